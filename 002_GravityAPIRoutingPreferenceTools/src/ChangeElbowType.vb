@@ -1,0 +1,20 @@
+Imports System
+Imports System.ComponentModel
+
+''' <summary>
+''' Inverse is -1, below Elbow, so zero stays Elbow.
+''' </summary>
+Public Enum ChangeElbowType
+    <Description("Inverse")>
+    Inverse = -1
+
+    <Description("Coude")>
+    Elbow = 0
+
+    <Description("Cintre")>
+    Arch = 1
+
+    <Description("Autre")>
+    Other = 2
+
+End Enum

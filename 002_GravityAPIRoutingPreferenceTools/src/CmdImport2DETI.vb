@@ -1,0 +1,107 @@
+Imports Autodesk.Revit.Attributes
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.DB.Events
+Imports Autodesk.Revit.UI
+Imports Autodesk.Revit.UI.Selection
+Imports System
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Windows.Interop
+Imports Gravity.API.FamilyBrowser
+
+''' <summary>
+''' Manual mode means Revit opens no transaction around this command, so the builder has to open
+''' and commit its own.
+''' </summary>
+<TransactionAttribute(TransactionMode.Manual)>
+Public Class CmdImport2DETI
+    Implements IExternalCommand
+    Implements IExternalCommandAvailability
+
+    Private Const TitleDialog As String = "Importe les Familles 2D des étiquettes"
+
+    Private ListFiles As List(Of String)
+
+    Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
+        Dim uiapp = commandData.Application
+        Dim uidoc = uiapp.ActiveUIDocument
+        Dim doc = uidoc.Document
+        Dim assemblyVersion As String = uiapp.Application.VersionNumber
+        Dim ImportsUtils = New ImportsUtils(doc.Application, "Gravity 2D Etiquettes.routingPreferences.xml", TitleDialog)
+
+        ' If the pre-import check fails, the command stops here, before any dialog is shown or
+        ' any handler is attached.
+        If Not ImportsUtils.ControlBeforeImport(doc, assemblyVersion, TitleDialog) Then Return Result.Cancelled
+
+        ' vérifie si tous les fichiers de préférences de routage leterne sont valides sinon propose l'import
+        If Not ImportsUtils.GetAllFamiliesValid() Then
+            Dim TaskD = New TaskDialog(TitleDialog)
+            Dim resultD = TaskDialogueUtility.ShowImportDialog(TaskD, TitleDialog)
+            ' Only CommandLink2 cancels. Any other result, such as closing the dialog, falls
+            ' through to the import just like CommandLink1.
+            Select Case resultD
+                Case TaskDialogResult.CommandLink1 ' oui on importe
+                ' continue build routing preference
+                Case TaskDialogResult.CommandLink2 ' non on affiche la liste des préférences invalides si le la checkbox est coché
+                    ' VerificationText is tested first so the checkbox state is read only when
+                    ' the dialog actually showed a checkbox.
+                    If Not TaskD.VerificationText Is Nothing AndAlso TaskD.WasVerificationChecked() Then
+                        ImportsUtils.ListFamiliesValidity(uiapp)
+                    End If
+                    Return Result.Cancelled
+            End Select
+        End If
+
+        Try
+            ' A new list on each run keeps paths from an earlier run out of this one.
+            ListFiles = New List(Of String)
+            ' The handler is attached just before the build, so it records only the families
+            ' this import loads.
+            AddHandler uiapp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+            Dim StatusRP As ImportSytemStatus = New RoutingPreferencePipeBuilder(doc, assemblyVersion).ParseAllPipingPoliciesFromXml(uiapp, ImportsUtils.RoutingPreferenceBuilderDoc)
+            uidoc.RefreshActiveView()
+            ImportsUtils.ShowListValidFamilies(uiapp, StatusRP)
+        Catch ex As RoutingPreferenceDataException
+            TaskDialogueUtility.ShowErrorDialog(TitleDialog, "Une erreur c'est produite lors de l'importation des préférences de routage Gravity !.", ex)
+            Return Result.Failed
+        Finally
+            ' This runs on success and on failure alike. Without it the handler would stay
+            ' attached to the application and fire on later family loads.
+            RemoveHandler uiapp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+        End Try
+        ' The explorer pane may not exist, in which case the refresh is skipped. Cancelled and
+        ' failed runs never reach this line.
+        DockPageExplorer.DockPageExplorerClass?.RefreshDatas()
+        Return Result.Succeeded
+    End Function
+
+
+    ''' <summary>
+    ''' Enabled only when a project document is open. It is disabled with no document and in the
+    ''' family editor.
+    ''' </summary>
+    Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
+        If applicationData.ActiveUIDocument Is Nothing Then
+            Return False
+        Else
+            If Not applicationData.ActiveUIDocument.Document.IsFamilyDocument Then
+                Return True
+            Else
+                Return False
+            End If
+        End If
+
+    End Function
+
+
+    Private Sub OnFamilyLoaded(sender As Object, e As FamilyLoadedIntoDocumentEventArgs)
+        Dim status As RevitAPIPostEventStatus = e.Status
+        Dim FamilyName As String = e.FamilyName
+        Dim FamilyPath As String = e.FamilyPath
+        ' Each entry is the family folder joined with name & ".rfa", for example C:\Lib and
+        ' Coude give C:\Lib\Coude.rfa.
+        ListFiles.Add(IO.Path.Combine(FamilyPath, FamilyName & ".rfa"))
+    End Sub
+
+
+End Class

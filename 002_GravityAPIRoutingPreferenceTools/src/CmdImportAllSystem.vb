@@ -1,0 +1,122 @@
+Imports Autodesk.Revit.Attributes
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.DB.Events
+Imports Autodesk.Revit.UI
+Imports Autodesk.Revit.UI.Selection
+Imports System
+Imports System.Collections.Generic
+Imports System.IO
+Imports System.Windows.Interop
+Imports Gravity.API.FamilyBrowser
+
+''' <summary>
+''' Manual mode means Revit opens no transaction around this command, so the builder has to open
+''' and commit its own.
+''' </summary>
+<TransactionAttribute(TransactionMode.Manual)>
+Public Class CmdImportAllSystem
+    Implements IExternalCommand, IExternalCommandAvailability
+
+    Private Const TitleDialog As String = "Importe tous les Systèmes de canalisations Gravity"
+
+    Private ListFiles As List(Of String)
+
+    Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
+        Dim uiapp = commandData.Application
+        Dim uidoc = uiapp.ActiveUIDocument
+        Dim doc = uidoc.Document
+        Dim assemblyVersion As String = uiapp.Application.VersionNumber
+        Dim ImportsUtils = New ImportsUtils(doc.Application, "Gravity All Systems.routingPreferences.xml", TitleDialog)
+
+        ' If the pre-import check fails, the command returns Cancelled before any dialog is
+        ' shown or any handler is attached.
+        If Not ImportsUtils.ControlBeforeImport(doc, assemblyVersion, TitleDialog) Then Return Result.Cancelled
+
+        ' vérifie si tous les fichiers de préférences de routage leterne sont valides sinon propose l'import
+        If Not ImportsUtils.GetAllFamiliesValid() Then
+            Dim TaskD = New TaskDialog(TitleDialog)
+            Dim resultD = TaskDialogueUtility.ShowImportDialog(TaskD, TitleDialog)
+            ' Only CommandLink2 cancels. Any other result, including closing the dialog,
+            ' continues to the import just like CommandLink1.
+            Select Case resultD
+                Case TaskDialogResult.CommandLink1 ' oui on importe
+                ' continue build routing preference
+                Case TaskDialogResult.CommandLink2 ' non on affiche la liste des préférences invalides si le la checkbox est coché
+                    ' The checkbox state is read only when the dialog was given a verification
+                    ' text, meaning a checkbox was shown.
+                    If Not TaskD.VerificationText Is Nothing AndAlso TaskD.WasVerificationChecked() Then
+                        ImportsUtils.ListFamiliesValidity(uiapp)
+                    End If
+                    Return Result.Cancelled
+            End Select
+        End If
+
+        Try
+            ' The list is recreated on each run, so paths from an earlier run never mix with
+            ' this one.
+            ListFiles = New List(Of String)
+            ' The handler is attached just before the build, so only families loaded by this
+            ' import are recorded.
+            AddHandler uiapp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+            Dim StatusRP As ImportSytemStatus = New RoutingPreferencePipeBuilder(doc, assemblyVersion).ParseAllPipingPoliciesFromXml(uiapp, ImportsUtils.RoutingPreferenceBuilderDoc)
+            uidoc.RefreshActiveView()
+            ImportsUtils.ShowListValidFamilies(uiapp, StatusRP)
+        Catch ex As RoutingPreferenceDataException
+            TaskDialogueUtility.ShowErrorDialog(TitleDialog, "Une erreur c'est produite lors de l'importation des préférences de routage Gravity !.", ex)
+            Return Result.Failed
+        Finally
+            ' The handler is detached on every path. If it stayed attached it would keep
+            ' firing on later family loads in the application.
+            RemoveHandler uiapp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+        End Try
+        ' The refresh is skipped when the explorer pane has not been created. Cancelled and
+        ' failed runs never reach this line.
+        DockPageExplorer.DockPageExplorerClass?.RefreshDatas()
+        Return Result.Succeeded
+    End Function
+
+
+    ''' <summary>
+    ''' True only for an open project document. It is false with no active document and in the
+    ''' family editor.
+    ''' </summary>
+    Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
+        If applicationData.ActiveUIDocument Is Nothing Then
+            Return False
+        Else
+            If Not applicationData.ActiveUIDocument.Document.IsFamilyDocument Then
+                Return True
+            Else
+                Return False
+            End If
+        End If
+
+    End Function
+
+
+    Private Sub OnFamilyLoaded(sender As Object, e As FamilyLoadedIntoDocumentEventArgs)
+        Dim status As RevitAPIPostEventStatus = e.Status
+        Dim FamilyName As String = e.FamilyName
+        Dim FamilyPath As String = e.FamilyPath
+        ' The path is the family folder plus name & ".rfa", for example C:\Lib and Coude give
+        ' C:\Lib\Coude.rfa.
+        ListFiles.Add(IO.Path.Combine(FamilyPath, FamilyName & ".rfa"))
+    End Sub
+
+    ''' <summary>
+    ''' Yes/No confirmation for the long import. No is the default button, so pressing Enter
+    ''' declines.
+    ''' </summary>
+    Private Function QuestionTaskDialog() As TaskDialogResult
+        Dim taskD = New TaskDialog(TitleDialog) With {
+            .Title = TitleDialog,
+            .MainInstruction = "Voulez-vous vraiment importer tous les systèmes de canalisations Gravity ?." & vbCrLf & vbCrLf & "Cette opération peut prendre un certain temps !.",
+            .MainIcon = TaskDialogIcon.TaskDialogIconNone,
+            .CommonButtons = TaskDialogCommonButtons.Yes Or TaskDialogCommonButtons.No,
+            .DefaultButton = TaskDialogResult.No
+        }
+        Return taskD.Show()
+
+    End Function
+
+End Class

@@ -1,0 +1,113 @@
+Imports System.IO
+
+Imports Autodesk.Revit
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.UI
+Imports Autodesk.Revit.Attributes
+Imports Autodesk.Revit.DB.Events
+
+Imports Gravity.WPF.RoutingPreference
+Imports Gravity.API.FamilyBrowser
+Imports Gravity.API.Common
+Imports Autodesk.Revit.DB.Electrical
+
+''' <summary>
+''' Manual mode means Revit opens no transaction around Execute. Model changes during the import
+''' rely on transactions started by the called code.
+''' </summary>
+<TransactionAttribute(TransactionMode.Manual)>
+Public Class CmdImportMAPI
+    Implements IExternalCommand, IExternalCommandAvailability
+
+    Private Const TitleDialog As String = "Importe le Système de canalisation Mapress Inox"
+
+    Private ListFiles As List(Of String)
+
+    ''' <summary>
+    ''' Adds the expected .rfa path of each family loaded while attached. Folder "Lib" and
+    ''' family "Valve" give "Lib\Valve.rfa".
+    ''' </summary>
+    Private Sub OnFamilyLoaded(sender As Object, e As Autodesk.Revit.DB.Events.FamilyLoadedIntoDocumentEventArgs)
+        Dim status_ As Autodesk.Revit.DB.Events.RevitAPIPostEventStatus = e.Status
+        Dim family_name = e.FamilyName
+        Dim family_path = e.FamilyPath
+
+
+        ListFiles.Add(Path.Combine(family_path, family_name & ".rfa"))
+    End Sub
+
+    Public Function Execute(commandData As ExternalCommandData,
+                           ByRef message As String,
+                           elements As ElementSet) As Autodesk.Revit.UI.Result Implements IExternalCommand.Execute
+        Dim uiApp As UIApplication = commandData.Application
+        Dim uiDoc As UIDocument = uiApp.ActiveUIDocument
+        Dim docR As Autodesk.Revit.DB.Document = uiDoc.Document
+        Dim versionApp = uiApp.Application.VersionNumber
+
+        Dim impUtils As New ImportsUtils(docR.Application, "Gravity MAPRESS INOX.routingPreferences.xml", TitleDialog)
+
+        If Not impUtils.ControlBeforeImport(docR, versionApp, TitleDialog) Then Return Result.Cancelled
+
+        If Not impUtils.GetAllFamiliesValid Then
+
+            Dim dialog As New TaskDialog(TitleDialog)
+
+            Dim resultsDialog = TaskDialogueUtility.ShowImportDialog(dialog, TitleDialog)
+
+            Select Case resultsDialog
+                Case TaskDialogResult.CommandLink1
+                ' Always cancels. The validity list appears only if a verification box exists
+                ' and was ticked. Unlike the PE-100 commands, no document is opened
+                ' afterwards.
+                Case TaskDialogResult.CommandLink2
+                    If Not dialog.VerificationText Is Nothing Then
+                        If dialog.WasVerificationChecked Then
+                            impUtils.ListFamiliesValidity(uiApp)
+                        End If
+                    End If
+                    Return Result.Cancelled
+                Case Else
+            End Select
+
+        End If
+
+        Try
+            ' Reset before attaching, so the handler never sees Nothing.
+            ListFiles = New List(Of String)
+
+            AddHandler uiApp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+
+            Dim PipingImport = New Preferences.RoutingPreferencePipeBuilder(docR, versionApp)
+            Dim importStatistics = PipingImport.ParseAllPipingPoliciesFromXml(uiApp, impUtils.RoutingPreferenceBuilderDoc)
+
+            ' Redraws the active view before the modal report opens.
+            uiDoc.RefreshActiveView()
+            impUtils.ShowListValidFamilies(uiApp, importStatistics)
+
+        Catch ex As RoutingPreferenceDataException
+            TaskDialogueUtility.ShowErrorDialog(TitleDialog, "Une erreur c'est produite lors de l'importation des préférences de routage Gravity !.", ex)
+            Return Result.Failed
+        Finally
+            ' Runs on every exit, including uncaught exceptions, so the handler does not stay
+            ' attached to the application.
+            RemoveHandler uiApp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
+        End Try
+        ' Not reached after a caught failure. It does nothing when the browser page was never
+        ' created.
+        DockPageExplorer.DockPageExplorerClass?.RefreshDatas()
+
+
+        Return Result.Succeeded
+    End Function
+
+    Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
+
+        If Not applicationData.ActiveUIDocument Is Nothing Then
+            Return Not applicationData.ActiveUIDocument.Document.IsFamilyDocument
+        End If
+
+        Return False
+
+    End Function
+
+End Class

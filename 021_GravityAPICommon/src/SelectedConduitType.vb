@@ -1,0 +1,8 @@
+Public Enum SelectedConduitType
+    ''' <summary>
+    ''' None is value 0, so an unset variable of this type means no selection.
+    ''' </summary>
+    None
+    Pipe
+    Duct
+End Enum

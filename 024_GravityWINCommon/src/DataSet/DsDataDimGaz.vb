@@ -1,0 +1,10 @@
+Namespace DataSet
+Partial Class DsDataDimGaz
+
+
+    Partial Class DimGazDataTable
+
+    End Class
+
+End Class
+End Namespace

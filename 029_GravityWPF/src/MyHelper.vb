@@ -1,0 +1,64 @@
+Imports System.Windows
+
+Namespace Gravity.WPF
+ Friend NotInheritable Class MyHelper
+
+  Private Sub New()
+  End Sub
+
+  ''' <summary>
+  ''' Walks up from the parent of current; current itself is never tested. The walk also stops at a
+  ''' parent that is not a FrameworkElement and returns Nothing.
+  ''' </summary>
+  Public Shared Function FindParent(Of T As FrameworkElement)(ByVal current As FrameworkElement) As T
+    Do
+      current = TryCast(System.Windows.Media.VisualTreeHelper.GetParent(current), FrameworkElement)
+      If TypeOf current Is T Then
+        Return DirectCast(current, T)
+      End If
+    Loop While current IsNot Nothing
+    Return Nothing
+  End Function
+
+  Public Shared Function GetAngle(ByVal value As Double, ByVal maximum As Double, ByVal minimum As Double) As Double
+    ' Value is not offset by minimum. For example, value 50 with range 0..100 gives 180.
+    Dim angle As Double = (value / (maximum - minimum)) * 360
+
+    If angle = 360 Then
+      ' A full range is pulled just below 360 so it stays distinct from zero.
+      angle = 359.999
+    End If
+
+    Return angle
+  End Function
+
+  ''' <summary>
+  ''' Returns radians clockwise from straight up around (radius, radius), snapped to 5 degrees. A
+  ''' point at the centre divides by zero, gives NaN and returns 0.
+  ''' </summary>
+  Public Shared Function GetAngleR(ByVal pos As Point, ByVal radius As Double) As Double
+    Dim center As New Point(radius, radius)
+    Dim num1 As Double = center.X - pos.X
+    Dim num2 As Double = center.Y - pos.Y
+    Dim num3 As Double = Math.Sqrt((num1 * num1) + (num2 * num2))
+    Dim num4 As Double = Math.Acos((center.Y - pos.Y) / num3)
+
+    If pos.X < radius Then
+      num4 = (2 * Math.PI) - num4
+    End If
+    num4 = RoundAngle(num4)
+    If Double.IsNaN(num4) Then
+      Return 0
+    End If
+    Return num4
+  End Function
+
+  Public Shared Function RoundAngle(ByVal Value As Double) As Double
+    Value *= (180 / Math.PI)
+    ' Snaps to a multiple of 5 degrees, with halves rounded away from zero. For example, 37.5
+    ' becomes 40 and 32 becomes 30.
+    Value = (Math.Round((CDbl(Value / 5)), MidpointRounding.AwayFromZero) * 5)
+    Return (Value / (180 / Math.PI))
+  End Function
+End Class
+End Namespace

@@ -1,0 +1,165 @@
+Option Compare Text
+
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.DB.Mechanical
+Imports Autodesk.Revit.UI
+Imports Autodesk.Revit.UI.Selection
+Imports Autodesk.Revit.DB.Electrical
+
+Imports Autodesk.Revit.Exceptions
+Imports Gravity.API.Common
+
+Public Class DuctUtils
+
+    ''' <summary>
+    ''' Tolerance used by IsPerpend, in the length units of the vectors compared.
+    ''' </summary>
+    Const _eps As Double = 0.0001
+
+    Public Shared Function GetDuctLevelId(ByVal eDuct As Duct) As ElementId
+        Dim _DefaultStartLevel As ElementId = eDuct.LevelId
+        Dim ParamLevelId As ElementId = eDuct.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM).AsElementId
+
+        ' -1 is the invalid id, so the duct's start-level parameter then supplies the level.
+        If eDuct.LevelId.Value = -1 Then
+            _DefaultStartLevel = ParamLevelId
+        End If
+
+        Return _DefaultStartLevel
+
+    End Function
+
+    Public Shared Function GetDuctCenterline(ByVal eDuct As Duct) As Line
+
+        Dim opt = New Options()
+        ' References let the returned line be passed to NewAlignment. Non-visible objects are
+        ' included so that a hidden centerline is still returned.
+        opt.ComputeReferences = True
+        opt.IncludeNonVisibleObjects = True
+        ' View and DetailLevel are never set together. Without an active view, Fine detail is
+        ' used.
+        If eDuct.Document.ActiveView IsNot Nothing Then
+            opt.View = eDuct.Document.ActiveView
+        Else
+            opt.DetailLevel = ViewDetailLevel.Fine
+        End If
+
+        Dim geo As GeometryElement = eDuct.Geometry(opt)
+        ' The first Line in the geometry is taken as the centerline, and Nothing comes back if
+        ' there is none.
+        For Each obj As GeometryObject In geo
+            Dim centerline As Line = TryCast(obj, Line)
+            If centerline IsNot Nothing Then
+                Return centerline
+            End If
+        Next
+
+        Return Nothing
+    End Function
+
+    Public Shared Function GetSystemDuct(ByVal uidoc As UIDocument, ByVal Id As ElementId) As String
+        Dim _SystemName As String = String.Empty
+        Dim _doc As Document = uidoc.Document
+
+        Dim _elements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(MechanicalSystemType)).ToElements
+
+        ' Only supply and return air system types are searched. Any other id gives
+        ' String.Empty.
+        For Each sysType As MechanicalSystemType In _elements
+
+            If sysType.SystemClassification = MEPSystemClassification.SupplyAir OrElse sysType.SystemClassification = MEPSystemClassification.ReturnAir Then
+
+                If Id = sysType.Id Then
+                    _SystemName = sysType.Name
+                    Exit For
+                End If
+
+            End If
+
+        Next
+
+        Return _SystemName
+
+    End Function
+
+    Public Shared Function GetNamedSystemDuct(ByVal uidoc As UIDocument, ByVal SystemName As String) As ElementId
+        Dim _SystemId As ElementId = ElementId.InvalidElementId
+        Dim _doc As Document = uidoc.Document
+
+        Dim _elements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(MechanicalSystemType)).ToElements
+
+        For Each sysType As MechanicalSystemType In _elements
+
+            If sysType.SystemClassification = MEPSystemClassification.SupplyAir OrElse sysType.SystemClassification = MEPSystemClassification.ReturnAir Then
+
+                ' Option Compare Text makes this name test case-insensitive. The first match
+                ' wins, else InvalidElementId.
+                If SystemName = sysType.Name Then
+                    _SystemId = sysType.Id
+                    Exit For
+                End If
+
+            End If
+
+        Next
+
+        Return _SystemId
+
+    End Function
+
+    Public Shared Function DuctIsParallel(ByVal Duct1 As Duct, ByVal Duct2 As Duct, ByVal InverseDuct As Boolean) As Boolean
+
+        Dim lineDuct1 As Curve = Duct1.GetCurve
+
+        Dim p1, p2 As XYZ
+
+        ' Reversing both runs negates both vectors and leaves their cross product unchanged,
+        ' so InverseDuct does not change the result.
+        If InverseDuct Then
+            p1 = lineDuct1.GetEndPoint(1)
+            p2 = lineDuct1.GetEndPoint(0)
+        Else
+            p1 = lineDuct1.GetEndPoint(0)
+            p2 = lineDuct1.GetEndPoint(1)
+        End If
+
+        Dim lineDuct2 As Curve = Duct2.GetCurve
+
+        Dim p3, p4 As XYZ
+        If InverseDuct Then
+            p3 = lineDuct2.GetEndPoint(1)
+            p4 = lineDuct2.GetEndPoint(0)
+        Else
+            p3 = lineDuct2.GetEndPoint(0)
+            p4 = lineDuct2.GetEndPoint(1)
+        End If
+
+        Dim v1 As XYZ = p1 - p2
+        Dim v2 As XYZ = p3 - p4
+
+        Dim pa As XYZ = If(p1.DistanceTo(p3) > p2.DistanceTo(p3), p1, p2)
+        Dim pb As XYZ = If(p3.DistanceTo(pa) > p4.DistanceTo(pa), p3, p4)
+
+        ' A zero cross product means the same or opposite direction: (10,0,0) and (-5,0,0)
+        ' give (0,0,0), so True.
+        Dim _IsParallel As Boolean = v1.CrossProduct(v2).IsZeroLength '!! Paralleles
+
+        Dim IsPerpendicular = IsPerpend(v1, v2)
+
+        Dim zer As Boolean = (pb - pa).CrossProduct(v1).IsZeroLength '!! Meme droite
+
+        Return _IsParallel
+
+    End Function
+
+    Private Shared Function IsPerpend(v As XYZ, w As XYZ) As Boolean
+        Dim l_v As Double = v.GetLength()
+        Dim l_w As Double = v.GetLength()
+        Dim dot As Double = Math.Abs(v.DotProduct(w))
+        ' True when both lengths exceed _eps and |v·w| is below it. The dot product is not
+        ' normalised, so longer vectors need a tighter angle; (2,0,0) with (0,3,0) gives dot
+        ' 0, so True.
+        Return _eps < l_v AndAlso _eps < l_w AndAlso _eps > dot
+    End Function
+
+End Class

@@ -1,0 +1,5 @@
+Imports Gravity.Win.Common
+
+Partial Public Class ExploreAndSetFamily
+
+End Class
