@@ -31,6 +31,20 @@ Public Enum BuiltInSettings
     RESERVED_8 = 8
     <Description("Reserved for others")>
     RESERVED_9 = 9
+    ' Names the clamp commands use for the groups above (one field per value, not per name).
+    BSGeneral = DIVERSE
+    ClampSettings = DIVERSE
+    SupportsSettings = DIVERSE
+    ForClampAndAnchor = DIVERSE
+    Pipe = PIPECLAMPS
+    PipeSupports = PIPECLAMPS
+    Duct = DUCTCLAMPS
+    DuctSupports = DUCTCLAMPS
+    Clamp_Ducts_For_Demo = DUCTCLAMPS
+    Formwork = FORMWORKCLAMPS
+    CONCRETE = FORMWORKCLAMPS
+    ConduitSupports = RESERVED_4
+    SamvazZoneAppartementCollective = RESERVED_5
 End Enum
 
 Public Enum ClampSettingField As Integer
@@ -253,7 +267,7 @@ Public Class SettingsStorage
                 settingsEntity.Set(Of String)("VersionAddin", doc.Application.VersionNumber)
                 settingsEntity.Set(Of String)("VersionSchema", "1.0")
 
-                Dim BisLength As Integer = [Enum].GetNames(GetType(BuiltInSettings)).Length
+                Dim BisLength As Integer = [Enum].GetValues(GetType(BuiltInSettings)).Cast(Of Integer).Distinct.Count
 
                 'Créé les champs pour les différents BuiltIn Type Of Settings
                 Dim EmptyDico As IDictionary(Of String, String) = New Dictionary(Of String, String)

@@ -20,7 +20,7 @@ Module SettingsDocumentSchema
         If existingSchema IsNot Nothing Then Return existingSchema
         Try
             ' Longueur des enumeration
-            Dim lenBuiltInSettings As Integer = System.Enum.GetNames(GetType(BuiltInSettings)).Length
+            Dim lenBuiltInSettings As Integer = System.Enum.GetValues(GetType(BuiltInSettings)).Cast(Of Integer).Distinct.Count
             Dim builder As New SchemaBuilder(SchemaGuid)
             With builder
                 .SetVendorId("RGY_")

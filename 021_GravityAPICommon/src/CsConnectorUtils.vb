@@ -1264,4 +1264,28 @@ Public Class CsConnectorUtils
 
         Return Fis.Parameter(ParameterDiameter.GetDefinition).Definition.Name
     End Function
+
+    ''' <summary>
+    ''' Collects every element that can hold MEP connectors: pipes, ducts, cable trays and conduits
+    ''' (and wires when IncludeWires is True), plus the family instances of the MEP categories below.
+    ''' </summary>
+    Public Shared Function GetConnectorElements(Doc As Document, IncludeWires As Boolean) As FilteredElementCollector
+        Dim Categories() As BuiltInCategory = {
+            BuiltInCategory.OST_CableTray, BuiltInCategory.OST_CableTrayFitting, BuiltInCategory.OST_Conduit,
+            BuiltInCategory.OST_ConduitFitting, BuiltInCategory.OST_DuctCurves, BuiltInCategory.OST_DuctFitting,
+            BuiltInCategory.OST_DuctTerminal, BuiltInCategory.OST_ElectricalEquipment, BuiltInCategory.OST_ElectricalFixtures,
+            BuiltInCategory.OST_LightingDevices, BuiltInCategory.OST_LightingFixtures, BuiltInCategory.OST_MechanicalEquipment,
+            BuiltInCategory.OST_PipeCurves, BuiltInCategory.OST_PipeFitting, BuiltInCategory.OST_PlumbingFixtures,
+            BuiltInCategory.OST_SpecialityEquipment, BuiltInCategory.OST_Sprinklers, BuiltInCategory.OST_Wire}
+        Dim CategoryFilters As IList(Of ElementFilter) = Categories.Select(Function(c) CType(New ElementCategoryFilter(c), ElementFilter)).ToList()
+        Dim FamilyInstanceFilter As New LogicalAndFilter(New LogicalOrFilter(CategoryFilters), New ElementClassFilter(GetType(FamilyInstance)))
+
+        Dim ClassFilters As New List(Of ElementFilter) From {
+            New ElementClassFilter(GetType(CableTray)), New ElementClassFilter(GetType(Conduit)),
+            New ElementClassFilter(GetType(Duct)), New ElementClassFilter(GetType(Pipe))}
+        If IncludeWires Then ClassFilters.Add(New ElementClassFilter(GetType(Wire)))
+        ClassFilters.Add(FamilyInstanceFilter)
+
+        Return New FilteredElementCollector(Doc).WherePasses(New LogicalOrFilter(ClassFilters))
+    End Function
 End Class

@@ -484,7 +484,7 @@ Public Class CsLookupTableDim
 			Dim DRow As DataRow
 			Dim ColCount As Integer = m_TableDiameters.Columns.Count
 			For i As Integer = IdxStart To m_TableDiameters.Rows.Count - 1
-				DRow = m_TableDiameters(i)
+				DRow = m_TableDiameters.Rows(i)
 				Select Case ColCount
 					Case 1
 						_List.Add(String.Format("{0}mm", DRow.Item(0)))
@@ -521,7 +521,7 @@ Public Class CsLookupTableDim
 			Dim DRow As DataRow
 			Dim ColCount As Integer = m_TableDiameters.Columns.Count
 			For i As Integer = IdxStart To m_TableDiameters.Rows.Count - 1
-				DRow = m_TableDiameters(i)
+				DRow = m_TableDiameters.Rows(i)
 				Select Case ColCount
 					Case 1
 						_List.Add(String.Format("{0}", GetGazDiameter(DRow.Item(0))))
@@ -566,7 +566,7 @@ Public Class CsLookupTableDim
 			Dim ColCount As Integer = m_TableDiameters.Columns.Count
 
 			For i As Integer = IdxStart To m_TableDiameters.Rows.Count - 1
-				DRow = m_TableDiameters(i)
+				DRow = m_TableDiameters.Rows(i)
 				Select Case ColCount
 					Case 1
 						_Collection.Add(New FittingsDiameters() With {
