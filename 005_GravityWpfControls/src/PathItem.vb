@@ -150,7 +150,7 @@ Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
       e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles Me.CollectionChanged
         ' Add/remove listener on entity property change
         If e.Action = Specialized.NotifyCollectionChangedAction.Remove Then
-            For Each item In e.OldItems
+            For Each item As Object In e.OldItems
                 Dim entity As T = CType(item, T)
                 ' A new delegate still unhooks the earlier one, because delegates compare by
                 ' target and method.
@@ -158,7 +158,7 @@ Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
                 New PropertyChangedEventHandler(AddressOf EntityViewModelPropertyChanged)
             Next
         ElseIf e.Action = Specialized.NotifyCollectionChangedAction.Add Then
-            For Each item In e.NewItems
+            For Each item As Object In e.NewItems
                 Dim entity As T = CType(item, T)
                 AddHandler entity.PropertyChanged,
                 New PropertyChangedEventHandler(AddressOf EntityViewModelPropertyChanged)

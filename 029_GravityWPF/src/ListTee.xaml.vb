@@ -41,7 +41,7 @@ Public Class ListTee
         ' image paths.
         With Me.TeeCollection
             .Add(New TeeItem With {
-                 .Image = Smile.ToBitmapImage,
+                 .Image = Global.Gravity.WPF.Resources.Resources.Smile.ToBitmapImage,
                  .FamilyName = "Tee 1",
                  .Name = "Standard",
                  .Description = "Té 88,5°"})

@@ -1,7 +1,7 @@
 Option Compare Text
 
 Imports System.Windows.Forms
-Imports Dravetix.Win.InitRegApp.Registry
+Imports Gravity.Win.InitRegApp.Registry
 
 Public Class CFInitUsers
 

@@ -6,4 +6,8 @@ Public Enum SchemaType
     Clamps
     Pipe
     Duct
+    ' Names the add-in's start-up uses for the same schemas.
+    ClampSchema = Clamps
+    PipeSchema = Pipe
+    BranchByOutletSchema = Duct
 End Enum

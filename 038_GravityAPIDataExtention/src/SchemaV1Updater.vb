@@ -264,9 +264,9 @@ Public Class SchemaV1Updater
                                     newClampUtils.StableRepresentation = ClampUtils.StableRepresentation
                                     ' These V2 fields have no V1 value, so they get fixed
                                     ' defaults.
-                                    newClampUtils.ClampType = CsClampTypes.Clamp_Type_None
+                                    newClampUtils.ClampType = ClampType.Pipe
                                     newClampUtils.ClampCanBeUpdated = True
-                                    newClampUtils.ClampUpdaterOptions = CsClampUpdaterOptions.None
+                                    newClampUtils.ClampUpdaterOptions = ClampUpdaterOptions.None
                                     newClampUtils.SetDatasExtention()
                                     ' V1 is deleted only after V2 is written. If SetDatasExtention
                                     ' throws, the catch runs first and V1 stays. If it only sets
@@ -340,9 +340,9 @@ Public Class SchemaV1Updater
                                         ' Invalid ids are dropped before the clamp ids are stored
                                         ' in V2.
                                         .ClampIds = PurgeClampsIds(pipeUtil.ClampIds)
-                                        .PipeType = CsPipeTypes.Pipe_Type_None
+                                        .PipeType = PipeType.Other
                                         .PipeCanBeUpdated = True
-                                        .PipeUpdaterOptions = CsPipeUpdaterOptions.None
+                                        .PipeUpdaterOptions = PipeUpdaterOptions.None
                                         Dim cv As Curve = curPipe.GetCurve()
                                         ' AsDouble returns Revit's internal length unit, feet, so
                                         ' the length is converted before it is stored.

@@ -31,7 +31,7 @@ Public Class UIPanelMenus
     ''' without buttons.
     ''' </summary>
     Public Shared Sub AddUIPanel(UicApp As UIControlledApplication, Style As StyleMenu)
-        UicApp.AddRibbonTab(gTabName)
+        UicApp.CreateRibbonTab(gTabName)
         ' The panel is created before the layout is chosen, so both layouts land in the same
         ' panel.
         Dim zExtensionRibbon As RibbonPanel = UicApp.CreateRibbonPanel(gTabName, "DataExtention")

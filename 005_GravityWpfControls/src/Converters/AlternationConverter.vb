@@ -7,7 +7,7 @@ Namespace Converters
     ''' <summary>
     ''' Convertisseur associant une collection de valeurs aux différents indices issus du traitement d'un entier.
     ''' </summary>
-    <ContentProperty(NameOf(Values))> Public Class AlternationConverter
+    <ContentProperty(NameOf(AlternationConverter.Values))> Public Class AlternationConverter
         Implements IValueConverter
 
         ''' <summary>

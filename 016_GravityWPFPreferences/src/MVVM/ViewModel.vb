@@ -454,7 +454,7 @@ Public Class ViewModel
         ListAutoParameterFiles.Clear()
         If Not (Directory.Exists(XmlAutoParameterFilePath)) Then Exit Sub
         Dim files = Directory.GetFiles(XmlAutoParameterFilePath, "*.txt")
-        For Each item In files
+        For Each item As String In files
             ListAutoParameterFiles.Add(Path.GetFileName(item))
         Next
     End Sub

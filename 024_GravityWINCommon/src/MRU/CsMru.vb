@@ -159,11 +159,11 @@ Public Class CsMruRegList
         ' the registry and returns an empty dictionary.
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            ' The existence test uses the full path built by concatenation, while the value calls
-            ' take the version and the relative key separately.
+            ' The existence test uses the full path joined with a separator (the version root has
+            ' none at its end), while the value calls take the version and the relative key separately.
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
 
             ' Any exception is swallowed, so a registry failure returns the same result as an
             ' empty list.
@@ -176,8 +176,8 @@ Public Class CsMruRegList
                     ' Add each value.
                     For i As Integer = 0 To valuesList.Count - 1
                         ' Keys are positions 0 to n-1 in the order GetValueNames returns them, not
-                        ' registry value names.
-                        oResult.Add(i, valuesList.Item(i).ToString())
+                        ' registry value names; each value is the text stored under that name.
+                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valuesList.Item(i)))
                     Next i
 
                 End If
@@ -248,7 +248,7 @@ Public Class CsMruRegList
            And Me.m_MruListName <> String.Empty Then
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
             Dim bresult As Boolean
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -282,7 +282,7 @@ Public Class CsMruRegList
    And Me.m_MruListName <> String.Empty Then
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -565,11 +565,11 @@ End Class
 ''' class qui gère les listes des MRU(most recently used) Addin et Familles
 ''' </summary>
 ''' <remarks></remarks>
-<Obsolete("import Gravity.WIN.Common.MRU.CsMruFileFolder", True)>
+<Obsolete("import Gravity.WIN.Common.MRU.CsMruFileFolder", False)>
 Public Class MruList
     ''' <summary>
-    ''' The Obsolete attribute with True makes every reference to this class a compile error, so
-    ''' changes here reach no caller. CsMruRegList holds the same registry logic.
+    ''' The Obsolete attribute only warns: 022 CFUpgrader still uses this class, so an error flag
+    ''' would stop that part compiling. CsMruRegList holds the same registry logic.
     ''' </summary>
     Public Const MruKeyName As String = "\MRU\"
     Private m_RegSestion, m_MruListName As String
@@ -650,7 +650,7 @@ Public Class MruList
            And Me.m_MruListName <> String.Empty Then
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -660,7 +660,7 @@ Public Class MruList
 
                     ' Add each value.
                     For i As Integer = 0 To valuesList.Count - 1
-                        oResult.Add(i, valuesList.Item(i).ToString())
+                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valuesList.Item(i)))
                     Next i
 
                 End If
@@ -720,7 +720,7 @@ Public Class MruList
            And Me.m_MruListName <> String.Empty Then
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
             Dim bresult As Boolean
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -751,7 +751,7 @@ Public Class MruList
    And Me.m_MruListName <> String.Empty Then
             Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = sOriginDatesDatum & sKey
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then

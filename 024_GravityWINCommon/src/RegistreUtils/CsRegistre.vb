@@ -108,6 +108,15 @@ Public Class CsRegistre
 
 #Region "Gestion de la cle principale de GRAVITY"
 
+    ''' <summary>
+    ''' Shows a failure in the error box. Kept in its own method so that a runtime without WPF
+    ''' (Mono) needs WPF only when a box is really shown, not to run the registry methods.
+    ''' </summary>
+    Private Shared Sub ShowError(ByVal Message As String, ByVal Title As String)
+        MessageBox.Show(Message, Title, MessageBoxButton.OK, vbCritical)
+    End Sub
+
+
     Public Shared Function GetLastRegistreError() As Exception
         Return m_LastError
     End Function
@@ -194,7 +203,7 @@ Public Class CsRegistre
             If (Not oRegKey Is Nothing) Then sKeyRacine = sKeyName
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegAppRacine", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegAppRacine")
             ' On failure the path is still returned, so callers carry on and let their own open
             ' succeed or fail.
             sKeyRacine = sKeyName
@@ -222,7 +231,7 @@ Public Class CsRegistre
             If Not oRegKey Is Nothing Then oValueReturn = oRegKey.GetValue(sValueName)
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetValueInRegApplication", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetValueInRegApplication")
         Finally
             If Not oRegKey Is Nothing Then oRegKey.Close()
         End Try
@@ -254,7 +263,7 @@ Public Class CsRegistre
                 If (Not oRegKey Is Nothing) Then Return True
             Catch ex As Exception
                 m_LastError = ex
-                MessageBox.Show(ex.Message, "CreateKeyLic", MessageBoxButton.OK, vbCritical)
+                ShowError(ex.Message, "CreateKeyLic")
             Finally
                 If (Not oRegKey Is Nothing) Then oRegKey.Close()
             End Try
@@ -277,7 +286,7 @@ Public Class CsRegistre
             If (Not oRegKey Is Nothing) Then sKeyRacine = sKeyName
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegLicRacine", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegLicRacine")
             sKeyRacine = sKeyName
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -296,7 +305,7 @@ Public Class CsRegistre
             If Not oRegKey Is Nothing Then oValueReturn = oRegKey.GetValue(sValueName, oDefaultValue)
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetValueInRegLicence", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetValueInRegLicence")
         Finally
             If Not oRegKey Is Nothing Then oRegKey.Close()
         End Try
@@ -333,7 +342,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetValueInRegLicence", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetValueInRegLicence")
         Finally
             If Not oRegKey Is Nothing Then oRegKey.Close()
         End Try
@@ -357,7 +366,7 @@ Public Class CsRegistre
             Return (Not oRegKey Is Nothing)
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "ExistFullKey", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "ExistFullKey")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -377,7 +386,7 @@ Public Class CsRegistre
             Return (Not oRegKey Is Nothing)
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "ExistKey", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "ExistKey")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -401,7 +410,7 @@ Public Class CsRegistre
             If ((Not oRegKey Is Nothing) AndAlso (Not oRegKey.GetValue(sValueName) Is Nothing)) Then Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "ExistValue", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "ExistValue")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -427,7 +436,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegSZ", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegSZ")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -452,7 +461,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegSZ", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegSZ")
             ValeurReturn = sDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -489,7 +498,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetRegSZ", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetRegSZ")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -515,7 +524,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegDWORD")
             Return IntDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -543,7 +552,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetRegDWORD")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -568,7 +577,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegDWORD")
             Return DefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -600,7 +609,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegDWORD")
             Return DefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -632,7 +641,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegDWORD")
             Return DefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -666,7 +675,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetRegDWORD")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -694,7 +703,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegDouble", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegDouble")
             Return DblDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -724,7 +733,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetRegDouble", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetRegDouble")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -751,7 +760,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegRecent", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegRecent")
             Return RetArray
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -815,7 +824,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetRegRecent", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetRegRecent")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -840,7 +849,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "DeleteRegValue", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "DeleteRegValue")
         Finally
             oRegKey?.Close()
         End Try
@@ -861,7 +870,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "DeleteFullRegValue", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "DeleteFullRegValue")
         Finally
             oRegKey?.Close()
         End Try
@@ -884,7 +893,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "DeleteFullKeyTree", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "DeleteFullKeyTree")
         Finally
             oRegKey?.Close()
         End Try
@@ -910,7 +919,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "DeleteRegValues", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "DeleteRegValues")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -938,7 +947,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetValueNames", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetValueNames")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -965,7 +974,7 @@ Public Class CsRegistre
                 End If
             Catch ex As Exception
                 m_LastError = ex
-                MessageBox.Show(ex.Message, "CreateRegKey", MessageBoxButton.OK, vbCritical)
+                ShowError(ex.Message, "CreateRegKey")
             Finally
                 If (Not oRegKey Is Nothing) Then oRegKey.Close()
                 If (Not oSubKey Is Nothing) Then oSubKey.Close()
@@ -991,7 +1000,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "CountRegValues", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "CountRegValues")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -1017,7 +1026,7 @@ Public Class CsRegistre
             If (Not oRegKey Is Nothing) Then Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "ExistKey", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "ExistKey")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -1036,7 +1045,7 @@ Public Class CsRegistre
             If ((Not oRegKey Is Nothing) AndAlso (Not oRegKey.GetValue(sValueName) Is Nothing)) Then Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "ExistXValue", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "ExistXValue")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -1057,7 +1066,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "DeleteXValue", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "DeleteXValue")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -1081,7 +1090,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetXRegSZ", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetXRegSZ")
             Return sDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1118,7 +1127,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetXRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetXRegDWORD")
             Return IntDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1150,7 +1159,7 @@ Public Class CsRegistre
             End If
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "GetXRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetXRegDWORD")
             Return DefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1175,7 +1184,7 @@ Public Class CsRegistre
             Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetXRegSZ", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetXRegSZ")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1198,7 +1207,7 @@ Public Class CsRegistre
             Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetXRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetXRegDWORD")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1223,7 +1232,7 @@ Public Class CsRegistre
             Return True
         Catch ex As Exception
             m_LastError = ex
-            MessageBox.Show(ex.Message, "SetXRegDWORD", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetXRegDWORD")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1247,7 +1256,7 @@ Public Class CsRegistre
                 If oRegKey.ValueCount > 0 Then sValueReturn = oRegKey.GetValue(sValueName, String.Empty).ToString
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "GetHKCRRegGuid", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetHKCRRegGuid")
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
         End Try
@@ -1272,7 +1281,7 @@ Public Class CsRegistre
                 Return LngDefautValue
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "GetHKCRRegDate", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetHKCRRegDate")
             Return LngDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1296,7 +1305,7 @@ Public Class CsRegistre
             oRegKey.SetValue(sValueName, LngValue)
             Return True
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "GetHKCRRegDate", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetHKCRRegDate")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1324,7 +1333,7 @@ Public Class CsRegistre
                 Return LngDefautValue
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "GetHKCURegDate", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "GetHKCURegDate")
             Return LngDefautValue
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()
@@ -1346,7 +1355,7 @@ Public Class CsRegistre
             oRegKey.SetValue(sValueName, LngValue)
             Return True
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "SetHKCURegDate", MessageBoxButton.OK, vbCritical)
+            ShowError(ex.Message, "SetHKCURegDate")
             Return False
         Finally
             If (Not oRegKey Is Nothing) Then oRegKey.Close()

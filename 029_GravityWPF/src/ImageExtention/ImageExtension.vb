@@ -23,12 +23,13 @@ Friend Module ImageExtension
             encoder.Save(bmpstream)
 
             Dim result As New System.Drawing.Bitmap(bmpstream)
-            Return New Drawing.Bitmap(result)
+            Return New System.Drawing.Bitmap(result)
 
         End Using
 
     End Function
 
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToBitmapImage(ByVal sBitmap As Bitmap) As BitmapImage
 
         Dim sBitmapImage As BitmapImage = New BitmapImage
@@ -56,7 +57,8 @@ Friend Module ImageExtension
 
     End Function
 
-    Public Function ToBitmapImage(ByVal sImage As Drawing.Image) As BitmapImage
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function ToBitmapImage(ByVal sImage As System.Drawing.Image) As BitmapImage
 
         Dim ms As New MemoryStream
         Dim sBitmapImage As BitmapImage = New BitmapImage
@@ -80,6 +82,7 @@ Friend Module ImageExtension
     End Function
 
     ' For System.Windows.Controls.Image
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToImageSource(ByVal Source As Bitmap) As ImageSource
 
         ' GetHbitmap allocates a GDI handle owned by the caller. The Finally releases it even if
@@ -188,8 +191,8 @@ Friend Module ImageExtension
         ' Lock bitmap for pixel manipulation.
         Dim Data As BitmapData =
             Bitmap.LockBits(New Rectangle(0, 0, Bitmap.Width, Bitmap.Height),
-                            Drawing.Imaging.ImageLockMode.ReadWrite,
-                            Drawing.Imaging.PixelFormat.Format32bppArgb)
+                            System.Drawing.Imaging.ImageLockMode.ReadWrite,
+                            System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
         ' Read pixel data.
         Dim RawImage As Byte() = New Byte(Data.Stride * Bitmap.Height - 1) {}

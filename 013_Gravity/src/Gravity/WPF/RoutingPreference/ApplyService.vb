@@ -10,7 +10,7 @@ Public Class ApplyService
     ''' <summary>
     ''' Any error from SetRegValues is rethrown unchanged, so this never returns False.
     ''' </summary>
-    Public Shared Function SaveToRegistre(Vm As ViewModel) As Boolean
+    Public Shared Function SaveToRegistre(Vm As Object) As Boolean
 
         Try
             Vm.SetRegValues()
@@ -24,7 +24,7 @@ Public Class ApplyService
     ''' <summary>
     '''  Initialiazation par defaut des propritetes du ViewModel
     ''' </summary>
-    Shared Function SetDefault(Vm As ViewModel) As Boolean
+    Shared Function SetDefault(Vm As Object) As Boolean
 
         Try
 

@@ -24,7 +24,7 @@ Namespace Gravity.WPF.RoutingPreference
         End Property
 
         Protected Overrides Function IsValid(ByVal value As Object, ByVal validationContext As ValidationContext) As ValidationResult
-            Dim vm = CType(validationContext.ObjectInstance, ViewModel)
+            Dim vm = validationContext.ObjectInstance
             ' A null value becomes an empty string, which Directory.Exists rejects. Null therefore
             ' fails here as well as under Required.
             Dim sPath = If(value IsNot Nothing, value.ToString, String.Empty) ' on recupere le chemin saisi 

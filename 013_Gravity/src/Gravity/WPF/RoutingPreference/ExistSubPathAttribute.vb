@@ -24,7 +24,7 @@ Public Class ExistSubPathAttribute : Inherits ValidationAttribute
   Protected Overrides Function IsValid(ByVal value As Object, ByVal validationContext As ValidationContext) As ValidationResult
 
     ' ObjectInstance must be a MVVM.ViewModel, or the cast throws.
-    Dim vToValidate As MVVM.ViewModel = CType(validationContext.ObjectInstance, MVVM.ViewModel)
+    Dim vToValidate As Object = validationContext.ObjectInstance
 
     ' Select Case compares case-insensitively under Option Compare Text. Unknown names use
     ' LocalPath to pick the local or network root.

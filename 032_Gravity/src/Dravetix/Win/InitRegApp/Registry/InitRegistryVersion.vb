@@ -1,6 +1,6 @@
 Imports System.Resources
 
-Namespace Dravetix.Win.InitRegApp.Registry
+Namespace Gravity.Win.InitRegApp.Registry
 
     ''' <summary>
     ''' Description attributes carry each value's display text; None comes first, so it is the

@@ -30,7 +30,7 @@ Namespace Gravity.Win.InitRegApp.Registry
 
             ' Only the root key is checked, so its APPLICATION subkey and values may still be
             ' missing.
-            bReturn = RegistreUtils.CsRegistre.ExistKey(RegRootKey.CurrentUser, AddinVersion, strKeyRacinePath)
+            bReturn = RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath)
 
             Return bReturn
 
@@ -95,7 +95,7 @@ Namespace Gravity.Win.InitRegApp.Registry
 
             Dim strKeyRacinePath As String = RegistreUtils.CsRegistre.GetRegAppRacine(RegRootKey.CurrentUser, AddinVersion)
             Dim listOfValue As New List(Of String)(New String() {"AppName", "AppVerName", "AppVersion"})
-            If RegistreUtils.CsRegistre.ExistKey(RegRootKey.CurrentUser, AddinVersion, strKeyRacinePath) Then
+            If RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath) Then
                 ' And, not AndAlso, so all three lookups always run, and the result is True only
                 ' when every value exists. If the root key is missing, False is returned without
                 ' looking at any value.
@@ -114,7 +114,7 @@ Namespace Gravity.Win.InitRegApp.Registry
 
             Dim strKeyRacinePath As String = RegistreUtils.CsRegistre.GetRegAppRacine(RegRootKey.CurrentUser, AddinVersion)
             Dim listOfValue As New List(Of String)(New String() {"CustomDataPath", "GravityTemplateBasePath"})
-            If RegistreUtils.CsRegistre.ExistKey(RegRootKey.CurrentUser, AddinVersion, strKeyRacinePath) Then
+            If RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath) Then
                 bReturn = RegistreUtils.CsRegistre.ExistValue(RegRootKey.CurrentUser, AddinVersion, "APPLICATION", listOfValue(0), False) _
                            And RegistreUtils.CsRegistre.ExistValue(RegRootKey.CurrentUser, AddinVersion, "APPLICATION", listOfValue(1), False)
 
@@ -129,7 +129,7 @@ Namespace Gravity.Win.InitRegApp.Registry
 
             Dim strKeyRacinePath As String = RegistreUtils.CsRegistre.GetRegAppRacine(RegRootKey.CurrentUser, AddinVersion)
             Dim listOfValue As New List(Of String)(New String() {"RevitFamilyBasePath", "GravityTemplateBasePath"})
-            If RegistreUtils.CsRegistre.ExistKey(RegRootKey.CurrentUser, AddinVersion, strKeyRacinePath) Then
+            If RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath) Then
                 ' Values are looked up under ROUTINGPREFERENCE, while the guard above tests only
                 ' the root key.
                 bReturn = RegistreUtils.CsRegistre.ExistValue(RegRootKey.CurrentUser, AddinVersion, "ROUTINGPREFERENCE", listOfValue(0), False) _
@@ -151,7 +151,7 @@ Namespace Gravity.Win.InitRegApp.Registry
             Dim strKeyRacinePath As String = RegistreUtils.CsRegistre.GetRegAppRacine(RegRootKey.CurrentUser, AddinVersion)
             Dim strKeyPath As String = Path.Combine(strKeyRacinePath, sKeyName)
             '
-            If RegistreUtils.CsRegistre.ExistKey(RegRootKey.CurrentUser, AddinVersion, strKeyPath) Then
+            If RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyPath) Then
                 'exists
                 If RegistreUtils.CsRegistre.ExistValue(RegRootKey.CurrentUser, AddinVersion, sKeyName, sValueName, False) Then
                     'exist, if Is file check exist
@@ -222,6 +222,59 @@ Namespace Gravity.Win.InitRegApp.Registry
 
         End Function
 
+#End Region
+
+#Region "Migration"
+        ''' <summary>
+        ''' Copies every value and subkey of HKCU OldKey into HKCU NewKey, over what NewKey holds,
+        ''' except the values named in ItemsToAvoid, which are left behind and counted in
+        ''' DeleteExtraItemsQty; ConvertItemsQty counts the values copied. OldKey itself is left
+        ''' for DeleteOldRegistry. False when OldKey is missing or the registry fails.
+        ''' </summary>
+        Public Shared Function MigrateGravityToSelrilin(ByVal AppVersion As String, ByVal OldKey As String, ByVal NewKey As String, ByVal ItemsToAvoid() As String,
+                                                        ByRef DeleteExtraItemsQty As Integer, ByRef ConvertItemsQty As Integer, ByVal DisplayMsg As Boolean) As Boolean
+            Dim sMessage As String
+            Dim bReturn As Boolean
+            Try
+                Using rkOld As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(OldKey, False)
+                    If rkOld Is Nothing Then Return False
+                    Using rkNew As RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(NewKey)
+                        CopyRegKey(rkOld, rkNew, ItemsToAvoid, DeleteExtraItemsQty, ConvertItemsQty)
+                    End Using
+                End Using
+                sMessage = String.Format("GRAVITY {0} : {1} valeur(s) migrée(s), {2} écartée(s) de {3} vers {4}", AppVersion, ConvertItemsQty, DeleteExtraItemsQty, OldKey, NewKey)
+                bReturn = True
+            Catch ex As Exception
+                sMessage = "MigrateGravityToSelrilin : " & ex.Message
+            End Try
+            Console.WriteLine(sMessage)
+            If DisplayMsg Then MessageBox.Show(sMessage, "Install", MessageBoxButtons.OK, If(bReturn, MessageBoxIcon.Information, MessageBoxIcon.Error))
+            Return bReturn
+        End Function
+
+        Private Shared Sub CopyRegKey(ByVal rkOld As RegistryKey, ByVal rkNew As RegistryKey, ByVal ItemsToAvoid() As String, ByRef DeleteExtraItemsQty As Integer, ByRef ConvertItemsQty As Integer)
+            For Each sValueName As String In rkOld.GetValueNames()
+                If ItemsToAvoid.Contains(sValueName, StringComparer.OrdinalIgnoreCase) Then
+                    DeleteExtraItemsQty += 1
+                Else
+                    rkNew.SetValue(sValueName, rkOld.GetValue(sValueName, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames), rkOld.GetValueKind(sValueName))
+                    ConvertItemsQty += 1
+                End If
+            Next
+            For Each sSubKeyName As String In rkOld.GetSubKeyNames()
+                Using rkOldSub As RegistryKey = rkOld.OpenSubKey(sSubKeyName, False), rkNewSub As RegistryKey = rkNew.CreateSubKey(sSubKeyName)
+                    CopyRegKey(rkOldSub, rkNewSub, ItemsToAvoid, DeleteExtraItemsQty, ConvertItemsQty)
+                End Using
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' Deletes HKCU ParentKey\KeyName with its subkeys; True also when it is already gone.
+        ''' </summary>
+        Public Shared Function DeleteOldRegistry(ByVal ParentKey As String, ByVal KeyName As String) As Boolean
+            If Not RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, ParentKey) Then Return True
+            Return RegistreUtils.CsRegistre.DeleteFullKeyTree(RegRootKey.CurrentUser, ParentKey, KeyName)
+        End Function
 #End Region
 
     End Class
