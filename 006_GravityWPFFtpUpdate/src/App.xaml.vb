@@ -17,7 +17,7 @@ Partial Class App
         Else
             Dim LVersion = FilesFolders.FileFolderWinUtils.GetAddInVersion
             Dim LLanguage = RegistreUtils.CsRegistre.GetRegSZ(RegistreUtils.RegRootKey.HKeyCurrentUser, LVersion, "APPLICATION", "Language", "", False)
-            Threading.Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.GetCultureInfo(LLanguage)
+            System.Threading.Thread.CurrentThread.CurrentUICulture = Globalization.CultureInfo.GetCultureInfo(LLanguage)
 
             Dim LWnd = New MainWindow
             LWnd.Show()

@@ -516,7 +516,7 @@ Public Class CsUpdateHttpClient
 
                     End Using
 
-                    DownloadMemoryStreamFromFtp = True
+                    Return True
 
                 End If
             Catch ex As Exception

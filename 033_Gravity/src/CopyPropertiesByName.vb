@@ -10,7 +10,7 @@ Friend Module CopyPropertiesByName
 	''' <typeparam name="T2">The properties on this type will overwrite the other.</typeparam>
 	''' <param name="ObjectTo">Properties on this instance will be overwritten.</param>
 	''' <param name="ObjectFrom">Properties of this instance will overwrite the other.</param>
-Public Sub CopyPropertiesByName(Of T1, T2)(ObjectTo As T1, ObjectFrom As T2)
+Public Sub CopyProperties(Of T1, T2)(ObjectTo As T1, ObjectFrom As T2)
 
         ' Properties come from the runtime types, not T1 or T2; a null object throws here.
         Dim ObjFromProperties As PropertyInfo() = ObjectFrom.[GetType]().GetProperties()

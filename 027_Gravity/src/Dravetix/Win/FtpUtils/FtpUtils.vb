@@ -3,11 +3,11 @@ Option Compare Text
 Imports System.IO
 Imports System.Windows
 Imports FluentFTP
-Imports Dravetix.Win.FtpUtils.DataSet
-Imports Dravetix.Win.FtpUtils.Extension
-Imports Dravetix.WIN.Common.RegistreUtils
+Imports Gravity.Win.FtpUtils.DataSet
+Imports Gravity.Win.FtpUtils.Extension
+Imports Gravity.WIN.Common.RegistreUtils
 
-Namespace Dravetix.Win.FtpUtils
+Namespace Gravity.Win.FtpUtils
 ''' <summary>
 ''' Reads FTP settings from the registry when built, downloads the version index into the temp
 ''' folder, loads it into DsVersionIdents and looks up Ident in it.
@@ -146,6 +146,14 @@ Public Class FtpUtils
 
 #Region "SUB"
 
+    ''' <summary>
+    ''' Shows a failure in the error box. Kept in its own method so that a runtime without WPF
+    ''' (Mono) needs WPF only when a box is really shown, as in CsRegistre.
+    ''' </summary>
+    Private Shared Sub ShowError(ByVal Message As String, ByVal Title As String)
+        System.Windows.MessageBox.Show(Message, Title, MessageBoxButton.OK, MessageBoxImage.Error)
+    End Sub
+
 
 
     Private Sub SetRegValues()
@@ -184,7 +192,7 @@ Public Class FtpUtils
             Try
                 IO.File.Delete(FtpFileTmp)
             Catch ex As Exception
-                System.Windows.MessageBox.Show($"Erreur lors de la suppression du fichier temporaire : {ex.Message}", "Téléchargement du fichier", MessageBoxButton.OK, MessageBoxImage.Error)
+                ShowError($"Erreur lors de la suppression du fichier temporaire : {ex.Message}", "Téléchargement du fichier")
             End Try
         End If
         Dim TempFolder As String = IO.Path.Combine(TempPath, XmlFileVersion)
@@ -241,10 +249,10 @@ Public Class FtpUtils
                 m_DsVersionIdents.AcceptChanges()
                 result = True
             Else
-                System.Windows.MessageBox.Show($"Le Fichier <{XmlFile}> n'existe pas !.", "Erreur", MessageBoxButton.OK, MessageBoxImage.Error)
+                ShowError($"Le Fichier <{XmlFile}> n'existe pas !.", "Erreur")
             End If
         Catch ex As Exception
-            System.Windows.MessageBox.Show($"Erreur :" & vbCrLf & vbCrLf & ex.Message, "Erreur", MessageBoxButton.OK, MessageBoxImage.Error)
+            ShowError($"Erreur :" & vbCrLf & vbCrLf & ex.Message, "Erreur")
         End Try
         Return result
     End Function
@@ -289,7 +297,7 @@ Public Class FtpUtils
                 End If
             End If
         Catch ex As Exception
-            System.Windows.MessageBox.Show($"Erreur lors de l'extraction de l'identifiant de version : {ex.Message}", "Erreur", MessageBoxButton.OK, MessageBoxImage.Error)
+            ShowError($"Erreur lors de l'extraction de l'identifiant de version : {ex.Message}", "Erreur")
         End Try
         Return bResult
     End Function
@@ -325,7 +333,7 @@ Public Class FtpUtils
             Try
                 IO.File.Delete(FtpFileTmp)
             Catch ex As Exception
-                System.Windows.MessageBox.Show($"Erreur lors de la suppression du fichier temporaire : {ex.Message}", "Téléchargement du fichier", MessageBoxButton.OK, MessageBoxImage.Error)
+                ShowError($"Erreur lors de la suppression du fichier temporaire : {ex.Message}", "Téléchargement du fichier")
             End Try
         End If
         Dim TempFolder As String = IO.Path.Combine(TempPath, XmlFileVersion)

@@ -32,6 +32,11 @@ Namespace Gravity.Win.FtpUtils
         DwnCanceled
         DwnSuccess
         UpdVersion
+        ' The names 006 (Gravity.WPF.FtpUpdate) uses.
+        Stop_ = None
+        Success = DwnSuccess
+        Failed = DwnError
+        Abort = DwnCanceled
     End Enum
 
 
@@ -59,6 +64,26 @@ Namespace Gravity.Win.FtpUtils
         DownloadSuccess
         DownloadCanceled
         DownloadError
+        ' The names 006 (Gravity.WPF.FtpUpdate) uses, matched by the status message it shows for each.
+        Unknow = UnknowVersion
+        Updated = IsUpdated
+        NoUpdateVersion = NotUpdateAviable
+        CheckedIfUpToUpdate = NotUpToUpdate
+        ErrorFtpConnect = NotConnection
+        ErrorNoData = NotData
+        ValideIdent = NotIdent
+        CheckedEcheance = IsEcheance
+        CheckedPathExist = NotFtpFolder
+        CheckedFileExist = NotUpdateFile
+        ErrorVersion = NotVersion
+        ErrorXmlFile = NotXmlFile
+        ErrorXmlFileData = NotXmlDataFile
+        ErrorSetupFile = NotSetupFile
+        Stop_Rvt_Open = CloseThis
+        MajFinish = DownloadSuccess
+        MajCanceled = DownloadCanceled
+        MajFailed = DownloadError
+        MajStartDwnload = 20
 
     End Enum
 

@@ -11,6 +11,8 @@ Public Enum sTypeSetup
     Full
     Update
     Patch
+    ' The name 006 (Gravity.WPF.FtpUpdate) uses.
+    Autocad
 End Enum
 
 ''' <summary>
@@ -23,6 +25,10 @@ Public Enum UpdateProcess
     DoNotUpdate
     ReadyForUpdate
     DirectUpdate
+    ' The names 006 (Gravity.WPF.FtpUpdate) uses: nothing to do, already up to date, an update to take.
+    [Nothing] = DoNotUpdate
+    UpTodate = 3
+    Updateable = ReadyForUpdate
 End Enum
 
 End Namespace

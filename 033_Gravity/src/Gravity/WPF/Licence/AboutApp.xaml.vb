@@ -18,7 +18,7 @@ Namespace Gravity.WPF.Licence
 ''' <summary>
 ''' Logique d'interaction pour AboutApp.xaml
 ''' </summary>
-Public Class AboutApp
+Public Class AboutGravity
     Implements INotifyPropertyChanged
 
     Private FtpFluent As FtpClient
@@ -404,7 +404,7 @@ Public Class AboutApp
             Else
                 ' L'Addin 
                 If ParentAssembyInfos.Title <> "" Then _
-                        ApplicationTitle = String.Format(Resources.Resources.Lic_About, LicMsg)
+                        ApplicationTitle = String.Format(Licence.Resources.Resources.Lic_About, LicMsg)
             End If
 
             Dim PrintAssemblyVersion As Version = ParentAssembyInfos.Version
@@ -416,7 +416,7 @@ Public Class AboutApp
                 Case LicStatus.Valid
                     ' Only a valid licence shows the expiry date. It always uses
                     ' day.month.four-digit-year, whatever the culture.
-                    InfoLicense = LicenceManager.MsgLicenceStatus & vbNewLine & Resources.Resources.Lic_Expire_Le & LicenceManager.DataLicence.DateEcheance.ToString("dd.MM.yyyy")
+                    InfoLicense = LicenceManager.MsgLicenceStatus & vbNewLine & Licence.Resources.Resources.Lic_Expire_Le & LicenceManager.DataLicence.DateEcheance.ToString("dd.MM.yyyy")
                 Case LicStatus.Invalid
                     InfoLicense = LicenceManager.MsgLicenceStatus
                 Case LicStatus.Expired
@@ -426,14 +426,14 @@ Public Class AboutApp
 
             End Select
             Trademark = "Gravity™"
-            ProductName = Resources.Resources.Lic_RevitGravityAddIn
+            ProductName = Licence.Resources.Resources.Lic_RevitGravityAddIn
             ' Wraps the raw value set by the constructor in the resource format. Running this
             ' twice would wrap it again.
-            AppVersion = String.Format(Resources.Resources.Lic_AddInVersion, AppVersion)
+            AppVersion = String.Format(Licence.Resources.Resources.Lic_AddInVersion, AppVersion)
             ' Replaces the constructor's raw VersionAddIn with the label followed by the resolved
             ' version.
-            VersionAddIn = Resources.Resources.Lic_GravityVersion & AddInVersion
-            BuildVersion = String.Format(Resources.Resources.Lic_BuildVersion, ParentAssembyInfos.Version.ToString())
+            VersionAddIn = Licence.Resources.Resources.Lic_GravityVersion & AddInVersion
+            BuildVersion = String.Format(Licence.Resources.Resources.Lic_BuildVersion, ParentAssembyInfos.Version.ToString())
             Copyright = ParentAssembyInfos.Copyright
             ' Defaults to True when the value is absent, so reminders are on by default. If any
             ' earlier step throws, this line is skipped, the checkbox stays False, and OK then

@@ -60,7 +60,7 @@ Namespace Gravity.WPF.Licence
             ' Runs before the manager is handed to AboutApp.
             LicenceManager.GetValidLicence()
 
-            Dim AboutApp As New AboutApp(LicenceManager, False, AddInVersion, False) With
+            Dim AboutApp As New AboutGravity(LicenceManager, False, AddInVersion, False) With
                 {.ApplicationTitle = "", .ParentAssembyInfos = AppAssemblyInfo, .EnabledBtnLicenseManager = False, .Topmost = True}
             AboutApp.Show()
 

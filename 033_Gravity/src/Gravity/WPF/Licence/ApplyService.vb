@@ -209,7 +209,7 @@ Public Class ApplyService
         ' this library, not the calling add-in.
         ParentAssemby = Reflection.Assembly.GetExecutingAssembly
         ParentAssembyInfo = New AssemblyInfo(ParentAssemby)
-        Dim fen = New AboutApp(LicenceManager, False, GetAddInVersion(), True) With {
+        Dim fen = New AboutGravity(LicenceManager, False, GetAddInVersion(), True) With {
                 .ApplicationTitle = String.Empty,
                 .ParentAssembyInfos = ParentAssembyInfo,
                 .EnabledBtnLicenseManager = False,

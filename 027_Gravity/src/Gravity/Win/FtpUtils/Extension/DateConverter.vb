@@ -1,6 +1,6 @@
 Namespace Gravity.Win.FtpUtils.Extension
 
-Friend Module DateConverter
+Public Module DateConverter
 
     Public Function ConvertStringDate(InputDate As String) As String
         Dim DateConverted As String = InputDate
@@ -21,6 +21,16 @@ Friend Module DateConverter
         Return DateConverted
     End Function
 
+
+    ''' <summary>
+    ''' Date.MinValue and Date.MaxValue count as unset. With UpToDateNow the date must also be
+    ''' later than now.
+    ''' </summary>
+    Public Function DateValide(ByVal dDate As Date, ByVal UpToDateNow As Boolean) As Boolean
+        Dim Valide As Boolean = (dDate > Date.MinValue And dDate < Date.MaxValue)
+        If Valide And UpToDateNow Then Valide = (dDate > Date.Now)
+        Return Valide
+    End Function
 
 End Module
 

@@ -2,7 +2,7 @@ Option Compare Text
 Option Strict Off
 Option Explicit On
 
-Namespace Dravetix.WPF.Licence.DataSet
+Namespace Gravity.WPF.Licence.DataSet
 '''<summary>
 '''Represents a strongly typed in-memory cache of data.
 '''</summary>

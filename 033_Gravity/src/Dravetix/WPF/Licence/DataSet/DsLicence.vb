@@ -1,5 +1,5 @@
 Imports Dravetix.WPF.Licence.DataSet
-Namespace Dravetix.WPF.Licence.DataSet
+Namespace Gravity.WPF.Licence.DataSet
     Partial Class DsLicence
         Partial Class TblLicenceDataTable
 

@@ -1,10 +1,12 @@
-Namespace Dravetix.WPF.Licence.Extension
+Namespace Gravity.WPF.Licence.Extension
 Module BoolFormat
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function IntegerToBoolean(ByVal IntValue As Integer) As Boolean
         Return CBool(IIf(IntValue = 1, True, False))
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function BooleanToInteger(ByVal BoolValue As Boolean) As Integer
         ' True becomes -1, the same value CInt(True) gives.
         Return CInt(IIf(BoolValue = True, -1, 0))

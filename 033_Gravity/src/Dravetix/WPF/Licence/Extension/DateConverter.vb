@@ -1,6 +1,7 @@
-Namespace Dravetix.WPF.Licence.Extension
+Namespace Gravity.WPF.Licence.Extension
 Module DateConverter
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function ConvertStringDate(ByVal InputDate As String) As String
         ' Defined Date
         Dim outputString As String = InputDate
@@ -30,6 +31,16 @@ Module DateConverter
 
         ' Input that matches no pattern, including Nothing, is returned unchanged.
         Return outputString
+    End Function
+
+    ''' <summary>
+    ''' Date.MinValue and Date.MaxValue count as unset. With UpToDateNow the date must also be
+    ''' later than now.
+    ''' </summary>
+    Public Function DateValide(ByVal dDate As Date, ByVal UpToDateNow As Boolean) As Boolean
+        Dim Valide As Boolean = (dDate > Date.MinValue And dDate < Date.MaxValue)
+        If Valide And UpToDateNow Then Valide = (dDate > Date.Now)
+        Return Valide
     End Function
 
 End Module

@@ -1,7 +1,8 @@
 Option Compare Text
-Namespace Dravetix.WPF.Licence.Extension
+Namespace Gravity.WPF.Licence.Extension
 Public Module IdentFormat
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function UnFormatKey(ByVal Key As String) As String
         Dim outputString As String = Key
 
@@ -17,6 +18,7 @@ Public Module IdentFormat
         Return outputString
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function FormatKey(ByVal Key As String, Optional ByVal LitteralChar As String = " ") As String
         Dim outputString As String = Key
         ' Key must not be Nothing. Only 12-character keys are grouped as 4+4+4, e.g.
@@ -32,6 +34,7 @@ Public Module IdentFormat
         Return outputString
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function NullText(ByVal Text As String, Optional ByVal LitteralChar As String = "-") As String
         Dim outputString As String = Text
 

@@ -1,6 +1,6 @@
 Option Compare Text
 Imports System.Reflection
-Namespace Dravetix.WPF.Licence.Extension
+Namespace Gravity.WPF.Licence.Extension
 Module ObjectExtensions
     Function GetPropertyValue(ByVal instanceObject As Object, ByVal propertyName As String) As Object
         ' Option Compare Text makes the name match ignore case. Single throws unless exactly one

@@ -91,18 +91,18 @@ Public Class CsLicenceManager
         End With
 
         Select Case TypeAddin
-            Case TypeAddin.AddinControles
+            Case TypeAddin.AddinControles, TypeAddin.Gravity
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_RGY
+                m_InputString = Resources.Resources.Lic_RGY
                 m_LicenceName = "GRAVITY"
 
             Case TypeAddin.AddinSigedoc
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_AC
+                m_InputString = Resources.Resources.Lic_AC
                 m_LicenceName = "SSCVS"
             Case TypeAddin.AddinWindev
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_AC
+                m_InputString = Resources.Resources.Lic_AC
                 m_LicenceName = "SSCVS"
 
         End Select
@@ -123,17 +123,17 @@ Public Class CsLicenceManager
         m_UseGuidIdent = True
 
         Select Case m_TypeAddin
-            Case TypeAddin.AddinControles
+            Case TypeAddin.AddinControles, TypeAddin.Gravity
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_RGY
+                m_InputString = Resources.Resources.Lic_RGY
                 m_LicenceName = "GRAVITY"
             Case TypeAddin.AddinSigedoc
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_AC
+                m_InputString = Resources.Resources.Lic_AC
                 m_LicenceName = "SSCVS"
             Case TypeAddin.AddinWindev
                 'se metre la cle d'enregistrement
-                m_InputString = My.Resources.Lic_AC
+                m_InputString = Resources.Resources.Lic_AC
                 m_LicenceName = "SSCVS"
 
         End Select
@@ -144,7 +144,7 @@ Public Class CsLicenceManager
 
         If DetectLicence Then
 
-            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_FindLicence))
+            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_FindLicence))
 
             m_TypeDataProvenance = TypeDataProvenance.None
             AddHandler CsLicenceUtils.FtpEvent, AddressOf SentFtpMessage
@@ -152,15 +152,15 @@ Public Class CsLicenceManager
 
             If m_DataLicence Is Nothing Then
                 m_LicenceStatus = LicStatus.None
-                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_NotDetectLicence))
+                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_NotDetectLicence))
             Else
                 Select Case m_TypeDataProvenance
                     Case TypeDataProvenance.Fichier
-                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromFile))
+                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromFile))
                     Case TypeDataProvenance.Registre
-                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromRegistry))
+                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromRegistry))
                     Case TypeDataProvenance.Server
-                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromServer))
+                        RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromServer))
                 End Select
             End If
         End If
@@ -192,15 +192,15 @@ Public Class CsLicenceManager
 
         If m_DataLicence Is Nothing Then
             m_LicenceStatus = LicStatus.None
-            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_NotDetectLicence))
+            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_NotDetectLicence))
         Else
             Select Case m_TypeDataProvenance
                 Case TypeDataProvenance.Fichier
-                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromFile))
+                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromFile))
                 Case TypeDataProvenance.Registre
-                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromRegistry))
+                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromRegistry))
                 Case TypeDataProvenance.Server
-                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_LicDetectedFromServer))
+                    RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_LicDetectedFromServer))
             End Select
         End If
 
@@ -221,16 +221,16 @@ Public Class CsLicenceManager
                 m_DataLicence.Ident = m_Ident
                 Call GetCodesKeys()
 
-                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Lic_MsgCodesUpdated_Text))
+                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Lic_MsgCodesUpdated_Text))
 
                 m_ServerIdentDetected = True
 
             Else
-                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_NotDetectLicence))
+                RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_NotDetectLicence))
                 m_ServerIdentDetected = False
             End If
         Else
-            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(My.Resources.Manager_Msg_NotConnectionInternet))
+            RaiseEvent MessageEvent(Me, New LicenceMessageEventArgs(Resources.Resources.Manager_Msg_NotConnectionInternet))
             m_ServerIdentDetected = False
         End If
 
@@ -530,13 +530,13 @@ Public Class CsLicenceManager
                            (DataLicence.Key_3 = .KeyGen_3) And (DataLicence.Key_3 = .KeyGen_3) And
                            (DataLicence.Key_3 = .KeyGen_3)
 
-                    ErrorStatus = My.Resources.Manager_Msg_KeyNotValide
+                    ErrorStatus = Resources.Resources.Manager_Msg_KeyNotValide
                 Case DataLicence.TypeLicence = .TypeLicence
-                    ErrorStatus = My.Resources.Manager_Msg_TypeLicenceInvalid
+                    ErrorStatus = Resources.Resources.Manager_Msg_TypeLicenceInvalid
                 Case DataLicence.TypeCodeLicence = .TypeCodeLicence
-                    ErrorStatus = My.Resources.Manager_Msg_TypeCodeLicenceInvalid
+                    ErrorStatus = Resources.Resources.Manager_Msg_TypeCodeLicenceInvalid
                 Case DataLicence.DateEcheance = .DateEcheance
-                    ErrorStatus = My.Resources.Manager_Msg_EcheanceDateInvalide
+                    ErrorStatus = Resources.Resources.Manager_Msg_EcheanceDateInvalide
             End Select
         End With
 
@@ -551,7 +551,9 @@ Public Class CsLicenceManager
         If m_LicenceName = "SIG" Or m_LicenceName = "SELVITRA" Then
             Compare = True
         Else
-            Compare = (m_Key_1_Valide And m_Key_2_Valide And m_Key_3_Valide And m_Key_4_Valide)
+            ' Without a machine ident every generated key is empty and would match the empty keys of
+            ' a machine with no licence data: an empty key is never valid.
+            Compare = (m_Key_1_Valide And m_Key_2_Valide And m_Key_3_Valide And m_Key_4_Valide) And m_Gen_Key_1 <> String.Empty
         End If
         If Compare Then
             If Compare Then
@@ -582,16 +584,16 @@ Public Class CsLicenceManager
     Private Sub SetValideMessage(ByVal LicStatus As LicStatus)
         Select Case LicStatus
             Case Manager.LicStatus.Valid
-                m_MsgLicenceStatus = My.Resources.Lic_Licence & Me.TypeLicence.ToString & My.Resources.Lic_ValideLocation
+                m_MsgLicenceStatus = Resources.Resources.Lic_Licence & Me.TypeLicence.ToString & Resources.Resources.Lic_ValideLocation
 
             Case Manager.LicStatus.Invalid
-                m_MsgLicenceStatus = My.Resources.Lic_Licence & Me.TypeLicence.ToString & My.Resources.Lic_LicenceInvalide
+                m_MsgLicenceStatus = Resources.Resources.Lic_Licence & Me.TypeLicence.ToString & Resources.Resources.Lic_LicenceInvalide
 
             Case Manager.LicStatus.Expired
-                m_MsgLicenceStatus = My.Resources.Lic_Licence & Me.TypeLicence.ToString & My.Resources.Lic_LicenceExpirée
+                m_MsgLicenceStatus = Resources.Resources.Lic_Licence & Me.TypeLicence.ToString & Resources.Resources.Lic_LicenceExpirée
 
             Case Manager.LicStatus.Essais
-                m_MsgLicenceStatus = String.Format(My.Resources.Lic_VersionEssais_Reste, DayEvaluation)
+                m_MsgLicenceStatus = String.Format(Resources.Resources.Lic_VersionEssais_Reste, DayEvaluation)
 
             Case Else
         End Select
@@ -644,15 +646,15 @@ Public Class CsLicenceManager
                     Else
                         Me.DataLicence.TypeLicence = TypeLicence.Essais
                         bCompute = False      ' Si la date est incorrect alors on ne calcul plus les cles
-                        Call MessageBox.Show(My.Resources.Manager_Msg_EcheanceDateInvalide,
-                                             My.Resources.Manager_Msg_EcheanceDateInvalide_Capion,
+                        Call MessageBox.Show(Resources.Resources.Manager_Msg_EcheanceDateInvalide,
+                                             Resources.Resources.Manager_Msg_EcheanceDateInvalide_Capion,
                                              MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
             End Select
 
             nTypeLicence = 0
             Select Case m_TypeAddin
-                Case TypeAddin.AddinControles
+                Case TypeAddin.AddinControles, TypeAddin.Gravity
                     nTypeLicence = 4
                 Case TypeAddin.AddinSigedoc
                     nTypeLicence = 0
@@ -898,7 +900,7 @@ Public Class CsLicenceManager
         If DateConverter.DateValide(NewDate, False) Then
             SetFirstDate = CsRegistre.SetHKCRRegDate("ProgId", NewDate.ToFileTime())
         Else
-            MessageBox.Show(My.Resources.Manager_Msg_DateInvalide, "SetFirstDate", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(Resources.Resources.Manager_Msg_DateInvalide, "SetFirstDate", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Function
     Public Sub ClearFirstDate()
@@ -935,42 +937,42 @@ Public Class CsLicenceManager
         With DataLicence
 
             Dim sbMessage As New StringBuilder
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_RequestCode)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_RequestCode)
             sbMessage.Append(ControlChars.NewLine)
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Ident)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Ident)
             sbMessage.Append(Trim(Ident.FormatKey(" ")))
             sbMessage.Append(ControlChars.NewLine)
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Entreprise)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Entreprise)
             sbMessage.Append(Trim(DataLicence.Entreprise))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Nom)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Nom)
             sbMessage.Append(Trim(DataLicence.Nom))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Prenom)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Prenom)
             sbMessage.Append(Trim(DataLicence.Prenom))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Adresse)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Adresse)
             sbMessage.Append(Trim(DataLicence.Adresse))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_CodePostal)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_CodePostal)
             sbMessage.Append(Trim(DataLicence.CodePostal))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Ville)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Ville)
             sbMessage.Append(Trim(DataLicence.Ville))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_NoTel)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_NoTel)
             sbMessage.Append(Trim(DataLicence.NoTel))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_NoMobile)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_NoMobile)
             sbMessage.Append(Trim(DataLicence.NoMobile))
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_AdresseEmail)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_AdresseEmail)
             sbMessage.Append(Trim(DataLicence.SendFrom))
             sbMessage.Append(ControlChars.NewLine)
             sbMessage.Append(ControlChars.NewLine)
-            sbMessage.Append(My.Resources.Lic_TxtMailBody_Remarque)
+            sbMessage.Append(Resources.Resources.Lic_TxtMailBody_Remarque)
             sbMessage.Append(Trim(RemarqueEmailMessage))
             sbMessage.Append(ControlChars.NewLine)
             GetMailBody = sbMessage.ToString

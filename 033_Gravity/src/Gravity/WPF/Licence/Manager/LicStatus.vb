@@ -15,5 +15,11 @@ Public Enum LicStatus
     Essais
     <Description("Echue")>
     Expired
+    ' The names 034 (Gravity.API) tests: Sucess and Trial are Valid and Essais; the manager sets
+    ' neither error status.
+    Sucess = Valid
+    Trial = Essais
+    Error_signature_file = 5
+    Error_wrong_option = 6
 End Enum
 End Namespace
