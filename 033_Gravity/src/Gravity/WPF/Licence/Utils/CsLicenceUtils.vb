@@ -622,7 +622,9 @@ Public Class CsLicenceUtils
         Try
             Using cPing As System.Net.NetworkInformation.Ping = New System.Net.NetworkInformation.Ping()
 
-                If cPing.Send("8.8.8.8", 3000).Status = System.Net.NetworkInformation.IPStatus.Success Then
+                ' The address pinged is a setting beside the FTP server's (HKLM ADMIN\FTP PingHost).
+                Dim PingHost As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, String.Empty, "ADMIN\FTP", "PingHost", "8.8.8.8", False)
+                If cPing.Send(PingHost, 3000).Status = System.Net.NetworkInformation.IPStatus.Success Then
 
                     cStatus = True
 
