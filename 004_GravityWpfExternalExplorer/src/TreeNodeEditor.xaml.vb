@@ -82,7 +82,7 @@ Partial Public Class TreeNodeEditor
     Private Function GetTextBox(TxtBlk As TextBlock) As TextBox
         ' CType throws if the parent is not a Grid.
         Dim parentGrid = CType(TxtBlk.Parent, Grid)
-        For Each item In parentGrid.Children
+        For Each item As Object In parentGrid.Children
             If TypeOf item Is TextBox Then
                 Dim Txtbox = CType(item, TextBox)
                 Return Txtbox
@@ -102,7 +102,7 @@ Partial Public Class TreeNodeEditor
     End Sub
     Private Function GetTextBlock(TxtBox As TextBox) As TextBlock
         Dim parentGrid = CType(TxtBox.Parent, Grid)
-        For Each item In parentGrid.Children
+        For Each item As Object In parentGrid.Children
             If TypeOf item Is TextBlock Then
                 Dim Txtblk = CType(item, TextBlock)
                 Return Txtblk

@@ -5,11 +5,11 @@ Imports System.IO
 Imports System.Windows
 Imports System.Xml
 
-Imports Dravetix.WPF.FilesCleaner.FilesFolders
+Imports Gravity.WPF.FilesCleaner.FilesFolders
 Imports System.Windows.Controls
 Imports System.Xml.Linq
 
-Namespace Dravetix.WPF.FilesCleaner
+Namespace Gravity.WPF.FilesCleaner
 ''' <summary>
 ''' SELRILIN\FILECLEANER\Datas
 ''' </summary>

@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
 
-Namespace Dravetix.WPF.FilesCleaner
+Namespace Gravity.WPF.FilesCleaner
 
 Public Class IconManager
     Implements IDisposable

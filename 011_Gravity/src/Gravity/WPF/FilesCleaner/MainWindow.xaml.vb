@@ -689,7 +689,7 @@ Public Class MainWindow
             ' descendant folder follows, and folders that cannot be opened are skipped. StartPath
             ' must exist, or the enumeration throws.
             DirectoryToSearch = New List(Of String) From {StartPath}
-            DirectoryToSearch.AddRange(Directory.EnumerateDirectories(StartPath, "*", New EnumerationOptions With {
+            DirectoryToSearch.AddRange(Microsoft.IO.Directory.EnumerateDirectories(StartPath, "*", New EnumerationOptions With {
                                            .IgnoreInaccessible = True,
                                            .RecurseSubdirectories = True}).ToList())
         Else
@@ -714,7 +714,7 @@ Public Class MainWindow
             ' Each pattern is enumerated separately and the results are appended without
             ' deduplication, so a file matching two patterns is listed twice. Only the given
             ' folder is searched here, because subfolders are already in Paths.
-            PreList.AddRange(Filters.SelectMany(Function(Filter) Directory.EnumerateFiles(item, Filter, EnumOptions)).ToList())
+            PreList.AddRange(Filters.SelectMany(Function(Filter) Microsoft.IO.Directory.EnumerateFiles(item, Filter, EnumOptions)).ToList())
         Next
 
         Dim ItemLW As FilesListItem
@@ -771,14 +771,14 @@ Public Class MainWindow
             Dim ActualDir As New DirectoryInfo(StartPath)
             'Ignore partition system
             If ActualDir.Parent Is Nothing Then
-                Dim ScannedDirectories() As String = Directory.GetDirectories(StartPath, "*.*", New EnumerationOptions)
+                Dim ScannedDirectories() As String = Microsoft.IO.Directory.GetDirectories(StartPath, "*.*", New EnumerationOptions)
                 DirectoryList.AddRange(ScannedDirectories)
                 For Each dir As String In ScannedDirectories
                     GetDirectories(dir, DirectoryList)
                 Next
                 'this dir is not in the attribute ignore list, so we can proceed
             ElseIf (ActualDir.Attributes And Attribute) <> Attribute Then
-                Dim ScannedDirectories() As String = Directory.GetDirectories(StartPath, "*.*", New EnumerationOptions)
+                Dim ScannedDirectories() As String = Microsoft.IO.Directory.GetDirectories(StartPath, "*.*", New EnumerationOptions)
                 DirectoryList.AddRange(ScannedDirectories)
                 For Each dir As String In ScannedDirectories
                     GetDirectories(dir, DirectoryList)
@@ -877,7 +877,7 @@ Public Class MainWindow
         Else
             ' The match is a case-insensitive substring anywhere in the name, so "wg" matches
             ' ".dwg".
-            bResult = (TryCast(item, LwViewData).Name.Contains(ChpLwToCleaner.Text, StringComparison.OrdinalIgnoreCase))
+            bResult = (TryCast(item, LwViewData).Name.IndexOf(ChpLwToCleaner.Text, StringComparison.OrdinalIgnoreCase) >= 0)
         End If
 
         Return bResult
@@ -1016,7 +1016,7 @@ Public Class MainWindow
 
         Dim Result As String = Filter
         If String.IsNullOrEmpty(Filter) = False Then
-            Dim PartFilter() As String = Filter.Split("."c, StringSplitOptions.RemoveEmptyEntries)
+            Dim PartFilter() As String = Filter.Split({"."c}, StringSplitOptions.RemoveEmptyEntries)
             Select Case True
                 Case PartFilter.Length = 1
                     If Filter.StartsWith("*.") Then

@@ -2,7 +2,7 @@ Option Compare Text
 Imports System.Threading
 Imports System.Windows
 
-Namespace Dravetix.WPF.Families.Explorer
+Namespace Gravity.WPF.Families.Explorer
 Public Class App
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Namespace Dravetix.WPF.Families.Explorer
+Namespace Gravity.WPF.Families.Explorer
 Partial Public Class DialogCategorie
 
     Public _Vm As ViewModel.ViewModelDlgCategorie

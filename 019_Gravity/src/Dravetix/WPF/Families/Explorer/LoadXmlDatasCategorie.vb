@@ -4,14 +4,14 @@ Imports System.Collections.ObjectModel
 Imports System.Xml
 Imports System.Windows
 Imports System.Windows.Media.Imaging
-Imports Dravetix.WPF.Shared.Resources
+Imports Gravity.WPF.Shared.Resources
 Imports System.Drawing
-Imports Dravetix.WIN.Common
-Imports Dravetix.WIN.Common.RegistreUtils
-Imports Dravetix.WPF.Families.Explorer.ImageExtention
-Imports Dravetix.WIN.Common.Provider
+Imports Gravity.WIN.Common
+Imports Gravity.WIN.Common.RegistreUtils
+Imports Gravity.WPF.Families.Explorer.ImageExtention
+Imports Gravity.WIN.Common.Provider
 
-Namespace Dravetix.WPF.Families.Explorer
+Namespace Gravity.WPF.Families.Explorer
 ''' <summary>
 ''' Settings come from the registry under HKEY_LOCAL_MACHINE. Each category file is an XML file in
 ''' XmlPathFile, and the class reads and writes its CategorieItem list.
@@ -34,7 +34,7 @@ Public Class LoadXmlDatasCategorie
         GetXmlCategorieFiles()
         ' This replaces the LocationImagesCategorie value read from the registry. The fixed
         ' folders are tried in order, ending with My Documents.
-        LocationImagesCategorie = "C:\ProgramData\Dravetix\Common Datas\FamiliesExplorer\Images Categorie"
+        LocationImagesCategorie = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\Images Categorie"
         If Not (IO.Directory.Exists(LocationImagesCategorie)) Then
             LocationImagesCategorie = "D:\REVIT\Revit Dravetix Core\Dravetix Net Api\Dravetix.API\Images Categorie"
             If Not (IO.Directory.Exists(LocationImagesCategorie)) Then LocationImagesCategorie = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
@@ -44,7 +44,7 @@ Public Class LoadXmlDatasCategorie
         If IO.File.Exists(smile) Then
             CategorieImage = System.Drawing.Image.FromFile(smile).ToBitmapImage
         Else
-            CategorieImage = New BitmapImage(New Uri("pack://application:,,,/Dravetix.WPF.Shared;component/Images Categorie/Smile_N 32x32.png"))
+            CategorieImage = New BitmapImage(New Uri("pack://application:,,,/Gravity.WPF.Shared;component/Images Categorie/Smile_N 32x32.png"))
         End If
     End Sub
 
@@ -53,8 +53,8 @@ Public Class LoadXmlDatasCategorie
     ''' </summary>
     Private Sub GetRegValues()
         Me.XmlFileName = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, "Win", "FAMILIES EXPLORER", "CategorieXmlFileName", "Categorie.xml", False)
-        Me.XmlPathFile = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, "Win", "FAMILIES EXPLORER", "CategorieXmlPathFile", "C:\ProgramData\Dravetix\Common Datas\FamiliesExplorer\XmlDatas", False)
-        LocationImagesCategorie = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, "Win", "FAMILIES EXPLORER", "LocationImagesCategorie", "C:\ProgramData\Dravetix\Common Datas\FamiliesExplorer\Images Categorie", False)
+        Me.XmlPathFile = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, "Win", "FAMILIES EXPLORER", "CategorieXmlPathFile", "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\XmlDatas", False)
+        LocationImagesCategorie = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE, "Win", "FAMILIES EXPLORER", "LocationImagesCategorie", "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\Images Categorie", False)
     End Sub
 
     Private Sub SetRegValues()
@@ -70,7 +70,7 @@ Public Class LoadXmlDatasCategorie
             ' directory.
             If Not IO.Directory.Exists(XmlPathFile) Then IO.Directory.CreateDirectory(XmlPathFile)
             ' Only top-level .xml files are listed, and inaccessible entries are skipped.
-            XmlCategoriesFiles = IO.Directory.EnumerateFiles(XmlPathFile, "*.xml", New IO.EnumerationOptions With {.IgnoreInaccessible = True, .RecurseSubdirectories = False})
+            XmlCategoriesFiles = Microsoft.IO.Directory.EnumerateFiles(XmlPathFile, "*.xml", New Microsoft.IO.EnumerationOptions With {.IgnoreInaccessible = True, .RecurseSubdirectories = False})
             If XmlCategoriesFiles.Count > 0 Then
                 For Each FileName In XmlCategoriesFiles
                     Dim fullName = IO.Path.GetFullPath(FileName)
@@ -240,7 +240,7 @@ Public Class LoadXmlDatasCategorie
     ''' </summary>
     Private Function GetCategorieImage(ImageName As String) As BitmapImage
         Dim AssemblyPath = IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location)
-        Dim img = Resources.Smile_N_32x32.ToBitmapImage
+        Dim img = Global.Gravity.WPF.Shared.Resources.Resources.Smile_N_32x32.ToBitmapImage
         Try
             If Not String.IsNullOrEmpty(LocationImagesCategorie) Then
                 If IO.Directory.Exists(LocationImagesCategorie) Then

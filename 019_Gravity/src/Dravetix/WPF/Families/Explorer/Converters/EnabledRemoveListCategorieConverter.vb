@@ -3,7 +3,7 @@ Imports System.Windows
 Imports System.Windows.Data
 
 
-Namespace Dravetix.WPF.Families.Explorer.Converters
+Namespace Gravity.WPF.Families.Explorer.Converters
 ''' <summary>
 '''  Converter 
 ''' </summary>

@@ -4,7 +4,7 @@ Imports System.Windows
 Imports System.Windows.Data
 
 
-Namespace Dravetix.WPF.Families.Explorer.Converters
+Namespace Gravity.WPF.Families.Explorer.Converters
 Public Class TypeListExplorerConverter
     Implements IValueConverter
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) _

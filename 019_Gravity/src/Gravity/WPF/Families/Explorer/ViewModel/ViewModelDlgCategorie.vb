@@ -419,7 +419,7 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
                     ' For example, root "C:\A" and choice "C:\A\B\C" give "B\C". Choosing the root
                     ' itself gives ".". A folder outside the root gives a "..\" path, or an
                     ' absolute path on another drive.
-                    SubFolder = Path.GetRelativePath(RootFolder, iPath)
+                    SubFolder = Microsoft.IO.Path.GetRelativePath(RootFolder, iPath)
                 End If
             Catch ex As Exception
                 Throw
