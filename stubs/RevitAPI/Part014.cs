@@ -7,7 +7,6 @@ using System.Text.RegularExpressions;
 
 namespace Autodesk.Revit.ApplicationServices
 {
-
     public partial class Application
     {
         private static readonly byte[] CompoundFileSignature = { 0xD0, 0xCF, 0x11, 0xE0, 0xA1, 0xB1, 0x1A, 0xE1 };

@@ -22,7 +22,7 @@ Namespace MVVM
     ''' the window.
     ''' </summary>
     Public Class ViewModel
-        Inherits Common.ViewBase(Of ViewModel)
+        Inherits Gravity.WPF.Shared.ViewBase(Of ViewModel)
 
 #Region " Events "
 

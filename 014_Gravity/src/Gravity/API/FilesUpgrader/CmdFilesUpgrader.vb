@@ -7,7 +7,7 @@ Imports Gravity.API.DataExtention
 Imports System.Windows
 Imports Xceed.Wpf.AvalonDock.Controls
 
-Namespace Gravity.API.FilesUpgrader
+Namespace Global.Gravity.API.FilesUpgrader
 ''' <summary>
 ''' Manual transaction mode. Any changes made to the opened documents must manage their own
 ''' transactions.

@@ -18,7 +18,7 @@ Imports Gravity.API.FilesUpgrader.ImageExtention
 Imports Xceed.Wpf.AvalonDock.Themes
 Imports System.Windows.Controls
 
-Namespace Gravity.API.FilesUpgrader
+Namespace Global.Gravity.API.FilesUpgrader
 ''' <summary>
 ''' Runs the upgrade of every file in the window's list. It keeps the target folder's structure the
 ''' same as the source folder's.

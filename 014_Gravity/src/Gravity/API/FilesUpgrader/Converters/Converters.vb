@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports System.Windows
 Imports System.Windows.Data
 
-Namespace Gravity.API.FilesUpgrader.Converters
+Namespace Global.Gravity.API.FilesUpgrader.Converters
 <ValueConversionAttribute(GetType(Boolean), GetType(Boolean))>
 Public Class InverseBooleanConverter
     Implements IValueConverter

@@ -1,4 +1,4 @@
-Namespace Gravity.API.FilesUpgrader.Resources
+Namespace Global.Gravity.API.FilesUpgrader.Resources
 
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
