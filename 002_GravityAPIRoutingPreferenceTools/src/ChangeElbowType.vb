@@ -17,4 +17,11 @@ Public Enum ChangeElbowType
     <Description("Autre")>
     Other = 2
 
+    ' Flags the elbow-change command combines (Remove Or Add): the rule moves to the front.
+    <Description("Retire")>
+    Remove = 4
+
+    <Description("Ajoute")>
+    Add = 8
+
 End Enum

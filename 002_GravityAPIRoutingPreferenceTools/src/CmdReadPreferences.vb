@@ -100,7 +100,7 @@ Public Class CmdReadPreferences
                     If System.IO.File.Exists(filepath) Then
                         System.IO.File.Delete(filepath)
                     End If
-                    Gravity.API.RoutingPreference.Tools.SerializeList.SerializeObject(Of List(Of String))(ListFiles, filepath)
+                    Gravity.API.RoutingPreference.Tools.SerializeList.SerializeObject(ListFiles, filepath)
                     ' Any status other than Success skips the report, and the command still
                     ' returns Succeeded.
                     If result2 = ImportSytemStatus.Success Then
@@ -125,7 +125,7 @@ Public Class CmdReadPreferences
                                         Dim result1 As New List(Of String)()
                                         ' The list shown is read back from the file written above,
                                         ' not taken from ListFiles.
-                                        Gravity.API.RoutingPreference.Tools.SerializeList.Deserialize(Of List(Of String))(result1, filepath)
+                                        Gravity.API.RoutingPreference.Tools.SerializeList.Deserialize(result1, filepath)
                                         ' Populate list
                                         w.LoadFamilies(result1)
                                         DirectCast(w, System.Windows.Window).Show()

@@ -24,6 +24,7 @@ Module ImageExtension
         End Using
     End Function
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function ToImageSource(Source As Bitmap) As ImageSource
         ' GetHbitmap creates a GDI bitmap owned by the caller; Finally frees it once WPF has
         ' copied the pixels.

@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 Imports System.Windows
 Imports Gravity.API.Common
 
-Friend Class TaskDialogueUtility
+Partial Friend Class TaskDialogueUtility
 
     ''' <summary>
     ''' Builds but does not show an OK-only information dialog. A non-empty VerificationText adds a

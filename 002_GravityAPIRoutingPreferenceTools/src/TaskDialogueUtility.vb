@@ -2,8 +2,11 @@ Imports System.Text
 
 Imports Autodesk.Revit.UI
 
-Module TaskDialogueUtility
+' The other half of this class stands in TaskDialogueUtility.2.vb; the members that repeat it
+' (ShowErrorDialog, ShowTaskDialog) are kept out below and the .2 copies are built.
+Partial Friend Class TaskDialogueUtility
 
+#If False Then
 	''' <summary>
 	''' Retourne un TaskDialog d'erreur amélioré avec détails, prêt à être affiché.
 	''' </summary>
@@ -24,12 +27,13 @@ Module TaskDialogueUtility
 	}
 		dlgError.Show()
 	End Sub
+#End If
 
 	''' <summary>
 	''' Uses the information icon when result is 0 and the warning icon for any other value; details
 	''' follow the message after a blank line.
 	''' </summary>
-	Friend Sub ShowStatusDialog(ByVal dlg1 As TaskDialog, result As UInteger, title As String, message As String, details As String)
+	Friend Shared Sub ShowStatusDialog(ByVal dlg1 As TaskDialog, result As UInteger, title As String, message As String, details As String)
 		Dim sb As StringBuilder = New StringBuilder()
 		sb.Append(message).AppendLine().AppendLine().AppendLine(details)
 		dlg1.Title = title
@@ -38,6 +42,7 @@ Module TaskDialogueUtility
 		dlg1.Show()
 	End Sub
 
+#If False Then
 	''' <summary>
 	''' Shows the caller's dialog with the family-report checkbox text set; callers read
 	''' WasVerificationChecked afterwards.
@@ -57,5 +62,6 @@ Module TaskDialogueUtility
 
 		dlg1.Show()
 	End Sub
+#End If
 
-End Module
+End Class

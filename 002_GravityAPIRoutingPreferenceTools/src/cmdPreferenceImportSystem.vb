@@ -29,7 +29,7 @@ Public Class CmdPreferenceImportSystem
 
         Try
             'pour ouvrir wpf
-            Dim wnd = New MainWindow()
+            Dim wnd = New Gravity.WPF.RoutingPreference.MainWindow()
             ' Making Revit's main window the owner keeps the dialog above Revit and modal to it.
             Dim helper = New System.Windows.Interop.WindowInteropHelper(wnd) With {
             .Owner = uiApp.MainWindowHandle}
@@ -37,7 +37,7 @@ Public Class CmdPreferenceImportSystem
         Catch DataException As RoutingPreferenceDataException
             ' Only RoutingPreferenceDataException becomes an error dialog and a Failed result;
             ' other exceptions propagate to Revit.
-            ShowErrorDialog(TitleDialog, "Une erreur c'est produite lors de l'affichage des préférences de routage Gravity !.", DataException)
+            TaskDialogueUtility.ShowErrorDialog(TitleDialog, "Une erreur c'est produite lors de l'affichage des préférences de routage Gravity !.", DataException)
 
             Return Result.Failed
         End Try

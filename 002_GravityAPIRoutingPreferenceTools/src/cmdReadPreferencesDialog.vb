@@ -60,7 +60,7 @@ Public Class CmdReadPreferencesDialog
         Dim SupportFolder As String
         SupportFolder = PreferencesPathUtils.GetPathRoutingPreference(revitVersion)
 
-        Dim win_choose_routing_pref As MainWindow = New MainWindow()
+        Dim win_choose_routing_pref As Gravity.WPF.RoutingPreference.MainWindow = New Gravity.WPF.RoutingPreference.MainWindow()
 
         Dim helper As New System.Windows.Interop.WindowInteropHelper(win_choose_routing_pref) With {
             .Owner = uiApp.MainWindowHandle
@@ -122,7 +122,7 @@ Public Class CmdReadPreferencesDialog
 
             If Result = ImportSytemStatus.Success Then
 
-                ShowTaskDialog(dlg1, ListFiles)
+                TaskDialogueUtility.ShowTaskDialog(dlg1, ListFiles)
 
 
                 ' The report opens only if the user ticked the verification box in the success

@@ -74,6 +74,13 @@ namespace Autodesk.Revit.DB
         RBS_START_OFFSET_PARAM = -1990031,
         RBS_SYSTEM_CLASSIFICATION_PARAM = -1990032,
         SCHEDULE_LEVEL_PARAM = -1990033,
+        // 002 and 025 (a C# enum takes no members from a Part file):
+        ALL_MODEL_TYPE_COMMENTS = -1990100,
+        ALL_MODEL_URL = -1990101,
+        ID_PARAM = -1990102,
+        RBS_PIPING_SYSTEM_SHAPE = -1990103,
+        SYMBOL_FAMILY_NAME_PARAM = -1990104,
+        SYMBOL_NAME_PARAM = -1990105,
     }
 
     public enum StorageType { None = 0, Integer = 1, Double = 2, String = 3, ElementId = 4 }
