@@ -342,8 +342,8 @@ Public Class CFUpgrader
             ' must be set before both. The stored list is then rewritten in full from the new
             ' dictionary.
             m_MruList.MruListName = "MruListPathSource"
-            m_MruList.ClearMruList("FILEUPGRADER")
-            m_MruList.WriteMruList("FILEUPGRADER", m_MruNewListPathSource)
+            m_MruList.ClearMruList()
+            m_MruList.WriteMruList(m_MruNewListPathSource)
 
         Catch ex As Exception
             ' Dictionary.Add throws on a key that already exists. The error is shown here, and
@@ -381,8 +381,8 @@ Public Class CFUpgrader
                 End Select
             End With
             m_MruList.MruListName = "MruListPathCible"
-            m_MruList.ClearMruList("FILEUPGRADER")
-            m_MruList.WriteMruList("FILEUPGRADER", m_MruNewListPathCible)
+            m_MruList.ClearMruList()
+            m_MruList.WriteMruList(m_MruNewListPathCible)
         Catch ex As Exception
             MessageBox.Show("Erreur WriteMruList Cible !." & vbCrLf & vbCrLf & ex.Message, "Upgrade", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

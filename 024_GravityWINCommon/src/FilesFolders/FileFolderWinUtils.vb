@@ -83,7 +83,7 @@ Namespace FilesFolders
 			Dim sFileName As String = IO.Path.Combine(sAddInsDir, Gravity.WIN.Common.FilesFolders.FileFolderWinUtils.FILE_INI_ADDINS)
 
 			If Not IO.File.Exists(sFileName) Then
-				System.Windows.MessageBox.Show("Le Fichier Ini <" & sFileName & "> n'exite pas !." & vbCrLf & vbCrLf & "Veuillez contrôler le dossier " & sAddInsDir, "Erreur", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+				ShowIniMissing(sFileName, sAddInsDir)
 			Else
 
 				Dim IniSettings As New IniFileUtils
@@ -103,6 +103,14 @@ Namespace FilesFolders
 			Return AddInVers.ToString
 
 		End Function
+
+		''' <summary>
+		''' The missing-file box, in its own method so that a runtime without WPF (Mono) needs WPF
+		''' only when the box is really shown.
+		''' </summary>
+		Private Shared Sub ShowIniMissing(ByVal sFileName As String, ByVal sAddInsDir As String)
+			System.Windows.MessageBox.Show("Le Fichier Ini <" & sFileName & "> n'exite pas !." & vbCrLf & vbCrLf & "Veuillez contrôler le dossier " & sAddInsDir, "Erreur", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
+		End Sub
 
 		Public Shared Function GetLicenceXmlFile() As String
 			' Building the name creates the Gravity folder under CommonApplicationData if needed,

@@ -2,8 +2,17 @@ using Infragistics.Win;
 using Infragistics.Win.UltraWinGrid;
 using System.Drawing;
 
-namespace Dravetix.Win.Grids.Shared
+namespace Gravity.Win.Grids.Shared
 {
+/// <summary>
+/// Look named by callers of SetGridAppearance(Layout, ..., SetCaptionAppearance); its value is the
+/// index of the band that gets the look (GridDefault: the first band).
+/// </summary>
+public enum GridAppearance
+{
+    GridDefault = 0
+}
+
 /// <summary>
 /// Static helpers that apply one shared look to a grid band and, optionally, to the layout caption;
 /// every call overwrites the same override settings, so calling it again is harmless.

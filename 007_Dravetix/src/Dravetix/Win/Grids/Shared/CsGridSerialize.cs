@@ -5,12 +5,12 @@ using System.IO;
 using System.Windows.Forms;
 using System.Xml;
 using System.Xml.Serialization;
-using Dravetix.WIN.Common.FilesFolders;
+using Gravity.WIN.Common.FilesFolders;
 using Infragistics.Shared;
 using Infragistics.Win.UltraWinGrid;
 using Microsoft.VisualBasic;
 
-namespace Dravetix.Win.Grids.Shared
+namespace Gravity.Win.Grids.Shared
 {
 /// <summary>
 /// One saved column entry. The XML serializer needs the public parameterless constructor and the

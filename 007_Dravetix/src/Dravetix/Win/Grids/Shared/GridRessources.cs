@@ -5,7 +5,7 @@ using Infragistics.Win.UltraWinGrid;
 #endregion
 
 
-namespace Dravetix.Win.Grids.Shared
+namespace Gravity.Win.Grids.Shared
 {
 	/// <summary>
 	/// Holds the French text for the grid's built-in strings; nothing here is tied to one grid

@@ -4,11 +4,11 @@ Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.DB.Plumbing
 Imports Autodesk.Revit.UI
 Imports Autodesk.Revit.UI.Selection
-Imports Dravetix.WIN.Common
-Imports Dravetix.WIN.Common.Enumeration
-Imports Dravetix.API.Common
+Imports Gravity.WIN.Common
+Imports Gravity.WIN.Common.Enumeration
+Imports Gravity.API.Common
 
-Namespace Dravetix.API.Parameter.Tools
+Namespace Gravity.API.Parameter.Tools
     ''' <summary>
     ''' Parameters are read once in the constructor, so later edits to the element are not
     ''' reflected.
@@ -484,7 +484,7 @@ Namespace Dravetix.API.Parameter.Tools
                             Dim pDiam As Autodesk.Revit.DB.Parameter = ParameterUtils.FindParaByName(parameters, vDiamValue)
                             If pDiam IsNot Nothing Then
                                 Dim u = pDiam.AsDouble()
-                                Dim vDouble = CsConvertUnitUtils.ConvertValueFromInternalUnits(pDiam.AsDouble(), UnitDisplayType.Millimeter)
+                                Dim vDouble = CsConvertUnitUtils.ConvertValueFromInternalUnits(pDiam.AsDouble(), UnitDisplayType.Millimeters)
                                 Dim v As String = vName.Substring(3)
                                 Dim Key As String = String.Empty
 
@@ -497,7 +497,7 @@ Namespace Dravetix.API.Parameter.Tools
                                 ' Case pDiam is a TypeParameter
                                 Dim pDiam2 As Autodesk.Revit.DB.Parameter = TryCast(e.Document.GetElement(e.GetTypeId()), ElementType).LookupParameter(vDiamValue)
                                 If pDiam2 IsNot Nothing Then
-                                    Dim vDouble = CsConvertUnitUtils.ConvertValueFromInternalUnits(pDiam2.AsDouble(), UnitDisplayType.Millimeter)
+                                    Dim vDouble = CsConvertUnitUtils.ConvertValueFromInternalUnits(pDiam2.AsDouble(), UnitDisplayType.Millimeters)
                                     Dim v As String = vName.Substring(3)
                                     Dim Key As String = String.Empty
 

@@ -54,7 +54,7 @@ Namespace Gravity.API.Parameter.Tools
         Public Shared Function SetParaInt(ByVal Elem As Element, ByVal ParaName As String, ByVal Value As Integer) As Boolean
 
             Dim tParas As ParameterSet = Elem.Parameters
-            Dim tPara As Parameter = Nothing
+            Dim tPara As Autodesk.Revit.DB.Parameter = Nothing
 
             ' The parameter must exist. Item(0) on an empty list throws. When several parameters
             ' share the name, only the first one is set. The result stays False for a read-only
@@ -70,7 +70,7 @@ Namespace Gravity.API.Parameter.Tools
         Public Shared Function SetParaInt(ByVal Elem As Element, ByVal ParaName As String, ByVal Value As Integer, ByVal WithMessage As Boolean) As Boolean
 
             Dim tParas As ParameterSet = Elem.Parameters
-            Dim tPara As Parameter = Nothing
+            Dim tPara As Autodesk.Revit.DB.Parameter = Nothing
 
             ' Missing parameters and exceptions from Set are both reported in a dialog when
             ' WithMessage is True, and never rethrown. The result is then False.
@@ -110,7 +110,7 @@ Namespace Gravity.API.Parameter.Tools
         Public Shared Function SetParaDbl(ByVal Elem As Element, ByVal ParaName As String, ByVal Value As Double) As Boolean
 
             Dim tParas As ParameterSet = Elem.Parameters
-            Dim tPara As Parameter = Nothing
+            Dim tPara As Autodesk.Revit.DB.Parameter = Nothing
             tPara = Elem.GetParameters(ParaName).Item(0)
 
             ' The value is taken in the document's length display unit, whatever the parameter's
@@ -129,7 +129,7 @@ Namespace Gravity.API.Parameter.Tools
         Public Shared Function SetParaDbl(ByVal Elem As Element, ByVal ParaName As String, ByVal Value As Double, ByVal InputUnitType As Autodesk.Revit.DB.ForgeTypeId) As Boolean
 
             Dim tParas As ParameterSet = Elem.Parameters
-            Dim tPara As Parameter = Nothing
+            Dim tPara As Autodesk.Revit.DB.Parameter = Nothing
             tPara = Elem.GetParameters(ParaName).Item(0)
             If tPara IsNot Nothing AndAlso tPara.IsReadOnly() = False Then
                 ' The caller names the input unit. For example, 250 with UnitTypeId.Millimeters is
@@ -143,7 +143,7 @@ Namespace Gravity.API.Parameter.Tools
         Public Shared Function SetParaDbl(ByVal Elem As Element, ByVal ParaName As String, ByVal Value As Double, ByVal WithMessage As Boolean) As Boolean
 
             Dim tParas As ParameterSet = Elem.Parameters
-            Dim ListPara As IList(Of Parameter)
+            Dim ListPara As IList(Of Autodesk.Revit.DB.Parameter)
             ListPara = Elem.GetParameters(ParaName)
 
             Dim LengthUnitType As FormatOptions = Elem.Document.GetUnits().GetFormatOptions(SpecTypeId.Length)
@@ -152,7 +152,7 @@ Namespace Gravity.API.Parameter.Tools
             Dim valueInternal As Double = UnitUtils.ConvertToInternalUnits(Value, LengthUnitType.GetUnitTypeId())
 
             If ListPara.Count > 0 Then
-                Dim tPara As Parameter = Elem.GetParameters(ParaName).Item(0)
+                Dim tPara As Autodesk.Revit.DB.Parameter = Elem.GetParameters(ParaName).Item(0)
                 Try
                     If tPara IsNot Nothing AndAlso tPara.IsReadOnly() = False Then
                         tPara.Set(valueInternal)
@@ -182,9 +182,9 @@ Namespace Gravity.API.Parameter.Tools
 
 
 
-        Public Shared Function FindParaByName(ByVal paras As ParameterSet, ByVal name As String) As Parameter
+        Public Shared Function FindParaByName(ByVal paras As ParameterSet, ByVal name As String) As Autodesk.Revit.DB.Parameter
             FindParaByName = Nothing
-            For Each p As Parameter In paras
+            For Each p As Autodesk.Revit.DB.Parameter In paras
                 ' Returns the first parameter whose name matches without regard to case, or
                 ' Nothing when none does.
                 If p.Definition.Name = name Then
@@ -221,7 +221,7 @@ Namespace Gravity.API.Parameter.Tools
 
         End Function
 
-        Public Shared Function SetParaNullId(ByVal para As Parameter) As Boolean
+        Public Shared Function SetParaNullId(ByVal para As Autodesk.Revit.DB.Parameter) As Boolean
 
             ' -1 is the id Revit uses for no element (ElementId.InvalidElementId), so this clears
             ' the reference.
@@ -270,7 +270,7 @@ Namespace Gravity.API.Parameter.Tools
 
             For Each familyParameter As FamilyParameter In Doc.FamilyManager.Parameters
                 If familyParameter.AssociatedParameters.Size > 0 Then
-                    For Each parameters As Parameter In familyParameter.AssociatedParameters
+                    For Each parameters As Autodesk.Revit.DB.Parameter In familyParameter.AssociatedParameters
                         If ConnectorParameter.Id = parameters.Id Then
                             If parameters.Element.Id = DirectCast(ConnElement, Element).Id Then
                                 ' Match! - use this parameter
@@ -305,7 +305,7 @@ Namespace Gravity.API.Parameter.Tools
 
                 If familyParameter.AssociatedParameters.Size > 0 Then
 
-                    For Each parameters As Parameter In familyParameter.AssociatedParameters
+                    For Each parameters As Autodesk.Revit.DB.Parameter In familyParameter.AssociatedParameters
 
                         If v_connectorParameter.Id = parameters.Id Then
                             If parameters.Element.Id = DirectCast(ConnElement, Element).Id Then
@@ -338,7 +338,7 @@ Namespace Gravity.API.Parameter.Tools
 
             For Each familyParameter As FamilyParameter In Doc.FamilyManager.Parameters
                 If familyParameter.AssociatedParameters.Size > 0 Then
-                    For Each parameters As Parameter In familyParameter.AssociatedParameters
+                    For Each parameters As Autodesk.Revit.DB.Parameter In familyParameter.AssociatedParameters
                         If ConnectorParameter.Id = parameters.Id Then
                             If parameters.Element.Id = DirectCast(ConnElement, Element).Id Then
                                 ' Match! - use this parameter
@@ -490,8 +490,8 @@ Namespace Gravity.API.Parameter.Tools
                 Dim tCategory As Category = fam.FamilyCategory
 
                 ' On recherche le parametre PartType se trouvant dans la famille
-                Dim [CType] As Parameter = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Parameter)
-                Dim S = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Parameter).AsValueString()
+                Dim [CType] As Autodesk.Revit.DB.Parameter = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter)
+                Dim S = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter).AsValueString()
                 ' Si le parametre est different de Nothing on verifie gère les differentes StrorageType
                 Dim value As String = String.Empty
                 If [CType] IsNot Nothing Then
