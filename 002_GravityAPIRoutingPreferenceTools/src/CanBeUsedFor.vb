@@ -21,4 +21,20 @@ Public Enum CanBeUsedFor
 
     <Description("Tous")>
     Alls = InListChangeElbows Or InListPipeConflicts Or InListRolling
+    Both = 8
+    BothParallelAndPerpendicular = 16
+    Both_Size_Set = 32
+    Cross = 64
+    IsMain_IsBranch = 128
+    Jonction = 256
+    ModularSystemAssembly = 512
+    Movement = 1024
+    MultiPlane = 2048
+    MultiPlaneOrUnknow = 4096
+    PipingSystem = 8192
+    Plan = 16384
+    Rolling = 32768
+    Standard = 65536
+    TeeBranch = 131072
+    All = Alls
 End Enum

@@ -24,4 +24,11 @@ Public Enum ChangeElbowType
     <Description("Ajoute")>
     Add = 8
 
+    None = 16
+    Original = 32
+    ReplaceSymbol = 48
+    Specific = 64
+    Undefined = 80
+    Unknew = 96
+    UseDefault = 112
 End Enum

@@ -7,7 +7,7 @@ Public Class CsConvertUnitUtils
     ''' Only Millimeters and Centimeters convert; any other UnitType returns 0, not the input.
     ''' Example: 1 internal foot gives 304.8 mm.
     ''' </summary>
-    Public Shared Function ConvertValueFromInternalUnits(ByVal Value As Double, ByVal UnitType As UnitDisplayType) As Double
+    Public Shared Function ConvertValueFromInternalUnits(ByVal Value As Double, Optional ByVal UnitType As UnitDisplayType = UnitDisplayType.Millimeters) As Double
         Dim Result As Double = 0
 
         Select Case UnitType

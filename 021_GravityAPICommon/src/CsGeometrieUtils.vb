@@ -36,12 +36,12 @@ Public Class CsGeometrieUtils
         Return IsZero(p.Normalize().CrossProduct(q.Normalize()).GetLength())
     End Function
 
-    ''' <summary>True when the vectors are parallel and point the same way (q = k·p with k &gt; 0).</summary>
+    ''' <summary>True when both vectors have a length and lie along one line within the tolerance, pointing either way (facing connectors are collinear).</summary>
     Public Shared Function IsCollinear(p As XYZ, q As XYZ, Optional tolerance As Double = CsGeometrieUtils.Tolerance) As Boolean
         If IsZero(p.GetLength()) OrElse IsZero(q.GetLength()) Then Return False
         Dim u As XYZ = p.Normalize()
         Dim v As XYZ = q.Normalize()
-        Return IsZero(u.CrossProduct(v).GetLength(), tolerance) AndAlso u.DotProduct(v) > 0
+        Return IsZero(u.CrossProduct(v).GetLength(), tolerance)
     End Function
 
     ''' <summary>True when both vectors have a length and the angle between them is within the tolerance (radians) of 0.</summary>

@@ -4,4 +4,31 @@ Public Enum UnitDisplayType
     ''' </summary>
     Millimeters
     Centimeters
+    ' Names 034's commands pass (issue 11). The millimetre and centimetre spellings are the
+    ' same values, so CsConvertUnitUtils converts them; the others are values of their own.
+    Millimeter = Millimeters
+    Mm = Millimeters
+    ToMm = Millimeters
+    DisplayMillimeters = Millimeters
+    Centimeter = Centimeters
+    Cm = Centimeters
+    Meter
+    Meters
+    Feet
+    Ft
+    FractionalFeet
+    Internal
+    Metric
+    Imperial
+    Mixed
+    [Default]
+    DisplayUnit
+    FromProject
+    UseDocumentsUnit
+    Revit
+    Standard
+    Coordinates
+    LongValue
+    ShortValue
+    umd_default
 End Enum

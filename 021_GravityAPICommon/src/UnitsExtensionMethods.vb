@@ -94,7 +94,7 @@ Public Module UnitsExtensionMethods
     '''   XYZ to String
     ''' </summary>
     <Runtime.CompilerServices.Extension()>
-    Public Function XyzToString(e As XYZ, UnitType As UnitDisplayType) As String
+    Public Function XyzToString(e As XYZ, Optional UnitType As UnitDisplayType = UnitDisplayType.Millimeters) As String
         ' Values are rounded to 4 places, but the format shows at most 2. Nothing yields the text
         ' "< null >" instead of throwing. The decimal separator follows the current culture.
         Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##}, {2:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.X, CType(UnitType, UnitDisplayType)), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Y, CType(UnitType, UnitDisplayType)), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Z, CType(UnitType, UnitDisplayType)), 4)))
@@ -122,7 +122,7 @@ Public Module UnitsExtensionMethods
     '''   Pointto String
     ''' </summary>
     <Runtime.CompilerServices.Extension()>
-    Public Function PointToString(e As XYZ, UnitType As UnitDisplayType) As String
+    Public Function PointToString(e As XYZ, Optional UnitType As UnitDisplayType = UnitDisplayType.Millimeters) As String
         ' Gives the same text as XyzToString for the same arguments.
         Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##}, {2:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.X, UnitType), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Y, UnitType), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Z, UnitType), 4)))
     End Function

@@ -11,4 +11,5 @@ Public Enum ClampUpdaterOptions
     <Description("Ne pas changer le diamètre")> DoNotChangeSize = 4
     <Description("Ne pas enregistrer les datas")> NoDataExtention = 8
     <Description("Ne pas mettre à jour")> CannotBeUpdated = 16
+    <Description("Déplacer pour éditer")> TranslateToEdit = 32
 End Enum

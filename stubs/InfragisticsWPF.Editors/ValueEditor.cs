@@ -39,6 +39,12 @@ namespace Infragistics.Windows.Editors
         private bool _syncing;
         private bool _textConverts = true;
 
+        /// <summary>The value the editor held when its edit mode started.</summary>
+        public object OriginalValue { get; private set; }
+
+        /// <summary>The format string the value is shown with.</summary>
+        public string Format { get; set; }
+
         public object Value { get => GetValue(ValueProperty); set => SetValue(ValueProperty, value); }
         public Type ValueType { get => (Type)GetValue(ValueTypeProperty); set => SetValue(ValueTypeProperty, value); }
         public ValueConstraint ValueConstraint { get => (ValueConstraint)GetValue(ValueConstraintProperty); set => SetValue(ValueConstraintProperty, value); }
@@ -105,6 +111,7 @@ namespace Infragistics.Windows.Editors
             base.OnGotKeyboardFocus(e);
             if (IsInEditMode || IsReadOnly) return;
             IsInEditMode = true;
+            OriginalValue = Value;
             RaiseEvent(new EditModeStartedEventArgs(EditModeStartedEvent, this));
         }
 

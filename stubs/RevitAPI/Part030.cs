@@ -8,6 +8,7 @@ namespace Autodesk.Revit.DB
         Transition = 7, Cross = 8, Cap = 9, TapPerpendicular = 10, TapAdjustable = 11, Offset = 12, Union = 13,
         PanelBoard = 14, Transformer = 15, SwitchBoard = 16, OtherPanel = 17, EquipmentSwitch = 18, Switch = 19,
         ValveBreaksInto = 20, SpudPerpendicular = 21, SpudAdjustable = 22, Damper = 23, Wye = 24, LateralTee = 25,
-        LateralCross = 26, Pants = 27, MultiPort = 28, ValveNormal = 29
+        LateralCross = 26, Pants = 27, MultiPort = 28, ValveNormal = 29,
+        DirectionChange = 100
     }
 }

@@ -17,9 +17,10 @@ Public Class GeometryAndUnitsTests
     <Fact>
     Public Sub DirectionTestsTellParallelCollinearAndPerpendicular()
         Dim x As New XYZ(2, 0, 0)
-        ' Parallel either way; collinear and same direction only when pointing the same way.
+        ' Parallel and collinear either way; same direction only when pointing the same way.
         Assert.True(CsGeometrieUtils.IsParallel(x, New XYZ(-5, 0, 0)))
-        Assert.False(CsGeometrieUtils.IsCollinear(x, New XYZ(-5, 0, 0)))
+        Assert.True(CsGeometrieUtils.IsCollinear(x, New XYZ(-5, 0, 0)))
+        Assert.False(CsGeometrieUtils.IsSameDirection(x, New XYZ(-5, 0, 0)))
         Assert.True(CsGeometrieUtils.IsCollinear(x, New XYZ(7, 0, 0)))
         Assert.True(CsGeometrieUtils.IsSameDirection(x, New XYZ(0.5, 0, 0)))
         Assert.False(CsGeometrieUtils.IsParallel(x, New XYZ(1, 0.01, 0)))
