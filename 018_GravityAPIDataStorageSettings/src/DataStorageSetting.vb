@@ -32,10 +32,11 @@ Public Enum BuiltInSettings
     <Description("Reserved for others")>
     RESERVED_9 = 9
     ' Names the clamp commands use for the groups above (one field per value, not per name).
-    BSGeneral = DIVERSE
-    ClampSettings = DIVERSE
-    SupportsSettings = DIVERSE
-    ForClampAndAnchor = DIVERSE
+    ' The placing commands read the pipe clamps under these names, which CmdListClamp saves as Pipe.
+    BSGeneral = PIPECLAMPS
+    ClampSettings = PIPECLAMPS
+    SupportsSettings = PIPECLAMPS
+    ForClampAndAnchor = PIPECLAMPS
     Pipe = PIPECLAMPS
     PipeSupports = PIPECLAMPS
     Duct = DUCTCLAMPS

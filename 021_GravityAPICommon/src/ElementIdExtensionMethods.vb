@@ -2,7 +2,7 @@ Imports System.Runtime.CompilerServices
 Imports Autodesk.Revit.DB
 
 
-Module ElementIdExtensionMethods
+Public Module ElementIdExtensionMethods
   <Extension>
   Public Function ElementIdToString(e As ElementId) As String
         ' ElementId.Value is 64-bit, so large ids convert to text without truncation.

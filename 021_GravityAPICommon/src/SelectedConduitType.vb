@@ -5,4 +5,7 @@ Public Enum SelectedConduitType
     None
     Pipe
     Duct
+    Undefined = None
+    Tuyau = Pipe
+    Gaine = Duct
 End Enum

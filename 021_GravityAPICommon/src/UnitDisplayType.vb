@@ -7,6 +7,8 @@ Public Enum UnitDisplayType
     ' Names 034's commands pass (issue 11). The millimetre and centimetre spellings are the
     ' same values, so CsConvertUnitUtils converts them; the others are values of their own.
     Millimeter = Millimeters
+    Milimeter = Millimeters
+    Smb_mm = Millimeters
     Mm = Millimeters
     ToMm = Millimeters
     DisplayMillimeters = Millimeters
@@ -31,4 +33,7 @@ Public Enum UnitDisplayType
     LongValue
     ShortValue
     umd_default
+    DialogBox
+    V1000mm
+    Foot = Feet
 End Enum

@@ -322,12 +322,12 @@ Public Class CFListFamilySymbol
             DataCol.DataType = column.DataType
             ListSymboles.Columns.Add(DataCol)
         Next
-        ds = New DataSet("DsDatas")
+        ds = New System.Data.DataSet("DsDatas")
         ds.Tables.Add(ListSymboles)
         rows = ListSymboles.Select()
     End Sub
 
-    Dim ds As DataSet
+    Dim ds As System.Data.DataSet
     Dim rows As DataRow()
     ''' <summary>
     ''' Adds one grid row from the current property values. Fields are never reset, so any property
@@ -496,7 +496,7 @@ Public Class CFListFamilySymbol
         Me.CbFilter.SelectedIndex = 0
 
     End Sub
-    Public Sub MergeData(ByVal DatasetFilters As DataSet)
+    Public Sub MergeData(ByVal DatasetFilters As System.Data.DataSet)
         ' Merge matches rows by primary key, so edited filters replace existing rows instead of
         ' duplicating them. AcceptChanges then clears the row states.
         DataSet.Merge(DatasetFilters)

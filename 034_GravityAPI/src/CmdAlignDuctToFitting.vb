@@ -11,7 +11,7 @@ Imports Autodesk.Revit.UI.Selection
 ''' Manual mode: the command opens and commits its own transaction for the move.
 ''' </summary>
 <Autodesk.Revit.Attributes.Transaction(Autodesk.Revit.Attributes.TransactionMode.Manual)>
-Friend Class CmdAlignDuctToFitting
+Public Class CmdAlignDuctToFitting
     Implements IExternalCommand
     Implements IExternalCommandAvailability
 

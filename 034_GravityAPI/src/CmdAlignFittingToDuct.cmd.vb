@@ -17,7 +17,7 @@ Imports Gravity.API.Common
 '''     This command is part of the ribbon:
 '''     * Tab: Gravity | Panel: Aérolique | Pulldown: Aligner | Split Button: Raccords sur une gaine
 ''' </summary>
-<Transaction(TransactionMode.Manual), Regeneration(RegenerationOption.Manual), Journaling(JournalingMode.NoCommandData)> Class CmdAlignFittingToDuct
+<Transaction(TransactionMode.Manual), Regeneration(RegenerationOption.Manual), Journaling(JournalingMode.NoCommandData)> Public Class CmdAlignFittingToDuct
 
     Implements IExternalCommand
     Implements IExternalCommandAvailability
@@ -79,9 +79,9 @@ Imports Gravity.API.Common
         Dim Duc As Duct
         Dim systemTypeId As ElementId
         Dim systemId As ElementId
-        Dim UseSys1 As Duct
-        Dim UseSys As Duct
-        Dim namedSystemetyp As Duct
+        Dim UseSys1 As String
+        Dim UseSys As String
+        Dim namedSystemetyp As ElementId
         Dim Conn As Connector = Nothing
         Dim eFamilyInstance As FamilyInstance = Nothing
 

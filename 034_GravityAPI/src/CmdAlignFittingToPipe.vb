@@ -15,7 +15,7 @@ Imports Gravity.API.Common.UnitsExtensionMethods
 ''' </summary>
 <Transaction(TransactionMode.Manual), Regeneration(RegenerationOption.Manual),
  Journaling(JournalingMode.UsingCommandData)>
-Friend Class CmdAlignFittingToPipe
+Public Class CmdAlignFittingToPipe
     Implements IExternalCommand
     Implements IExternalCommandAvailability
 
@@ -37,7 +37,7 @@ Friend Class CmdAlignFittingToPipe
         'Variables pour la gestion de changement de systeme
         Dim InitPipeTypeId As ElementId
         Dim InitSystemId As ElementId
-        Dim Initial As SystemTypeData
+        Dim Initial As Object
         'Variables pour la gestion du changement de systeme
         Dim sMsg As String = String.Empty
         Dim PipeLineCenter As Line

@@ -13,7 +13,7 @@ Imports Gravity.API.Common
 ''' commit its own before changing the model.
 ''' </summary>
 <TransactionAttribute(TransactionMode.Manual)>
-Friend Class CmdAlignPipeToFitting
+Public Class CmdAlignPipeToFitting
     Implements IExternalCommand, IExternalCommandAvailability
 
 #Region "Members"
@@ -53,12 +53,12 @@ Friend Class CmdAlignPipeToFitting
         Dim rPipemep As Reference
         Dim oTuyauDirectionMEP As XYZ
         Dim ePipe As Plumbing.Pipe
-        Dim SystemIds As IList(Of ElementId)
+        Dim SystemIds As String
         Dim Sysid As ElementId
         Dim TypeId As ElementId
 
         Dim Namesystem As String
-        Dim lNameSystem As List(Of String)
+        Dim lNameSystem As ElementId
 
         Dim SelNearConnector As New SelectNearConnector(uidoc)
         Dim coordinates As String = String.Empty

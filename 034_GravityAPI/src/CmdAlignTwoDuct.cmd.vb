@@ -14,7 +14,7 @@ Imports Gravity.API.Common
 '''     This command is part of the ribbon:
 '''     * Tab: Gravity | Panel: Aérolique | Pulldown: Aligner | Split Button: Aligner 2 Gaines
 ''' </summary>
-<Transaction(TransactionMode.Manual)> Class CmdAlignTwoDuct
+<Transaction(TransactionMode.Manual)> Public Class CmdAlignTwoDuct
 
     Implements IExternalCommand
     Implements IExternalCommandAvailability
@@ -39,9 +39,9 @@ Imports Gravity.API.Common
         Dim systemTypeId As ElementId
         Dim systemId As ElementId
 
-        Dim UseSys1 As Duct
-        Dim UseSys As Duct
-        Dim namedSystemetyp As Duct
+        Dim UseSys1 As String
+        Dim UseSys As String
+        Dim namedSystemetyp As ElementId
 
         Dim strPointType As String = String.Empty
 

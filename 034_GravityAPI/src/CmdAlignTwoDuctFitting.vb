@@ -143,7 +143,7 @@ Public Class CmdAlignTwoDuctFitting
                     Dim TrName = My.Resources.Cls_Trans_CmdAlignTwoPipeFitting_Title
                     T.Start(TrName)
 
-                    Dim FirstB As Parameter = FirstFitting.get_Parameter(BuiltInParameter.FAMILY_LEVEL_PARAM)
+                    Dim FirstB As Autodesk.Revit.DB.Parameter = FirstFitting.get_Parameter(BuiltInParameter.FAMILY_LEVEL_PARAM)
                     ' The first fitting takes the second element's level before it is moved.
                     FirstB.Set(SecondLevelId)
 
@@ -187,7 +187,7 @@ Public Class CmdAlignTwoDuctFitting
                     If Not ConFirst.Radius = ConSecond.Radius Then
                         Try
                             Dim cInfo As MEPConnectorInfo = ConFirst.GetMEPConnectorInfo
-                            Dim PDia As Parameter = CsConnectorUtils.GetAssociatedParameter(doc, FirstFitting, ConFirst)
+                            Dim PDia As Autodesk.Revit.DB.Parameter = CsConnectorUtils.GetAssociatedParameter(doc, FirstFitting, ConFirst)
                             Dim sName As String = PDia.Definition.Name
                             Dim ConSize As Double
                             ConSize = PDia.AsDouble.FeetToMilimeter

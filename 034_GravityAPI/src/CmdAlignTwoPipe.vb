@@ -12,7 +12,7 @@ Imports Gravity.API.Common
 ''' Manual mode means this command opens and commits its own transaction.
 ''' </summary>
 <TransactionAttribute(TransactionMode.Manual)>
-Friend Class CmdAlignTwoPipe
+Public Class CmdAlignTwoPipe
     Implements IExternalCommand, IExternalCommandAvailability
 
 #Region "Members"
@@ -50,8 +50,8 @@ Friend Class CmdAlignTwoPipe
         Dim TypeId As ElementId
         Dim Sysid As ElementId
         Dim ductTypeName As String
-        Dim SystemIds As IList(Of ElementId)
-        Dim lNameSystem As List(Of String)
+        Dim SystemIds As String
+        Dim lNameSystem As ElementId
         Dim coordinates As String = String.Empty
 
         Const step2 As Integer = 0

@@ -240,7 +240,7 @@ Public Class CmdAlignTwoPipeFitting
                         Try
                             fitting1.GetMEPConnectorInfo()
 
-                            Dim dimension1 As Parameter = CsConnectorUtils.GetAssociatedParameter(doc, fiFirst, fitting1)
+                            Dim dimension1 As Autodesk.Revit.DB.Parameter = CsConnectorUtils.GetAssociatedParameter(doc, fiFirst, fitting1)
                             Dim name As String = dimension1.Definition.Name
                             Dim dDiameter1 As Double = dimension1.AsDouble.FeetToMilimeter
 
@@ -324,7 +324,7 @@ Public Class CmdAlignTwoPipeFitting
             ' When no pipe is picked, the user chooses the pipe type in a dialog based on the
             ' first fitting.
             If (pipe1 Is Nothing) Then
-                Dim fisPipeType1 As PipeType = Gravity.API.RoutingPreference.Tools.CsPipeSelectionUtils.GetPipeTypeWithDialog(uiapp, Fis)
+                Dim fisPipeType1 As Autodesk.Revit.DB.Plumbing.PipeType = Gravity.API.RoutingPreference.Tools.CsPipeSelectionUtils.GetPipeTypeWithDialog(uiapp, Fis)
                 MyPipe = Pipe.Create(uidoc.Document, fisPipeType1.Id, LevelId, Con1, Con2)
             Else
                 MyPipe = Pipe.Create(uidoc.Document, pipe1.PipeType.Id, LevelId, Con1, Con2)

@@ -100,7 +100,7 @@ Public Class CmdChangeConnector
         Dim dtClass As New CsLookupTableDim(doc, e, True)
         Dim dtTableDimensions As DataTable
         Dim dtDimId As DataTable
-        Dim lookupTable As LookupTable
+        Dim lookupTable As FamilySizeTable
         Dim mItemCount As Integer
 
         ' Without a size table there is nothing to check against. A table flagged as existing
@@ -176,7 +176,7 @@ Public Class CmdChangeConnector
         End If
 
         Dim ConnectorIsPrimary As Boolean = eConnectInfo.IsPrimary
-        Dim ConnectorId As ElementId = eConnector.Id
+        Dim ConnectorId As ElementId = New ElementId(eConnector.Id)
 
         Select Case FittingPartType
             Case PartType.Cross

@@ -191,9 +191,9 @@ Public Class CmdChangeTypeUnion
         ' Joints are numbered 1 to 4 through the X1_ to X4_ parameter names. An index with no
         ' TypeUnion parameter is skipped.
         For i As Integer = 1 To 4
-            Dim TypeUnionParam As Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_TypeUnion")
-            Dim UnionWithParam As Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_UnionWith")
-            Dim UnionsMayBeParam As Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_UnionsMayBe")
+            Dim TypeUnionParam As Autodesk.Revit.DB.Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_TypeUnion")
+            Dim UnionWithParam As Autodesk.Revit.DB.Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_UnionWith")
+            Dim UnionsMayBeParam As Autodesk.Revit.DB.Parameter = GetParameter(Elm, eType, "X" & i.ToString & "_UnionsMayBe")
             If (TypeUnionParam IsNot Nothing) Then
                 ' With no UnionWith parameter the joint is always overwritten.
                 If (UnionWithParam Is Nothing) Then
@@ -253,8 +253,8 @@ Public Class CmdChangeTypeUnion
     ''' The type parameter wins over an instance parameter of the same name. Returns Nothing if
     ''' neither exists. eType must not be Nothing.
     ''' </summary>
-    Private Function GetParameter(Elm As Element, eType As ElementType, ParameterName As String) As Parameter
-        Dim TypeParameter As Parameter = Nothing
+    Private Function GetParameter(Elm As Element, eType As ElementType, ParameterName As String) As Autodesk.Revit.DB.Parameter
+        Dim TypeParameter As Autodesk.Revit.DB.Parameter = Nothing
         TypeParameter = eType.LookupParameter(ParameterName)
         If (TypeParameter Is Nothing) Then
             TypeParameter = Gravity.API.Parameter.Tools.ParameterUtils.FindParaByName(Elm.Parameters, ParameterName)
@@ -269,7 +269,7 @@ Public Class CmdChangeTypeUnion
     ''' </summary>
     Private Function GetParameterString(SelectedElement As Element, eType As ElementType, ParameterName As String, ByRef AsValue As Boolean) As String
         Dim Value As String = String.Empty
-        Dim TypeParameter As Parameter = Nothing
+        Dim TypeParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim builtInName As String = String.Empty
 
         TypeParameter = eType.LookupParameter(ParameterName)
@@ -292,7 +292,7 @@ Public Class CmdChangeTypeUnion
     ''' </summary>
     Private Function GetParameterInteger(SelectedElement As Element, eType As ElementType, ParameterName As String, ByRef AsValue As Boolean) As Integer
         Dim Value As Integer = 0
-        Dim TypeParameter As Parameter = Nothing
+        Dim TypeParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim builtInName As String = String.Empty
 
         TypeParameter = eType.LookupParameter(ParameterName)
@@ -316,7 +316,7 @@ Public Class CmdChangeTypeUnion
     ''' </summary>
     Private Function GetParameterDouble(SelectedElement As Element, eType As ElementType, ParameterName As String, ByRef AsValue As Boolean) As Double
         Dim Value As Double = 0
-        Dim TypeParameter As Parameter = Nothing
+        Dim TypeParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim builtInName As String = String.Empty
 
         TypeParameter = eType.LookupParameter(ParameterName)

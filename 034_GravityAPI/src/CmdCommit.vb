@@ -31,7 +31,7 @@ Public Class CmdCommit
         Try
             ' Pressing Escape makes PickObject throw OperationCanceledException, which is reported
             ' as Cancelled rather than Failed.
-            Dim refPickedObj1 As Reference = uiDoc.Selection.PickObject(Selection.ObjectType.Element, New FittingAndPipeSelectionFilter, "Sélectionnez un premier Tuyau ou Raccord de canalisation...")
+            Dim refPickedObj1 As Reference = uiDoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element, New FittingAndPipeSelectionFilter, "Sélectionnez un premier Tuyau ou Raccord de canalisation...")
             If refPickedObj1 Is Nothing Then Return Result.Cancelled
 
         Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException

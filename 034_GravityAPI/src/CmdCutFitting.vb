@@ -118,7 +118,7 @@ Public Class CmdCutFitting
 					Catch ex As Exception
 						tran.RollBack()
 						TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
-						Return Result.Error
+						Return Result.Failed
 					End Try
 				End Using
 
@@ -139,7 +139,7 @@ Public Class CmdCutFitting
 					Catch ex As Exception
 						tran.RollBack()
 						TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
-						Return Result.Error
+						Return Result.Failed
 					End Try
 				End Using
 
@@ -184,7 +184,7 @@ Public Class CmdCutFitting
 					Catch ex As Exception
 						tran.RollBack()
 						TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
-						Return Result.Error
+						Return Result.Failed
 					End Try
 				End Using
 
@@ -195,7 +195,7 @@ Public Class CmdCutFitting
 
 		Catch ex As Exception
 			' Errors outside the inner blocks return Error without showing a message.
-			Return Result.Error
+			Return Result.Failed
 		End Try
 
 	End Function

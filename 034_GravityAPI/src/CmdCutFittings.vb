@@ -61,7 +61,7 @@ Public Class CmdCutFittings
             Try
                 ' Pressing Escape throws OperationCanceledException, which the Catch below turns
                 ' into Cancelled.
-                Dim refPickedObj1 As Reference = uiDoc.Selection.PickObject(Selection.ObjectType.Element, New FittingAndFixturesSelectionFilter, "Sélectionnez le premier raccord de canalisation...")
+                Dim refPickedObj1 As Reference = uiDoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element, New FittingAndFixturesSelectionFilter, "Sélectionnez le premier raccord de canalisation...")
                 If refPickedObj1 IsNot Nothing Then
                     Elem1 = doc.GetElement(refPickedObj1.ElementId)
                     ' This implicit cast from Element throws when the pick is not a
@@ -81,7 +81,7 @@ Public Class CmdCutFittings
             End Try
 
             Try
-                Dim refPickedObj2 As Reference = uiDoc.Selection.PickObject(Selection.ObjectType.Element, New FittingAndFixturesSelectionFilter, "Sélectionnez le deuxième raccord...")
+                Dim refPickedObj2 As Reference = uiDoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element, New FittingAndFixturesSelectionFilter, "Sélectionnez le deuxième raccord...")
                 If refPickedObj2 IsNot Nothing Then
                     Elem2 = doc.GetElement(refPickedObj2.ElementId)
                     Fitting2 = Elem2

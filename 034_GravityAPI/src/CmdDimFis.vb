@@ -43,7 +43,7 @@ Public Class CmdDimFis
 End Class
 
 <Transaction(TransactionMode.Manual)>
-Friend Class CmdDimGaz
+Public Class CmdDimGaz
     Implements IExternalCommand, IExternalCommandAvailability
 
     Public Function Execute(ByVal commandData As ExternalCommandData, ByRef message As String, ByVal elements As ElementSet) As Result Implements IExternalCommand.Execute

@@ -68,7 +68,7 @@ Public Class CmdExtendPipeToFitting
         If UserSelectedElement Is Nothing Then
             SelectedPipe = PickPipe(uidoc)
             If SelectedPipe IsNot Nothing Then
-                Dim PipeSystem As PipeType = SelectedPipe.PipeType
+                Dim PipeSystem As Autodesk.Revit.DB.Plumbing.PipeType = SelectedPipe.PipeType
                 If (SelectedPipe.MEPSystem IsNot Nothing) Then
                     Dim systemType As ElementId = SelectedPipe.MEPSystem.GetTypeId()
                     Dim id As ElementId = SelectedPipe.MEPSystem.Id
@@ -141,7 +141,7 @@ Public Class CmdExtendPipeToFitting
 
         'Préférer la définition du pipe d'origine
         '--------------------------------------------
-        Dim SelectedPipeType As PipeType = SelectedPipe.PipeType
+        Dim SelectedPipeType As Autodesk.Revit.DB.Plumbing.PipeType = SelectedPipe.PipeType
         If SelectedPipe.LevelId.Value = -1 Then
             SelectedPipe.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM).AsElementId()
         End If
@@ -424,7 +424,7 @@ End Class
 <Autodesk.Revit.Attributes.Transaction(Autodesk.Revit.Attributes.TransactionMode.Manual)> _
 <Autodesk.Revit.Attributes.Regeneration(Autodesk.Revit.Attributes.RegenerationOption.Manual)> _
 <Autodesk.Revit.Attributes.Journaling(Autodesk.Revit.Attributes.JournalingMode.[UsingCommandData])> _
-Friend Class CmdSettings
+Public Class CmdSettings
     Implements IExternalCommand
     Implements IExternalCommandAvailability
 

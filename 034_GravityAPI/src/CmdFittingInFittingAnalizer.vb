@@ -120,7 +120,7 @@ Public Class CmdFittingInFittingAnalizer
     ''' </summary>
     Private Function GetParameterString(ByVal SelectedElement As Element, ByVal eType As Autodesk.Revit.DB.ElementType, ByVal ParameterName As String, ByRef AsValue As Boolean) As String
         Dim ParameterString As String = String.Empty
-        Dim typePara As Parameter = eType.LookupParameter(ParameterName)
+        Dim typePara As Autodesk.Revit.DB.Parameter = eType.LookupParameter(ParameterName)
         Dim strSchedule As String = String.Empty
         Dim strValue As String = String.Empty
 
@@ -139,7 +139,7 @@ Public Class CmdFittingInFittingAnalizer
     End Function
     Private Function GetParameterInteger(ByVal SelectedElement As Element, ByVal eType As Autodesk.Revit.DB.ElementType, ByVal ParameterName As String, ByRef AsValue As Boolean) As Integer
         Dim ParameterInteger As Integer = 0
-        Dim typePara As Parameter = eType.LookupParameter(ParameterName)
+        Dim typePara As Autodesk.Revit.DB.Parameter = eType.LookupParameter(ParameterName)
         Dim strSchedule As String = String.Empty
         Dim strValue As String = String.Empty
 
@@ -158,7 +158,7 @@ Public Class CmdFittingInFittingAnalizer
     End Function
     Private Function GetParameterDouble(ByVal SelectedElement As Element, ByVal eType As Autodesk.Revit.DB.ElementType, ByVal ParameterName As String, ByRef AsValue As Boolean) As Double
         Dim ParameterDouble As Double = 0.0R
-        Dim typePara As Parameter = eType.LookupParameter(ParameterName)
+        Dim typePara As Autodesk.Revit.DB.Parameter = eType.LookupParameter(ParameterName)
         Dim strSchedule As String = String.Empty
         Dim strValue As String = String.Empty
 

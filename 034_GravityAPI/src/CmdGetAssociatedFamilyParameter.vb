@@ -33,7 +33,7 @@ Public Class CmdGetAssociatedFamilyParameter
             t.Start()
 
             'We get the ConnectorElements from the Family Document using the helper "CsConnectorUtils" 
-            Dim ConnectorElementList As List(Of Element) = CsConnectorUtils.GetConnectorElements(doc, False)
+            Dim ConnectorElementList As List(Of Element) = CsConnectorUtils.GetConnectorElements(doc, False).ToList()
 
             Dim FamMan As FamilyManager = doc.FamilyManager
 
@@ -47,15 +47,15 @@ Public Class CmdGetAssociatedFamilyParameter
 
             For Each ce As ConnectorElement In coll
 
-                Dim parameterSet As IList(Of Parameter) = ce.GetOrderedParameters()
-                For Each p As Parameter In parameterSet
+                Dim parameterSet As IList(Of Autodesk.Revit.DB.Parameter) = ce.GetOrderedParameters()
+                For Each p As Autodesk.Revit.DB.Parameter In parameterSet
                     FamMan.GetAssociatedFamilyParameter(p)
 
                     ' Every connector parameter is checked against all family parameters and their
                     ' associations.
                     For Each item As FamilyParameter In doc.FamilyManager.Parameters
                         Dim itemParameterName = item.Definition.Name  'name of the family type parameter like "Height" 
-                        For Each linkedParameter As Parameter In item.AssociatedParameters
+                        For Each linkedParameter As Autodesk.Revit.DB.Parameter In item.AssociatedParameters
 
                             ' The owner check is needed as well as the id check, because the same
                             ' built-in parameter id appears on every connector.

@@ -48,7 +48,7 @@ Public Class CmdGetInfosElement
                 ' empty value.
                 Dim TEST_PARAM As String = String.Empty
 
-                Dim p As Parameter = familyInstance.Symbol.Parameter(BuiltInParameter.FAMILY_RFA_PATH_PSEUDO_PARAM)
+                Dim p As Autodesk.Revit.DB.Parameter = familyInstance.Symbol.Parameter(BuiltInParameter.FAMILY_RFA_PATH_PSEUDO_PARAM)
                 If p IsNot Nothing Then
                     Dim value As String = p.AsValueString()
                     TEST_PARAM = p.AsString()
@@ -62,7 +62,7 @@ Public Class CmdGetInfosElement
 
                     ' The parameter is read again after the ElementDesign calls. Whenever it
                     ' exists, this second value replaces the first.
-                    Dim p2 As Parameter = familyInstance.Symbol.Parameter(BuiltInParameter.FAMILY_RFA_PATH_PSEUDO_PARAM)
+                    Dim p2 As Autodesk.Revit.DB.Parameter = familyInstance.Symbol.Parameter(BuiltInParameter.FAMILY_RFA_PATH_PSEUDO_PARAM)
                     If p2 IsNot Nothing Then
                         Dim value As String = p2.AsValueString()
                         TEST_PARAM = p2.AsString()

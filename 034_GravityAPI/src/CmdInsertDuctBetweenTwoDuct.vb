@@ -16,7 +16,7 @@ Imports Gravity.API.Common
 Public Class CmdInsertDuctBetweenTwoDuct
     Implements IExternalCommand, IExternalCommandAvailability
 
-    Private Const BipDiameter As Autodesk.Revit.DB.BuiltInParameter = BuiltInParameter.RBS_CURVE_DIAM_PARAM
+    Private Const BipDiameter As Autodesk.Revit.DB.BuiltInParameter = BuiltInParameter.RBS_CURVE_DIAMETER_PARAM
     ''' <summary>
     ''' Tolerance in Revit internal units (feet): 0.0001 ft is about 0.03 mm.
     ''' </summary>
@@ -180,7 +180,7 @@ Public Class CmdInsertDuctBetweenTwoDuct
         Dim doc As Document = uidoc.Document
         Dim duct As Duct = Nothing
         Try
-            Dim pRef As Reference = uidoc.Selection.PickObject(Selection.ObjectType.Element, New DuctSelectionFilter, "Sélectionnez une Gaine...")
+            Dim pRef As Reference = uidoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element, New DuctSelectionFilter, "Sélectionnez une Gaine...")
             If pRef IsNot Nothing Then
 
                 Dim pnt As String = pRef.GlobalPoint.PointToString(UnitDisplayType.Coordinates)
@@ -245,8 +245,8 @@ Public Class CmdInsertDuctBetweenTwoDuct
     ''' Set must run inside an open transaction, and both ducts need the round diameter parameter.
     ''' </summary>
     Private Sub CopyParameters(Source As Duct, Target As Duct)
-        Dim dia As Double = Source.Parameter(BuiltInParameter.RBS_CURVE_DIAM_PARAM).AsDouble()
-        Target.Parameter(BuiltInParameter.RBS_CURVE_DIAM_PARAM).Set(dia)
+        Dim dia As Double = Source.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).AsDouble()
+        Target.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).Set(dia)
     End Sub
 
     ''' <summary>

@@ -52,7 +52,7 @@ Public Class CmdListLookupTable
                 Dim ListParameterName As String() = System.Enum.GetNames(GetType(Autodesk.Revit.DB.BuiltInParameter))
 
                 Dim elemParaUtils As New ElementParametersUtils(eFamilyInstance)
-                Dim Cnx_Params As ParameterSet = elemParaUtils.ElementParameters
+                Dim Cnx_Params As Gravity.API.Parameter.Tools.ElementParameters = elemParaUtils.ElementParameters
 
                 Dim CollDiameter As New List(Of Double)
 

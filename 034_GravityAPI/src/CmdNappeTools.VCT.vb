@@ -7,7 +7,7 @@ Imports Gravity.API.Common
 Imports Gravity.API.RoutingPreference.Tools
 
 <Autodesk.Revit.Attributes.Transaction(Autodesk.Revit.Attributes.TransactionMode.Manual)>
-Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvailability
+Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvailability
 
     Private Const _prompt As String = ""
 
@@ -373,7 +373,7 @@ Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                     Dim pt22 As String = CsGeometrieUtils.PointToString(EndCon.Origin, UnitDisplayType.ToMm)
                     Dim pt32 As String = CsGeometrieUtils.PointToString(ConnectorEClosest3.Origin, UnitDisplayType.ToMm)
                     Dim TubeTrou As Element = Plumbing.Pipe.Create(doc, tuyau.PipeType.Id, idNiveau1, ConnectorEClosest3, EndCon)
-                    Dim param As Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+                    Dim param As Autodesk.Revit.DB.Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
                     param.Set(pipes.DiameterFrom)
 
                 Else
@@ -385,7 +385,7 @@ Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                     If ConnectorEClosest3.Origin.DistanceTo(pipes.p01) >= _dist _
                     AndAlso CsGeometrieUtils.IsSameDirection(pipes.p01 - pipes.p00, pipes.p01 - ConnectorEClosest3.Origin) = True Then
                         Dim TubeTrou As Element = Plumbing.Pipe.Create(doc, tuyau.PipeType.Id, idNiveau1, ConnectorEClosest3, pipes.p01)
-                        Dim param As Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+                        Dim param As Autodesk.Revit.DB.Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
                         param.Set(pipes.DiameterFrom)
                     End If
                     '==================================================================
@@ -410,7 +410,7 @@ Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                     connectorClosest5.ConnectTo(connectorClosest6)
                 Else
                     Dim TubeTrou As Element = Plumbing.Pipe.Create(doc, tuyau.PipeType.Id, idNiveau1, connectorClosest5, connectorClosest6)
-                    Dim param As Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+                    Dim param As Autodesk.Revit.DB.Parameter = TubeTrou.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
                     param.Set(pipes.DiameterTo)
                 End If
 
@@ -441,7 +441,7 @@ Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
     ''' units.
     ''' </summary>
     Private Function GetStartAngle(fis As FamilyInstance, StartAngle As Double) As Double
-        Dim param As Parameter = fis.LookupParameter("Angle")
+        Dim param As Autodesk.Revit.DB.Parameter = fis.LookupParameter("Angle")
         If param Is Nothing Then Return 90.0
         If StartAngle = 0 Then Return param.AsDouble Else Return StartAngle
     End Function
@@ -452,7 +452,7 @@ Friend Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
     ''' </summary>
     Private Function SetAngleAndDiameter(fis As FamilyInstance, AngleInDegree As Double, d1 As Double, d2 As Double, RollingType As CsRollingEnumerators.RollingTypeElement, ByRef ErrorMessage As String) As Boolean
         With fis
-            Dim param As Parameter = .LookupParameter("Angle")
+            Dim param As Autodesk.Revit.DB.Parameter = .LookupParameter("Angle")
             If param IsNot Nothing AndAlso Not param.IsReadOnly Then
                 ' Revit stores angles in radians. For example, 90° becomes π/2 ≈ 1.5708.
                 .LookupParameter("Angle").Set(AngleInDegree * Math.PI / 180.0)

@@ -14,7 +14,7 @@ Imports Gravity.WIN.Common
 ''' In Manual mode, Revit opens no transaction for the command, so Execute opens its own.
 ''' </summary>
 <Transaction(TransactionMode.Manual)>
-Friend Class CmdNappeTools_Dialogue
+Public Class CmdNappeTools_Dialogue
     Implements IExternalCommand
     Implements IExternalCommandAvailability
 
@@ -326,8 +326,8 @@ Friend Class CmdNappeTools_Dialogue
         Dim Offset1 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(pipe_1.LevelOffset, UnitDisplayType.Millimeters)
         Dim Offset2 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(pipe_2.LevelOffset, UnitDisplayType.Millimeters)
 
-        Dim ReferenceLevel_1 As ElementId = pipe_1.ReferenceLevel
-        Dim ReferenceLevel_2 As ElementId = pipe_2.ReferenceLevel
+        Dim ReferenceLevel_1 As ElementId = pipe_1.ReferenceLevel.Id
+        Dim ReferenceLevel_2 As ElementId = pipe_2.ReferenceLevel.Id
 
         ' Every change below happens in this one transaction, because the command runs in Manual
         ' mode. A Return before Commit leaves the transaction uncommitted, and disposing it at the
@@ -722,7 +722,7 @@ Friend Class CmdNappeTools_Dialogue
     Private Function GetStartAngle(ByVal fis As FamilyInstance, _
                                    ByVal StartAngle As Double) As Double
         ' --------------------------------------------------------------------------------------------
-        Dim AngleParameter As Parameter = fis.LookupParameter("Angle")
+        Dim AngleParameter As Autodesk.Revit.DB.Parameter = fis.LookupParameter("Angle")
         ' --------------------------------------------------------------------------------------------
         If AngleParameter Is Nothing Then
             Return 90
@@ -750,7 +750,7 @@ Friend Class CmdNappeTools_Dialogue
         ' --------------------------------------------------------------------------------------------
         Dim famInst As FamilyInstance = fis
 
-        Dim AngleParam As Parameter = famInst.LookupParameter("Angle")
+        Dim AngleParam As Autodesk.Revit.DB.Parameter = famInst.LookupParameter("Angle")
         ' --------------------------------------------------------------------------------------------
         If AngleParam IsNot Nothing Then
             If Not AngleParam.IsReadOnly Then

@@ -171,7 +171,7 @@ Public Class CmdPlaceCrossDuct
                 ' The new duct runs from the fitting connector nearest the old end to the old end
                 ' point. Together with the shortened duct, it covers the original span.
                 Dim UpDuct As Autodesk.Revit.DB.Mechanical.Duct = Autodesk.Revit.DB.Mechanical.Duct.Create(doc, nSystemTypeId, nDuctTypeId, nReferenceLevelId, ConnectorClosestEnd.Origin, EndPoint)
-                Dim nDiameterParam As Parameter = UpDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM)
+                Dim nDiameterParam As Autodesk.Revit.DB.Parameter = UpDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM)
                 ' Duct.Create takes no size, so the picked duct's diameter is copied onto the new
                 ' duct.
                 nDiameterParam.Set(dDiameter)
@@ -238,11 +238,11 @@ Public Class CmdPlaceCrossDuct
                     .LookupParameter("d1").Set(Diameter)
                     SetDiameters = True
                 End If
-                If Not .LookupParameter("d2") Is Nothing AndAlso Not CType(.LookupParameter("d2"), Parameter).IsReadOnly Then
+                If Not .LookupParameter("d2") Is Nothing AndAlso Not CType(.LookupParameter("d2"), Autodesk.Revit.DB.Parameter).IsReadOnly Then
                     .LookupParameter("d2").Set(Diameter)
                     SetDiameters = True
                 End If
-                If Not .LookupParameter("d3") Is Nothing AndAlso Not CType(.LookupParameter("d3"), Parameter).IsReadOnly Then
+                If Not .LookupParameter("d3") Is Nothing AndAlso Not CType(.LookupParameter("d3"), Autodesk.Revit.DB.Parameter).IsReadOnly Then
                     .LookupParameter("d3").Set(Diameter)
                     SetDiameters = True
                 End If

@@ -13,7 +13,6 @@ Imports Autodesk.Revit.DB.Plumbing
 Imports Autodesk.Revit.UI
 Imports Autodesk.Revit.UI.Selection
 Imports Gravity.API.Common
-Imports Gravity.API.DataExtention
 Imports Gravity.API.ParameterExtention
 Imports Gravity.API.RoutingPreference.Tools
 Imports Gravity.WPF

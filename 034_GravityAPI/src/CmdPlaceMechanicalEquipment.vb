@@ -170,7 +170,7 @@ Class CmdPlaceMechanicalEquipment
 
         If Not Fs Is Nothing Then
 
-            Dim p As Parameter = Fs.Parameter(Bip)
+            Dim p As Autodesk.Revit.DB.Parameter = Fs.Parameter(Bip)
 
             If Not p Is Nothing Then
                 Dim ss As String = p.AsValueString

@@ -566,7 +566,7 @@ Public Class CmdGetInfosConnector
         Return objType
     End Function
 
-    Private Function GetAssociatedParameter(doc As Document, Fis As FamilyInstance, eConnector As Connector) As Parameter
+    Private Function GetAssociatedParameter(doc As Document, Fis As FamilyInstance, eConnector As Connector) As Autodesk.Revit.DB.Parameter
 
         Dim mepc As MEPConnectorInfo = eConnector.GetMEPConnectorInfo
 
@@ -581,7 +581,7 @@ Public Class CmdGetInfosConnector
             associeId = mepfci.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_RADIUS))
         End If
         Dim associeProps As ParameterElement = DirectCast(doc.GetElement(associeId), ParameterElement)
-        Dim associeParam As Parameter = Fis.Parameter(associeProps.GetDefinition)
+        Dim associeParam As Autodesk.Revit.DB.Parameter = Fis.Parameter(associeProps.GetDefinition)
         Dim DefName As String = associeParam.Definition.Name
         Dim Diameter = FeetToMilimeter(associeParam.AsDouble)
         Return associeParam

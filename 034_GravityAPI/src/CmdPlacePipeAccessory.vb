@@ -123,7 +123,7 @@ Friend Class CmdPlacePipeAccessory : Implements IExternalCommand, IExternalComma
 
         Dim Val As String = String.Empty
         If Fs IsNot Nothing Then
-            Dim aParam As Parameter = Fs.Parameter(Bip)
+            Dim aParam As Autodesk.Revit.DB.Parameter = Fs.Parameter(Bip)
             If aParam IsNot Nothing Then
                 Val = aParam.AsValueString()
                 Val = aParam.AsString()
@@ -136,7 +136,7 @@ Friend Class CmdPlacePipeAccessory : Implements IExternalCommand, IExternalComma
     ''' Only a stored value of 1 counts as shared; any other value means not shared.
     ''' </summary>
     Private Function FamilyIsShared(FamilyToCheck As Autodesk.Revit.DB.Family) As Boolean
-        Dim familyIsType1 As Parameter = FamilyToCheck.Parameter(BuiltInParameter.FAMILY_IS_SHARED)
+        Dim familyIsType1 As Autodesk.Revit.DB.Parameter = FamilyToCheck.Parameter(BuiltInParameter.FAMILY_IS_SHARED)
         If familyIsType1.AsInteger = 1 Then
             Return True
         End If

@@ -115,7 +115,7 @@ Friend Class CmdPlacePipeFitting : Implements IExternalCommand, IExternalCommand
 
         Dim Val As String = String.Empty
         If Fs IsNot Nothing Then
-            Dim aParam As Parameter = Fs.Parameter(Bip)
+            Dim aParam As Autodesk.Revit.DB.Parameter = Fs.Parameter(Bip)
             If aParam IsNot Nothing Then
                 Val = aParam.AsValueString()
                 Val = aParam.AsString()
@@ -125,7 +125,7 @@ Friend Class CmdPlacePipeFitting : Implements IExternalCommand, IExternalCommand
 
     End Function
     Private Function FamilyIsShared(FamilyToCheck As Autodesk.Revit.DB.Family) As Boolean
-        Dim familyIsType1 As Parameter = FamilyToCheck.Parameter(BuiltInParameter.FAMILY_IS_SHARED)
+        Dim familyIsType1 As Autodesk.Revit.DB.Parameter = FamilyToCheck.Parameter(BuiltInParameter.FAMILY_IS_SHARED)
         ' Only the value 1 means shared.
         If familyIsType1.AsInteger = 1 Then
             Return True

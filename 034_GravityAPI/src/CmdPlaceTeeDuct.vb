@@ -14,7 +14,7 @@ Imports Gravity.WPF
 ''' </summary>
 <Transaction(TransactionMode.Manual)> _
 <Regeneration(RegenerationOption.Manual)> _
-<Journaling(JournalingMode.UserChoice)> _
+<Journaling(JournalingMode.NoCommandData)> _
 Public Class CmdPlaceTeeDuct
     Implements IExternalCommand
     Implements IExternalCommandAvailability
@@ -382,7 +382,7 @@ End Class
 ''' </summary>
 <Transaction(TransactionMode.Manual)> _
 <Regeneration(RegenerationOption.Manual)> _
-<Journaling(JournalingMode.UserChoice)> _
+<Journaling(JournalingMode.NoCommandData)> _
 Public Class CmdPlaceUnionsDuct
     Implements IExternalCommand
     Implements IExternalCommandAvailability

@@ -171,7 +171,7 @@ Public Class CmdPlaceUnionsFitting
                 Dim PipeFamily As New ElementId(PipeElement.PipeType.Id.Value)
                 Dim LevelId2ndPipe As New ElementId(PipeElement.ReferenceLevel.Id.Value)
                 'Place le 2nd tuyau par extrapolation
-                Dim pipeCreateMEP_2nd As Pipe = Pipe.Create(doc, PipeTypeId, PipeFamily, LevelId2ndPipe, FitingCon2.Origin, pipeParentEnd)
+                Dim pipeCreateMEP_2nd As Autodesk.Revit.DB.Plumbing.Pipe = Autodesk.Revit.DB.Plumbing.Pipe.Create(doc, PipeTypeId, PipeFamily, LevelId2ndPipe, FitingCon2.Origin, pipeParentEnd)
                 'Donne le diametre au tuyau didjoint
                 pipeCreateMEP_2nd.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM).Set(PipeParentdiameterValue)
                 'Connect le tuyau didjoint

@@ -16,7 +16,7 @@ Imports Autodesk.Revit.DB.Mechanical
 ''' fitting or plumbing fixture, the fitting takes the target's axes and is moved onto the
 ''' target's location point. It is available only in project documents.
 ''' </summary>
-<Transaction(TransactionMode.Manual), Regeneration(RegenerationOption.Manual), Journaling(JournalingMode.UserChoice)>
+<Transaction(TransactionMode.Manual), Regeneration(RegenerationOption.Manual), Journaling(JournalingMode.NoCommandData)>
 Public Class CmdPlaceXYZ_Element
     Implements Autodesk.Revit.UI.IExternalCommand
     Implements Autodesk.Revit.UI.IExternalCommandAvailability
@@ -96,7 +96,7 @@ Public Class CmdPlaceXYZ_Element
                         Case BuiltInCategory.OST_PipeCurves
                             Dim iPipe As Pipe = DirectCast(iElem, Pipe)
                             If iPipe.LevelId.Value = -1 Then
-                                Dim iParam As Parameter = iPipe.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM)
+                                Dim iParam As Autodesk.Revit.DB.Parameter = iPipe.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM)
                                 Dim OBName As ElementId = iParam.AsElementId
                             End If
 
@@ -180,7 +180,7 @@ Public Class CmdPlaceXYZ_Element
     ''' </summary>
     Private Function GetViewType(ByVal view As Autodesk.Revit.DB.View, ByRef PickObjectMessage As String) _
         As ObjectType
-        Dim vType As ObjectType = ObjectType.None
+        Dim vType As ObjectType = ObjectType.Nothing
 
 
         Select Case view.ViewType

@@ -167,7 +167,7 @@ Public Class CmdPlaceXYZ_Fis
 	End Function
 
 	Private Function GetViewType(ByVal view As View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
-		Dim objectType As ObjectType = ObjectType.None
+		Dim objectType As ObjectType = ObjectType.Nothing
 		Select Case view.ViewType
 			Case ViewType.FloorPlan, ViewType.ThreeD
 				objectType = ObjectType.Element
@@ -175,7 +175,7 @@ Public Class CmdPlaceXYZ_Fis
 			Case ViewType.Elevation, ViewType.Section
 				objectType = ObjectType.PointOnElement
 				PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
-			' Ceiling plans and unlisted view types return ObjectType.None and keep the caller's
+			' Ceiling plans and unlisted view types return ObjectType.Nothing and keep the caller's
 			' message.
 			Case ViewType.CeilingPlan
 				Exit Select

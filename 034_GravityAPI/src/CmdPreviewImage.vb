@@ -12,7 +12,7 @@ Imports System.Drawing
 ''' Saves the type preview of a picked element as a PNG and opens it.
 ''' </summary>
 <Transaction(TransactionMode.Manual)> _
-Friend Class CmdPreviewImage : Implements IExternalCommand : Implements IExternalCommandAvailability
+Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExternalCommandAvailability
 
     Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
 

@@ -16,13 +16,13 @@ Imports System.Runtime.InteropServices.Marshal
 ''' </summary>
 <Transaction(TransactionMode.Manual)>
 Friend Class CmdPreviewImage32
-    Implements UI.IExternalCommand, UI.IExternalCommandAvailability
+    Implements Autodesk.Revit.UI.IExternalCommand, Autodesk.Revit.UI.IExternalCommandAvailability
 
-    Public Function Execute(commandData As UI.ExternalCommandData, ByRef message As String, elements As DB.ElementSet) As UI.Result Implements UI.IExternalCommand.Execute
+    Public Function Execute(commandData As Autodesk.Revit.UI.ExternalCommandData, ByRef message As String, elements As DB.ElementSet) As Autodesk.Revit.UI.Result Implements Autodesk.Revit.UI.IExternalCommand.Execute
 
         'Acces Objet UIApplication and Application
         Dim uiapp = commandData.Application
-        Dim uidoc As UI.UIDocument = uiapp.ActiveUIDocument
+        Dim uidoc As Autodesk.Revit.UI.UIDocument = uiapp.ActiveUIDocument
         Dim doc As DB.Document = uidoc.Document
         Dim collector As New DB.FilteredElementCollector(doc)
         Dim selected_elmt As DB.Element = Nothing
@@ -32,10 +32,10 @@ Friend Class CmdPreviewImage32
         Try
             ' Pressing Esc raises OperationCanceledException, which is reported as Cancelled
             ' rather than as a failure.
-            Dim selected_ref = uidoc.Selection.PickObject(UI.Selection.ObjectType.Element, "S'il vous plaît choisir un élément")
+            Dim selected_ref = uidoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element, "S'il vous plaît choisir un élément")
             selected_elmt = uidoc.Document.GetElement(selected_ref)
         Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
-            Return UI.Result.Cancelled
+            Return Autodesk.Revit.UI.Result.Cancelled
         End Try
 
         '
@@ -85,16 +85,16 @@ Friend Class CmdPreviewImage32
             '
             Diagnostics.Process.Start(imageFilename)
         Else
-            Return UI.Result.Cancelled
+            Return Autodesk.Revit.UI.Result.Cancelled
         End If
-        Return UI.Result.Succeeded
+        Return Autodesk.Revit.UI.Result.Succeeded
 
     End Function
 
     ''' <summary>
     ''' Available only when a project document is open, not in the family editor.
     ''' </summary>
-    Public Function IsCommandAvailable(applicationData As UI.UIApplication, selectedCategories As DB.CategorySet) As Boolean Implements UI.IExternalCommandAvailability.IsCommandAvailable
+    Public Function IsCommandAvailable(applicationData As Autodesk.Revit.UI.UIApplication, selectedCategories As DB.CategorySet) As Boolean Implements Autodesk.Revit.UI.IExternalCommandAvailability.IsCommandAvailable
         'Acces Objet UIApplication and Application
         Return applicationData.ActiveUIDocument IsNot Nothing AndAlso Not applicationData.ActiveUIDocument.Document.IsFamilyDocument
     End Function
@@ -110,7 +110,7 @@ Friend Class CmdPreviewImage32
     ''' <summary>
     ''' 200x200 preview of the element's type for WPF display; the element must have an ElementType.
     ''' </summary>
-    Public Shared Function GetPreviewImage(uidoc As UI.UIDocument, e As DB.Element) As System.Windows.Media.Imaging.BitmapSource
+    Public Shared Function GetPreviewImage(uidoc As Autodesk.Revit.UI.UIDocument, e As DB.Element) As System.Windows.Media.Imaging.BitmapSource
 
         ' get element type of the selected element
         Dim doc As DB.Document = uidoc.Document

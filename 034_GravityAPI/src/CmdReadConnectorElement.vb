@@ -14,12 +14,12 @@ Imports UI = Autodesk.Revit.UI
 <Regeneration(RegenerationOption.Manual)>
 <Journaling(JournalingMode.NoCommandData)>
 Public Class CmdReadConnectorElement
-    Implements UI.IExternalCommand, UI.IExternalCommandAvailability
+    Implements Autodesk.Revit.UI.IExternalCommand, Autodesk.Revit.UI.IExternalCommandAvailability
 
-    Public Function Execute(commandData As UI.ExternalCommandData, ByRef message As String, elements As DB.ElementSet) As UI.Result Implements UI.IExternalCommand.Execute
+    Public Function Execute(commandData As Autodesk.Revit.UI.ExternalCommandData, ByRef message As String, elements As DB.ElementSet) As Autodesk.Revit.UI.Result Implements Autodesk.Revit.UI.IExternalCommand.Execute
 
-        Dim uiapp As UI.UIApplication = commandData.Application
-        Dim uiDoc As UI.UIDocument = uiapp.ActiveUIDocument
+        Dim uiapp As Autodesk.Revit.UI.UIApplication = commandData.Application
+        Dim uiDoc As Autodesk.Revit.UI.UIDocument = uiapp.ActiveUIDocument
         Dim Application As Autodesk.Revit.ApplicationServices.Application = uiapp.Application
         Dim Document As DB.Document = uiDoc.Document
 
@@ -27,19 +27,19 @@ Public Class CmdReadConnectorElement
         Dim selElement As Autodesk.Revit.DB.Reference
         Try
             ' Only elements that pass FittingConnectedSelectionFilter can be picked.
-            selElement = uiDoc.Selection.PickObject(UI.Selection.ObjectType.Element,
+            selElement = uiDoc.Selection.PickObject(Autodesk.Revit.UI.Selection.ObjectType.Element,
                                                     New Common.FittingConnectedSelectionFilter,
                                                     "Sélectionnez le côté d'un Raccord de canalisation...")
             ' Escape and an empty pick both end the command as Cancelled.
-            If selElement Is Nothing Then Return UI.Result.Cancelled
+            If selElement Is Nothing Then Return Autodesk.Revit.UI.Result.Cancelled
 
         Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
-            Return UI.Result.Cancelled
+            Return Autodesk.Revit.UI.Result.Cancelled
         End Try
 
 
         Dim selConnector As Autodesk.Revit.DB.Connector = Common.CsConnectorUtils.SelNearConnector(selElement, uiDoc)
-        Dim selElement2 As Autodesk.Revit.DB.Element = Common.CsConnectorUtils.GetIsConnectedAt(selConnector)
+        Dim selElement2 As Autodesk.Revit.DB.Element = Common.CsConnectorUtils.GetIsConnectedAt(selConnector).Owner
 
 
         'Commencement de la transaction pour lancer la command
@@ -52,19 +52,19 @@ Public Class CmdReadConnectorElement
                 tgroup.Commit()
             Catch ex As Exception
                 tgroup.RollBack()
-                UI.TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, ex.Message)
-                Return UI.Result.Failed
+                Autodesk.Revit.UI.TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, ex.Message)
+                Return Autodesk.Revit.UI.Result.Failed
             End Try
         End Using
 
-        Return UI.Result.Succeeded
+        Return Autodesk.Revit.UI.Result.Succeeded
 
     End Function
 
     ''' <summary>
     ''' Same rule as the other commands: only with an open project document.
     ''' </summary>
-    Public Function IsCommandAvailable(applicationData As UI.UIApplication, selectedCategories As DB.CategorySet) As Boolean Implements UI.IExternalCommandAvailability.IsCommandAvailable
+    Public Function IsCommandAvailable(applicationData As Autodesk.Revit.UI.UIApplication, selectedCategories As DB.CategorySet) As Boolean Implements Autodesk.Revit.UI.IExternalCommandAvailability.IsCommandAvailable
         'Acces Objet UIApplication and Application
         Return applicationData.ActiveUIDocument IsNot Nothing AndAlso Not applicationData.ActiveUIDocument.Document.IsFamilyDocument
     End Function

@@ -24,7 +24,7 @@ Imports Gravity.WPF.UI.Controls
 Imports Gravity.WPF.UC.Controls
 
 <Transaction(TransactionMode.Manual)>
-Class CmdRollingDuct_Elbow
+Public Class CmdRollingDuct_Elbow
   Implements IExternalCommand, Autodesk.Revit.UI.IExternalCommandAvailability
 
   Const _prompt As String = ""
@@ -166,8 +166,8 @@ Class CmdRollingDuct_Elbow
     Dim Du2Offset_ft As Double = duct2.LevelOffset
     Dim Du1Offset_mm As Double = Common.CsConvertUnitUtils.ConvertValueFromInternalUnits(duct1.LevelOffset, UnitDisplayType.mm)
     Dim Du2Offset_mm As Double = Common.CsConvertUnitUtils.ConvertValueFromInternalUnits(duct2.LevelOffset, UnitDisplayType.mm)
-    Dim DuctRefereceLEvel1Id As ElementId = duct1.ReferenceLevel
-    Dim DuctRefereceLEvel2Id As ElementId = duct2.ReferenceLevel
+    Dim DuctRefereceLEvel1Id As ElementId = duct1.ReferenceLevel.Id
+    Dim DuctRefereceLEvel2Id As ElementId = duct2.ReferenceLevel.Id
 
 
     ' Every model change happens in this one transaction. Any Return Result.Failed inside the
@@ -288,7 +288,7 @@ Class CmdRollingDuct_Elbow
   ''' and a family without an "Angle" parameter gives 90.
   ''' </summary>
   Private Function GetStartAngle(fis As FamilyInstance, StartAngle As Double) As Double
-    Dim parSymbAnuglar As Parameter = fis.LookupParameter("Angle")
+    Dim parSymbAnuglar As Autodesk.Revit.DB.Parameter = fis.LookupParameter("Angle")
     If parSymbAnuglar Is Nothing Then
       Return 90
     Else
@@ -303,18 +303,18 @@ Class CmdRollingDuct_Elbow
   Private Function SetAngleAndDiameter_(fis As FamilyInstance, AngleInDegree As Double, DiameterInmm As Double, ByRef ErrorMessage As String) As Boolean
     With fis
       'traiter l'angle
-      Dim parSymbAnuglar As Parameter = fis.LookupParameter("Angle")
+      Dim parSymbAnuglar As Autodesk.Revit.DB.Parameter = fis.LookupParameter("Angle")
       If parSymbAnuglar IsNot Nothing Then
         If Not parSymbAnuglar.IsReadOnly Then
           fis.LookupParameter("Angle").Set(AngleInDegree * Math.PI / 180)
         End If
       End If
       'traiter le diameter
-      Dim paramD As Parameter = fis.LookupParameter("d")
+      Dim paramD As Autodesk.Revit.DB.Parameter = fis.LookupParameter("d")
       If paramD IsNot Nothing Then fis.LookupParameter("d").Set(DiameterInmm)
-      Dim paramD1 As Parameter = fis.LookupParameter("d1")
+      Dim paramD1 As Autodesk.Revit.DB.Parameter = fis.LookupParameter("d1")
       If paramD1 IsNot Nothing Then fis.LookupParameter("d1").Set(DiameterInmm)
-      Dim paramD2 As Parameter = fis.LookupParameter("d2")
+      Dim paramD2 As Autodesk.Revit.DB.Parameter = fis.LookupParameter("d2")
       If paramD2 IsNot Nothing Then fis.LookupParameter("d2").Set(DiameterInmm)
     End With
     Return True
@@ -326,8 +326,8 @@ Class CmdRollingDuct_Elbow
   ''' for indexes -1, 1 and 2. This returns True on every path.
   ''' </summary>
   Private Function SetAngleAndDiameter(fis As FamilyInstance, AngleInDegree As Double, DiameterInmm As Double, ByRef ErrorMessage As String) As Boolean
-    Dim Paramd1 As Parameter = Nothing
-    Dim parSymbAnuglar As Parameter = Nothing
+    Dim Paramd1 As Autodesk.Revit.DB.Parameter = Nothing
+    Dim parSymbAnuglar As Autodesk.Revit.DB.Parameter = Nothing
     With fis
       'traiter l'angle
       parSymbAnuglar = fis.LookupParameter("Angle")

@@ -31,7 +31,7 @@ Imports RSC = Gravity.API.RoutingPreference.Tools.PipePreferencesUtils
 ''' et ouvre un dialogue permettant de créer un nouveau type de tuyau, et de changer le diamètre du premier tuyau sélectionné avec le nouveau type de tuyau créé.
 ''' </summary>
 <Transaction(TransactionMode.Manual)>
-Friend Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCommandAvailability
+Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCommandAvailability
     Const _prompt As String = ""
 
     ''' <summary>
@@ -52,7 +52,7 @@ Friend Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
         Dim Angle As Double = 45
 
         'Seclt & Validate first obj
-        Dim pref_1 As Reference
+        Dim pref_1 As Autodesk.Revit.DB.Reference
         ' PickObject throws OperationCanceledException when the user presses Esc, so that case
         ' maps to Cancelled rather than Failed.
         Try
@@ -78,7 +78,7 @@ Friend Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
         End Try
 
         'Seclt & Validate two obj
-        Dim pref_2 As Reference
+        Dim pref_2 As Autodesk.Revit.DB.Reference
         Try
             pref_2 = uiDoc.Selection.PickObject(ObjectType.Element,
                                                 New PipeSelectionFilter(),
@@ -406,7 +406,7 @@ Friend Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
     ''' instance's current angle, otherwise StartAngle unchanged.
     ''' </summary>
     Private Function GetStartAngle(fis As FamilyInstance, StartAngle As Double) As Double
-        Dim angleParam As Parameter
+        Dim angleParam As Autodesk.Revit.DB.Parameter
         angleParam = fis.LookupParameter("Angle")
         If angleParam Is Nothing Then
             Return 90.0
@@ -422,8 +422,8 @@ Friend Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
     ''' parameter is skipped without error.
     ''' </summary>
     Private Function SetAngleAndDiameter(ByVal fis As FamilyInstance, AngleInDegree As Double, DiameterInmm As Double, ByRef ErrorMessage As String) As Boolean
-        Dim DiamParam As Parameter = Nothing
-        Dim AngleParam As Parameter = Nothing
+        Dim DiamParam As Autodesk.Revit.DB.Parameter = Nothing
+        Dim AngleParam As Autodesk.Revit.DB.Parameter = Nothing
 
         With fis
             AngleParam = .LookupParameter("Angle")

@@ -16,7 +16,7 @@ Imports Autodesk.Revit.Exceptions
 ''' manual transaction.
 ''' </summary>
 <Transaction(TransactionMode.Manual)>
-Friend Class CmdRollingPipe_Elbow
+Public Class CmdRollingPipe_Elbow
     Implements IExternalCommand
     Implements IExternalCommandAvailability
 
@@ -174,7 +174,7 @@ Friend Class CmdRollingPipe_Elbow
         '################################ TUYAU 1 ################################
 
         'Diamètre Pipe
-        Dim Dia As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Pipe.DiameterOrWidth, UnitDisplayType.Standard)
+        Dim Dia As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Pipe.Diameter, UnitDisplayType.Standard)
 
         'ReferenceLevel exprime bien le level, or levelOffset décale bien le tuyau par rapport au tuyau Parent exemple celui d'un bac à douche.
         Dim ElevationPipe = CsConvertUnitUtils.ConvertValueFromInternalUnits(PipeLevel.Elevation, UnitDisplayType.Standard)
@@ -319,7 +319,7 @@ Friend Class CmdRollingPipe_Elbow
                                                               Con_q1_1,
                                                               Con_q0_1)
 
-                    Dim Param As Parameter = Pipe_3.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+                    Dim Param As Autodesk.Revit.DB.Parameter = Pipe_3.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
                     Param.Set(PreparedDataOfRollingCreator.DiameterFrom)
                     Pipe_3.SetSystemType(RollingCreator.MepSystemTypeId)
 
@@ -358,7 +358,7 @@ Friend Class CmdRollingPipe_Elbow
     ''' internal value, which is in radians; a non-zero StartAngle comes back unchanged, in degrees.
     ''' </summary>
     Private Function GetStartAngle(ByVal fis As FamilyInstance, ByVal StartAngle As Double) As Double
-        Dim AngleP As Parameter = fis.LookupParameter("Angle")
+        Dim AngleP As Autodesk.Revit.DB.Parameter = fis.LookupParameter("Angle")
         If AngleP Is Nothing Then
             Return 90
         End If
@@ -377,24 +377,24 @@ Friend Class CmdRollingPipe_Elbow
                                            ByVal DiameterInmm As Double,
                                            ByRef ErrorMessage As String) As Boolean
         With fis
-            Dim Ap As Parameter = .LookupParameter("Angle")
+            Dim Ap As Autodesk.Revit.DB.Parameter = .LookupParameter("Angle")
             If Not Ap Is Nothing Then
                 If Not Ap.IsReadOnly Then
                     .LookupParameter("Angle").Set(AngleInDegree * Math.PI / 180)
                 End If
             End If
 
-            Dim Dp As Parameter = .LookupParameter("d")
+            Dim Dp As Autodesk.Revit.DB.Parameter = .LookupParameter("d")
             If Dp IsNot Nothing Then
                 Dp.Set(DiameterInmm)
             End If
 
-            Dim d1p As Parameter = .LookupParameter("d1")
+            Dim d1p As Autodesk.Revit.DB.Parameter = .LookupParameter("d1")
             If d1p IsNot Nothing Then
                 d1p.Set(DiameterInmm)
             End If
 
-            Dim d2p As Parameter = .LookupParameter("d2")
+            Dim d2p As Autodesk.Revit.DB.Parameter = .LookupParameter("d2")
             If d2p IsNot Nothing Then
                 d2p.Set(DiameterInmm)
             End If
@@ -414,10 +414,10 @@ Friend Class CmdRollingPipe_Elbow
                                            ByVal AngleInDegree As Double,
                                            ByVal DiameterInmm As Double,
                                            ByRef ErrorMessage As String) As Boolean
-        Dim ParamDiameter As Parameter = Nothing
+        Dim ParamDiameter As Autodesk.Revit.DB.Parameter = Nothing
 
         With fis
-            Dim Ap As Parameter = .LookupParameter("Angle")
+            Dim Ap As Autodesk.Revit.DB.Parameter = .LookupParameter("Angle")
             If Not Ap Is Nothing Then
                 If Not Ap.IsReadOnly Then
                     .LookupParameter("Angle").Set(AngleInDegree * Math.PI / 180)

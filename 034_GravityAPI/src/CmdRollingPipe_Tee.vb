@@ -22,7 +22,7 @@ Imports WinForms = System.Windows.Forms
 ''' Manual mode is required because the command opens its own Transaction.
 ''' </summary>
 <Autodesk.Revit.Attributes.Transaction(Autodesk.Revit.Attributes.TransactionMode.Manual)>
-Friend Class CmdRollingPipe_Tee
+Public Class CmdRollingPipe_Tee
 	Implements ARUI.IExternalCommand, IExternalCommandAvailability
 
 
@@ -554,7 +554,7 @@ Friend Class CmdRollingPipe_Tee
 	  ByVal RollingType As RollingTypeElement,
 	  ByRef ErrorMessage As String) As Boolean
 
-		Dim p, pd, pd1, pd2, pd3 As Parameter
+		Dim p, pd, pd1, pd2, pd3 As Autodesk.Revit.DB.Parameter
 
 		With fis
 
@@ -630,7 +630,7 @@ Friend Class CmdRollingPipe_Tee
 	  ByVal RollingType As RollingTypeElement,
 	  ByRef ErrorMessage As String) As Boolean
 
-		Dim p, pd As Parameter
+		Dim p, pd As Autodesk.Revit.DB.Parameter
 
 		pd = Nothing
 

@@ -5,7 +5,7 @@ Imports Autodesk.Revit.UI
 Imports Gravity.WIN.Common.Constant
 #End Region
 <Transaction(TransactionMode.Manual)>
-Friend Class CmdShowDockPanel_Explorer
+Public Class CmdShowDockPanel_Explorer
     Implements IExternalCommand
     Implements IExternalCommandAvailability
     ''' <summary>

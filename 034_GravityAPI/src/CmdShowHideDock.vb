@@ -33,11 +33,11 @@ Public Class CmdShowHideDock
             If (FamilyPaneDockable.IsShown()) Then
                 FamilyPaneDockable.Hide()
                 ribbonItem.ItemText = CommandConstants.Show
-                TryCast(ribbonItem, RibbonButton).LargeImage = ImageUtil.ToBitmapImage(Resources.ShowPanelProperties)
+                TryCast(ribbonItem, RibbonButton).LargeImage = Gravity.WIN.Common.DrawingUtils.ImageUtils.BitmapToBitmapImage(My.Resources.ShowPanelProperties)
             Else
                 FamilyPaneDockable.Show()
                 ribbonItem.ItemText = CommandConstants.Hide
-                TryCast(ribbonItem, RibbonButton).LargeImage = ImageUtil.ToBitmapImage(Resources.HideProperties)
+                TryCast(ribbonItem, RibbonButton).LargeImage = Gravity.WIN.Common.DrawingUtils.ImageUtils.BitmapToBitmapImage(My.Resources.HideProperties)
             End If
         Catch ex As System.Exception
             ' The exception text goes back to Revit through Message.

@@ -59,12 +59,12 @@ Public Class CmdTestPlaceFitting
 
                 ' The family must have an "Angle" parameter; without it the Set throws and the
                 ' transaction rolls back. The value is π/4, which is 45°.
-                Dim AngleParam As Parameter = instance.LookupParameter("Angle")
+                Dim AngleParam As Autodesk.Revit.DB.Parameter = instance.LookupParameter("Angle")
                 Dim NewAngle As Double = Math.PI / 4
                 AngleParam.Set(NewAngle)
                 ' Families name their size parameters either d and d1 or d1 and d2; whichever
                 ' pair exists is set to the same value.
-                Dim Dp As Parameter = instance.LookupParameter("d")
+                Dim Dp As Autodesk.Revit.DB.Parameter = instance.LookupParameter("d")
                 If Dp IsNot Nothing Then
                     instance.LookupParameter("d").Set(Offset)
                     If instance.LookupParameter("d1") IsNot Nothing Then

@@ -125,10 +125,10 @@ Friend Class CmdListFamily
     End Sub
 
     Public Sub GetNestedFamilyTypes(ByVal instance As FamilyInstance)
-        Dim familyTypeParameterDefinition As Parameter = Nothing
+        Dim familyTypeParameterDefinition As Autodesk.Revit.DB.Parameter = Nothing
         Dim familyTypeParameterValues As ISet(Of ElementId) = Nothing
         Dim family As Family = instance.Symbol.Family
-        For Each parameter As Parameter In instance.Symbol.Parameters
+        For Each parameter As Autodesk.Revit.DB.Parameter In instance.Symbol.Parameters
             ' The first parameter whose data type is a category is taken as the FamilyType
             ' parameter, and any later ones are ignored.
             If Category.IsBuiltInCategory(parameter.Definition.GetDataType) Then

@@ -338,7 +338,7 @@ Public Class CsChangeDim
         ' In Visual Basic, "=" treats Nothing as equal to an empty string. A parameter whose
         ' AsString returns Nothing therefore also triggers the scan by name.
         If (TableDim_Value = String.Empty) Then
-            For Each P As Parameter In Params
+            For Each P As Autodesk.Revit.DB.Parameter In Params
                 If (P.Definition.Name = "Table_Dim") Then
                     TableDim_Value = P.AsValueString()
                 End If
@@ -365,7 +365,7 @@ Public Class CsChangeDim
         End If
 
         If (Parameter_Value = String.Empty) Then
-            For Each P As Parameter In Params
+            For Each P As Autodesk.Revit.DB.Parameter In Params
                 If (P.Definition.Name = ParameterName) Then
                     Parameter_Value = P.AsValueString()
                 End If
@@ -394,7 +394,7 @@ Public Class CsChangeDim
         ' A stored value of exactly 0 cannot be told apart from a missing one, so it also triggers
         ' the scan. Values are in Revit's internal units.
         If (Parameter_Value = 0.000000) Then
-            For Each P As Parameter In Params
+            For Each P As Autodesk.Revit.DB.Parameter In Params
                 If (P.Definition.Name = ParameterName) Then
                     Parameter_Value = P.AsDouble()
                 End If
@@ -422,7 +422,7 @@ Public Class CsChangeDim
 
         ' -1 means not found. A parameter whose real value is -1 also triggers the scan.
         If (ClampType = -1) Then
-            For Each P As Parameter In Params
+            For Each P As Autodesk.Revit.DB.Parameter In Params
                 If (P.Definition.Name = "Clamp_Type") Then
                     ClampType = P.AsInteger()
                 End If
@@ -636,7 +636,7 @@ Public Class CsChangeDim
             Api_Type = (Param.AsString() = "CLAMP")
         End If
         If (Not Api_Type) Then
-            For Each P As Parameter In Params
+            For Each P As Autodesk.Revit.DB.Parameter In Params
                 If (P.Definition.Name = "Api_Type") Then
                     Api_Type = (P.AsValueString() = "CLAMP")
                 End If

@@ -193,7 +193,7 @@ Public Class CsClampUpdater : Implements IUpdater
                                 Dim PipeInsideDiameter As Double = ePipe.Parameter(BuiltInParameter.RBS_PIPE_INNER_DIAM_PARAM).AsDouble
                                 ' A clamp family without a parameter named "d" keeps its size, and
                                 ' no message is shown.
-                                Dim d As Parameter = eClamp.LookupParameter("d")
+                                Dim d As Autodesk.Revit.DB.Parameter = eClamp.LookupParameter("d")
                                 If d IsNot Nothing Then
                                     d.Set(PipeInsideDiameter)
                                 End If
@@ -203,7 +203,7 @@ Public Class CsClampUpdater : Implements IUpdater
                                 ' Ducts take RBS_CURVE_DIAMETER_PARAM, while pipes take the inner
                                 ' diameter.
                                 Dim DuctInsideDiameter As Double = eDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).AsDouble
-                                Dim d As Parameter = eClamp.LookupParameter("d")
+                                Dim d As Autodesk.Revit.DB.Parameter = eClamp.LookupParameter("d")
                                 If d IsNot Nothing Then
                                     d.Set(DuctInsideDiameter)
                                 End If
@@ -280,7 +280,7 @@ Public Class CsClampUpdater : Implements IUpdater
                             ptIs = Result.XYZPoint
                             ' Si la longueur du point jusqu'à la position du parent est identique à celle
                             ' du résultat de la projection on été modifé uniquement le piquage
-                            If Result.Parameter.IsEqual(ptInsertDbl) And Result.Distance.IsZero(0.0001) Then IsOK = True
+                            If CsGeometrieUtils.IsEqual(Result.Parameter, ptInsertDbl) And CsGeometrieUtils.IsZero(Result.Distance, 0.0001) Then IsOK = True
                         End If
 
                         ' IsOK holds only if the projection parameter equals the straight distance
@@ -288,7 +288,7 @@ Public Class CsClampUpdater : Implements IUpdater
                         ' axis keeps its old offset.
                         If IsOK Then
                             ' Si la longuer stocker a changée alors enregistrement de la valeur est la longuer
-                            If Not .LenghtOfStartElement.IsEqual(ptInsertDbl) Then
+                            If Not CsGeometrieUtils.IsEqual(.LenghtOfStartElement, ptInsertDbl) Then
                                 ' The offset is stored in feet, measured from endpoint 0 of the
                                 ' host curve.
                                 .LenghtOfStartElement = ptInsertDbl

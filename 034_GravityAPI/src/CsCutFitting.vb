@@ -181,7 +181,7 @@ Public Class CsCutFitting
     ''' from a stored 0.
     ''' </summary>
     Private Function GetCanBeCut(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Integer
-        Dim XParameter As Parameter = GetXParameter(e, IndexXc, ParameterName)
+        Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, IndexXc, ParameterName)
         If XParameter Is Nothing Then
             Return -1
         Else
@@ -192,7 +192,7 @@ Public Class CsCutFitting
     ''' Falls back to the slot index itself when X&lt;n&gt;_IndexConnector is missing.
     ''' </summary>
     Private Function GetIndexConnector(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Integer
-        Dim XParameter As Parameter = GetXParameter(e, IndexXc, ParameterName)
+        Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, IndexXc, ParameterName)
         If XParameter Is Nothing Then
             Return IndexXc
         Else
@@ -202,16 +202,16 @@ Public Class CsCutFitting
     ''' <summary>
     ''' Builds "X&lt;n&gt;_&lt;name&gt;", so slot 2 with "CanBeCut" gives "X2_CanBeCut".
     ''' </summary>
-    Private Function GetXParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Parameter
-        Dim resultParameter As Parameter = Nothing
+    Private Function GetXParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Autodesk.Revit.DB.Parameter
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("X", IndexXc.ToString)
         Dim Parameter1 As String = Prefix + "_" + ParameterName
         resultParameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         Return resultParameter
     End Function
-    Private Function GetKParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Parameter
-        Dim resultParameter As Parameter = Nothing
+    Private Function GetKParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Autodesk.Revit.DB.Parameter
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("K", IndexXc.ToString)
         Dim Parameter1 As String = Prefix + "_" + ParameterName
@@ -233,7 +233,7 @@ Public Class CsCutFitting
             Dim Prefix As String = String.Concat("K", IndexXc.ToString)
             Parameter1 = Prefix + "_" + ParameterName
         End If
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -245,7 +245,7 @@ Public Class CsCutFitting
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("XC", IndexXc.ToString)
         Dim Parameter1 As String = Prefix
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -257,7 +257,7 @@ Public Class CsCutFitting
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("XK", IndexXc.ToString)
         Dim Parameter1 As String = Prefix
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -272,7 +272,7 @@ Public Class CsCutFitting
     Private Function GetXcIndex(ByVal e As Element, IndexConnector As Integer) As Integer
         Dim result As Integer = IndexConnector
         For i = 1 To 5
-            Dim XParameter As Parameter = GetXParameter(e, i, "IndexConnector")
+            Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, i, "IndexConnector")
             If XParameter IsNot Nothing Then
                 If XParameter.AsInteger = IndexConnector Then
                     result = i

@@ -247,7 +247,7 @@ Public Class CsCutFittings
     End Sub
 
     Private Function GetCanBeCut(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Integer
-        Dim XParameter As Parameter = GetXParameter(e, IndexXc, ParameterName)
+        Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, IndexXc, ParameterName)
         If XParameter Is Nothing Then
             Return -1
         Else
@@ -255,7 +255,7 @@ Public Class CsCutFittings
         End If
     End Function
     Private Function GetIndexConnector(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Integer
-        Dim XParameter As Parameter = GetXParameter(e, IndexXc, ParameterName)
+        Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, IndexXc, ParameterName)
         If XParameter Is Nothing Then
             Return IndexXc
         Else
@@ -263,16 +263,16 @@ Public Class CsCutFittings
         End If
     End Function
 
-    Private Function GetXParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Parameter
-        Dim resultParameter As Parameter = Nothing
+    Private Function GetXParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Autodesk.Revit.DB.Parameter
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("X", IndexXc.ToString)
         Dim Parameter1 As String = Prefix + "_" + ParameterName
         resultParameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         Return resultParameter
     End Function
-    Private Function GetKParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Parameter
-        Dim resultParameter As Parameter = Nothing
+    Private Function GetKParameter(ByVal e As Element, IndexXc As Integer, ParameterName As String) As Autodesk.Revit.DB.Parameter
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Nothing
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("K", IndexXc.ToString)
         Dim Parameter1 As String = Prefix + "_" + ParameterName
@@ -290,7 +290,7 @@ Public Class CsCutFittings
             Dim Prefix As String = String.Concat("K", IndexXc.ToString)
             Parameter1 = Prefix + "_" + ParameterName
         End If
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -302,7 +302,7 @@ Public Class CsCutFittings
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("XC", IndexXc.ToString)
         Dim Parameter1 As String = Prefix
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -314,7 +314,7 @@ Public Class CsCutFittings
         Dim parameters = e.Parameters
         Dim Prefix As String = String.Concat("XK", IndexXc.ToString)
         Dim Parameter1 As String = Prefix
-        Dim resultParameter As Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
+        Dim resultParameter As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(parameters, Parameter1)
         If resultParameter IsNot Nothing Then
             result = resultParameter.AsDouble
         End If
@@ -324,7 +324,7 @@ Public Class CsCutFittings
     Private Function GetXcIndex(ByVal e As Element, IndexConnector As Integer) As Integer
         Dim result As Integer = IndexConnector
         For i = 1 To 5
-            Dim XParameter As Parameter = GetXParameter(e, i, "IndexConnector")
+            Dim XParameter As Autodesk.Revit.DB.Parameter = GetXParameter(e, i, "IndexConnector")
             If XParameter IsNot Nothing Then
                 If XParameter.AsInteger = IndexConnector Then
                     result = i

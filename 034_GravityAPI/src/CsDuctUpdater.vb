@@ -92,11 +92,11 @@ Public Class CsDuctUpdater
                 UpdateClampSystemType(eDuct)
 
             ElseIf data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_CTC_PACKAGING_MARK))) Then
-                Dim pMark As Parameter = eDuct.Parameter(BuiltInParameter.RBS_CTC_PACKAGING_MARK)
+                Dim pMark As Autodesk.Revit.DB.Parameter = eDuct.Parameter(BuiltInParameter.RBS_CTC_PACKAGING_MARK)
                 UpDateDuct(eDuct)
 
             ElseIf data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_DUCT_UPPER_END_CURVE_TYPE_PARAM))) Then
-                Dim pUCP As Parameter = eDuct.Parameter(BuiltInParameter.RBS_DUCT_UPPER_END_CURVE_TYPE_PARAM)
+                Dim pUCP As Autodesk.Revit.DB.Parameter = eDuct.Parameter(BuiltInParameter.RBS_DUCT_UPPER_END_CURVE_TYPE_PARAM)
                 UpDateDuct(eDuct)
 
             ElseIf data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_DUCT_LOWER_END_CURVE_TYPE_PARAM))) Then
@@ -336,7 +336,7 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
             If nb > 0 Then
                 For Each Cf As FamilyInstance In collierlist
                     If Not Cf.LookupParameter("d") Is Nothing Then
-                        Dim parD As Parameter = Cf.LookupParameter("d")
+                        Dim parD As Autodesk.Revit.DB.Parameter = Cf.LookupParameter("d")
                         If Not (parD.IsReadOnly) Then parD.Set(Largeur)
                     End If
                 Next
@@ -354,10 +354,10 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
                         Dim systemTypeDuct As String = String.Empty
                         systemTypeDuct = GetBuiltInParameters(eDuct, BuiltInParameter.RBS_DUCT_SYSTEM_TYPE_PARAM)
                         systemTypeDuct = eDuct.MEPSystem.LookupParameter("Type").AsValueString
-                        For Each par As Parameter In eDuct.Parameters
+                        For Each par As Autodesk.Revit.DB.Parameter In eDuct.Parameters
                             If par.Definition.Name = "Type de système" Then Exit For
                         Next
-                        For Each par As Parameter In FInst.Parameters
+                        For Each par As Autodesk.Revit.DB.Parameter In FInst.Parameters
                             If par.Definition.Name = "Type System Dependency" Then
                                 par.Set(systemTypeDuct)
                                 Exit For
@@ -381,7 +381,7 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
                 For Each littypenew As ElementId In ClampIds
                     If Not littypenew = ElementId.InvalidElementId Then
                         Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
-                        For Each par As Parameter In FInst.Parameters
+                        For Each par As Autodesk.Revit.DB.Parameter In FInst.Parameters
                             If par.Definition.Name = "Type System Dependency" Then
                                 par.Set(eDuct.MEPSystem.LookupParameter("Type").AsValueString)
                                 Exit For
@@ -401,7 +401,7 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
         If TypeOf e Is Duct Then
             Dim typeId = e.GetTypeId()
             If typeId IsNot Nothing Then
-                Dim Pa As Parameter = e.Document.GetElement(typeId).Parameter(Bip)
+                Dim Pa As Autodesk.Revit.DB.Parameter = e.Document.GetElement(typeId).Parameter(Bip)
 
                 If Pa IsNot Nothing Then
                     Dim temp As String = Pa.AsValueString

@@ -76,10 +76,10 @@ Public Class CsPipeUpdater
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.ELEM_TYPE_PARAM)))
                         UpdateClampSystemType(duct)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_OFFSET_PARAM)))
-                        Dim offsetParam As Parameter = duct.Parameter(BuiltInParameter.RBS_OFFSET_PARAM)
+                        Dim offsetParam As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_OFFSET_PARAM)
                         UpDatePipe(duct)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_PIPE_SLOPE)))
-                        Dim slopeParam As Parameter = duct.Parameter(BuiltInParameter.RBS_PIPE_SLOPE)
+                        Dim slopeParam As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_PIPE_SLOPE)
                         UpDatePipe(duct)
                     ' A size or outer-diameter change matches here and takes no action, and it
                     ' still stops the diameter case below from running for the same edit.
@@ -285,7 +285,7 @@ Public Class CsPipeUpdater
 
 
                                 ' 1)Déplacement de la conduite ne dépendant d'une longueur, on déplace le collier
-                                If (.ClampUpdaterOptions And Enums.ClampUpdaterOptions.TranslateToEdit) <> Enums.ClampUpdaterOptions.TranslateToEdit Then
+                                If (.ClampUpdaterOptions And Gravity.API.DataExtention.ClampUpdaterOptions.TranslateToEdit) <> Gravity.API.DataExtention.ClampUpdaterOptions.TranslateToEdit Then
                                     Dim oldpoint As XYZ = (TryCast(fi.Location, LocationPoint)).Point
                                     Dim pt = oldpoint.XyzToString
                                     Dim sp = m_StartPointChange.ToString
@@ -384,7 +384,7 @@ Public Class CsPipeUpdater
             If count > 0 Then
                 For Each Collier As FamilyInstance In clampsOnPipe
                     If Not Collier.LookupParameter("d") Is Nothing Then
-                        Dim param As Parameter = Collier.LookupParameter("d")
+                        Dim param As Autodesk.Revit.DB.Parameter = Collier.LookupParameter("d")
                         If Not param.IsReadOnly Then
                             param.Set(diameter)
                         End If
@@ -409,11 +409,11 @@ Public Class CsPipeUpdater
                         Dim Cps As FamilyInstance = m_Doc.GetElement(id)
                         Dim SystemType As String = GetBuiltInParameters(ePipe, BuiltInParameter.RBS_SYSTEM_CLASSIFICATION_PARAM)
                         Dim value As String = TryCast(ePipe.MEPSystem, MEPSystem).LookupParameter("Type").AsValueString
-                        For Each pp As Parameter In ePipe.Parameters
+                        For Each pp As Autodesk.Revit.DB.Parameter In ePipe.Parameters
                             If pp.Definition.Name = "Type de système" Then Exit For
                         Next
 
-                        For Each p As Parameter In Cps.Parameters
+                        For Each p As Autodesk.Revit.DB.Parameter In Cps.Parameters
                             If p.Definition.Name = "Type System Dependency" Then
                                 p.Set(SystemType)
                                 Exit For
@@ -440,7 +440,7 @@ Public Class CsPipeUpdater
                 For Each id As ElementId In clampIds
                     If id <> ElementId.InvalidElementId Then
                         Dim Cps As FamilyInstance = m_Doc.GetElement(id)
-                        For Each p As Parameter In Cps.Parameters
+                        For Each p As Autodesk.Revit.DB.Parameter In Cps.Parameters
                             If p.Definition.Name = "Type System Dependency" Then
                                 p.Set(TryCast(ePipe.MEPSystem, MEPSystem).LookupParameter("Type").AsValueString)
                                 Exit For
@@ -463,7 +463,7 @@ Public Class CsPipeUpdater
             Dim type As ElementId = e.GetTypeId
 
             If type IsNot Nothing Then
-                Dim valueParam As Parameter = e.Document.GetElement(type).Parameter(Bip)
+                Dim valueParam As Autodesk.Revit.DB.Parameter = e.Document.GetElement(type).Parameter(Bip)
 
                 If valueParam IsNot Nothing Then
                     valueParam.AsValueString()
@@ -513,7 +513,7 @@ Public Class CsPipeUpdater
                 With cstorage
                     If .AsData Then
 
-                        Dim datas As Dictionary(Of String, Object) = .GetDatasExtention
+                        Dim datas As Boolean = .GetDatasExtention
 
                         .PositionOfElement = newloc
                         .LenghtOfStartElement = NewlenghtOfStartElement

@@ -21,7 +21,7 @@ Public Class PlaceDucts
     ''' leave the message as passed in.
     ''' </summary>
     Public Shared Function GetViewType(ByVal view As Autodesk.Revit.DB.View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
-        Dim retType As ObjectType = ObjectType.None
+        Dim retType As ObjectType = ObjectType.Nothing
         Select Case view.ViewType
             Case ViewType.ThreeD, ViewType.FloorPlan
                 retType = ObjectType.Element

@@ -62,10 +62,10 @@ Public Class PlaceFittings
     ''' <summary>
     ''' Chooses the pick mode and prompt for the active view. Plans and 3D views pick an element,
     ''' while elevations and sections pick a point on the element. Any other view type, ceiling
-    ''' plans included, returns ObjectType.None and leaves the prompt as passed in.
+    ''' plans included, returns ObjectType.Nothing and leaves the prompt as passed in.
     ''' </summary>
     Public Shared Function GetViewType(ByVal view As Autodesk.Revit.DB.View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
-        Dim Ot As Autodesk.Revit.UI.Selection.ObjectType = ObjectType.None
+        Dim Ot As Autodesk.Revit.UI.Selection.ObjectType = ObjectType.Nothing
         Select Case view.ViewType
             'Cas par élément
             Case Autodesk.Revit.DB.ViewType.FloorPlan, Autodesk.Revit.DB.ViewType.ThreeD
@@ -84,7 +84,7 @@ Public Class PlaceFittings
     ''' Returns the instance parameter of Fis that the family associates with the connector's
     ''' diameter, so the caller can resize the connector through it.
     ''' </summary>
-    Public Shared Function GetAssociatedParameter(ByVal doc As Document, ByVal Fis As FamilyInstance, ByVal eConnector As Connector) As Parameter
+    Public Shared Function GetAssociatedParameter(ByVal doc As Document, ByVal Fis As FamilyInstance, ByVal eConnector As Connector) As Autodesk.Revit.DB.Parameter
 
         ' Cherchez le “paramètre de famille associé” pour ce connecteur de raccord de tuyau
         Dim coninfo As MEPConnectorInfo = eConnector.GetMEPConnectorInfo()
@@ -104,7 +104,7 @@ Public Class PlaceFittings
 
         Dim connectorDiameterParam As ParameterElement = CType(doc.GetElement(connectorDiameterParamId), ParameterElement)
 
-        Dim fisDiameterParameter As Parameter = Fis.get_Parameter(connectorDiameterParam.GetDefinition())
+        Dim fisDiameterParameter As Autodesk.Revit.DB.Parameter = Fis.get_Parameter(connectorDiameterParam.GetDefinition())
         Dim ParamDiameterName As String = fisDiameterParameter.Definition.Name
         Dim ParamValue As Double = fisDiameterParameter.AsDouble.FeetToMilimeter
 
@@ -156,7 +156,7 @@ Public Class PlaceFittings
                     SourceConnector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(SourceFamilyInstance), ptSelect)
                     If SourceConnector Is Nothing Then
                         Message = "Cet élément ne contient pas de connecteur !."
-                        TaskDialog.Show(Resources.Com_MsgErrorTitle, Message)
+                        TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                         Return Autodesk.Revit.UI.Result.Cancelled
                     End If
 
@@ -165,7 +165,7 @@ Public Class PlaceFittings
                     ' Resizing works through radius and diameter, so only round connectors are
                     ' accepted.
                     If SourceConnector.Shape <> ConnectorProfileType.Round Then
-                        TaskDialog.Show(Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
+                        TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                         Return Autodesk.Revit.UI.Result.Cancelled
                     End If
                 Else
@@ -189,15 +189,15 @@ Public Class PlaceFittings
 
                             ' Picking the source again as the target is refused.
                             If (SourceFamilyInstance.Id.Equals(TargetFamilyInstance.Id)) Then
-                                Message = Resources.Cls_ElementMustDifferent
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, Message)
+                                Message = My.Resources.Cls_ElementMustDifferent
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                                 Return Autodesk.Revit.UI.Result.Cancelled
                             End If
 
                             TargetConnector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(TargetFamilyInstance), ptSelect1)
                             If TargetConnector Is Nothing Then
                                 Message = "Cet élément ne contient pas de connecteur !."
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, Message)
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                                 Return Autodesk.Revit.UI.Result.Cancelled
                             End If
 
@@ -211,7 +211,7 @@ Public Class PlaceFittings
                             levelId = Common.CsLevelUtility.GetLevelId(TargetFamilyInstance)
 
                             If SourceConnector.Shape <> ConnectorProfileType.Round Then
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                                 Return Autodesk.Revit.UI.Result.Cancelled
                             End If
 
@@ -288,15 +288,15 @@ Public Class PlaceFittings
                             ' connection below still run in the same transaction.
                             Try
                                 SourceConnector.GetMEPConnectorInfo()
-                                Dim sourceDiameterParameter As Parameter = GetAssociatedParameter(doc, SourceFamilyInstance, SourceConnector)
+                                Dim sourceDiameterParameter As Autodesk.Revit.DB.Parameter = GetAssociatedParameter(doc, SourceFamilyInstance, SourceConnector)
                                 Dim ParamDiameterName As String = sourceDiameterParameter.Definition.Name
                                 Dim ParamValue As Double = sourceDiameterParameter.AsDouble.FeetToMilimeter
 
                                 If sourceDiameterParameter.IsReadOnly Then
                                     If ptype = PartType.Tee Then
-                                        TaskDialog.Show(Resources.Com_MsgErrorTitle, String.Concat("les diamètres des raccords de Type ", ptype.ToString(), " sont en lecteure seule !." & vbCrLf & "Préferez les raccords de type Union." & vbCrLf & vbCrLf & "Le raccord sera déplacé et connecté, mais pas raccordé au bon diamètre !."))
+                                        TaskDialog.Show(My.Resources.Com_MsgErrorTitle, String.Concat("les diamètres des raccords de Type ", ptype.ToString(), " sont en lecteure seule !." & vbCrLf & "Préferez les raccords de type Union." & vbCrLf & vbCrLf & "Le raccord sera déplacé et connecté, mais pas raccordé au bon diamètre !."))
                                     Else
-                                        TaskDialog.Show(Resources.Com_MsgErrorTitle, String.Concat("le diamètre ", ParamDiameterName, " est en lecture seule !."))
+                                        TaskDialog.Show(My.Resources.Com_MsgErrorTitle, String.Concat("le diamètre ", ParamDiameterName, " est en lecture seule !."))
                                     End If
                                 Else
                                     ' Radius and the length parameter are both in internal units
@@ -306,11 +306,11 @@ Public Class PlaceFittings
                                 End If
 
                             Catch ex As Autodesk.Revit.Exceptions.ArgumentOutOfRangeException
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, ex.Message)
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
                             Catch ex As Autodesk.Revit.Exceptions.InvalidOperationException
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, ex.Message)
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
                             Catch ex As Exception
-                                TaskDialog.Show(Resources.Com_MsgErrorTitle, ex.Message)
+                                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
                             End Try
                         End If
 
@@ -331,7 +331,7 @@ Public Class PlaceFittings
 
                     Catch ex As Exception
                         tr.RollBack()
-                        TaskDialog.Show(Resources.Com_MsgErrorTitle, ex.Message)
+                        TaskDialog.Show(My.Resources.Com_MsgErrorTitle, ex.Message)
                         Return Autodesk.Revit.UI.Result.Failed
                     End Try
                 End Using

@@ -40,7 +40,7 @@ Public Class RevitTool
                     ' Check connector type 
                     If connRef IsNot Nothing AndAlso (connRef.ConnectorType = ConnectorType.End OrElse connRef.ConnectorType = ConnectorType.Curve OrElse connRef.ConnectorType = ConnectorType.Physical) Then
                         If TypeOf connRef.Owner Is Pipe Then
-                            Dim C_iparamPipe As Parameter = (TryCast(connRef.Owner, Pipe)).Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+                            Dim C_iparamPipe As Autodesk.Revit.DB.Parameter = (TryCast(connRef.Owner, Pipe)).Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
 
                             TaskDialog.Show("Diamètre : ", C_iparamPipe.AsValueString)
                         Else
@@ -61,14 +61,14 @@ Public Class RevitTool
     ''' project shown in millimetres.
     ''' </summary>
     Shared Sub ChangeDuctSize(ByVal duct As Duct, ByVal sWidth As String, ByVal sHeight As String)
-        Dim width_param As Parameter = duct.Parameter(BuiltInParameter.RBS_CURVE_WIDTH_PARAM)
-        Dim height_param As Parameter = duct.Parameter(BuiltInParameter.RBS_CURVE_HEIGHT_PARAM)
+        Dim width_param As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_CURVE_WIDTH_PARAM)
+        Dim height_param As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_CURVE_HEIGHT_PARAM)
         width_param.SetValueString(sWidth)
         height_param.SetValueString(sHeight)
     End Sub
 
     Shared Sub ChangePipeSize(ByVal Pipe As Pipe, ByVal Diameter As String)
-        Dim IParm As Parameter = Pipe.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
+        Dim IParm As Autodesk.Revit.DB.Parameter = Pipe.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
         IParm.SetValueString(Diameter)
     End Sub
 

@@ -56,7 +56,7 @@ Public Class UIPanelMenus
     Private Shared ReadOnly m_PathEmbeddedResource As String = Path.Combine(m_DirAssembly, "Videos")
 
     ''' <summary>
-    ''' Enables or disables every item of the tab, except panels whose internal name is "Infos".
+    ''' Enables or disables every item of the tab, except panels whose internal name is "Rbp_AboutPanel" (About and Language stay usable).
     ''' When ApplicationInitiated is True, it also hides the properties and explorer panes while
     ''' menus are disabled. It never shows them again when menus are re-enabled.
     ''' </summary>
@@ -70,7 +70,7 @@ Public Class UIPanelMenus
         For Each oPanel As RibbonPanel In m_Panels
             ' Compares against the internal panel name passed to CreateRibbonPanel, not the
             ' displayed Title. Option Compare Text makes this test ignore case.
-            If (oPanel.Name = "Infos") Then Continue For
+            If (oPanel.Name = "Rbp_AboutPanel") Then Continue For
             For Each RbnItem As RibbonItem In oPanel.GetItems
                 ' An item with Enabled False stays grey whatever its availability class says. Only
                 ' top-level items are visited here, and a disabled pulldown blocks its whole menu.
@@ -152,7 +152,7 @@ Public Class UIPanelMenus
 
         ' Revit refuses a second tab with the same name, so this method can run only once per
         ' session. A repeated call throws here, before any panel is created.
-        UicApp.AddRibbonTab("Gravity™")
+        UicApp.CreateRibbonTab("Gravity™")
 
         '-----------------------------------------
         'About

@@ -18,7 +18,7 @@ Imports Gravity.API.Common
 ''' </summary>
 <Transaction(TransactionMode.Manual)>
 <Regeneration(RegenerationOption.Manual)>
-<Journaling(JournalingMode.UserChoice)>
+<Journaling(JournalingMode.NoCommandData)>
 Public Class CmdAlignInstanceToPlane
     Implements Autodesk.Revit.UI.IExternalCommand
     Public Function Execute(ByVal CommandData As Autodesk.Revit.UI.ExternalCommandData,
@@ -38,7 +38,7 @@ Public Class CmdAlignInstanceToPlane
         If iRef Is Nothing Then Return Result.Cancelled
 
         Dim familyInst As FamilyInstance = Document.GetElement(iRef.ElementId)
-        Dim cons As ConnectorSet = CsConnectorUtils.GetFisConnectors(familyInst)
+        Dim cons As ConnectorSet = familyInst.MEPModel.ConnectorManager.Connectors
 
         ' Defaults in centimetres converted to feet; they stay in use when the dialog closes
         ' with a result other than OK or Cancel.

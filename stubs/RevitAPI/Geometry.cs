@@ -140,7 +140,7 @@ namespace Autodesk.Revit.DB
         public override double Length => _p0.DistanceTo(_p1);
     }
 
-    public enum SetComparisonResult { Disjoint = 2, Overlap = 4, Subset = 8, Superset = 16, Equal = 64 }
+    public enum SetComparisonResult { LeftEmpty = 1, RightEmpty = 2, BothEmpty = 3, Disjoint = 4, Overlap = 8, Subset = 16, Superset = 32, Equal = 64 }
 
     public partial class Plane : GeometryObject
     {

@@ -1061,6 +1061,12 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property PlaceOnConnector() As String
+            Get
+                Return ResourceManager.GetString("PlaceOnConnector", resourceCulture)
+            End Get
+        End Property
+        
         Friend ReadOnly Property ParameterUtils() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("ParameterUtils", resourceCulture)

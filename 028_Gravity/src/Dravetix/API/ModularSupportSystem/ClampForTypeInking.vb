@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Namespace Dravetix.API.ModularSupportSystem
+Namespace Gravity.API.ModularSupportSystem
 ''' <summary>
 ''' Non-zero values are distinct bits, so categories can be OR-combined.
 ''' </summary>

@@ -1,4 +1,4 @@
-Namespace Dravetix.API.ModularSupportSystem
+Namespace Gravity.API.ModularSupportSystem
 ''' <summary>
 ''' Values are implicit, numbered from 0 in order; reordering changes them.
 ''' </summary>

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Namespace Dravetix.API.ModularSupportSystem
+Namespace Gravity.API.ModularSupportSystem
 ''' <summary>
 ''' Formwork and Support have swapped values compared with ClampForTypeInking; never cast between
 ''' them.

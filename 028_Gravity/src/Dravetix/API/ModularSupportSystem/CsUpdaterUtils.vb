@@ -2,10 +2,10 @@ Option Compare Text
 
 Imports System.Collections.ObjectModel
 Imports Autodesk.Revit.DB
-Imports Dravetix.API.Common
-Imports Dravetix.API.DataExtention
+Imports Gravity.API.Common
+Imports Gravity.API.DataExtention
 
-Namespace Dravetix.API.ModularSupportSystem
+Namespace Gravity.API.ModularSupportSystem
 Public Class CsUpdaterUtils
 
     ''' <summary>

@@ -1,4 +1,4 @@
-Namespace Dravetix.API.ModularSupportSystem
+Namespace Gravity.API.ModularSupportSystem
 ''' <summary>
 ''' Sequential, not bit values: 3 is Duct, not Alls combined with Pipe.
 ''' </summary>

@@ -275,7 +275,7 @@ Partial Public Class CFListClampsV2
         ' with that FamilyId supplies the name, so several symbols of one family resolve to the
         ' same name. CollFamilySymbol must be assigned before any real id is looked up.
         If Id <> -1 And Id <> 0 Then
-            Dim index As Integer = m_CollFamilySymbol.FindIndex(Function(FamilySymbolItem) FamilySymbolItem.FamilyId = Id)
+            Dim index As Integer = m_CollFamilySymbol.FindIndex(Function(FamilySymbolItem) FamilySymbolItem.IdFamily.IntegerValue = Id)
             If index <> -1 Then
                 FamilyName = m_CollFamilySymbol(index).FamilyName
             End If
@@ -289,7 +289,7 @@ Partial Public Class CFListClampsV2
         Dim FamilySymbolName As String = String.Empty
 
         If Id <> -1 And Id <> 0 Then
-            Dim index As Integer = m_CollFamilySymbol.FindIndex(Function(FamilySymbolItem) FamilySymbolItem.FamilySymbolId = Id)
+            Dim index As Integer = m_CollFamilySymbol.FindIndex(Function(FamilySymbolItem) FamilySymbolItem.IdFamilySymbol.IntegerValue = Id)
             If index <> -1 Then
                 FamilySymbolName = m_CollFamilySymbol(index).FamilySymbolName
             End If

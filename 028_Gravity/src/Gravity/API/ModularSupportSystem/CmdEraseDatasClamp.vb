@@ -39,7 +39,7 @@ Public Class CmdEraseDatasClamp
 #Region "Sélection des colliers"
         '---Sélection des colliers...
         Dim cltSelectedIds As ICollection(Of ElementId) = New List(Of ElementId)
-        Dim sel As Selection.Selection = uidoc.Selection
+        Dim sel As Autodesk.Revit.UI.Selection.Selection = uidoc.Selection
         cltSelectedIds = uidoc.Selection.GetElementIds()
         ' A non-empty current selection is used as it is, and the pick prompt appears only when
         ' nothing is preselected. Preselected elements skip ClampSelectionFilter, so the

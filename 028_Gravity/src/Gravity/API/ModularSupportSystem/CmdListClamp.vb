@@ -62,7 +62,7 @@ Namespace Gravity.API.ModularSupportSystem
             End If
 
             'Create data  clamp object list
-            Dim DefaultFamilySymbolItem As FamilySymbolItem = m_ObjPipeClamps.FilterSymbol
+            Dim DefaultFamilySymbolItem As FamilySymbol = m_ObjPipeClamps.FilterSymbol
 
             'Test Slope Value
             Dim _slop As Double = m_ObjPipeClamps.AngleClamp

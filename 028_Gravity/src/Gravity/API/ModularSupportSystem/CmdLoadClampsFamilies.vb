@@ -22,7 +22,7 @@ Namespace Gravity.API.ModularSupportSystem
             Dim doc As Document = uidoc.Document
 
             ' Setting Parameters
-            Dim oUtils As New CsClampUtils(doc, 1)
+            Dim oUtils As New CsClampUtils(doc, Gravity.API.DataStorageSettings.BuiltInSettings.Pipe)
             ' Leave before touching the disk or the document if the clamp settings step was
             ' cancelled or failed.
             If oUtils.IsCanceled Then

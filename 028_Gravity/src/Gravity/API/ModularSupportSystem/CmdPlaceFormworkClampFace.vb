@@ -272,7 +272,7 @@ Namespace Gravity.API.ModularSupportSystem
                 ' This line goes from the pipe axis point to its foot on the anchor face. Its
                 ' length is checked against MaxProximity, and SetAngleClamp uses its direction.
                 L = Line.CreateBound(SelectedPipeOrDuct.MedianLinePoint, p)
-                If (CsPlaceClampUtils.ControlValues(SelectedPipeOrDuct.Vector, L, Angle, RadiusCylinder, ErrorMessage) <> SelectionError.NonError) Then
+                If (CsPlaceClampUtils.ControlValues(SelectedPipeOrDuct.Vector, L, Angle, RadiusCylinder, ErrorMessage) <> CsPlaceClampUtils.TypeError.None) Then
                     L = Nothing
                 End If
             Else

@@ -156,8 +156,8 @@ Namespace Gravity.API.ModularSupportSystem
                             ' falls through to placement.
                             Select Case CsPlaceClampUtils.ControlValues(iPipeOrDuct.Vector, pPositionLine, iAnchorAngleClamp, searchFace, status)
 
-                                Case CsPlaceClampUtils.TypeError.Validate
-                                Case CsPlaceClampUtils.TypeError.TooBig, CsPlaceClampUtils.TypeError.TooSmall
+                                Case CsPlaceClampUtils.TypeError.None
+                                Case CsPlaceClampUtils.TypeError.IsParallel, CsPlaceClampUtils.TypeError.IsPerpendicular
                                     pPositionLine = Nothing
                                     Dim iMessage = New TaskDialog("Place des colliers au millieu d'une Face...")
                                     Dim iResult As TaskDialogResult = ShowErrorDialog_0("Impossible de placer un collier sur la Face sélectionnée !.", status, iMessage)

@@ -38,7 +38,7 @@ Public Class CmdPlaceOnSupportClamp
         ' This symbol is only the starting value; each pick replaces it with the symbol matching
         ' that pipe's diameter and type.
         Dim clampSymbol As FamilySymbol = clampUtil.FilterSymbol
-        Dim angleClamp As ClampAngle = clampUtil.AngleClamp
+        Dim angleClamp As Double = clampUtil.AngleClamp
 
         Dim supportInstance As FamilyInstance = Nothing
         Dim point As XYZ = XYZ.Zero

@@ -33,7 +33,7 @@ Public Class CmdPlacePipeClamp
         If clampUtil.IsCanceled Then Return Autodesk.Revit.UI.Result.Cancelled
         If clampUtil.Status = ClampStatus.SettingsError Then Return Autodesk.Revit.UI.Result.Failed
         Dim clampSymbol As FamilySymbol = clampUtil.FilterSymbol
-        Dim angleClamp As  ClampAngle = clampUtil.AngleClamp
+        Dim angleClamp As Double = clampUtil.AngleClamp
         Dim selType As SelectedConduitType = SelectedConduitType.Undefined
 
         Dim PipeDuct As New CsSelectionPipeOrDuctUtils(_uiDoc, "Sélectionnez un Tuyau ou une Gaine circulaire...")

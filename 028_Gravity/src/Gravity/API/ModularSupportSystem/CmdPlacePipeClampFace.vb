@@ -139,7 +139,7 @@ Namespace Gravity.API.ModularSupportSystem
 
                 ' Moves by the remaining gap so the clamp origin sits exactly on the pipe's median
                 ' point.
-                If Not locPoint.Point.IsEqual(PipeSel.MedianLinePoint) Then
+                If Not CsGeometrieUtils.IsEqual(locPoint.Point, PipeSel.MedianLinePoint) Then
                     FamInst.Location.Move(PipeSel.MedianLinePoint - locPoint.Point)
                 End If
 

@@ -167,7 +167,7 @@ Namespace Gravity.API.ModularSupportSystem
                         ParamD.[Set](PipeSel.DiameterInFeet)
                     End If
 
-                    If Not locPoint.Point.IsEqual(PipeSel.MedianLinePoint) Then
+                    If Not CsGeometrieUtils.IsEqual(locPoint.Point, PipeSel.MedianLinePoint) Then
                         FamInst.Location.Move(PipeSel.MedianLinePoint - locPoint.Point)
                     End If
 

@@ -220,7 +220,7 @@ Namespace Gravity.API.ModularSupportSystem
                                     End If
                                     ' The reference is updated before the clamp data is written
                                     ' back, so the stored data includes it.
-                                    UpdateReference(m_Doc, eClamp, clampDatas)
+                                    CsUpdaterUtils.UpdateReference(m_Doc, eClamp, clampDatas)
                                     clampDatas.UpdateDatasExtention()
 
                                     'Set System Type Clamps datas update
@@ -369,7 +369,7 @@ Namespace Gravity.API.ModularSupportSystem
                                         Dim ligneA = Line.CreateBound(tInst.Origin, tInst.Origin + tInst.BasisZ.Normalize)
                                         eClamp.Location.Rotate(ligneA, angleRotate)
                                     End If
-                                    UpdateReference(m_Doc, eClamp, clampDatas)
+                                    CsUpdaterUtils.UpdateReference(m_Doc, eClamp, clampDatas)
                                     clampDatas.UpdateDatasExtention()
 
                                     'Set System Type Clamps datas update

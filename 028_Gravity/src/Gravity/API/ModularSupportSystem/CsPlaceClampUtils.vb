@@ -570,7 +570,7 @@ Public Class CsPlaceClampUtils
         Dim coll = (New FilteredElementCollector(doc)).WherePasses(vfilter)
         ' This query is lazy and runs again for each loop below. Only non-template plan and
         ' section views are used.
-        Dim vcoll = (From v As View In coll Where v.IsTemplate = False)
+        Dim vcoll = (From v As View In coll.Cast(Of View)() Where v.IsTemplate = False)
         ' The clamp family must define a CenterLeftRight reference, since index 0 is read
         ' directly.
         Dim refsARr As IList(Of Reference) = Clamp.GetReferences(FamilyInstanceReferenceType.CenterLeftRight)

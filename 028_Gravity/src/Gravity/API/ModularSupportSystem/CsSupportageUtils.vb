@@ -432,7 +432,7 @@ Public Class CsSupportageUtils
                     Select Case ItemValues.CtrlValues
                         ' These two codes still leave CtrlValues different from None, so Compute
                         ' discards the face.
-                        Case TypeError.O_NormalLengh, TypeError.O_LengthNull
+                        Case TypeError.IsPerpendicular, TypeError.TooShort
                             'On a pas fait l'intersection avec le suport et c'est normal que ce ne soit pas orthogonal.
                             'au type de support où il peut ne pas y avoir d'intersections
                         Case Else

@@ -2,28 +2,24 @@ Option Strict On
 Option Explicit On
 
 
-Namespace Gravity.API.ModularSupportSystem.Resources
+Namespace My.Resources
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.
     '''</summary>
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "18.0.0.0"),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-    Friend Class Resources
+    Friend Module Resources
         
-        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        Private resourceMan As Global.System.Resources.ResourceManager
         
-        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
-        
-        Friend Sub New()
-            MyBase.New
-        End Sub
+        Private resourceCulture As Global.System.Globalization.CultureInfo
         
         '''<summary>
         '''  Returns the cached ResourceManager instance used by this class.
         '''</summary>
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
                     Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Gravity.API.ModularSupportSystem.Resources", GetType(Resources).Assembly)
@@ -38,7 +34,7 @@ Namespace Gravity.API.ModularSupportSystem.Resources
         '''  resource lookups using this strongly typed resource class.
         '''</summary>
         <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
-        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+        Friend Property Culture() As Global.System.Globalization.CultureInfo
             Get
                 Return resourceCulture
             End Get
@@ -47,172 +43,172 @@ Namespace Gravity.API.ModularSupportSystem.Resources
             End Set
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_BothEmpty() As String
+        Friend ReadOnly Property Cls_ComparisonResult_BothEmpty() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_BothEmpty", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_DisJoint() As String
+        Friend ReadOnly Property Cls_ComparisonResult_DisJoint() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_DisJoint", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_Equal() As String
+        Friend ReadOnly Property Cls_ComparisonResult_Equal() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_Equal", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_LeftEmpty() As String
+        Friend ReadOnly Property Cls_ComparisonResult_LeftEmpty() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_LeftEmpty", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_NotMessage() As String
+        Friend ReadOnly Property Cls_ComparisonResult_NotMessage() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_NotMessage", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_Overlap() As String
+        Friend ReadOnly Property Cls_ComparisonResult_Overlap() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_Overlap", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_RightEmpty() As String
+        Friend ReadOnly Property Cls_ComparisonResult_RightEmpty() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_RightEmpty", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_SubSet() As String
+        Friend ReadOnly Property Cls_ComparisonResult_SubSet() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_SubSet", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_ComparisonResult_SupSet() As String
+        Friend ReadOnly Property Cls_ComparisonResult_SupSet() As String
             Get
                 Return ResourceManager.GetString("Cls_ComparisonResult_SupSet", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Error_ShemaNotFound() As String
+        Friend ReadOnly Property Cls_Error_ShemaNotFound() As String
             Get
                 Return ResourceManager.GetString("Cls_Error_ShemaNotFound", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Prompt_CmdInfosFaceClamp() As String
+        Friend ReadOnly Property Cls_Prompt_CmdInfosFaceClamp() As String
             Get
                 Return ResourceManager.GetString("Cls_Prompt_CmdInfosFaceClamp", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_SelectAPipe() As String
+        Friend ReadOnly Property Cls_SelectAPipe() As String
             Get
                 Return ResourceManager.GetString("Cls_SelectAPipe", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_SelectClamp_EscForCancel() As String
+        Friend ReadOnly Property Cls_SelectClamp_EscForCancel() As String
             Get
                 Return ResourceManager.GetString("Cls_SelectClamp_EscForCancel", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_SelectThePipe() As String
+        Friend ReadOnly Property Cls_SelectThePipe() As String
             Get
                 Return ResourceManager.GetString("Cls_SelectThePipe", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_ConnectionSameDiameter_Content() As String
+        Friend ReadOnly Property Cls_TaskDialog_ConnectionSameDiameter_Content() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_ConnectionSameDiameter_Content", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Taskdialog_FaceNotFound_Content() As String
+        Friend ReadOnly Property Cls_Taskdialog_FaceNotFound_Content() As String
             Get
                 Return ResourceManager.GetString("Cls_Taskdialog_FaceNotFound_Content", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Taskdialog_FindFace_Content() As String
+        Friend ReadOnly Property Cls_Taskdialog_FindFace_Content() As String
             Get
                 Return ResourceManager.GetString("Cls_Taskdialog_FindFace_Content", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Taskdialog_FindFace_Title() As String
+        Friend ReadOnly Property Cls_Taskdialog_FindFace_Title() As String
             Get
                 Return ResourceManager.GetString("Cls_Taskdialog_FindFace_Title", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_MainContent() As String
+        Friend ReadOnly Property Cls_TaskDialog_MainContent() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_MainContent", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_MainContent1() As String
+        Friend ReadOnly Property Cls_TaskDialog_MainContent1() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_MainContent1", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_MainContent2() As String
+        Friend ReadOnly Property Cls_TaskDialog_MainContent2() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_MainContent2", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_PlaceAPipe_Title() As String
+        Friend ReadOnly Property Cls_TaskDialog_PlaceAPipe_Title() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_PlaceAPipe_Title", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_Projection_Title() As String
+        Friend ReadOnly Property Cls_TaskDialog_Projection_Title() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_Projection_Title", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_ProjectionPointFound_Content() As String
+        Friend ReadOnly Property Cls_TaskDialog_ProjectionPointFound_Content() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_ProjectionPointFound_Content", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_ProjectionPointNotFound_Content() As String
+        Friend ReadOnly Property Cls_TaskDialog_ProjectionPointNotFound_Content() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_ProjectionPointNotFound_Content", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_TaskDialog_Title() As String
+        Friend ReadOnly Property Cls_TaskDialog_Title() As String
             Get
                 Return ResourceManager.GetString("Cls_TaskDialog_Title", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Cls_Trans_CmdInfosFaceClamp_Title() As String
+        Friend ReadOnly Property Cls_Trans_CmdInfosFaceClamp_Title() As String
             Get
                 Return ResourceManager.GetString("Cls_Trans_CmdInfosFaceClamp_Title", resourceCulture)
             End Get
         End Property
         
-        Friend Shared ReadOnly Property Com_MsgErrorTitle() As String
+        Friend ReadOnly Property Com_MsgErrorTitle() As String
             Get
                 Return ResourceManager.GetString("Com_MsgErrorTitle", resourceCulture)
             End Get
         End Property
-    End Class
+    End Module
 End Namespace

@@ -1,0 +1,73 @@
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.UI
+
+Namespace Common
+
+    ''' <summary>
+    ''' The connector of a picked element nearest the pick point, for fittings, fixtures,
+    ''' accessories, pipes and ducts alike. After SelNearConnector, Element, FamilyInstance
+    ''' (Nothing for a pipe or duct), Pipe, Duct and Diameter (2 x radius of a round connector, else 0)
+    ''' describe the pick.
+    ''' </summary>
+    Public Class SelectNearConnector
+        Private ReadOnly m_UiDoc As UIDocument
+
+        Public Sub New(ByVal uidoc As UIDocument)
+            m_UiDoc = uidoc
+        End Sub
+
+        Public ReadOnly Property Element As Element
+        Public ReadOnly Property FamilyInstance As FamilyInstance
+        Public ReadOnly Property Connector As Connector
+
+        ''' <summary>The picked element as a pipe, else Nothing.</summary>
+        Public ReadOnly Property Pipe As Autodesk.Revit.DB.Plumbing.Pipe
+            Get
+                Return TryCast(_Element, Autodesk.Revit.DB.Plumbing.Pipe)
+            End Get
+        End Property
+
+        ''' <summary>The picked element as a duct, else Nothing.</summary>
+        Public ReadOnly Property Duct As Autodesk.Revit.DB.Mechanical.Duct
+            Get
+                Return TryCast(_Element, Autodesk.Revit.DB.Mechanical.Duct)
+            End Get
+        End Property
+        Public ReadOnly Property Diameter As Double
+
+        ''' <summary>
+        ''' Nothing when nothing was picked or the element has no connector.
+        ''' </summary>
+        Public Function SelNearConnector(ByVal Picked As Reference) As Connector
+            _Element = Nothing
+            _FamilyInstance = Nothing
+            _Connector = Nothing
+            _Diameter = 0
+            If Picked Is Nothing Then Return Nothing
+
+            _Element = m_UiDoc.Document.GetElement(Picked.ElementId)
+            _FamilyInstance = TryCast(_Element, FamilyInstance)
+
+            Dim Connectors As List(Of Connector)
+            If _FamilyInstance IsNot Nothing Then
+                If _FamilyInstance.MEPModel Is Nothing Then Return Nothing
+                Connectors = CsConnectorUtils.GetFisConnectors(_FamilyInstance)
+            Else
+                Connectors = CsConnectorUtils.GetConnectors(_Element).ToList()
+            End If
+            If Connectors.Count = 0 Then Return Nothing
+
+            Dim Point As XYZ = Picked.GlobalPoint
+            If Point Is Nothing Then
+                Dim lp As LocationPoint = TryCast(_Element.Location, LocationPoint)
+                Point = If(lp IsNot Nothing, lp.Point, Connectors(0).Origin)
+            End If
+
+            _Connector = CsConnectorUtils.GetNearConnector(Connectors, Point)
+            If _Connector.Shape = ConnectorProfileType.Round Then _Diameter = 2 * _Connector.Radius
+            Return _Connector
+        End Function
+
+    End Class
+
+End Namespace
