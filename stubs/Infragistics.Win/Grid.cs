@@ -777,9 +777,16 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 InitializeLayout = l => OnInitializeLayout(new InitializeLayoutEventArgs(l)),
                 InitializeRow = r => OnInitializeRow(new InitializeRowEventArgs(r, false)),
-                RowsRebuilt = () => { m_Selected.Rows.Clear(); m_ActiveRow = null; }
+                RowsRebuilt = () => { m_Selected.Rows.Clear(); m_ActiveRow = null; if (IsRelationMember && base.DataSource != m_Binder.List) base.DataSource = m_Binder.List; }
             };
+            // The grid has no add-row unless the layout asks for one (AllowAddNew defaults to No).
+            AllowUserToAddRows = false;
         }
+        /// <summary>
+        /// A "Table.Relation" member: the DataGridView shows the child rows the binder resolved, as Mono's
+        /// related currency manager throws on a parent table that has no rows yet.
+        /// </summary>
+        private bool IsRelationMember { get { return m_DataSource is System.Data.DataSet && m_DataMember.IndexOf('.') > 0; } }
         public UltraGridLayout DisplayLayout { get { return m_Layout; } }
         public new RowsCollection Rows { get { return m_Rows; } }
         public new Selected Selected { get { return m_Selected; } }
@@ -790,6 +797,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (m_InInit) return;
             m_Binder.Bind(m_DataSource, m_DataMember);
+            if (IsRelationMember) return;
             try { base.DataMember = m_DataMember; base.DataSource = m_DataSource; } catch (Exception) { }
         }
         public UltraGridRow ActiveRow

@@ -133,11 +133,6 @@ namespace Autodesk.Revit.DB
         public Element SuperComponent { get; set; }
     }
 
-    public partial class FamilySymbol
-    {
-        /// <summary>Previews are drawn by Revit; none here.</summary>
-        public Bitmap GetPreviewImage(Size size) => null;
-    }
 
     public enum ViewDiscipline { Architectural = 1, Structural = 2, Mechanical = 4, Electrical = 8, Plumbing = 16, Coordination = 4095 }
     public enum DisplayStyle { Undefined = -1, Wireframe = 1, HLR = 2, Shading = 3, ShadingWithEdges = 4, Rendering = 5, Realistic = 6, FlatColors = 7, RealisticWithEdges = 8 }

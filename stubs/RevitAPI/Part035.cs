@@ -56,7 +56,7 @@ namespace Autodesk.Revit.DB
 
     public partial class ElementType
     {
-        /// <summary>Previews are drawn by Revit; none here.</summary>
-        public Bitmap GetPreviewImage(Size size) => null;
+        /// <summary>Previews are drawn by Revit; a blank picture of the asked size here.</summary>
+        public Bitmap GetPreviewImage(Size size) => new Bitmap(size.Width, size.Height);
     }
 }

@@ -74,7 +74,7 @@ Public Class ClampTests
         Assert.Single(utils.ClampsCollection)
     End Sub
 
-    <Fact(Skip:="Needs the stand-ins to give a preview picture (FamilySymbol.GetPreviewImage) and the symbol grid's rows through the DataSet relation (UltraGrid DataMember ""TableFamily.FamilyToFamily"").")>
+    <Fact>
     Public Sub ListClampWritesTheClampAssignedInTheFormOnOk()
         Dim doc As New Document()
         Dim symbol = NewClampSymbol(doc, "F", "Collier")
@@ -88,8 +88,12 @@ Public Class ClampTests
                     Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFListClampsV2)().FirstOrDefault()
                     If form Is Nothing OrElse Not form.Visible Then Return
                     timer.Stop()
+                    ' Clicks activate the family row, then the type's card; the form handles the card's click.
+                    DirectCast(form.Controls.Find("GridFamily", True).Single(), Infragistics.Win.UltraWinGrid.UltraGrid).Rows(0).Activate()
                     Dim grid = DirectCast(form.Controls.Find("GridFamilySymbol", True).Single(), Infragistics.Win.UltraWinGrid.UltraGrid)
-                    grid.Rows(0).Selected = True
+                    grid.Rows(0).Activate()
+                    GetType(System.Windows.Forms.Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                        Invoke(grid, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 0, 0)})
                     DirectCast(form.Controls.Find("BtnPipeDefault", True).Single(), System.Windows.Forms.Button).PerformClick()
                     DirectCast(form.Controls.Find("CkPipeUseAutoDiameter", True).Single(), System.Windows.Forms.CheckBox).Checked = True
                     DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
