@@ -181,7 +181,7 @@ Public Class CsClampUpdater : Implements IUpdater
                             Dim pt As String = ptIs.XyzToString(CType(1, UnitDisplayType))
 
                             ' Modifier la position du piquage
-                            eClamp.Location.Move(TryCast(eClamp.Location, LocationPoint).Point - ptIs)
+                            eClamp.Location.Move(ptIs - TryCast(eClamp.Location, LocationPoint).Point)
                         End If
                     End If
 

@@ -1,8 +1,12 @@
 Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.DB.ExtensibleStorage
+Imports Autodesk.Revit.DB.Mechanical
 Imports Gravity.API
 
-''' <summary>CsPipeUpdater, registered at start on pipes: when a pipe goes, the clamps left holding no pipe go with it.</summary>
+''' <summary>
+''' The updaters registered at start. CsPipeUpdater (pipes): when a pipe goes, the clamps left holding
+''' no pipe go with it. CsClampUpdater (clamps) and CsDuctUpdater (ducts): below.
+''' </summary>
 Public Class UpdaterTests
 
     <Fact>
@@ -26,6 +30,66 @@ Public Class UpdaterTests
 
         Assert.Null(s.Doc.GetElement(orphan.Id))
         Assert.NotNull(s.Doc.GetElement(held.Id))
+    End Sub
+
+    Private Shared ReadOnly App As New AddInId(New Guid("80e445dc-bcc3-4e7f-9c9c-365b41113edc"))
+
+    Private Shared Function SchemaOf(t As Gravity.API.DataExtention.SchemaType) As Schema
+        Return New Gravity.API.DataExtention.SchemaV2Constructor(App.GetGUID().ToString(), t).Schema
+    End Function
+
+    ''' <summary>A clamp holding the element, stored at the distance from its start (as the clamp commands store it).</summary>
+    Private Shared Function AddClamp(s As RevitScene, at As XYZ, host As Element, fromStart As Double) As FamilyInstance
+        Dim clamp = s.AddFitting(at)
+        clamp.AddParameter(New Autodesk.Revit.DB.Parameter("d", 0.0))
+        Dim ent As New Entity(SchemaOf(Gravity.API.DataExtention.SchemaType.ClampSchema))
+        ent.Set(Of ElementId)("PipeId", host.Id)
+        ent.Set(Of Double)("LenghtOfStartPipe", fromStart, UnitTypeId.Centimeters)
+        clamp.SetEntity(ent)
+        Return clamp
+    End Function
+
+    <Fact>
+    Public Sub AClampChangingTypeGoesBackOntoItsPipeAndTakesItsInnerDiameter()
+        Dim s As New RevitScene()
+        Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
+        pipe.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_PIPE_INNER_DIAM_PARAM, 0.3))
+        ' The new type left the clamp 4 ft off the pipe, 5 ft from its start.
+        Dim clamp = AddClamp(s, New XYZ(3, 4, 0), pipe, 5.0)
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Modified.Add(clamp.Id)
+        data.Trigger(clamp.Id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.ELEM_FAMILY_AND_TYPE_PARAM)))
+        Call New CsClampUpdater(App).Execute(data)
+
+        Assert.True(CType(clamp.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        Assert.Equal(0.3, clamp.LookupParameter("d").AsDouble(), 9)
+    End Sub
+
+    <Fact>
+    Public Sub AMovedDuctTakesItsClampsAlongAndRecordsItsNewEnds()
+        Dim s As New RevitScene()
+        s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim ductSchema = SchemaOf(Gravity.API.DataExtention.SchemaType.Duct)
+        ' The duct was stored from (0,0,0) to (10,0,0) and has been moved 2 ft along Y.
+        Dim duct As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .LevelId = s.Level.Id,
+                                                          .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 2, 0), New XYZ(10, 2, 0))}})
+        duct.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        Dim clamp = AddClamp(s, New XYZ(3, 0, 0), duct, 3.0)
+        Dim ent As New Entity(ductSchema)
+        ent.Set(Of Double)("Length", 304.8, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("StartPoint", XYZ.Zero, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("EndPoint", New XYZ(10, 0, 0), UnitTypeId.Centimeters)
+        ent.Set(Of IList(Of ElementId))("ClampIds", New List(Of ElementId) From {clamp.Id})
+        duct.SetEntity(ent)
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Modified.Add(duct.Id)
+        data.Trigger(duct.Id, Element.GetChangeTypeGeometry())
+        Call New CsDuctUpdater(App).Execute(data)
+
+        Assert.True(CType(clamp.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(3, 2, 0)))
+        Assert.True(duct.GetEntity(ductSchema).Get(Of XYZ)("StartPoint", UnitTypeId.Centimeters).IsAlmostEqualTo(New XYZ(0, 2, 0)))
     End Sub
 
 End Class
