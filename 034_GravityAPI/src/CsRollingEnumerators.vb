@@ -50,8 +50,12 @@ Namespace Common
             TypeRolling_Offset = 6
         End Enum
 
+        ''' <summary>
+        ''' The pipe creator computes its points in two ways, Rolling2D (between the two pipes) and
+        ''' Curve1D; the two-elbow rolling names Pipe, which is the Rolling2D computation.
+        ''' </summary>
         Public Enum RollingTypeElement
-            Pipe = 0
+            Pipe = Rolling2D
             Duct = 1
             Curve = 2
             Curve1D = 3

@@ -83,7 +83,9 @@ namespace Autodesk.Revit.DB
         public string UniqueId { get; internal set; } = string.Empty;
         public virtual string Name { get; set; } = string.Empty;
         public Category Category { get; set; }
-        public Location Location { get; set; }
+        /// <summary>Where the element stands; moving or rotating it carries the element (transform, connectors) along.</summary>
+        public Location Location { get => _location; set { _location = value; if (value != null) value.Owner = this; } }
+        private Location _location;
         public ElementId LevelId { get; set; } = ElementId.InvalidElementId;
         /// <summary>Id of the element's type (FamilySymbol, PipeType ...).</summary>
         public ElementId TypeId { get; set; } = ElementId.InvalidElementId;
@@ -127,6 +129,8 @@ namespace Autodesk.Revit.DB
     public partial class Family : Element
     {
         public Category FamilyCategory { get; set; }
+        /// <summary>The connectors the family defines (origin and outward direction in family coordinates), as a test sets them; each new instance gets them placed through its transform.</summary>
+        public List<Connector> ConnectorTemplates { get; } = new List<Connector>();
     }
 
     public partial class FamilySymbol : ElementType

@@ -27,25 +27,41 @@ namespace Autodesk.Revit.DB
     {
         public virtual bool Move(XYZ translation) => false;
         public virtual bool Rotate(Line axis, double angle) => false;
+        internal Element Owner { get; set; }
+        /// <summary>Carries the owner along a move or rotation: an instance's transform and the owner's connectors (origin and coordinate system).</summary>
+        protected void CarryOwner(Transform t)
+        {
+            if (Owner is Instance i) i.Transform = t.Multiply(i.Transform);
+            if (Owner == null) return;
+            foreach (var c in Document.ConnectorsOf(Owner))
+            {
+                var cs = c.CoordinateSystem;
+                cs.Origin = t.OfPoint(cs.Origin); cs.BasisX = t.OfVector(cs.BasisX); cs.BasisY = t.OfVector(cs.BasisY); cs.BasisZ = t.OfVector(cs.BasisZ);
+            }
+        }
     }
 
     public partial class LocationPoint
     {
-        public override bool Move(XYZ translation) { Point = Point + translation; return true; }
+        public override bool Move(XYZ translation) { Point = Point + translation; CarryOwner(Transform.CreateTranslation(translation)); return true; }
         public override bool Rotate(Line axis, double angle)
         {
-            Point = Transform.CreateRotationAtPoint(axis.Direction, angle, axis.Origin).OfPoint(Point);
+            var r = Transform.CreateRotationAtPoint(axis.Direction, angle, axis.Origin);
+            Point = r.OfPoint(Point);
             Rotation += angle;
+            CarryOwner(r);
             return true;
         }
     }
 
     public partial class LocationCurve
     {
-        public override bool Move(XYZ translation) { Curve = Curve.CreateTransformed(Transform.CreateTranslation(translation)); return true; }
+        public override bool Move(XYZ translation) { Curve = Curve.CreateTransformed(Transform.CreateTranslation(translation)); CarryOwner(Transform.CreateTranslation(translation)); return true; }
         public override bool Rotate(Line axis, double angle)
         {
-            Curve = Curve.CreateTransformed(Transform.CreateRotationAtPoint(axis.Direction, angle, axis.Origin));
+            var r = Transform.CreateRotationAtPoint(axis.Direction, angle, axis.Origin);
+            Curve = Curve.CreateTransformed(r);
+            CarryOwner(r);
             return true;
         }
     }

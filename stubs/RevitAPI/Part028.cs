@@ -270,13 +270,24 @@ namespace Autodesk.Revit.Creation
 {
     public partial class Document
     {
-        /// <summary>Adds an instance of the symbol at the point, on the level.</summary>
-        public DB.FamilyInstance NewFamilyInstance(DB.XYZ location, DB.FamilySymbol symbol, DB.Level level, DB.Structure.StructuralType structuralType) =>
-            _doc.AddElement(new DB.FamilyInstance
+        /// <summary>Adds an instance of the symbol at the point, on the level, with the connectors its family defines placed through its transform.</summary>
+        public DB.FamilyInstance NewFamilyInstance(DB.XYZ location, DB.FamilySymbol symbol, DB.Level level, DB.Structure.StructuralType structuralType)
+        {
+            var at = new DB.XYZ(location.X, location.Y, location.Z + (level?.Elevation ?? 0));
+            var fi = _doc.AddElement(new DB.FamilyInstance
             {
                 Symbol = symbol, TypeId = symbol.Id, Category = symbol.Category, Name = symbol.Name, LevelId = level?.Id ?? DB.ElementId.InvalidElementId,
-                Location = new DB.LocationPoint { Point = new DB.XYZ(location.X, location.Y, location.Z + (level?.Elevation ?? 0)) },
+                Location = new DB.LocationPoint { Point = at }, Transform = DB.Transform.CreateTranslation(at),
             }.WithInstanceParameters(symbol.Family));
+            var templates = symbol.Family?.ConnectorTemplates;
+            if (templates != null && templates.Count > 0)
+            {
+                fi.MEPModel = new DB.MEPModel(fi);
+                foreach (var c in templates)
+                    fi.MEPModel.ConnectorManager.Add(new DB.Connector(fi, fi.Transform.OfPoint(c.Origin), fi.Transform.OfVector(c.CoordinateSystem.BasisZ)) { Radius = c.Radius });
+            }
+            return fi;
+        }
         /// <summary>Alignments are Revit's constraints: none is made here.</summary>
         public DB.Dimension NewAlignment(DB.View view, DB.Reference reference1, DB.Reference reference2) => throw new Autodesk.Revit.Exceptions.InvalidOperationException("No alignment here.");
     }

@@ -233,7 +233,7 @@ namespace Autodesk.Revit.DB
         private readonly List<ElementId> _members = new List<ElementId>();
         internal Group(IEnumerable<ElementId> members) { _members.AddRange(members); Location = new GroupLocation(this); }
 
-        /// <summary>Moving a group moves its members, their connectors with them.</summary>
+        /// <summary>Moving a group moves its members (their locations carry their connectors).</summary>
         private sealed class GroupLocation : Location
         {
             private readonly Group _group;
@@ -241,10 +241,7 @@ namespace Autodesk.Revit.DB
             public override bool Move(XYZ translation)
             {
                 foreach (var e in _group._members.Select(id => _group.Document.GetElement(id)).Where(e => e != null))
-                {
                     e.Location?.Move(translation);
-                    foreach (var c in Document.ConnectorsOf(e)) c.Origin = c.Origin + translation;
-                }
                 return true;
             }
         }
