@@ -8,7 +8,7 @@ Imports System.Windows.Media.Imaging
 
 Namespace ImageExtention
 
-Friend Module ImageExtension
+Public Module ImageExtension
 #Region "Constant Declarations"
     ''' <summary>
     ''' GetHbitmap creates a GDI bitmap that the managed Bitmap does not own, so every handle it
@@ -157,6 +157,7 @@ Friend Module ImageExtension
     ''' Convert the specified <see cref="System.Drawing.Bitmap"/> to <see cref="BitmapImage"/>.
     ''' </summary>
     ''' <param name="sBitmap">The specified <see cref="System.Drawing.Bitmap"/> to convert.</param>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToBitmapImage(ByVal sBitmap As System.Drawing.Bitmap) As BitmapImage
         ' A null input returns an empty, uninitialized BitmapImage rather than Nothing.
         Dim bitmapImage As New BitmapImage()
@@ -188,6 +189,7 @@ Friend Module ImageExtension
     ''' Convert the specified <see cref="BitmapSource"/> to <see cref="BitmapImage"/>.
     ''' </summary>
     ''' <param name="Source">The specified <see cref="BitmapSource"/> to convert.</param>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToBitmapImage(ByVal Source As BitmapSource) As BitmapImage
 
         ' An existing BitmapImage is returned as the same instance, neither copied nor frozen.
@@ -221,6 +223,7 @@ Friend Module ImageExtension
     ''' Convert the specified <see cref="System.Drawing.Image"/> to <see cref="BitmapImage"/>.
     ''' </summary>
     ''' <param name="Source">The specified <see cref="System.Drawing.Image"/> to convert.</param>
+    <System.Runtime.CompilerServices.Extension()>
     Public Function ToBitmapImage(ByVal Source As System.Drawing.Image) As BitmapImage
 
         ' A Bitmap argument selects the Bitmap overload, which returns an empty image for null.
