@@ -311,7 +311,9 @@ Public Class ModelessMvvmFilesUpgrader
     End Sub
 
     Private Sub LwList_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-
+        ' Hands the change on to the view model's command, which counts the selection into Status.
+        Dim Vm As ViewModel = TryCast(DataContext, ViewModel)
+        If Vm IsNot Nothing AndAlso Vm.SelectionChangedCmd.CanExecute(Me) Then Vm.SelectionChangedCmd.Execute(Me)
     End Sub
 
     Private Sub Scroll_Click(sender As Object, e As RoutedEventArgs)
