@@ -293,6 +293,16 @@ Namespace DataTools
         End Sub
 
         ''' <summary>
+        ''' Writes an import list as 017's list commands read it: a root element holding one child
+        ''' per family path.
+        ''' </summary>
+        Public Shared Sub SaveImportList(Files As IEnumerable(Of String), FullFileName As String)
+            Directory.CreateDirectory(Path.GetDirectoryName(FullFileName))
+            Dim Xdoc As New XDocument(New XElement("root", Files.Select(Function(f) New XElement("File", f))))
+            Xdoc.Save(FullFileName)
+        End Sub
+
+        ''' <summary>
         ''' Retourne la liste des Paths 'FamilyFullPath'
         ''' </summary>
         ''' <returns></returns>

@@ -68,5 +68,28 @@ Namespace Global.Gravity.WIN.Common.FilesFoldersExplorer
             Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Gravity", GetLastVersion(), "Libraries", Language)
         End Function
 
+        ''' <summary>
+        ''' The family files (*.rfa) of a sub-category: its NodePath (Categorie&gt;SousCategorie) as
+        ''' folders under the families folder of the preferences (DefaultFamilyPath). Empty when
+        ''' either folder is unset or missing.
+        ''' </summary>
+        Public Shared Function GetNodeFamilyFiles(NodePath As String) As List(Of String)
+            Dim PathFamilies = CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, "Win", "EXTERNAL EXPLORER", "DefaultFamilyPath", String.Empty, False)
+            If Not Directory.Exists(PathFamilies) Then Return New List(Of String)
+            Dim Folder = Path.Combine({PathFamilies}.Concat(NodePath.Split(">"c)).ToArray())
+            If Not Directory.Exists(Folder) Then Return New List(Of String)
+            Return Directory.GetFiles(Folder, "*.rfa").OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).ToList()
+        End Function
+
+        ''' <summary>
+        ''' The import list that 017's CmdLoadTempList loads: TempListFiles.elx (the
+        ''' DefaultXmlImportTempListFile of 017's Application) in the common data folder
+        ''' Gravity\Common Datas\ExternalExplorer\ListImport.
+        ''' </summary>
+        Public Shared Function GetTempListImportFile() As String
+            Dim ListPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Gravity\Common Datas\ExternalExplorer\ListImport")
+            Return Path.Combine(ListPath, "TempListFiles.elx")
+        End Function
+
     End Class
 End Namespace

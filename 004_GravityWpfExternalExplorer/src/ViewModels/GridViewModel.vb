@@ -239,6 +239,33 @@ Namespace ViewModels
         End Sub
 
         ''' <summary>
+        ''' Shows in the explorer grid the families of the sub-category whose NodePath is given.
+        ''' </summary>
+        Public Sub ShowFamilies(NodePath As String)
+            SetGridExplorerDatas(GetNodeFamilyFiles(NodePath), True)
+        End Sub
+
+        ''' <summary>
+        ''' Adds the families selected in the explorer grid (SelectedDataItems) to the import list,
+        ''' each path once; rows of files in use carry no path and are left out.
+        ''' </summary>
+        Public Sub AddSelectedToImport()
+            If Me.SelectedDataItems Is Nothing Then Return
+            Dim Added = Me.SelectedDataItems.OfType(Of FamilyItem).Select(Function(f) f.FileName).Where(AddressOf File.Exists)
+            SetGridImportDatas(If(Me.ImportListFiles, New List(Of String)).Union(Added).ToList(), True)
+        End Sub
+
+        ''' <summary>
+        ''' Writes the import list as TempListFiles.elx, which 017's CmdLoadTempList loads into Revit;
+        ''' returns the number of families written.
+        ''' </summary>
+        Public Function WriteImportList() As Integer
+            Dim Files = If(Me.ImportListFiles, New List(Of String))
+            DataTools.XmlDatasTools.SaveImportList(Files, GetTempListImportFile())
+            Return Files.Count
+        End Function
+
+        ''' <summary>
         ''' A missing file counts as not in use. Any open failure, including denied access, counts
         ''' as in use.
         ''' </summary>
