@@ -18,7 +18,8 @@ namespace Autodesk.Revit.DB
         public static XYZ BasisY => new XYZ(0, 1, 0);
         public static XYZ BasisZ => new XYZ(0, 0, 1);
         public double GetLength() => Math.Sqrt(X * X + Y * Y + Z * Z);
-        public XYZ Normalize() { var l = GetLength(); return l == 0 ? Zero : new XYZ(X / l, Y / l, Z / l); }
+        /// <summary>The unit vector, or zero when the vector is almost zero (IsZeroLength).</summary>
+        public XYZ Normalize() { var l = GetLength(); return IsZeroLength() ? Zero : new XYZ(X / l, Y / l, Z / l); }
         public XYZ Negate() => new XYZ(-X, -Y, -Z);
         public XYZ Add(XYZ s) => new XYZ(X + s.X, Y + s.Y, Z + s.Z);
         public XYZ Subtract(XYZ s) => new XYZ(X - s.X, Y - s.Y, Z - s.Z);

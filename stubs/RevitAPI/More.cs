@@ -1,4 +1,4 @@
-// Stand-in for Revit's API (RevitAPI.dll, Autodesk.Revit.DB): transforms of elements, filters, ray casting and views. Moving and rotating are real; what needs Revit's engine (ray hits, previews) gives an empty result.
+// Stand-in for Revit's API (RevitAPI.dll, Autodesk.Revit.DB): transforms of elements, filters, ray casting against planar faces and views. Moving and rotating are real; what needs Revit's engine (previews) gives an empty result.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -120,12 +120,39 @@ namespace Autodesk.Revit.DB
         public Reference GetReference() => _reference;
     }
 
-    /// <summary>Ray casting needs Revit's geometry engine: no element is ever hit here.</summary>
+    /// <summary>
+    /// Casts the ray against the planar faces of the view document's elements the filter passes (their
+    /// geometry as set on them): each hit inside a face gives a reference (to the face, or to the element
+    /// for the Element target) with the hit point, the distance along the ray as proximity, nearest first.
+    /// Edges, curves and meshes are not hit.
+    /// </summary>
     public partial class ReferenceIntersector
     {
-        public ReferenceIntersector(ElementFilter filter, FindReferenceTarget targetType, View3D view3d) { }
-        public IList<ReferenceWithContext> Find(XYZ origin, XYZ direction) => new List<ReferenceWithContext>();
-        public ReferenceWithContext FindNearest(XYZ origin, XYZ direction) => null;
+        private readonly View3D _view;
+        private ElementFilter _filter;
+        public ReferenceIntersector(ElementFilter filter, FindReferenceTarget targetType, View3D view3d) { _filter = filter; TargetType = targetType; _view = view3d; }
+        public IList<ReferenceWithContext> Find(XYZ origin, XYZ direction)
+        {
+            var d = direction.Normalize();
+            var hits = new List<ReferenceWithContext>();
+            if (TargetType != FindReferenceTarget.Face && TargetType != FindReferenceTarget.Element && TargetType != FindReferenceTarget.All) return hits;
+            var type = TargetType == FindReferenceTarget.Element ? ElementReferenceType.REFERENCE_TYPE_NONE : ElementReferenceType.REFERENCE_TYPE_SURFACE;
+            foreach (var e in _view.Document.Elements.Where(e => _filter == null || _filter.PassesFilter(e)))
+                foreach (var f in PlanarFaces(e.GeometryElement))
+                {
+                    double den = d.DotProduct(f.FaceNormal);
+                    if (Math.Abs(den) < 1e-9) continue;
+                    double t = (f.Origin - origin).DotProduct(f.FaceNormal) / den;
+                    XYZ p = origin + d * t, v = p - f.Origin;
+                    if (t < 0 || !f.IsInside(new UV(v.DotProduct(f.XVector), v.DotProduct(f.YVector)))) continue;
+                    hits.Add(new ReferenceWithContext(new Reference(e) { GlobalPoint = p, ElementReferenceType = type }, t));
+                }
+            return hits.OrderBy(h => h.Proximity).ToList();
+        }
+        public ReferenceWithContext FindNearest(XYZ origin, XYZ direction) => Find(origin, direction).FirstOrDefault();
+        private static IEnumerable<PlanarFace> PlanarFaces(GeometryElement geometry) =>
+            geometry == null ? Enumerable.Empty<PlanarFace>() : geometry.SelectMany(o =>
+                o is Solid s ? s.Faces.OfType<PlanarFace>() : o is GeometryInstance gi ? PlanarFaces(gi.GetInstanceGeometry()) : Enumerable.Empty<PlanarFace>());
     }
 
     public partial class ReferencePlane : Element { }
@@ -177,9 +204,9 @@ namespace Autodesk.Revit.DB.Mechanical
 
     public partial class Duct
     {
-        /// <summary>A new duct of the type, running between the two connectors' origins.</summary>
+        /// <summary>A new duct of the type between the two connectors' origins, joined to both.</summary>
         public static Duct Create(Document document, ElementId ductTypeId, ElementId levelId, Connector startConnector, Connector endConnector) =>
-            document.AddElement(new Duct { TypeId = ductTypeId, LevelId = levelId, Location = new LocationCurve { Curve = Line.CreateBound(startConnector.Origin, endConnector.Origin) } });
+            Plumbing.Pipe.Place(document, new Duct(), ductTypeId, levelId, startConnector.Origin, endConnector.Origin, startConnector, endConnector);
     }
 }
 

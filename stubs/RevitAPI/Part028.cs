@@ -197,7 +197,13 @@ namespace Autodesk.Revit.DB
         public Curve Curve { get; set; }
     }
 
-    public partial class Dimension : Element { }
+    /// <summary>A dimension or alignment: the references it binds.</summary>
+    public partial class Dimension : Element
+    {
+        public ReferenceArray References { get; } = new ReferenceArray();
+    }
+
+    public partial class ReferenceArray : APIObjectList<Reference> { }
 
     /// <summary>Passes the elements whose id is not in the set.</summary>
     public partial class ExclusionFilter : ElementFilter
@@ -236,9 +242,9 @@ namespace Autodesk.Revit.DB
 
     public partial class ReferenceIntersector
     {
-        public ReferenceIntersector(View3D view3d) { }
+        public ReferenceIntersector(View3D view3d) { _view = view3d; }
         public FindReferenceTarget TargetType { get; set; } = FindReferenceTarget.Element;
-        public void SetFilter(ElementFilter filter) { }
+        public void SetFilter(ElementFilter filter) { _filter = filter; }
     }
 
     public partial class MEPCurve
@@ -288,8 +294,14 @@ namespace Autodesk.Revit.Creation
             }
             return fi;
         }
-        /// <summary>Alignments are Revit's constraints: none is made here.</summary>
-        public DB.Dimension NewAlignment(DB.View view, DB.Reference reference1, DB.Reference reference2) => throw new Autodesk.Revit.Exceptions.InvalidOperationException("No alignment here.");
+        /// <summary>A locked alignment in the view, holding the two references (Revit does not move them into line).</summary>
+        public DB.Dimension NewAlignment(DB.View view, DB.Reference reference1, DB.Reference reference2)
+        {
+            if (view == null || reference1 == null || reference2 == null) throw new Autodesk.Revit.Exceptions.ArgumentNullException(view == null ? "view" : "reference");
+            var d = _doc.AddElement(new DB.Dimension());
+            d.References.Append(reference1); d.References.Append(reference2);
+            return d;
+        }
     }
 }
 

@@ -55,6 +55,9 @@ Public Class DuctCommandsTests
         Assert.Equal(model.TypeId, inserted.TypeId)
         Assert.True(Axis(inserted).GetEndPoint(0).IsAlmostEqualTo(New XYZ(1, 0, 0)))
         Assert.True(Axis(inserted).GetEndPoint(1).IsAlmostEqualTo(New XYZ(4, 0, 0)))
+        ' Joined to both fittings.
+        Assert.True(RevitScene.Ends(a)(0).IsConnectedTo(RevitScene.Ends(inserted)(0)))
+        Assert.True(RevitScene.Ends(b)(0).IsConnectedTo(RevitScene.Ends(inserted)(1)))
     End Sub
 
     <Fact>

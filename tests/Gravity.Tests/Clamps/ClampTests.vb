@@ -162,6 +162,48 @@ Public Class ClampTests
         Assert.Equal(0.25, clamp.LookupParameter("d").AsDouble(), 9)
         ' The fixing rod is one and a half diameters long.
         Assert.Equal(0.375, clamp.LookupParameter("L_Fix").AsDouble(), 9)
+        ' The clamp's X axis keeps the pipe's axis.
+        Assert.True(clamp.GetTransform().BasisX.CrossProduct(XYZ.BasisX).IsZeroLength())
+    End Sub
+
+    <Fact>
+    Public Sub PlacePipeClampAutoHangsTheClampFromTheCeilingFaceAboveThePipe()
+        Dim doc As New Document()
+        doc.AddElement(New View3D())
+        ' The data schemas the add-in's start registers.
+        Dim clampSchema = New SchemaV2Constructor(AppId, SchemaType.ClampSchema).Schema
+        Dim pipeSchema = New SchemaV2Constructor(AppId, SchemaType.PipeSchema).Schema
+        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
+        Dim system = doc.AddElement(New MEPSystem())
+        system.AddParameter(New Parameter("Type", "Chauffage"))
+        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level, .MEPSystem = system,
+            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
+        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
+        pipe.ConnectorManager.Add(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
+        pipe.ConnectorManager.Add(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        ' A floor whose underside (a face looking down) lies 2 ft above the pipe.
+        Dim floor = doc.AddElement(New Element With {.Category = New Category(BuiltInCategory.OST_Floors), .GeometryElement = New GeometryElement()})
+        Dim slab As New Solid()
+        slab.Faces.Append(New PlanarFace With {.Origin = New XYZ(-5, -5, 6), .FaceNormal = XYZ.BasisZ.Negate(), .BoundingBoxUV = New BoundingBoxUV(0, 0, 20, 10)})
+        floor.GeometryElement.Objects.Add(slab)
+        Dim symbol = NewClampSymbol(doc, "F", "Collier")
+        symbol.Family.AddParameter(New Parameter("d", 0.0))
+        symbol.Family.AddParameter(New Parameter("L_Fix", 0.0))
+        symbol.Family.AddParameter(New Parameter("Type System Dependency", ""))
+        Assert.True(New SettingsClamps(doc, BuiltInSettings.BSGeneral) With {.DefaultFamilySymbolId = CInt(symbol.Id.Value)}.WriteSettings())
+
+        Dim cd = CommandData(doc)
+        cd.Application.ActiveUIDocument.Selection.Picks.Enqueue(New Reference(pipe) With {.GlobalPoint = New XYZ(3, 0, 4)})
+        Dim message As String = String.Empty
+        Assert.Equal(Result.Succeeded, New CmdPlacePipeClampAuto().Execute(cd, message, New ElementSet()))
+
+        Dim clamp = New FilteredElementCollector(doc).OfClass(GetType(FamilyInstance)).Cast(Of FamilyInstance)().Single()
+        Assert.True(CsGeometrieUtils.IsEqual(New XYZ(3, 0, 4), DirectCast(clamp.Location, LocationPoint).Point))
+        ' The rod reaches the face straight above, along the clamp's -Z.
+        Assert.Equal(2.0, clamp.LookupParameter("L_Fix").AsDouble(), 9)
+        Assert.True(clamp.GetTransform().BasisZ.IsAlmostEqualTo(XYZ.BasisZ.Negate()))
+        ' The floor is recorded as the clamp's anchor.
+        Assert.Equal(floor.Id, clamp.GetEntity(clampSchema).Get(Of IList(Of ElementId))("DependencyIds").Single())
     End Sub
 
     <Fact>
