@@ -1,5 +1,6 @@
 // Stand-in for Infragistics Windows Forms (Infragistics.Win.UltraWinListView): a ListView holding
-// UltraListViewItems (each mirrored by a plain ListViewItem), sub-item columns, check states and selection.
+// UltraListViewItems (each shown as a plain ListViewItem, its sub-items in the details view's columns),
+// sub-item columns, check states and selection (ItemSelectionChanged after any change of SelectedItems).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -40,7 +41,9 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewSubItem(UltraListViewSubItemColumn column, object value) { Column = column; Value = value; }
         public UltraListViewSubItem(object value, AppearanceBase appearance) { Value = value; m_Appearance = appearance; }
         public UltraListViewSubItemColumn Column { get; internal set; }
-        public object Value { get; set; }
+        internal UltraListViewItem Item;
+        private object m_Value;
+        public object Value { get { return m_Value; } set { m_Value = value; if (Item != null && Item.ListView != null) Item.ListView.Mirror(Item); } }
         public string Text { get { return Value == null ? string.Empty : Value.ToString(); } }
         public AppearanceBase Appearance { get { return m_Appearance ?? (m_Appearance = new Infragistics.Win.Appearance()); } set { m_Appearance = value; } }
     }
@@ -54,12 +57,14 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewItem(object value, object[] subItemValues) : this(value)
         {
             if (subItemValues != null) foreach (var v in subItemValues) m_SubItems.Add(v as UltraListViewSubItem ?? new UltraListViewSubItem(null, v));
+            foreach (var s in m_SubItems) s.Item = this;
         }
         public UltraListViewItem(object value, object[] subItemValues, AppearanceBase appearance) : this(value, subItemValues) { m_Appearance = appearance; }
         /// <summary>Makes the item the active and only selected one.</summary>
-        public void Activate() { if (ListView != null) { ListView.SelectedItems.Clear(); ListView.SelectedItems.Add(this); } }
+        public void Activate() { if (ListView != null) ListView.SelectedItems.SelectOnly(this); }
         public string Key { get; set; }
-        public object Value { get; set; }
+        private object m_Value;
+        public object Value { get { return m_Value; } set { m_Value = value; if (ListView != null) ListView.Mirror(this); } }
         public object Tag { get; set; }
         public string Text { get { return Value == null ? string.Empty : Value.ToString(); } }
         public CheckState CheckState
@@ -76,7 +81,7 @@ namespace Infragistics.Win.UltraWinListView
         public UltraListViewSubItem this[int index] { get { return SubItems(index); } }
         public UltraListViewSubItem SubItems(int index)
         {
-            while (m_SubItems.Count <= index) m_SubItems.Add(new UltraListViewSubItem());
+            while (m_SubItems.Count <= index) m_SubItems.Add(new UltraListViewSubItem { Item = this });
             return m_SubItems[index];
         }
     }
@@ -95,22 +100,37 @@ namespace Infragistics.Win.UltraWinListView
         public int Add(UltraListViewItem item) { item.ListView = m_Owner; m_Items.Add(item); m_Owner.Mirror(item); return m_Items.Count - 1; }
         public UltraListViewItem Add(string key, object value) { var i = new UltraListViewItem(value) { Key = key }; Add(i); return i; }
         public void AddRange(UltraListViewItem[] items) { foreach (var i in items) Add(i); }
-        public void Remove(UltraListViewItem item) { m_Items.Remove(item); m_Owner.Rebuild(); }
+        public void Remove(UltraListViewItem item) { m_Items.Remove(item); m_Owner.SelectedItems.Remove(item); m_Owner.Rebuild(); }
         public void Clear() { m_Items.Clear(); m_Owner.SelectedItems.Clear(); m_Owner.Rebuild(); }
         public IEnumerator GetEnumerator() { return m_Items.GetEnumerator(); }
     }
 
+    /// <summary>The selected items; a change made from code is shown and raises the owner's ItemSelectionChanged.</summary>
     public class UltraListViewSelectedItemsCollection : IEnumerable
     {
         private readonly List<UltraListViewItem> m_Items = new List<UltraListViewItem>();
+        private readonly UltraListView m_Owner;
+        internal UltraListViewSelectedItemsCollection(UltraListView owner) { m_Owner = owner; }
         public int Count { get { return m_Items.Count; } }
         public UltraListViewItem this[int index] { get { return m_Items[index]; } }
         public UltraListViewItem First { get { return m_Items.Count == 0 ? null : m_Items[0]; } }
         public bool Contains(UltraListViewItem item) { return m_Items.Contains(item); }
-        public void Add(UltraListViewItem item) { if (!m_Items.Contains(item)) m_Items.Add(item); }
-        public void AddRange(UltraListViewItem[] items) { foreach (var i in items) Add(i); }
-        public void Remove(UltraListViewItem item) { m_Items.Remove(item); }
-        public void Clear() { m_Items.Clear(); }
+        public void Add(UltraListViewItem item) { AddRange(new[] { item }); }
+        public void AddRange(UltraListViewItem[] items)
+        {
+            int n = m_Items.Count;
+            foreach (var i in items) if (!m_Items.Contains(i)) m_Items.Add(i);
+            if (m_Items.Count != n) m_Owner.OnSelectedItemsChanged();
+        }
+        public void Remove(UltraListViewItem item) { if (m_Items.Remove(item)) m_Owner.OnSelectedItemsChanged(); }
+        public void Clear() { if (m_Items.Count == 0) return; m_Items.Clear(); m_Owner.OnSelectedItemsChanged(); }
+        internal void SelectOnly(UltraListViewItem item)
+        {
+            if (m_Items.Count == 1 && m_Items[0] == item) return;
+            m_Items.Clear(); m_Items.Add(item); m_Owner.OnSelectedItemsChanged();
+        }
+        /// <summary>Takes the selection the user made on the control (no event: the owner raises it).</summary>
+        internal void Reset(IEnumerable<UltraListViewItem> items) { m_Items.Clear(); m_Items.AddRange(items); }
         public IEnumerator GetEnumerator() { return m_Items.GetEnumerator(); }
     }
 
@@ -127,10 +147,12 @@ namespace Infragistics.Win.UltraWinListView
     public class UltraListViewSubItemColumnsCollection : IEnumerable
     {
         private readonly List<UltraListViewSubItemColumn> m_Items = new List<UltraListViewSubItemColumn>();
+        private readonly UltraListView m_Owner;
+        internal UltraListViewSubItemColumnsCollection(UltraListView owner) { m_Owner = owner; }
         public int Count { get { return m_Items.Count; } }
         public UltraListViewSubItemColumn this[int index] { get { return m_Items[index]; } }
-        public UltraListViewSubItemColumn Add(string key) { var c = new UltraListViewSubItemColumn(key); m_Items.Add(c); return c; }
-        public void AddRange(UltraListViewSubItemColumn[] columns) { m_Items.AddRange(columns); }
+        public UltraListViewSubItemColumn Add(string key) { var c = new UltraListViewSubItemColumn(key); AddRange(new[] { c }); return c; }
+        public void AddRange(UltraListViewSubItemColumn[] columns) { m_Items.AddRange(columns); m_Owner.ShowView(); m_Owner.Rebuild(); }
         public IEnumerator GetEnumerator() { return m_Items.GetEnumerator(); }
     }
 
@@ -145,18 +167,22 @@ namespace Infragistics.Win.UltraWinListView
 
     public class UltraListViewDetailsSettings
     {
+        internal UltraListView Owner;
+        private CheckBoxStyle m_CheckBoxStyle;
         public bool AllowColumnMoving { get; set; }
         public bool AllowColumnSizing { get; set; }
         public AutoFitColumns AutoFitColumns { get; set; }
-        public CheckBoxStyle CheckBoxStyle { get; set; }
+        public CheckBoxStyle CheckBoxStyle { get { return m_CheckBoxStyle; } set { m_CheckBoxStyle = value; if (Owner != null) Owner.ShowView(); } }
         public bool FullRowSelect { get; set; }
     }
 
     public class UltraListViewListSettings
     {
         public bool MultiColumn { get; set; }
+        internal UltraListView Owner;
+        private CheckBoxStyle m_CheckBoxStyle;
         public System.Drawing.Size ImageSize { get; set; }
-        public CheckBoxStyle CheckBoxStyle { get; set; }
+        public CheckBoxStyle CheckBoxStyle { get { return m_CheckBoxStyle; } set { m_CheckBoxStyle = value; if (Owner != null) Owner.ShowView(); } }
     }
 
     public class AppearancesCollection : IEnumerable
@@ -188,9 +214,9 @@ namespace Infragistics.Win.UltraWinListView
     public class UltraListView : ListView, ISupportInitialize
     {
         private readonly UltraListViewItemsCollection m_Items;
-        private readonly UltraListViewSelectedItemsCollection m_Selected = new UltraListViewSelectedItemsCollection();
+        private readonly UltraListViewSelectedItemsCollection m_Selected;
         private readonly UltraListViewCheckedItemsCollection m_Checked;
-        private readonly UltraListViewSubItemColumnsCollection m_SubItemColumns = new UltraListViewSubItemColumnsCollection();
+        private readonly UltraListViewSubItemColumnsCollection m_SubItemColumns;
         private readonly UltraListViewMainColumn m_MainColumn = new UltraListViewMainColumn();
         private readonly UltraListViewItemSettings m_ItemSettings = new UltraListViewItemSettings();
         private readonly UltraListViewDetailsSettings m_Details = new UltraListViewDetailsSettings();
@@ -198,8 +224,13 @@ namespace Infragistics.Win.UltraWinListView
         private readonly AppearancesCollection m_Appearances = new AppearancesCollection();
         private readonly EventManager m_EventManager = new EventManager();
         private UltraListViewStyle m_View;
-        private bool m_Syncing;
-        public UltraListView() { m_Items = new UltraListViewItemsCollection(this); m_Checked = new UltraListViewCheckedItemsCollection(this); }
+        private bool m_Syncing, m_SelectionSyncing;
+        public UltraListView()
+        {
+            m_Items = new UltraListViewItemsCollection(this); m_Checked = new UltraListViewCheckedItemsCollection(this);
+            m_Selected = new UltraListViewSelectedItemsCollection(this); m_SubItemColumns = new UltraListViewSubItemColumnsCollection(this);
+            m_Details.Owner = this; m_ListSettings.Owner = this;
+        }
         public new UltraListViewItemsCollection Items { get { return m_Items; } }
         public new UltraListViewSelectedItemsCollection SelectedItems { get { return m_Selected; } }
         public new UltraListViewCheckedItemsCollection CheckedItems { get { return m_Checked; } }
@@ -215,8 +246,32 @@ namespace Infragistics.Win.UltraWinListView
         public new UltraListViewStyle View
         {
             get { return m_View; }
-            set { m_View = value; base.View = value == UltraListViewStyle.Details ? System.Windows.Forms.View.Details : System.Windows.Forms.View.List; }
+            set { m_View = value; ShowView(); }
         }
+        /// <summary>
+        /// Shows the view on the Windows Forms list: its style, the check boxes of the view's settings and, in
+        /// the details view, a header for the main column and for each sub-item column.
+        /// </summary>
+        internal void ShowView()
+        {
+            bool details = m_View == UltraListViewStyle.Details;
+            base.View = details ? System.Windows.Forms.View.Details : System.Windows.Forms.View.List;
+            base.CheckBoxes = (details ? m_Details.CheckBoxStyle : m_ListSettings.CheckBoxStyle) != CheckBoxStyle.None;
+            base.Columns.Clear();
+            if (!details) return;
+            base.Columns.Add(m_MainColumn.Text ?? m_MainColumn.Key, m_MainColumn.Width > 0 ? m_MainColumn.Width : 100);
+            foreach (UltraListViewSubItemColumn c in m_SubItemColumns) base.Columns.Add(c.Text ?? c.Key, c.Width > 0 ? c.Width : 100);
+            FitColumns();
+        }
+        /// <summary>With AutoFitColumns the columns fill the width: the main column takes what the others leave.</summary>
+        private void FitColumns()
+        {
+            if (m_Details.AutoFitColumns != AutoFitColumns.ResizeAllColumns || base.Columns.Count == 0) return;
+            int rest = ClientSize.Width;
+            for (int i = 1; i < base.Columns.Count; i++) rest -= base.Columns[i].Width;
+            base.Columns[0].Width = Math.Max(rest, 60);
+        }
+        protected override void OnResize(EventArgs e) { base.OnResize(e); FitColumns(); }
         public new event EventHandler<ItemCheckStateChangedEventArgs> ItemCheckStateChanged;
         public new event EventHandler<ItemSelectionChangedEventArgs> ItemSelectionChanged;
         internal void OnItemCheckStateChanged(UltraListViewItem item)
@@ -226,12 +281,34 @@ namespace Infragistics.Win.UltraWinListView
             if (m_EventManager.AllEventsEnabled && ItemCheckStateChanged != null) ItemCheckStateChanged(this, new ItemCheckStateChangedEventArgs(item));
         }
         public bool PerformAction(UltraListViewAction action) { return true; }
+        /// <summary>Shows the item as a row: its text, one sub-item per sub-item column, its check state and selection.</summary>
         internal void Mirror(UltraListViewItem item)
         {
-            var lvi = new ListViewItem(item.Text) { Tag = item, Checked = item.CheckState == CheckState.Checked };
-            base.Items.Add(lvi);
+            if (m_Items.IndexOf(item) < 0) return;
+            var lvi = FindMirror(item);
+            if (lvi == null) { lvi = new ListViewItem { Tag = item }; base.Items.Insert(m_Items.IndexOf(item), lvi); }
+            lvi.Text = item.Text;
+            while (lvi.SubItems.Count > 1) lvi.SubItems.RemoveAt(1);
+            for (int i = 0; i < m_SubItemColumns.Count; i++) lvi.SubItems.Add(item.SubItems(i).Text);
+            bool syncing = m_Syncing, selecting = m_SelectionSyncing;
+            m_Syncing = m_SelectionSyncing = true;
+            try { lvi.Checked = item.CheckState == CheckState.Checked; lvi.Selected = m_Selected.Contains(item); }
+            finally { m_Syncing = syncing; m_SelectionSyncing = selecting; }
         }
-        internal void Rebuild() { base.Items.Clear(); foreach (UltraListViewItem i in m_Items) Mirror(i); }
+        internal void Rebuild()
+        {
+            m_SelectionSyncing = true;
+            try { base.Items.Clear(); } finally { m_SelectionSyncing = false; }
+            foreach (UltraListViewItem i in m_Items) Mirror(i);
+        }
+        /// <summary>After a change of SelectedItems: shows it on the rows, then raises ItemSelectionChanged.</summary>
+        internal void OnSelectedItemsChanged()
+        {
+            m_SelectionSyncing = true;
+            try { foreach (ListViewItem l in base.Items) l.Selected = m_Selected.Contains((UltraListViewItem)l.Tag); }
+            finally { m_SelectionSyncing = false; }
+            if (m_EventManager.AllEventsEnabled && ItemSelectionChanged != null) ItemSelectionChanged(this, new ItemSelectionChangedEventArgs(m_Selected));
+        }
         private ListViewItem FindMirror(UltraListViewItem item) { foreach (ListViewItem l in base.Items) if (l.Tag == item) return l; return null; }
         protected override void OnItemChecked(ItemCheckedEventArgs e)
         {
@@ -242,11 +319,13 @@ namespace Infragistics.Win.UltraWinListView
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             base.OnSelectedIndexChanged(e);
-            m_Selected.Clear();
-            foreach (ListViewItem l in base.SelectedItems) m_Selected.Add((UltraListViewItem)l.Tag);
+            if (m_SelectionSyncing) return;
+            var selected = new List<UltraListViewItem>();
+            foreach (ListViewItem l in base.SelectedItems) selected.Add((UltraListViewItem)l.Tag);
+            m_Selected.Reset(selected);
             if (m_EventManager.AllEventsEnabled && ItemSelectionChanged != null) ItemSelectionChanged(this, new ItemSelectionChangedEventArgs(m_Selected));
         }
         public virtual void BeginInit() { }
-        public virtual void EndInit() { }
+        public virtual void EndInit() { ShowView(); }
     }
 }

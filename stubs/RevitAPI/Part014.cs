@@ -3,7 +3,6 @@
 using System;
 using System.IO;
 using System.Text;
-using System.Text.RegularExpressions;
 
 namespace Autodesk.Revit.ApplicationServices
 {
@@ -51,6 +50,7 @@ namespace Autodesk.Revit.DB
         /// <summary>
         /// Writes the document to a file in the running version's format: the opened file's bytes with
         /// the "Format: yyyy" field of its BasicFileInfo stream (UTF-16) set to the application's version.
+        /// The header before that text may have an odd length, so the field is found at any byte offset.
         /// </summary>
         public void SaveAs(string filepath, SaveAsOptions options)
         {
@@ -58,10 +58,16 @@ namespace Autodesk.Revit.DB
             if (File.Exists(filepath) && (options == null || !options.OverwriteExistingFile))
                 throw new Exceptions.InvalidOperationException("The file " + filepath + " already exists.");
             byte[] data = (byte[])(FileData ?? new byte[0]).Clone();
-            string text = Encoding.Unicode.GetString(data, 0, data.Length - data.Length % 2);
             string year = (Application.VersionNumber ?? "").PadRight(4).Substring(0, 4);
-            foreach (Match m in Regex.Matches(text, "Format: (\\d{4})"))
-                Encoding.Unicode.GetBytes(year, 0, 4, data, m.Groups[1].Index * 2);
+            byte[] key = Encoding.Unicode.GetBytes("Format: "), newYear = Encoding.Unicode.GetBytes(year);
+            for (int i = 0; i + key.Length + newYear.Length <= data.Length; i++)
+            {
+                int k = 0, at = i + key.Length;
+                while (k < key.Length && data[i + k] == key[k]) k++;
+                bool digits = k == key.Length;
+                for (int d = 0; d < 8 && digits; d += 2) digits = data[at + d] >= '0' && data[at + d] <= '9' && data[at + d + 1] == 0;
+                if (digits) Array.Copy(newYear, 0, data, at, newYear.Length);
+            }
             try { File.WriteAllBytes(filepath, data); }
             catch (IOException e) { throw new Exceptions.FileAccessException(e.Message); }
             FileData = data;
