@@ -3,7 +3,7 @@ Imports Autodesk.Revit.DB.Plumbing
 Imports Autodesk.Revit.UI
 Imports Gravity.API
 
-''' <summary>CmdPlaceUnionFitting (button BtnPlaceUnionFitting): splits the picked pipe in its middle around a union.</summary>
+''' <summary>CmdPlaceUnionFitting (button BtnPlaceUnionFitting): splits the picked pipe in its middle around a union; CmdChangeTypeUnion: writes the union type chosen in its dialog.</summary>
 Public Class UnionCommandTests
 
     <Fact>
@@ -29,6 +29,32 @@ Public Class UnionCommandTests
         Assert.All(pipes, Sub(p) Assert.Equal(0.36, p.get_Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM).AsDouble(), 6))
         Assert.True(RevitScene.Ends(left)(0).IsConnected AndAlso RevitScene.Ends(right)(0).IsConnected)
         Assert.True(RevitScene.Ends(left)(0).AllRefs.Cast(Of Connector).Any(Function(c) c.Owner.Id <> pipe.Id))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeTypeUnionWritesTheRowTheDialogPreselectsWhenTheUserKeepsIt()
+        Dim s As New RevitScene()
+        Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = "Té PEHD"})
+        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_PEHD_TE"))
+        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 4))
+        Dim fitting = s.AddFitting(New XYZ(0, 0, 0), New XYZ(0, 0, 0), XYZ.BasisX)
+        fitting.Symbol = symbol : fitting.TypeId = symbol.Id
+        Dim joint = fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", 0))
+        s.UiDoc.Selection.SetElementIds(New List(Of ElementId) From {fitting.Id})
+        Using revitWindow As New System.Windows.Forms.Form(), timer As New System.Windows.Forms.Timer With {.Interval = 50}
+            s.Data.Application.MainWindowHandle = revitWindow.Handle
+            ' The dialog opens on its first row (Bride, what UnionsMayBe 4 allows); the user answers OK.
+            AddHandler timer.Tick,
+                Sub()
+                    Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFDlgChangeUnion)().FirstOrDefault()
+                    If form Is Nothing OrElse Not form.Visible Then Return
+                    timer.Stop()
+                    DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
+                End Sub
+            timer.Start()
+            Assert.Equal(Result.Succeeded, s.Run(New CmdChangeTypeUnion()))
+        End Using
+        Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), joint.AsInteger())
     End Sub
 
 End Class

@@ -6,7 +6,7 @@ Imports Infragistics.Win.UltraWinListView
 Imports Microsoft.Win32
 
 Namespace Upgrader
-    ''' <summary>022 CFUpgrader (WinForms, Infragistics stand-in): its search lists the Revit files of the source folder it reads under HKCU &lt;version&gt;\FILEUPGRADER.</summary>
+    ''' <summary>022 CFUpgrader (WinForms, Infragistics stand-in): its search lists the Revit files of the source folder it reads under HKCU &lt;version&gt;\FILEUPGRADER; it upgrades the files ticked.</summary>
     Public Class CFUpgraderTests
 
         <Fact>
@@ -32,7 +32,43 @@ Namespace Upgrader
                     Assert.Equal({"..\Sub\C.rfa", "..\F.rvt", "..\Sub\B.rvt"}.OrderBy(Function(s) s), List.Items.Cast(Of UltraListViewItem).Select(Function(i) CStr(i.Value).Replace("/", "\")).OrderBy(Function(s) s))
                     Assert.Equal(".rfa", Path.GetExtension(CStr(List.Items(0).Value)))
                     Assert.Equal("3 Fichiers seront mis à niveau...", CType(Form.Controls.Find("StatusStrip", True)(0), StatusStrip).Items("Status").Text)
+                    ' The user sees a row per file found, under the columns Nom and Status.
+                    Dim Shown As ListView = List
+                    Assert.Equal({"Nom", "Status"}, Shown.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
+                    Assert.Equal(List.Items.Cast(Of UltraListViewItem).Select(Function(i) CStr(i.Value)), Shown.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                 End Using
+            Finally
+                Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & Version, False)
+                Directory.Delete(Work, True)
+            End Try
+        End Sub
+
+        <Fact>
+        Public Sub UpgradesTheTickedFileToTheRunningYearWhateverTheLengthOfItsHeader()
+            Dim Version As String = "T" & Guid.NewGuid().ToString("N")
+            Dim Work = Path.Combine(Path.GetTempPath(), "F" & Guid.NewGuid().ToString("N"))
+            Dim Source = Path.Combine(Work, "In"), Target = Path.Combine(Work, "Out")
+            ' BasicFileInfo's text follows a header of odd length; B.rvt is left unticked.
+            UpgradeServiceTests.MakeRevitFile(Path.Combine(Source, "A.rfa"), "2019", 3)
+            UpgradeServiceTests.MakeRevitFile(Path.Combine(Source, "B.rvt"), "2019", 3)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathSourceFiles", Source)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathCibleFiles", Target)
+            Dim App As New Autodesk.Revit.ApplicationServices.Application With {.VersionNumber = "2024"}
+            Try
+                Using Form As New CFUpgrader(New ExternalCommandData(New UIApplication(App)), Version, IntPtr.Zero)
+                    Form.Show()
+                    CType(Form.Controls.Find("BtnRechercheFiles", True)(0), Button).PerformClick()
+                    CType(Form.Controls.Find("BtnSelectByCheck", True)(0), CheckBox).Checked = True
+                    Dim Shown As ListView = CType(Form.Controls.Find("ListViewLog", True)(0), UltraListView)
+                    Assert.True(Shown.CheckBoxes)
+                    Shown.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.EndsWith("A.rfa")).Checked = True
+                    Assert.Equal("1 Fichier sera mis à niveau...", CType(Form.Controls.Find("StatusStrip", True)(0), StatusStrip).Items("Status").Text)
+                    CType(Form.Controls.Find("BtnUpgradeFiles", True)(0), Button).PerformClick()
+                    ' The row of the upgraded file tells its result in the Status column.
+                    Assert.StartsWith(" > a été mis à niveau", Shown.Items.Cast(Of ListViewItem).Single().SubItems(1).Text)
+                End Using
+                Assert.Equal("2024", New Gravity.Win.OleStorage.StructuredStorage.Storage(Path.Combine(Target, "A.rfa")).BasicInfo.Format)
+                Assert.False(File.Exists(Path.Combine(Target, "B.rvt")))
             Finally
                 Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & Version, False)
                 Directory.Delete(Work, True)

@@ -10,11 +10,12 @@ Namespace Upgrader
     ''' <summary>014/020 UpgradeService: each file opened, purged of obsolete Gravity schemas and saved under the running version (Revit stand-in).</summary>
     Public Class UpgradeServiceTests
 
-        ''' <summary>A Revit-like compound file whose BasicFileInfo names the format year.</summary>
-        Friend Shared Function MakeRevitFile(FileName As String, Year As String) As String
+        ''' <summary>A Revit-like compound file whose BasicFileInfo names the format year after a binary header of HeaderLength bytes.</summary>
+        Friend Shared Function MakeRevitFile(FileName As String, Year As String, Optional HeaderLength As Integer = 0) As String
             Directory.CreateDirectory(Path.GetDirectoryName(FileName))
             Using root = OpenMcdf.RootStorage.Create(FileName)
                 Using s = root.CreateStream("BasicFileInfo")
+                    s.Write(New Byte(HeaderLength - 1) {}, 0, HeaderLength)
                     Dim text = Encoding.Unicode.GetBytes("Worksharing: Not enabled" & vbCrLf & "Format: " & Year & vbCrLf)
                     s.Write(text, 0, text.Length)
                 End Using
