@@ -4,7 +4,8 @@ Imports Autodesk.Revit.DB
 Public Class CsConvertUnitUtils
 
     ''' <summary>
-    ''' Only Millimeters and Centimeters convert; any other UnitType returns 0, not the input.
+    ''' Millimeters, Centimeters, Meters and Feet (and the names that share their values) convert;
+    ''' any other UnitType returns 0, not the input.
     ''' Example: 1 internal foot gives 304.8 mm.
     ''' </summary>
     Public Shared Function ConvertValueFromInternalUnits(ByVal Value As Double, Optional ByVal UnitType As UnitDisplayType = UnitDisplayType.Millimeters) As Double
@@ -15,6 +16,10 @@ Public Class CsConvertUnitUtils
                 Result = UnitUtils.ConvertFromInternalUnits(Value, UnitTypeId.Millimeters)
             Case UnitDisplayType.Centimeters
                 Result = UnitUtils.ConvertFromInternalUnits(Value, UnitTypeId.Centimeters)
+            Case UnitDisplayType.Meters
+                Result = UnitUtils.ConvertFromInternalUnits(Value, UnitTypeId.Meters)
+            Case UnitDisplayType.Feet
+                Result = UnitUtils.ConvertFromInternalUnits(Value, UnitTypeId.Feet)
         End Select
 
         Return Result
@@ -28,6 +33,10 @@ Public Class CsConvertUnitUtils
                 Result = UnitUtils.ConvertToInternalUnits(Value, UnitTypeId.Millimeters)
             Case UnitDisplayType.Centimeters
                 Result = UnitUtils.ConvertToInternalUnits(Value, UnitTypeId.Centimeters)
+            Case UnitDisplayType.Meters
+                Result = UnitUtils.ConvertToInternalUnits(Value, UnitTypeId.Meters)
+            Case UnitDisplayType.Feet
+                Result = UnitUtils.ConvertToInternalUnits(Value, UnitTypeId.Feet)
         End Select
 
         Return Result

@@ -20,19 +20,25 @@ Namespace Common
         Public ReadOnly Property FamilyInstance As FamilyInstance
         Public ReadOnly Property Connector As Connector
 
-        ''' <summary>The picked element as a pipe, else Nothing.</summary>
+        ''' <summary>The picked pipe, or the pipe joined at the chosen connector of a picked fitting; else Nothing.</summary>
         Public ReadOnly Property Pipe As Autodesk.Revit.DB.Plumbing.Pipe
             Get
-                Return TryCast(_Element, Autodesk.Revit.DB.Plumbing.Pipe)
+                Return TryCast(OnConnector(), Autodesk.Revit.DB.Plumbing.Pipe)
             End Get
         End Property
 
-        ''' <summary>The picked element as a duct, else Nothing.</summary>
+        ''' <summary>The picked duct, or the duct joined at the chosen connector of a picked fitting; else Nothing.</summary>
         Public ReadOnly Property Duct As Autodesk.Revit.DB.Mechanical.Duct
             Get
-                Return TryCast(_Element, Autodesk.Revit.DB.Mechanical.Duct)
+                Return TryCast(OnConnector(), Autodesk.Revit.DB.Mechanical.Duct)
             End Get
         End Property
+
+        ''' <summary>A picked pipe or duct itself; for a family instance, the element joined at the chosen connector.</summary>
+        Private Function OnConnector() As Element
+            If _FamilyInstance Is Nothing OrElse _Connector Is Nothing Then Return _Element
+            Return CsConnectorUtils.IsConnectedToElement(_Connector, Nothing)
+        End Function
         Public ReadOnly Property Diameter As Double
 
         ''' <summary>

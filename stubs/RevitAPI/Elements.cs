@@ -104,7 +104,10 @@ namespace Autodesk.Revit.DB
         public GeometryElement GeometryElement { get; set; }
         public GeometryElement Geometry(Options options) => GeometryElement;
         public GeometryElement get_Geometry(Options options) => GeometryElement;
-        public virtual GeometryObject GetGeometryObjectFromReference(Reference reference) => null;
+        /// <summary>The face or edge of this element's geometry (directly or on a solid) that the reference names.</summary>
+        public virtual GeometryObject GetGeometryObjectFromReference(Reference reference) =>
+            GeometryElement?.Objects.SelectMany(o => o is Solid s ? s.Faces.Cast<GeometryObject>() : new[] { o })
+                .FirstOrDefault(g => reference != null && ((g as Face)?.Reference == reference || (g as Edge)?.Reference == reference));
 
         // Extensible storage: one entity per schema, held in memory.
         public Entity GetEntity(Schema schema)

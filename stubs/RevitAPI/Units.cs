@@ -22,6 +22,7 @@ namespace Autodesk.Revit.DB
         public static ForgeTypeId Feet => new ForgeTypeId("autodesk.unit.unit:feet-1.0.1");
         public static ForgeTypeId Millimeters => new ForgeTypeId("autodesk.unit.unit:millimeters-1.0.1");
         public static ForgeTypeId Centimeters => new ForgeTypeId("autodesk.unit.unit:centimeters-1.0.1");
+        public static ForgeTypeId Meters => new ForgeTypeId("autodesk.unit.unit:meters-1.0.1");
     }
 
     public static partial class SpecTypeId
@@ -39,6 +40,7 @@ namespace Autodesk.Revit.DB
             [UnitTypeId.Feet.TypeId] = 1.0,
             [UnitTypeId.Millimeters.TypeId] = 304.8,
             [UnitTypeId.Centimeters.TypeId] = 30.48,
+            [UnitTypeId.Meters.TypeId] = 0.3048,
         };
         private static double Factor(ForgeTypeId unitTypeId)
         {
