@@ -39,6 +39,23 @@ Namespace Licence
             Assert.Equal(CsLicenceManager.LIC_VALIDATE_DAY - 10, Manager.DayEvaluation)
         End Sub
 
+        ''' <summary>Built as GravityApplication.OnStartup builds it, on a machine whose HKCR holds a GuidId (written at
+        ''' install) and licence data in HKLM (no server is asked): the ident the hidden key table cannot derive
+        ''' ends empty and the licence reads as refused instead of the start throwing.</summary>
+        <Fact>
+        Public Sub OnAMachineWithAGuidIdTheManagerBuiltAs034BuildsItRefuses()
+            Using Key As RegistryKey = Registry.ClassesRoot.CreateSubKey(CLSID_KEY)
+                Key.SetValue("GuidId", "8452280-905274397-51872595")
+                Key.SetValue(CsRegistre.REG_KEY_FIRST, Date.Today.AddDays(-40).ToFileTime())
+            End Using
+            Registry.LocalMachine.CreateSubKey(CsRegistre.REG_FULLKEY_GRAVITY_LICENCE).Close()
+
+            Dim Manager As New CsLicenceManager(TypeAddin.GRAVITY, TypeLicence.Undefined, True, False, False)
+
+            Assert.Equal(LicStatus.Invalid, Manager.GetValidLicence())
+            Assert.Equal(String.Empty, Manager.Ident)
+        End Sub
+
         <Fact>
         Public Sub CountsTheDaysLeftToTheDueDate()
             Registry.CurrentUser.CreateSubKey(CsRegistre.REG_FULLKEY_GRAVITY_LICENCE).Close()
@@ -50,6 +67,7 @@ Namespace Licence
         Public Sub Dispose() Implements IDisposable.Dispose
             Registry.ClassesRoot.DeleteSubKeyTree(CLSID_KEY, False)
             Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_FULLKEY_GRAVITY_LICENCE, False)
+            Registry.LocalMachine.DeleteSubKeyTree(CsRegistre.REG_FULLKEY_GRAVITY_LICENCE, False)
         End Sub
     End Class
 End Namespace

@@ -491,16 +491,22 @@ Public Class CsLicenceManager
         If CodeString.Length > 0 Then
 
             nIndexOffset = 4
-            For nId = 0 To CodeString.Length - 1
-                nIndex = Convert.ToInt16(Convert.ToChar(CodeString.Substring(nId, 1))) - 32
+            Try
+                For nId = 0 To CodeString.Length - 1
+                    nIndex = Convert.ToInt16(Convert.ToChar(CodeString.Substring(nId, 1))) - 32
 
-                If sCode.Length = nIndexOffset Then
-                    nIndexOffset = nIndexOffset + 4
-                End If
+                    If sCode.Length = nIndexOffset Then
+                        nIndexOffset = nIndexOffset + 4
+                    End If
 
-                sCode += m_InputString.Substring(nIndex, 1)
+                    sCode += m_InputString.Substring(nIndex, 1)
 
-            Next
+                Next
+            Catch ex As Exception
+                ' A key table that does not cover the GuidId's characters gives no ident, as GetGuidId
+                ' gives none on its own failure: every key is then refused.
+                sCode = String.Empty
+            End Try
         End If
 
         GetCodeIdent = sCode
