@@ -336,6 +336,7 @@ Public Class CmdAboutGravity : Implements IExternalCommand, IExternalCommandAvai
             ' building the dialog fall to the outer handler, which returns Failed with no message.
             Try
                 dlgAboutLicence.ShowDialog()
+                If dlgAboutLicence.OpenLicenseManager Then GravityApplication.OpenLicenceManager(uiapp.MainWindowHandle)
             Catch ex As Exception
                 GravityApplication.ShowErrorDialog("OpenAboutGravity", "Une erreur c'est produite lors de l'ouverture de la boîte de dialogue About !." + vbCrLf + vbCrLf + ex.Message)
             End Try

@@ -251,8 +251,6 @@ Public Class GravityApplication
         ' Only Sucess and Trial open the licence; every other status keeps the add-in
         ' restricted.
         m_LicenceOpen = If(m_LicenceStatus = Gravity.WPF.Licence.Manager.LicStatus.Sucess Or m_LicenceStatus = Gravity.WPF.Licence.Manager.LicStatus.Trial, True, False)
-        '---------------------------------------------------------------------------------------
-        AboutGravity()
 
         '--------------------------------------------------------------------------------------- 
         UIPanelMenus.AddUIPanels(UicApp, m_AddinVersion, m_TypeLicence)
@@ -277,6 +275,9 @@ Public Class GravityApplication
             OnStartupErrorMsg(ex)
             Return Result.Failed
         End Try
+        '---------------------------------------------------------------------------------------
+        ' Once the ribbon stands, so that a licence entered from the About window refreshes it.
+        AboutGravity()
 
         ' Reached only when startup did not return early.
         LoadAssembly()
@@ -523,19 +524,32 @@ Public Class GravityApplication
 #Region "Refresh Licence And Panel"
 
     ''' <summary>
-    ''' Re-reads the licence. InitApplication runs here whenever it has not yet succeeded,
-    ''' whatever the new status. Its result is not checked, so a failure leaves
+    ''' Re-reads the licence data as OnStartup reads them (what the licence window saved) and
+    ''' checks them. InitApplication runs here, as in OnStartup, only with an open licence and
+    ''' when it has not yet succeeded. Its result is not checked, so a failure leaves
     ''' m_ApplicationInitiated False and the next refresh tries again. Depends on m_GravityApp
-    ''' and m_UicApp, so it must not be called before OnStartup.
+    ''' and m_UicApp and on the ribbon, so it must not be called before OnStartup has built it.
     ''' </summary>
     Public Shared Sub RefreshLicence()
+        m_ObjLicenceManager = New Gravity.WPF.Licence.Manager.CsLicenceManager(Gravity.WIN.Common.Enumeration.TypeAddin.GRAVITY, Gravity.WIN.Common.Enumeration.TypeLicence.Undefined, True, False, False)
         m_ObjLicenceManager.GetValidLicence()
         m_LicenceStatus = m_ObjLicenceManager.LicenceStatus
         m_LicenceOpen = If(m_LicenceStatus = Gravity.WPF.Licence.Manager.LicStatus.Sucess Or m_LicenceStatus = Gravity.WPF.Licence.Manager.LicStatus.Trial, True, False)
-        If m_ApplicationInitiated = False Then
+        If m_ApplicationInitiated = False And m_LicenceOpen Then
             Dim ResultInitApplication As Result = m_GravityApp.InitApplication(m_UicApp)
         End If
         UIPanelMenus.RefreshUIPanels(m_UicApp, m_LicenceOpen, m_ApplicationInitiated)
+    End Sub
+
+    ''' <summary>
+    ''' The About window's Licence button: opens 033's licence window over Revit's window and,
+    ''' once it is closed, re-reads the licence so that keys entered there take effect at once.
+    ''' </summary>
+    Friend Shared Sub OpenLicenceManager(OwnerHandle As IntPtr)
+        Dim LicenceWindow As New Gravity.WPF.Licence.MainLicence
+        Dim Help As New System.Windows.Interop.WindowInteropHelper(LicenceWindow) With {.Owner = OwnerHandle}
+        LicenceWindow.ShowDialog()
+        RefreshLicence()
     End Sub
 
 #End Region
@@ -612,6 +626,7 @@ Public Class GravityApplication
                     Gravity.WIN.Common.RegistreUtils.CsRegistre.SetRegBool(Gravity.WIN.Common.RegistreUtils.RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "APPLICATION", "ShowMessageEcheance", True, False)
                 End If
             End If
+            If AboutGravity.OpenLicenseManager Then OpenLicenceManager(m_UicApp.MainWindowHandle)
         Catch ex As Exception
             ShowErrorDialog("OpenAboutGravity", "Une erreur c'est produite lors de l'ouverture de la boîte de dialogue About !." & vbCrLf & vbCrLf & ex.Message)
         End Try
