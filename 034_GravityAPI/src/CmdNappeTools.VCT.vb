@@ -245,13 +245,13 @@ Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                 Dim Vector_T1 As XYZ = connectorClosest.Origin - pipes2.p0
                 Dim Vector_T As XYZ = pipes2.p01 - pipes2.p00
 
-                ' pT sits 2 mm from p00 toward p01. If the tee connector lines up with p01 -
-                ' pT, the tee is taken to fall past the pipe end.
+                ' pT sits 2 mm from p00 toward p01. Unless the tee connector lies ahead of p0
+                ' toward p01, the tee is taken to fall past the pipe end.
                 Dim l As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(2, UnitDisplayType.ToMm)
                 Dim pT As XYZ = pipes2.p00 + l * Vector_T.Normalize
 
 
-                If CsGeometrieUtils.IsCollinear(Vector_T1, pipes2.p01 - pT) Then
+                If Not CsGeometrieUtils.IsSameDirection(Vector_T1, pipes2.p01 - pT) Then
                     TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, "Pas assez d'espace pour décalager : Position du té va au-delà de l'extremité du Tuyau !...")
                     ' Returning inside the Using without Commit disposes the started
                     ' transaction, which rolls back the tee and any disconnection made so far.

@@ -456,7 +456,7 @@ Public Class CmdNappeTools_Dialogue
                     '
                     ' Vérifier si le té ne va pas à l'intérieur ou au-delà du tuyau
                     '
-                    If CsGeometrieUtils.IsCollinear(StartCorrectionSpace, .p01 - ActualStartpoint) = True Then
+                    If Not CsGeometrieUtils.IsSameDirection(StartCorrectionSpace, .p01 - ActualStartpoint) Then
                         ' This failure is reported through its own TaskDialog, not through
                         ' message.
                         TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Pas assez d'espace pour décalager : Position du té va au-delà de l'extremité du Tuyau !...")

@@ -297,7 +297,7 @@ Public Class CmdRollingPipe_Tee
 				' p01.
 				Dim w As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(2, UnitDisplayType.Centimeter)
 				Dim pi As XYZ = RollingCreator.p00 + w * v2.Normalize
-				Dim ebo As Boolean = CsGeometrieUtils.IsCollinear(v1, RollingCreator.p01 - pi)
+				Dim ebo As Boolean = Not CsGeometrieUtils.IsSameDirection(v1, RollingCreator.p01 - pi)
 
 				' Returns without setting message, so the reason is shown only in this dialog.
 				If ebo = True Then

@@ -19,7 +19,8 @@ Namespace Common
             Offset = 64
             DiameterFactor = 128
             Standard = 256
-            Yes = 511
+            ' Every check a rolling between two parallel runs can pass: all but Perpendicular.
+            Yes = Straightpipes Or SimilarMEPSystem Or SameLevel Or SameDiameter Or Parallel Or Offset Or DiameterFactor Or Standard
             Ped_Initial = 512
             Pedf_Initial = 1024
             ElbowAfterAfter = 2048
@@ -34,54 +35,62 @@ Namespace Common
         End Enum
 
         ''' <summary>
-        ''' The pipe creator computes two ways: Default (the two-elbow rolling, from the pipes'
-        ''' geometry) and IsCustomer (angles the user gave: the dialogue, tee and nappe
-        ''' commands). The duct creator reads the TypeRolling_* values.
+        ''' The pipe creator computes two ways: Default (the rolling found from the pipes' geometry:
+        ''' the elbow, offset and tee commands) and IsCustomer (the nappe: the branch turned about
+        ''' the first pipe to meet the second). The duct creator's TypeRolling_* names are the same
+        ''' two kinds.
         ''' </summary>
         Public Enum TypeRolling
             [Default] = 0
             Elbow = [Default]
             IsCustomer = 1
-            RollingOffset = IsCustomer
-            RollingAtLevel = IsCustomer
+            RollingOffset = [Default]
+            RollingAtLevel = [Default]
             PipeRolling = IsCustomer
             __90 = IsCustomer
-            TypeRolling_TangentOrTangentLine = 5
-            TypeRolling_Offset = 6
+            TypeRolling_TangentOrTangentLine = [Default]
+            TypeRolling_Offset = IsCustomer
         End Enum
 
         ''' <summary>
-        ''' The pipe creator computes its points in two ways, Rolling2D (between the two pipes) and
-        ''' Curve1D; the two-elbow rolling names Pipe, which is the Rolling2D computation.
+        ''' The pipe creator computes its points in two ways: Rolling2D, from the first pipe's far
+        ''' end (two elbows: Pipe, ProducesElbow), and Curve1D, on the first pipe, which runs on
+        ''' past the fitting (Tee45, FittingComingBack, Fitting). The duct command's Duct is the
+        ''' duct creator's RollingTypeElement_TangentOrTangentLine.
         ''' </summary>
         Public Enum RollingTypeElement
             Pipe = Rolling2D
-            Duct = 1
+            Duct = RollingTypeElement_TangentOrTangentLine
             Curve = 2
             Curve1D = 3
-            Fitting = 4
-            FittingComingBack = 5
+            Fitting = Curve1D
+            FittingComingBack = Curve1D
             Elbow = 6
             Elbow90 = 7
-            Tee45 = 8
+            Tee45 = Curve1D
             Jonction = 9
             Union = 10
             EndElement = 11
             FollowPipe = 12
             Permanent = 13
-            ProducesElbow = 14
+            ProducesElbow = Rolling2D
             Rolling2D = 15
             RollingTypeElement_TangentOrTangentLine = 16
             RollingTypeElement_Offset = 17
         End Enum
 
+        ''' <summary>
+        ''' The pipe creator places OnHorizontal (the rolling centred between the pipes' far ends:
+        ''' the offset dialogue's first option, UpToDown) or OnVertical (its default: from the
+        ''' angle, DownToUp, and the nappe's Automatic and ChangeType).
+        ''' </summary>
         Public Enum RollingTypePlacement
-            Automatic = 0
-            ChangeType = 1
+            Automatic = OnVertical
+            ChangeType = OnVertical
             OnHorizontal = 2
             OnVertical = 3
-            DownToUp = 4
-            UpToDown = 5
+            DownToUp = OnVertical
+            UpToDown = OnHorizontal
             RollingTypePlacement_ZeroPlacement = 6
             RollingTypePlacement_MiddlePlacement = 7
         End Enum

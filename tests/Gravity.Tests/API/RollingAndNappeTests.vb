@@ -1,11 +1,14 @@
 Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.DB.Mechanical
 Imports Autodesk.Revit.DB.Plumbing
 Imports Autodesk.Revit.UI
 Imports Gravity.API
+Imports Gravity.API.Common
 
 ''' <summary>
-''' CmdRollingPipe_Elbow (BtnRollingPipeElbow): the first picked pipe is offset onto the second
-''' with two elbows and a pipe between them. The fittings' connectors come from their family
+''' The rolling and nappe commands: the first picked pipe is offset onto the second with two
+''' elbows (CmdRollingPipe_Elbow), a 45° tee and an elbow (CmdRollingPipe_Tee) or a 90° tee and an
+''' elbow (CmdNappeTools), and pipes between them. The fittings' connectors come from their family
 ''' (Family.ConnectorTemplates), placed, moved and turned with the instance.
 ''' </summary>
 Public Class RollingAndNappeTests
@@ -16,7 +19,7 @@ Public Class RollingAndNappeTests
     End Sub
 
     ''' <summary>A pipe-fitting type whose family defines the connectors (origin, outward direction in family coordinates) and an Angle parameter; it is the pipe type's first rule of the group.</summary>
-    Private Shared Function AddFittingType(s As RevitScene, name As String, group As RoutingPreferenceRuleGroupType, angle As Double, ParamArray ends As XYZ()) As FamilySymbol
+    Friend Shared Function AddFittingType(s As RevitScene, name As String, group As RoutingPreferenceRuleGroupType, angle As Double, ParamArray ends As XYZ()) As FamilySymbol
         Dim cat = Category.GetCategory(s.Doc, BuiltInCategory.OST_PipeFitting)
         Dim family = s.Doc.AddElement(New Family With {.Name = name, .FamilyCategory = cat})
         family.AddParameter(New Autodesk.Revit.DB.Parameter("Angle", angle))
@@ -55,6 +58,113 @@ Public Class RollingAndNappeTests
         Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5 + 0.2 * d, 0.2 * d, 0)))
         Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8 - 0.2 * d, 3 - 0.2 * d, 0)))
         Assert.True(RevitScene.Ends(elbows(0)).All(Function(c) c.IsConnected) AndAlso RevitScene.Ends(elbows(1)).All(Function(c) c.IsConnected))
+    End Sub
+
+    ''' <summary>A 90° tee (branch along its -Y, as the nappe and tee commands turn it toward the second pipe) and a 90° elbow.</summary>
+    Friend Shared Sub AddNappeFittings(s As RevitScene)
+        AddFittingType(s, "Té", RoutingPreferenceRuleGroupType.Junctions, Math.PI / 2,
+                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2, 0, 0), XYZ.BasisX, New XYZ(0, -0.2, 0), -XYZ.BasisY)
+        AddFittingType(s, "Coude", RoutingPreferenceRuleGroupType.Elbows, Math.PI / 2,
+                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0, 0.2, 0), XYZ.BasisY)
+    End Sub
+
+    ''' <summary>
+    ''' The nappe: the second pipe crosses 2 ft above the first. The first pipe gets a tee under the
+    ''' crossing, a riser goes up to an elbow, and the second pipe is drawn back to the elbow.
+    ''' </summary>
+    Friend Shared Sub AssertNappe(s As RevitScene, a As Pipe, b As Pipe)
+        Dim fittings = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
+        Assert.Equal(2, fittings.Count)
+        Assert.True(CType(fittings(0).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        Assert.True(CType(fittings(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 2)))
+        Assert.True(CType(a.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(4.8, 0, 0)))
+        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(5, 0.2, 2)))
+        ' The first pipe runs on past the tee to its old end; the riser joins tee and elbow.
+        Dim added = s.Doc.Elements.OfType(Of Pipe)().Where(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).
+            Select(Function(p) CType(p.Location, LocationCurve).Curve).ToList()
+        Assert.Equal(2, added.Count)
+        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5.2, 0, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(10, 0, 0)))
+        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5, 0, 0.2)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(5, 0, 1.8)))
+        Assert.True(fittings.All(Function(f) RevitScene.Ends(f).All(Function(c) c.IsConnected)))
+    End Sub
+
+    <Fact>
+    Public Sub NappeTakesTheFirstPipeUpToTheSecondWhereItCrossesAbove()
+        Dim s As New RevitScene()
+        AddNappeFittings(s)
+        Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
+        Dim b = s.AddPipe(New XYZ(5, 1, 2), New XYZ(5, 6, 2))
+        s.Pick(a, New XYZ(2, 0, 0))
+        s.Pick(b, New XYZ(5, 3, 2))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdNappeTools()))
+        AssertNappe(s, a, b)
+    End Sub
+
+    <Fact>
+    Public Sub TeeRollingBranchesTheFirstPipeAt45DegreesOntoTheSecond()
+        Dim s As New RevitScene()
+        Dim d As Double = Math.Sqrt(0.5)
+        ' A 45° tee whose branch leaves along its (-1,1) diagonal, and a 45° elbow.
+        AddFittingType(s, "Té", RoutingPreferenceRuleGroupType.Junctions, Math.PI / 4,
+                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2, 0, 0), XYZ.BasisX, New XYZ(-0.25 * d, 0.25 * d, 0), New XYZ(-d, d, 0))
+        AddFittingType(s, "Coude", RoutingPreferenceRuleGroupType.Elbows, Math.PI / 4,
+                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2 * d, 0.2 * d, 0), New XYZ(d, d, 0))
+        Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
+        Dim b = s.AddPipe(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+        s.Pick(a, New XYZ(2, 0, 0))
+        s.Pick(b, New XYZ(9, 3, 0))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdRollingPipe_Tee()))
+
+        ' The tee sits on the first pipe 3 ft before the second pipe's start, the elbow at that start.
+        Dim fittings = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
+        Assert.Equal(2, fittings.Count)
+        Assert.True(CType(fittings(0).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        Assert.True(CType(fittings(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(8, 3, 0)))
+        Assert.True(CType(a.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(4.8, 0, 0)))
+        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8.2, 3, 0)))
+        ' The first pipe runs on past the tee; a 45° pipe joins the tee's branch to the elbow.
+        Dim added = s.Doc.Elements.OfType(Of Pipe)().Where(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).
+            Select(Function(p) CType(p.Location, LocationCurve).Curve).ToList()
+        Assert.Equal(2, added.Count)
+        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5.2, 0, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(10, 0, 0)))
+        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5 + 0.25 * d, 0.25 * d, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8 - 0.2 * d, 3 - 0.2 * d, 0)))
+        Assert.True(fittings.All(Function(f) RevitScene.Ends(f).All(Function(c) c.IsConnected)))
+    End Sub
+
+    ''' <summary>
+    ''' CmdRollingDuct_Elbow asks its angle through a WPF window, which Mono can't load; this drives its
+    ''' duct creator as the command does after the window, with what the command hands it.
+    ''' </summary>
+    <Fact>
+    Public Sub DuctRollingComputesTheTwoElbowPointsTheDuctCommandPlaces()
+        Dim s As New RevitScene()
+        Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
+        Dim system As MEPSystem = s.Doc.AddElement(New MEPSystem With {.Name = "Soufflage 1"})
+        Dim addDuct = Function(p0 As XYZ, p1 As XYZ) As Duct
+                          Dim du As Duct = s.Doc.AddElement(New Duct With {
+                              .Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .TypeId = dt.Id, .LevelId = s.Level.Id,
+                              .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
+                          du.MEPSystem = system
+                          du.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, 0.5))
+                          du.ConnectorManager.Add(New Connector(du, p0, (p0 - p1).Normalize()))
+                          du.ConnectorManager.Add(New Connector(du, p1, (p1 - p0).Normalize()))
+                          Return du
+                      End Function
+        Dim a = addDuct(XYZ.Zero, New XYZ(5, 0, 0))
+        Dim b = addDuct(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+
+        Dim creator As New CsDuctRollingsCreator(a, b, CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
+            .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 3, 0), .MustControl = CsRollingEnumerators.MustControl.Yes}
+        creator.CalculeGeometric()
+        Assert.True(creator.AsConditionForContinue, creator.Message)
+        creator.CalculRolling(45, 0)
+
+        ' As the pipe elbow rolling: a 45° run from the first duct to the second duct's start.
+        Assert.True(creator.q0.IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        Assert.True(creator.q1.IsAlmostEqualTo(New XYZ(8, 3, 0)))
+        Assert.Equal(45, creator.Angle_2, 6)
     End Sub
 
 End Class
