@@ -286,21 +286,22 @@ Public Class ApplyService
             item.Status = "*** (En cours d'utilisation) ***"
         Else
             Dim oStorage As New Storage(FullFileName)
+            item.FileFullName = FullFileName
+            item.FileName = Path.GetFileName(FullFileName)
+            item.FilePath = Path.GetDirectoryName(FullFileName)
             If oStorage.IsInitialized Then
                 Dim s = oStorage.BasicInfo.ToString()
                 'Renseignement de la liste des familles
                 item.Thumbnail = oStorage.ThumbnailImage.GetPreviewAsImage().ToImageSource()
                 item.Img = My.Resources.Resources.Smile_N_32x32.ToImageSource()
-                item.FileFullName = FullFileName
-                item.FileName = Path.GetFileName(FullFileName)
-                item.FilePath = Path.GetDirectoryName(FullFileName)
                 item.RvtFormat = oStorage.BasicInfo.Format
                 item.Status = "..."
             End If
         End If
 
-        ' An item is added for every path. When the storage did not initialize, it carries
-        ' only FamilyItem's default values.
+        ' An item is added for every path. When the storage did not initialize, it carries its
+        ' full name, name and folder, and FamilyItem's default values otherwise, so the upgrade
+        ' reaches the file and reports it as corrupt.
         Vm.DataFamilies.Add(item)
     End Sub
 
