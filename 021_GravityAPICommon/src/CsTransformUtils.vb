@@ -47,13 +47,14 @@ Public Class CsTransformUtils
         ' Already aligned, so the element is left untouched.
         If Not CsGeometrieUtils.IsZeroOrInfiniTy(angl) Then
             ' Parallel or opposite bases give a zero cross product. For opposite bases (angle pi)
-            ' a fixed fallback axis is used instead: X when aligning Z, Z when aligning X or Y.
+            ' the half turn is made about an axis of the instance that keeps what is already
+            ' aligned: its own X when aligning Y or Z, its own Z (across X) when aligning X.
             If xyzAxeCrossProduct.IsZeroLength() Then
-                If xyzIdx = 2 Then
-                    xyzAxeCrossProduct = XYZ.BasisX
+                If xyzIdx = 0 Then
+                    xyzAxeCrossProduct = Tout.BasisZ
 
                 Else
-                    xyzAxeCrossProduct = XYZ.BasisZ
+                    xyzAxeCrossProduct = Tout.BasisX
 
                 End If
             End If

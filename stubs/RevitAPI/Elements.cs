@@ -173,7 +173,9 @@ namespace Autodesk.Revit.DB
     }
     public partial class LocationCurve : Location
     {
-        public Curve Curve { get; set; }
+        private Curve _curve;
+        /// <summary>Setting the curve of a pipe or duct moves its end connectors with it, as Revit does.</summary>
+        public Curve Curve { get => _curve; set { var old = _curve; _curve = value; CarryEnds(old); } }
     }
 
     public partial class ElementSet : APIObjectList<Element>

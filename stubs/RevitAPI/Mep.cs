@@ -12,9 +12,14 @@ namespace Autodesk.Revit.DB
         public Connector(Element owner, XYZ origin, XYZ basisZ, ConnectorType type = ConnectorType.End)
         {
             Owner = owner; ConnectorType = type;
+            CoordinateSystem = Transform.Identity;
+            SetFrame(origin, basisZ);
+        }
+        /// <summary>Places the connector at the origin, facing along basisZ.</summary>
+        internal void SetFrame(XYZ origin, XYZ basisZ)
+        {
             var z = basisZ.Normalize();
             var x = (Math.Abs(z.Z) < 0.9 ? XYZ.BasisZ : XYZ.BasisX).CrossProduct(z).Normalize();
-            CoordinateSystem = Transform.Identity;
             CoordinateSystem.BasisZ = z; CoordinateSystem.BasisX = x; CoordinateSystem.BasisY = z.CrossProduct(x);
             Origin = origin;
         }

@@ -56,13 +56,25 @@ namespace Autodesk.Revit.DB
 
     public partial class LocationCurve
     {
-        public override bool Move(XYZ translation) { Curve = Curve.CreateTransformed(Transform.CreateTranslation(translation)); CarryOwner(Transform.CreateTranslation(translation)); return true; }
+        public override bool Move(XYZ translation) { _curve = _curve.CreateTransformed(Transform.CreateTranslation(translation)); CarryOwner(Transform.CreateTranslation(translation)); return true; }
         public override bool Rotate(Line axis, double angle)
         {
             var r = Transform.CreateRotationAtPoint(axis.Direction, angle, axis.Origin);
-            Curve = Curve.CreateTransformed(r);
+            _curve = _curve.CreateTransformed(r);
             CarryOwner(r);
             return true;
+        }
+        /// <summary>Each end connector of an MEP curve goes to the new end of the end it stood at, facing out along the curve.</summary>
+        private void CarryEnds(Curve old)
+        {
+            if (old == null || _curve == null || !(Owner is MEPCurve m)) return;
+            XYZ p0 = _curve.GetEndPoint(0), p1 = _curve.GetEndPoint(1), dir = (p1 - p0).Normalize();
+            foreach (Connector c in m.ConnectorManager.Connectors)
+            {
+                if (c.ConnectorType != ConnectorType.End) continue;
+                var atStart = c.Origin.DistanceTo(old.GetEndPoint(0)) <= c.Origin.DistanceTo(old.GetEndPoint(1));
+                c.SetFrame(atStart ? p0 : p1, atStart ? dir.Negate() : dir);
+            }
         }
     }
 

@@ -55,6 +55,25 @@ Friend Class RevitScene
         Return cmd.Execute(Data, message, New ElementSet())
     End Function
 
+    ''' <summary>Every fitting connector is joined, and every join is made at connectors that coincide.</summary>
+    Public Sub AssertJoined()
+        For Each e In Doc.Elements.Where(Function(x) TypeOf x Is MEPCurve OrElse (TypeOf x Is FamilyInstance AndAlso CType(x, FamilyInstance).MEPModel IsNot Nothing))
+            For Each c In Ends(e)
+                If TypeOf e Is FamilyInstance Then Assert.True(c.IsConnected, "free fitting connector at " & c.Origin.ToString())
+                For Each other As Connector In c.AllRefs
+                    Assert.True(other.Origin.IsAlmostEqualTo(c.Origin), "joined at " & c.Origin.ToString() & " and " & other.Origin.ToString())
+                Next
+            Next
+        Next
+    End Sub
+
+    ''' <summary>The picked pipe's far end stays where it was, its connector there free.</summary>
+    Public Shared Sub AssertFreeEndAt(p As Pipe, at As XYZ)
+        Dim curve = CType(p.Location, LocationCurve).Curve
+        Assert.True(curve.GetEndPoint(0).IsAlmostEqualTo(at) OrElse curve.GetEndPoint(1).IsAlmostEqualTo(at))
+        Assert.Contains(Ends(p), Function(c) c.Origin.IsAlmostEqualTo(at) AndAlso Not c.IsConnected)
+    End Sub
+
     Public Shared Function Ends(e As Element) As List(Of Connector)
         Dim cm As ConnectorManager = If(TypeOf e Is MEPCurve, CType(e, MEPCurve).ConnectorManager, CType(e, FamilyInstance).MEPModel.ConnectorManager)
         Return cm.Connectors.Cast(Of Connector).ToList()

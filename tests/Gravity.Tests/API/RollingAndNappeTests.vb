@@ -31,8 +31,11 @@ Public Class RollingAndNappeTests
         Return symbol
     End Function
 
-    <Fact>
-    Public Sub ElbowRollingJoinsTheTwoPipesWithTwo45DegreeElbows()
+    ''' <summary>The second pipe on either side of the first: on its -Y side the elbows' frames take a half turn.</summary>
+    <Theory>
+    <InlineData(1)>
+    <InlineData(-1)>
+    Public Sub ElbowRollingJoinsTheTwoPipesWithTwo45DegreeElbows(side As Integer)
         Dim s As New RevitScene()
         Dim d As Double = Math.Sqrt(0.5)
         ' A 45° elbow: one end 0.2 ft behind its point, the other 0.2 ft out at 45°.
@@ -40,9 +43,9 @@ Public Class RollingAndNappeTests
                        New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2 * d, 0.2 * d, 0), New XYZ(d, d, 0))
         ' Two parallel pipes 3 ft apart; the second starts 3 ft further along.
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(5, 0, 0))
-        Dim b = s.AddPipe(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+        Dim b = s.AddPipe(New XYZ(8, 3 * side, 0), New XYZ(15, 3 * side, 0))
         s.Pick(a, New XYZ(4, 0, 0))
-        s.Pick(b, New XYZ(9, 3, 0))
+        s.Pick(b, New XYZ(9, 3 * side, 0))
 
         Assert.Equal(Result.Succeeded, s.Run(New CmdRollingPipe_Elbow()))
 
@@ -50,14 +53,16 @@ Public Class RollingAndNappeTests
         Dim elbows = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
         Assert.Equal(2, elbows.Count)
         Assert.True(CType(elbows(0).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
-        Assert.True(CType(elbows(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(8, 3, 0)))
+        Assert.True(CType(elbows(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(8, 3 * side, 0)))
         ' Each pipe now ends on its elbow's connector; a 45° pipe joins the two elbows.
         Assert.True(CType(a.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(4.8, 0, 0)))
-        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8.2, 3, 0)))
+        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8.2, 3 * side, 0)))
+        RevitScene.AssertFreeEndAt(a, XYZ.Zero)
+        RevitScene.AssertFreeEndAt(b, New XYZ(15, 3 * side, 0))
         Dim middle = CType(CType(s.Doc.Elements.OfType(Of Pipe)().Single(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).Location, LocationCurve).Curve, Line)
-        Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5 + 0.2 * d, 0.2 * d, 0)))
-        Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8 - 0.2 * d, 3 - 0.2 * d, 0)))
-        Assert.True(RevitScene.Ends(elbows(0)).All(Function(c) c.IsConnected) AndAlso RevitScene.Ends(elbows(1)).All(Function(c) c.IsConnected))
+        Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5 + 0.2 * d, 0.2 * d * side, 0)))
+        Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8 - 0.2 * d, (3 - 0.2 * d) * side, 0)))
+        s.AssertJoined()
     End Sub
 
     ''' <summary>A 90° tee (branch along its -Y, as the nappe and tee commands turn it toward the second pipe) and a 90° elbow.</summary>
@@ -69,45 +74,55 @@ Public Class RollingAndNappeTests
     End Sub
 
     ''' <summary>
-    ''' The nappe: the second pipe crosses 2 ft above the first. The first pipe gets a tee under the
-    ''' crossing, a riser goes up to an elbow, and the second pipe is drawn back to the elbow.
+    ''' The nappe: the second pipe, running along run, crosses 2 ft off the first on the given side
+    ''' of it. The first pipe gets a tee at the crossing, a riser goes across to an elbow, and the
+    ''' second pipe is drawn back to the elbow.
     ''' </summary>
-    Friend Shared Sub AssertNappe(s As RevitScene, a As Pipe, b As Pipe)
+    Friend Shared Sub AssertNappe(s As RevitScene, a As Pipe, b As Pipe, side As XYZ, run As XYZ)
         Dim fittings = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
+        Dim crossing As New XYZ(5, 0, 0)
         Assert.Equal(2, fittings.Count)
-        Assert.True(CType(fittings(0).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
-        Assert.True(CType(fittings(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 2)))
+        Assert.True(CType(fittings(0).Location, LocationPoint).Point.IsAlmostEqualTo(crossing))
+        Assert.True(CType(fittings(1).Location, LocationPoint).Point.IsAlmostEqualTo(crossing + 2 * side))
         Assert.True(CType(a.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(4.8, 0, 0)))
-        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(5, 0.2, 2)))
+        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(crossing + 2 * side + 0.2 * run))
+        RevitScene.AssertFreeEndAt(a, XYZ.Zero)
+        RevitScene.AssertFreeEndAt(b, crossing + 2 * side + 6 * run)
         ' The first pipe runs on past the tee to its old end; the riser joins tee and elbow.
         Dim added = s.Doc.Elements.OfType(Of Pipe)().Where(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).
             Select(Function(p) CType(p.Location, LocationCurve).Curve).ToList()
         Assert.Equal(2, added.Count)
         Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5.2, 0, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(10, 0, 0)))
-        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5, 0, 0.2)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(5, 0, 1.8)))
-        Assert.True(fittings.All(Function(f) RevitScene.Ends(f).All(Function(c) c.IsConnected)))
+        Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(crossing + 0.2 * side) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(crossing + 1.8 * side))
+        s.AssertJoined()
     End Sub
 
-    <Fact>
-    Public Sub NappeTakesTheFirstPipeUpToTheSecondWhereItCrossesAbove()
+    ''' <summary>The second pipe above the first, or beside it (+Y), where the tee's frame takes a half turn.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub NappeTakesTheFirstPipeToTheSecondWhereItCrosses(beside As Boolean)
         Dim s As New RevitScene()
         AddNappeFittings(s)
+        Dim side = If(beside, XYZ.BasisY, XYZ.BasisZ)
+        Dim run = If(beside, XYZ.BasisZ, XYZ.BasisY)
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
-        Dim b = s.AddPipe(New XYZ(5, 1, 2), New XYZ(5, 6, 2))
+        Dim b = s.AddPipe(New XYZ(5, 0, 0) + 2 * side + run, New XYZ(5, 0, 0) + 2 * side + 6 * run)
         s.Pick(a, New XYZ(2, 0, 0))
-        s.Pick(b, New XYZ(5, 3, 2))
+        s.Pick(b, New XYZ(5, 0, 0) + 2 * side + 3 * run)
 
         Assert.Equal(Result.Succeeded, s.Run(New CmdNappeTools()))
-        AssertNappe(s, a, b)
+        AssertNappe(s, a, b, side, run)
     End Sub
 
     <Fact>
     Public Sub TeeRollingBranchesTheFirstPipeAt45DegreesOntoTheSecond()
         Dim s As New RevitScene()
         Dim d As Double = Math.Sqrt(0.5)
-        ' A 45° tee whose branch leaves along its (-1,1) diagonal, and a 45° elbow.
+        ' A 45° tee whose branch leaves forward on its -Y side (the command turns that side toward
+        ' the second pipe), and a 45° elbow.
         AddFittingType(s, "Té", RoutingPreferenceRuleGroupType.Junctions, Math.PI / 4,
-                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2, 0, 0), XYZ.BasisX, New XYZ(-0.25 * d, 0.25 * d, 0), New XYZ(-d, d, 0))
+                       New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2, 0, 0), XYZ.BasisX, New XYZ(0.25 * d, -0.25 * d, 0), New XYZ(d, -d, 0))
         AddFittingType(s, "Coude", RoutingPreferenceRuleGroupType.Elbows, Math.PI / 4,
                        New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2 * d, 0.2 * d, 0), New XYZ(d, d, 0))
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
@@ -130,7 +145,9 @@ Public Class RollingAndNappeTests
         Assert.Equal(2, added.Count)
         Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5.2, 0, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(10, 0, 0)))
         Assert.Contains(added, Function(c) c.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5 + 0.25 * d, 0.25 * d, 0)) AndAlso c.GetEndPoint(1).IsAlmostEqualTo(New XYZ(8 - 0.2 * d, 3 - 0.2 * d, 0)))
-        Assert.True(fittings.All(Function(f) RevitScene.Ends(f).All(Function(c) c.IsConnected)))
+        RevitScene.AssertFreeEndAt(a, XYZ.Zero)
+        RevitScene.AssertFreeEndAt(b, New XYZ(15, 3, 0))
+        s.AssertJoined()
     End Sub
 
     ''' <summary>

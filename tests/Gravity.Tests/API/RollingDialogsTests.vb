@@ -118,7 +118,9 @@ Public Class RollingDialogsTests
         Dim middle = CType(s.Doc.Elements.OfType(Of Pipe)().Single(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).Location, LocationCurve).Curve
         Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(6 + 0.2 * d, 0.2 * d, 0)))
         Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(9 - 0.2 * d, 3 - 0.2 * d, 0)))
-        Assert.True(elbows.All(Function(e) RevitScene.Ends(e).All(Function(c) c.IsConnected)))
+        RevitScene.AssertFreeEndAt(a, XYZ.Zero)
+        RevitScene.AssertFreeEndAt(b, New XYZ(15, 3, 0))
+        s.AssertJoined()
     End Sub
 
     <Fact>
@@ -141,7 +143,7 @@ Public Class RollingDialogsTests
         Finally
             Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber, False)
         End Try
-        RollingAndNappeTests.AssertNappe(s, a, b)
+        RollingAndNappeTests.AssertNappe(s, a, b, XYZ.BasisZ, XYZ.BasisY)
     End Sub
 
 End Class
