@@ -183,6 +183,7 @@ namespace Infragistics.Controls.Inputs.Implementation
                 case ActualHoverBackgroundColorPropertyName:
                 case ActualBorderColorPropertyName:
                 case ActualFocusTextColorPropertyName:
+                case ActualTextColorPropertyName:
                 case ActualHoverTextColorPropertyName:
                 case ActualElevationModePropertyName:
                     UpdateButton();
