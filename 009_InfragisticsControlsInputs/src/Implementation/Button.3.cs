@@ -126,7 +126,7 @@ namespace Infragistics.Controls.Inputs.Implementation
                     this.ActualHoverBackgroundColor = this.HoverBackgroundColor ?? this.FabHoverBackgroundColor ?? this.DefaultFabHoverBackgroundColor;
                     this.ActualCornerRadius = this.CombineRadius(this.CornerRadius, this.CombineRadius(this.FabCornerRadius, this.DefaultFabCornerRadius));
                     this.ActualBorderWidth = !Double.IsNaN(this.BorderWidth) ? this.BorderWidth : !Double.IsNaN(this.FabBorderWidth) ? this.FabBorderWidth : this.DefaultFabBorderWidth;
-                    this.ActualRippleColor = this.RippleColor ?? this.FabRippleColor ?? this.DefaultRaisedRippleColor;
+                    this.ActualRippleColor = this.RippleColor ?? this.FabRippleColor ?? this.DefaultFabRippleColor;
                     this.ActualFocusBackgroundColor = this.FocusBackgroundColor ?? this.FabFocusBackgroundColor ?? this.DefaultFabFocusBackgroundColor;
                     this.ActualFocusTextColor = this.FocusTextColor ?? this.FabFocusTextColor ?? this.DefaultFabFocusTextColor;
                     this.ActualTextColor = this.TextColor ?? this.FabTextColor ?? this.DefaultFabTextColor;
