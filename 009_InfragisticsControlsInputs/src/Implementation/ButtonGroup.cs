@@ -513,6 +513,8 @@ namespace Infragistics.Controls.Inputs.Implementation
                 // Style and colour inputs all funnel into one full re-resolution of the Actual*
                 // values for the current DisplayType.
                 case DisplayTypePropertyName:
+                case ItemCornerRadiusPropertyName:
+                case ItemBorderWidthPropertyName:
                 case ItemBorderColorPropertyName:
                 case ItemDisabledBorderColorPropertyName:
                 case ItemBackgroundColorPropertyName:
@@ -558,9 +560,13 @@ namespace Infragistics.Controls.Inputs.Implementation
                     break;
 
 
-                // The resolved colours are pushed onto the buttons. ActualItemCornerRadius and
-                // ActualItemBorderWidth are not listed here, so a change to them alone does not
-                // restyle the buttons.
+                // The resolved values are pushed onto the buttons.
+                case ActualItemCornerRadiusPropertyName:
+                case ActualItemBorderWidthPropertyName:
+                case ActualItemHoverBackgroundColorPropertyName:
+                case ActualItemHoverTextColorPropertyName:
+                case ActualSelectedItemHoverBackgroundColorPropertyName:
+                case ActualSelectedItemHoverTextColorPropertyName:
                 case ActualItemBorderColorPropertyName:
                 case ActualItemDisabledBorderColorPropertyName:
                 case ActualItemDisabledBackgroundColorPropertyName:
@@ -1503,8 +1509,8 @@ namespace Infragistics.Controls.Inputs.Implementation
 				this._itemCornerRadius = value;
 
                 // If the radius is NaN, setting NaN again still notifies, because NaN compares
-                // unequal to itself. A change to this property is not in the switch in
-                // PropertyUpdatedOverride, so it triggers no recalculation.
+                // unequal to itself. A change to this property re-resolves the Actual* values
+                // through the switch in PropertyUpdatedOverride.
                 if (oldValue != this._itemCornerRadius)
                 {
                     this.OnPropertyChanged(ItemCornerRadiusPropertyName, oldValue, value);
@@ -1744,8 +1750,8 @@ namespace Infragistics.Controls.Inputs.Implementation
 				double oldValue = this._itemBorderWidth;
 				this._itemBorderWidth = value;
 
-                // A change to this property is not in the switch in PropertyUpdatedOverride, so it
-                // triggers no recalculation.
+                // A change to this property re-resolves the Actual* values through the switch in
+                // PropertyUpdatedOverride.
                 if (oldValue != this._itemBorderWidth)
                 {
                     this.OnPropertyChanged(ItemBorderWidthPropertyName, oldValue, value);
