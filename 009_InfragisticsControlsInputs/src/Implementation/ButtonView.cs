@@ -222,7 +222,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         }
         /// <summary>
         /// The values declared first are the defaults, used when the density matches no case below.
-        /// Each density case overrides only the values it sets. Comfortable is the only density
+        /// Each density case overrides only the values it sets. Minimal is the only density
         /// that also shrinks icon buttons.
         /// </summary>
         public void UpdateSize()
@@ -265,7 +265,7 @@ namespace Infragistics.Controls.Inputs.Implementation
                     SMALLFAB_WIDTH = GetRemSize(40d / 16d);
                     SATURNFAB_PADDING = Thickness(GetRemSize(7d / 16d));
                     break;
-                case ControlDisplayDensity.Comfortable:
+                case ControlDisplayDensity.Minimal:
                     SMALLRECT_PADDING = Thickness(GetRemSize(8d / 16d), GetRemSize(1.5d / 16d), GetRemSize(8d / 16d), GetRemSize(1.5d / 16d));
                     SMALLRECT_MINHEIGHT = GetRemSize(8d / 16d);
                     SMALLFAB_MINHEIGHT = GetRemSize(24d / 16d);
@@ -281,14 +281,14 @@ namespace Infragistics.Controls.Inputs.Implementation
                     break;
             }
 
-            // If any one content padding side is set, all four model values replace the density
-            // padding together.
+            // If any one content padding side is set, it replaces that side of the density
+            // padding, and sides left as NaN keep the density value.
             if (!double.IsNaN(Model.ContentPaddingLeft) ||
                 !double.IsNaN(Model.ContentPaddingTop) ||
                 !double.IsNaN(Model.ContentPaddingRight) ||
                 !double.IsNaN(Model.ContentPaddingBottom))
             {
-                SMALLRECT_PADDING = new Thickness(Model.ContentPaddingLeft,Model.ContentPaddingTop,Model.ContentPaddingRight,Model.ContentPaddingBottom);
+                SMALLRECT_PADDING = new Thickness(double.IsNaN(Model.ContentPaddingLeft) ? SMALLRECT_PADDING.Left : Model.ContentPaddingLeft, double.IsNaN(Model.ContentPaddingTop) ? SMALLRECT_PADDING.Top : Model.ContentPaddingTop, double.IsNaN(Model.ContentPaddingRight) ? SMALLRECT_PADDING.Right : Model.ContentPaddingRight, double.IsNaN(Model.ContentPaddingBottom) ? SMALLRECT_PADDING.Bottom : Model.ContentPaddingBottom);
             }
 
             // Icon and Fab buttons get a fixed width and height and are centred. The rectangular
