@@ -483,7 +483,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         private void UpdateStyle()
         {
-            if (_textStyle != null)
+            if (_textStyle != null && _input != null)
             {
                 _input.FontInfo = _textStyle;
             }
@@ -596,6 +596,8 @@ namespace Infragistics.Controls.Inputs.Implementation
                 _input = input;
                 _input.BaseTheme = BaseTheme;
                 _input.DesiredDisplayDensity = Density;
+                _input.Label = this.Label;
+                UpdateStyle();
                 _input.SuffixIconSVGPath = paintBrushPath;
                 _input.SuffixIconFill = BrushUtil.FromArgb(0xff, 0xff, 0xff, 0xff);
                 _input.SuffixIconOutline = BrushUtil.FromArgb(0xff, 0x0, 0x0, 0x0);
@@ -793,7 +795,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 
             // Opening on focus happens only if the popup is closed, OpenOnFocus is set, no toggle
             // is pending, and no clear-icon press is in progress.
-            if (this._popup.IsShown == false)
+            if (this._popup != null && this._popup.IsShown == false)
             {
                 if (this.OpenOnFocus)
                 {
