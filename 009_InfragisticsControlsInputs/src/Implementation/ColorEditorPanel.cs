@@ -477,7 +477,9 @@ else
 		
 		this.RebuildPicker();
  
-		this.OnSelectedValueChanged(this.Value);
+		var newBrush = this.Value;
+		this._value = (System.Windows.Media.Brush)oldValue;
+		this.OnSelectedValueChanged(newBrush);
 }
 break;
 }
@@ -657,9 +659,9 @@ comp43.Clicked = new Infragistics.NativeUIButtonClickedEventHandler(this.resetBu
 			mainGrid.SetRow(comp2, (int)0);			
 			mainGrid.SetColumn(comp2, (int)1);		
 			mainGrid.SetRow(comp21, (int)0);			
-			mainGrid.SetColumn(comp21, (int)3);		
+			mainGrid.SetColumn(comp21, (int)2);		
 			mainGrid.SetRow(comp3, (int)0);			
-			mainGrid.SetColumn(comp3, (int)3);		
+			mainGrid.SetColumn(comp3, (int)2);		
 			mainGrid.SetRow(comp31, (int)1);			
 			mainGrid.SetColumn(comp31, (int)0);		
 			mainGrid.SetColumnSpan(comp31, 3);		
@@ -800,8 +802,7 @@ private void _transparencySliderValueChanging(object sender, NativeUISliderValue
             // Writes the field rather than the Value property. Going through the setter would
             // trigger PropertyUpdatedOverride, which calls RebuildPicker and pushes values back
             // into the sliders that raised this update.
-            this._value = Infragistics.BrushUtil.FromArgb(resultColor.A, resultColor.R, resultColor.G, resultColor.B);            
-            this.OnSelectedValueChanged(this.Value);
+            this.OnSelectedValueChanged(Infragistics.BrushUtil.FromArgb(resultColor.A, resultColor.R, resultColor.G, resultColor.B));
         }
 private void _hueSliderValueChanging(object sender, NativeUISliderValueChangedEventArgs args)
         {
