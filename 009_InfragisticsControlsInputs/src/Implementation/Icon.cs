@@ -252,6 +252,8 @@ namespace Infragistics.Controls.Inputs.Implementation
 				case HoverFillPropertyName:
 				case HoverStrokePropertyName:
 				case HoverStrokeThicknessPropertyName:
+				case TextColorPropertyName:
+				case HoverTextColorPropertyName:
 				case IsHoverPropertyName:
 					UpdateIconTheme();
 					break;
@@ -260,6 +262,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 				case ActualFillPropertyName:
 				case ActualStrokePropertyName:
 				case ActualStrokeWidthPropertyName:
+				case ActualTextColorPropertyName:
 					UpdateIcon();
 					break;
 				// SVG, SVGPath and SVGPaths are mutually exclusive. The others are cleared through
