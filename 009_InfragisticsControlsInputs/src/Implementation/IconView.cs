@@ -149,6 +149,7 @@ namespace Infragistics.Controls.Inputs.Implementation
             if (container == null)
             {
                 UnhookEvents();
+                return;
             }
 
             this.Container = (Grid)container;
@@ -600,6 +601,8 @@ namespace Infragistics.Controls.Inputs.Implementation
         public void OnAttachedToUI()
         {
             _attached = true;
+            UnhookEvents();
+            this._content.MouseDown += OnMouseDown;
             this.Container.MouseEnter += _mouseEnter;
             this.Container.MouseLeave += _mouseLeave;
         }
@@ -733,6 +736,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             this.UpdateViewbox();
             _nativeSVGCanvas.Children.Clear();
+            _currSvg = null;
         }
     }
 }
