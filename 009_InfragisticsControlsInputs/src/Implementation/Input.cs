@@ -551,10 +551,10 @@ namespace Infragistics.Controls.Inputs.Implementation
 			{
 				var keyCode = e.KeyCode;
 
-				// keyCode cannot equal 17 and 90, or 17 and 89, at once, so both conditions are
-				// always false and PreventDefault is never reached.
-				if (keyCode == 17 && keyCode == 90 ||
-				   keyCode == 17 && keyCode == 89)
+				// Undo and redo (Ctrl held with 90 or 89) are blocked so the masked text state is
+				// not altered by the native history.
+				if (e.Ctrl && keyCode == 90 ||
+				   e.Ctrl && keyCode == 89)
 				{
 					e.PreventDefault();
 				}
@@ -629,6 +629,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 			{
 				this._oldText = this.Value;
 				_start = this.GetSelectionStart();
+				_end = this.GetSelectionEnd();
 			}
 		}
 
