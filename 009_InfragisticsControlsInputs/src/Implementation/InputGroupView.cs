@@ -105,26 +105,25 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         }
         /// <summary>
-        /// Only the middle grid is cleared; prefix and suffix elements stay in their stacks.
+        /// Each input is removed from the panel its kind was placed in.
         /// </summary>
         public void ClearInputs()
         {
             foreach (var i in this.Model.Inputs)
             {
-                var contentElement = i.ExternalObject;
-
-                this._subContentContainer.Children.Remove(contentElement);
+                this.DetachInput(i);
             }
         }
         /// <summary>
         /// Builds the visual tree inside the given grid. Children are added in the order border
-        /// box, main box, underline, so the underline draws on top. A null container unhooks events
-        /// first, but the cast and Children calls that follow then need a non-null grid.
+        /// box, main box, underline, so the underline draws on top. A null container only unhooks
+        /// events.
         /// </summary>
         public void OnContainerProvided(object container)
         {
             if (container == null) {
                 UnhookEvents();
+                return;
             }
             this.Container = (System.Windows.Controls.Grid)container;
             System.Windows.Controls.Border underLineBox = new System.Windows.Controls.Border();
@@ -195,8 +194,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 
             this.Container.Children.Add(hr);
 
-            // Hooks focus events; it does nothing unless the view was detached before, because
-            // _attached starts true.
+            // Hooks focus events; it does nothing if they are already hooked.
             this.OnAttachedToUI();
 
             // Tells the model the view is built, so it must come after all parts exist.
@@ -232,7 +230,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         private System.Collections.Generic.List<Action> _events = new System.Collections.Generic.List<Action>();
 
-        private bool _attached = true;
+        private bool _attached = false;
 
         public System.Windows.Controls.Border ContentBox { get; private set; }
         /// <summary>
@@ -271,7 +269,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         }
 
         /// <summary>
-        /// Hooks only after a detach, so repeated calls do not add handlers twice.
+        /// Hooks only when not already hooked, so repeated calls do not add handlers twice.
         /// </summary>
         public void OnAttachedToUI()
         {
