@@ -93,14 +93,15 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         /// <summary>
         /// Builds the TextBox and adds it to the given grid. Handlers are hooked before the box is
-        /// added so no early event is lost; a null container unhooks events but the code that
-        /// follows then needs a non-null grid.
+        /// added so no early event is lost; a null container unhooks events and returns without
+        /// building a box.
         /// </summary>
         public void OnContainerProvided(object container)
         {
             if (container == null)
             {
                 UnhookEvents();
+                return;
             }
 
             this.Container = (System.Windows.Controls.Grid)container;
@@ -321,7 +322,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             this._attached = true;
             this._nativeInput.TextChanged += this._nativeChanging;
-            this._nativeInput.TextInput += this._nativeChange;
+            this._nativeInput.AddHandler(UIElement.TextInputEvent, new TextCompositionEventHandler(this._nativeChange), true);
             this._nativeInput.GotFocus += this._nativeFocus;
             this._nativeInput.LostFocus += this._nativeBlur;
             this._nativeInput.MouseEnter += this._mouseEnter;
@@ -330,8 +331,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             this._nativeInput.PreviewKeyUp += this._nativeKeyUp;
             this._nativeInput.DragEnter += this._nativeDragEnter;
             this._nativeInput.DragLeave += this._nativeDragLeave;
-            this._nativeInput.MouseDown += this._nativeMouseDown;
-            this._nativeInput.MouseUp += this._nativeMouseUp;          
+            this._nativeInput.AddHandler(UIElement.MouseDownEvent, new MouseButtonEventHandler(this._nativeMouseDown), true);
+            this._nativeInput.AddHandler(UIElement.MouseUpEvent, new MouseButtonEventHandler(this._nativeMouseUp), true);          
         }
         public void OnDetachedFromUI()
         {
@@ -345,7 +346,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         private void UnhookEvents()
         {
             this._nativeInput.TextChanged -= this._nativeChanging;
-            this._nativeInput.TextInput -= this._nativeChange;
+            this._nativeInput.RemoveHandler(UIElement.TextInputEvent, new TextCompositionEventHandler(this._nativeChange));
             this._nativeInput.GotFocus -= this._nativeFocus;
             this._nativeInput.LostFocus -= this._nativeBlur;
             this._nativeInput.MouseEnter -= this._mouseEnter;
@@ -354,8 +355,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             this._nativeInput.PreviewKeyUp -= this._nativeKeyUp;
             this._nativeInput.DragEnter -= this._nativeDragEnter;
             this._nativeInput.DragLeave -= this._nativeDragLeave;
-            this._nativeInput.MouseDown -= this._nativeMouseDown;
-            this._nativeInput.MouseUp -= this._nativeMouseUp;
+            this._nativeInput.RemoveHandler(UIElement.MouseDownEvent, new MouseButtonEventHandler(this._nativeMouseDown));
+            this._nativeInput.RemoveHandler(UIElement.MouseUpEvent, new MouseButtonEventHandler(this._nativeMouseUp));
         }
 
         public void UpdateTextStyle(FontInfo fontInfo)
