@@ -666,12 +666,12 @@ namespace Infragistics.Controls.Inputs.Implementation
         internal const string HoverHighlightTextColorPropertyName = "HoverHighlightTextColor";
 
         /// <summary>
-        /// These instance defaults read the static defaults as they stand at construction. A later
-        /// theme change updates the statics but not these fields.
+        /// These requested colours start unset, so the theme defaults apply until a colour is
+        /// set explicitly.
         /// </summary>
-        Brush _textColor = DefaultTextColor;
-        Brush _highlightTextColor = DefaultHighlightTextColor;
-        Brush _hoverHighlightTextColor = DefaultHoverHighlightTextColor;
+        Brush _textColor = null;
+        Brush _highlightTextColor = null;
+        Brush _hoverHighlightTextColor = null;
 
         #endregion Internal
 
