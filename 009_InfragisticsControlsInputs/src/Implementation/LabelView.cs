@@ -83,14 +83,15 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         private ContentControl Content { get; set; }
         /// <summary>
-        /// Builds the caption inside the given grid. A null container unhooks events, but the code
-        /// that follows then needs a non-null grid.
+        /// Builds the caption inside the given grid. A null container unhooks events and returns
+        /// without building anything.
         /// </summary>
         public void OnContainerProvided(object container)
         {
             if (container == null)
             {
                 UnhookEvents();
+                return;
             }
 
             this.Container = (Grid)container;
