@@ -346,13 +346,13 @@ namespace Infragistics.Controls.Inputs.Implementation
                 this.InsetViewport = new Rect(this.Viewport.Left,
                 this.Viewport.Top + this.StartInset,
                 this.Viewport.Width,
-                this.Viewport.Height - (this.StartInset + this.EndInset));
+                Math.Max(0.0, this.Viewport.Height - (this.StartInset + this.EndInset)));
                 
     
                 this.TrackViewport = new Rect(this.InsetViewport.Left,
                 this.InsetViewport.Top + this.TrackStartInset,
                 this.InsetViewport.Width,
-                this.InsetViewport.Height - (this.TrackStartInset + this.TrackEndInset));
+                Math.Max(0.0, this.InsetViewport.Height - (this.TrackStartInset + this.TrackEndInset)));
                 
     
             }
@@ -561,12 +561,12 @@ namespace Infragistics.Controls.Inputs.Implementation
                 {
                     if (this.YValueChanging != null)
                     {
-                        this.YValueChanging(this, new MultiSliderYValueChangingEventArgs() { Value = subjectThumb.Value });
+                        this.YValueChanging(this, new MultiSliderYValueChangingEventArgs() { Value = this.YValue });
                     }
     
                     if (this.YValueChanged != null)
                     {
-                        this.YValueChanged(this, new MultiSliderYValueChangingEventArgs() { Value = subjectThumb.Value });
+                        this.YValueChanged(this, new MultiSliderYValueChangingEventArgs() { Value = this.YValue });
                     }
                 }
             }
@@ -939,8 +939,8 @@ namespace Infragistics.Controls.Inputs.Implementation
     
             // Both edges start at the thumb centre. Comparing them below tells whether the callout
             // was flipped to the left.
-            double right = (thumb.ActualPosition * this.TrackViewport.Width) + this.TrackViewport.Left;
-            double left = (thumb.ActualPosition * this.TrackViewport.Width) + this.TrackViewport.Left;
+            double right = this.Orientation == MultiSliderOrientation.Vertical ? this.TrackViewport.Left + (this.TrackViewport.Width / 2.0) : (thumb.ActualPosition * this.TrackViewport.Width) + this.TrackViewport.Left;
+            double left = right;
     
             double translateX = 0.0;
             double translateY = 0.0;
@@ -955,8 +955,8 @@ namespace Infragistics.Controls.Inputs.Implementation
                 translateX = right;
             }
     
-            // A callout flipped to the left is anchored to the top of the track. A callout on the
-            // right is anchored so its bottom meets the track bottom.
+            // Outside vertical mode, a callout flipped to the left is anchored to the top of the
+            // track, and a callout on the right is anchored so its bottom meets the track bottom.
             if (translateX < left)
             {
                 translateY = this.TrackViewport.Top;
@@ -966,6 +966,12 @@ namespace Infragistics.Controls.Inputs.Implementation
                 translateY = this.TrackViewport.Bottom - textSize.Height;
             }
     
+            // In vertical mode the callout is centred on the thumb's position along the track.
+            if (this.Orientation == MultiSliderOrientation.Vertical)
+            {
+                translateY = pixelPosition - (textSize.Height / 2.0);
+            }
+
             calloutVisual.Width = textSize.Width;
             calloutVisual.Height = textSize.Height;
             calloutVisual.TranslateX = translateX;
@@ -1137,7 +1143,8 @@ namespace Infragistics.Controls.Inputs.Implementation
         /// </summary>
         private bool CheckRangeHit(Point point, MultiSliderTrackThumbRange range, IMultiSliderTrackRangeVisual visualRange)
         {
-            if (this.Orientation == MultiSliderOrientation.Horizontal)
+            if (this.Orientation == MultiSliderOrientation.Horizontal ||
+                this.Orientation == MultiSliderOrientation.TwoDimensional)
             {
                 // Example: Position 0.5, a track 270 px wide starting at 15, and a visual 30 px
                 // wide gives a centre of 150 and a hit span from 135 to 165.
@@ -2108,6 +2115,8 @@ namespace Infragistics.Controls.Inputs.Implementation
     
                 case TrackStartInsetPropertyName:
                 case TrackEndInsetPropertyName:
+                case YTrackStartInsetPropertyName:
+                case YTrackEndInsetPropertyName:
                 case StartInsetPropertyName:
                 case EndInsetPropertyName:
                     this.OnInsetsChanged();
