@@ -354,15 +354,14 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (calloutText.Text != text)
                 calloutText.Text = text;
-            // The font is cached across all callouts; it is reapplied only when a different
-            // FontInfo instance arrives. A null FontSize keeps the existing size.
+            // The font is applied to each callout text block when it differs from the block's
+            // current settings. A null FontSize keeps the existing size.
             if (_currentCalloutFontInfo != fontInfo)
-            {
                 _currentCalloutFontInfo = fontInfo;
+            if (calloutText.FontFamily != fontInfo.FontFamily)
                 calloutText.FontFamily = fontInfo.FontFamily;
-                if (fontInfo.FontSize.HasValue)
-                    calloutText.FontSize = fontInfo.FontSize.Value;
-            }
+            if (fontInfo.FontSize.HasValue && calloutText.FontSize != fontInfo.FontSize.Value)
+                calloutText.FontSize = fontInfo.FontSize.Value;
         }
         #endregion //UpdateTextBlock
 
@@ -439,12 +438,23 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (item.Visual != null)
             {
+                if (this._canvas != null)
+                {
+                    foreach (var path in item.Visual.AllPaths)
+                        this._canvas.Children.Remove(path);
+                }
                 this.ThumbVisuals.Remove(item.Visual);
                 item.Visual = null;
             }
 
             if (item.CalloutVisual != null)
             {
+                if (this._canvas != null)
+                {
+                    foreach (var path in item.CalloutVisual.AllPaths)
+                        this._canvas.Children.Remove(path);
+                    this._canvas.Children.Remove(item.CalloutVisual.CalloutText);
+                }
                 this.CalloutVisuals.Remove(item.CalloutVisual);
                 item.CalloutVisual = null;
             }
