@@ -76,6 +76,12 @@ namespace Infragistics.Controls.Inputs.Implementation
                 var fe = (System.Windows.FrameworkElement)Model.EventSource;
                 if (_source != fe)
                 {
+                    if (_source != null)
+                    {
+                        _source.PreviewMouseUp -= EventSource_Clicked;
+                        _source.MouseEnter -= EventSource_MouseEnter;
+                        _source.MouseLeave -= EventSource_MouseLeave;
+                    }
                     _source = fe;
                     _source.PreviewMouseUp += EventSource_Clicked;
                     _source.MouseEnter += EventSource_MouseEnter;
