@@ -64,6 +64,7 @@ namespace Infragistics.Controls.Inputs.Implementation
             if (container == null)
             {
                 UnhookEvents();
+                return;
             }
             this.Container = (Grid)container;
             // Every call adds a fresh inner grid to the container; appended sub content goes into
