@@ -50,14 +50,13 @@ namespace Infragistics.Controls.Inputs
         {
             get
             {
-                // Returns the thumb's linked wrapper; throws if no higher thumb is set.
-                return (Infragistics.Controls.Inputs.MultiSliderThumb)(this.Implementation.HigherThumb.ToExternalObject());
+                // Returns the thumb's linked wrapper; null if no higher thumb is set.
+                return this.Implementation.HigherThumb == null ? null : (Infragistics.Controls.Inputs.MultiSliderThumb)(this.Implementation.HigherThumb.ToExternalObject());
             }
             set
             {
-                // Assigning null throws here, because FromExternalObject is called on the value;
-                // the same holds for LowerThumb.
-                this.Implementation.HigherThumb = (Infragistics.Controls.Inputs.Implementation.MultiSliderThumb)(value.FromExternalObject());
+                // Assigning null clears the thumb; the same holds for LowerThumb.
+                this.Implementation.HigherThumb = value == null ? null : (Infragistics.Controls.Inputs.Implementation.MultiSliderThumb)(value.FromExternalObject());
             }
         }
         internal Infragistics.Controls.Inputs.Implementation.MultiSliderTrackThumbRange Implementation
@@ -77,11 +76,11 @@ namespace Infragistics.Controls.Inputs
         {
             get
             {
-                return (Infragistics.Controls.Inputs.MultiSliderThumb)(this.Implementation.LowerThumb.ToExternalObject());
+                return this.Implementation.LowerThumb == null ? null : (Infragistics.Controls.Inputs.MultiSliderThumb)(this.Implementation.LowerThumb.ToExternalObject());
             }
             set
             {
-                this.Implementation.LowerThumb = (Infragistics.Controls.Inputs.Implementation.MultiSliderThumb)(value.FromExternalObject());
+                this.Implementation.LowerThumb = value == null ? null : (Infragistics.Controls.Inputs.Implementation.MultiSliderThumb)(value.FromExternalObject());
             }
         }
 
