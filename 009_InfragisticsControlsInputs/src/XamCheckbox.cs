@@ -525,7 +525,7 @@ namespace Infragistics.Controls.Inputs
 			// echo from being copied back with SetCurrentValue, which would re-enter the
 			// property-changed callback and form a feedback loop. Notifications for any other name
 			// still pass through.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 			{
 				return;
 			}
