@@ -850,6 +850,10 @@ namespace Infragistics.Controls.Inputs
         public override void OnApplyTemplate()
         {
             base.OnApplyTemplate();
+            if (this.RootContent != null)
+            {
+                this.RootContent.Content = null;
+            }
             this.RootContent = ((System.Windows.Controls.ContentControl)(this.GetTemplateChild("PART_CONTENT")));
             // The same grid instance is reused whenever the template is reapplied. A WPF element
             // can have only one logical parent, so the previous RootContent has to release it.
