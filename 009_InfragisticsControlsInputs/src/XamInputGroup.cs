@@ -4667,7 +4667,7 @@ namespace Infragistics.Controls.Inputs
 			// dropped. Copying it back would re-enter the same dependency property's change
 			// callback. A null name never matches a non-null property in progress, so refresh-all
 			// still runs during a setter.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 				return;
 			// Every other name, including other properties the model changed as a side effect of
 			// the set, is synced back.
