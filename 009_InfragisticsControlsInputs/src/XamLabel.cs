@@ -741,6 +741,11 @@ namespace Infragistics.Controls.Inputs
         {
             base.OnApplyTemplate();
 
+            if (RootContent != null && RootContent.Content == _contentGrid)
+            {
+                RootContent.Content = null;
+            }
+
             // The template must contain a ContentControl named PART_CONTENT. A part of another
             // type makes the cast throw, and a missing part leaves RootContent null so the next
             // line throws.
