@@ -377,6 +377,9 @@ namespace Infragistics.Controls.Inputs
             {
                 inpcImpl.PropertyChanged += this.OnImplementation_PropertyChangedImpl;
             }
+            // The engine does not see dependency property defaults, so the Min default is pushed
+            // explicitly to keep both ranges in agreement.
+            XamMultiSlider.SetInnerProperty(this, this.Min, (c, v) => c.Implementation.Min = (double)v, "Min");
             // Hooks SizeChanged so the engine hears of every resize.
             this.OnCreateImplementation();
         }
