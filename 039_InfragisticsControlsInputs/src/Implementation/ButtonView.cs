@@ -247,12 +247,11 @@ namespace Infragistics.Controls.Inputs.Implementation
                     break;
             }
 
-            // Any one explicit content padding side replaces the whole density padding, so sides
-            // left as NaN are passed into the Thickness as NaN rather than falling back to the
-            // density value.
+            // Any explicit content padding side replaces that side of the density padding, and
+            // sides left as NaN fall back to the density value.
             if ((!double.IsNaN(this.Model.ContentPaddingLeft)) || (!double.IsNaN(this.Model.ContentPaddingTop)) || ((!double.IsNaN(this.Model.ContentPaddingRight)) || (!double.IsNaN(this.Model.ContentPaddingBottom))))
             {
-                thickness3 = new Thickness(this.Model.ContentPaddingLeft, this.Model.ContentPaddingTop, this.Model.ContentPaddingRight, this.Model.ContentPaddingBottom);
+                thickness3 = new Thickness(double.IsNaN(this.Model.ContentPaddingLeft) ? thickness3.Left : this.Model.ContentPaddingLeft, double.IsNaN(this.Model.ContentPaddingTop) ? thickness3.Top : this.Model.ContentPaddingTop, double.IsNaN(this.Model.ContentPaddingRight) ? thickness3.Right : this.Model.ContentPaddingRight, double.IsNaN(this.Model.ContentPaddingBottom) ? thickness3.Bottom : this.Model.ContentPaddingBottom);
             }
             if (this.Model.DisplayType == ButtonDisplayStyle.Icon)
             {
