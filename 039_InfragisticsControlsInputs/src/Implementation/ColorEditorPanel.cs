@@ -491,7 +491,9 @@ namespace Infragistics.Controls.Inputs.Implementation
                     // The sliders are moved to match the new color first, then listeners are told
                     // of the value.
                     this.RebuildPicker();
-                    this.OnSelectedValueChanged(this.Value);
+                    var newBrush = this.Value;
+                    this._value = (System.Windows.Media.Brush)oldValue;
+                    this.OnSelectedValueChanged(newBrush);
                     break;                
                 case ColorEditorPanel.TextColorPropertyName:
                 case ColorEditorPanel.BackgroundColorPropertyName:
@@ -603,8 +605,7 @@ namespace Infragistics.Controls.Inputs.Implementation
             // The backing field is written directly rather than through Value. The setter would
             // raise PropertyChanged and call RebuildPicker, which would set the sliders again from
             // the color that was just built from them.
-            this._value = global::Infragistics.BrushUtil.FromArgb((byte)(color.A), (byte)(color.R), (byte)(color.G), (byte)(color.B));
-            OnSelectedValueChanged(this.Value);
+            OnSelectedValueChanged(global::Infragistics.BrushUtil.FromArgb((byte)(color.A), (byte)(color.R), (byte)(color.G), (byte)(color.B)));
         }
         #endregion
 
@@ -1265,9 +1266,9 @@ namespace Infragistics.Controls.Inputs.Implementation
             columnContainer.SetRow(imageMapSlider, 0);
             columnContainer.SetColumn(imageMapSlider, 1);
             columnContainer.SetRow(transparencyMapHolder, 0);
-            columnContainer.SetColumn(transparencyMapHolder, 3);
+            columnContainer.SetColumn(transparencyMapHolder, 2);
             columnContainer.SetRow(transparencySlider, 0);
-            columnContainer.SetColumn(transparencySlider, 3);
+            columnContainer.SetColumn(transparencySlider, 2);
             columnContainer.SetRow(hueMapHolder, 1);
             columnContainer.SetColumn(hueMapHolder, 0);
             // The hue strip, the text inputs and the buttons span all three columns below the
