@@ -114,6 +114,7 @@ namespace Infragistics.Controls.Inputs.Implementation
             if (container == null)
             {
                 UnhookEvents();
+                return;
             }
             Container = (Grid)container;
             _content = new ContentControl();
@@ -597,12 +598,14 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         private bool _attached = true;
         /// <summary>
-        /// Only the hover handlers are attached again here.
+        /// The click and hover handlers are attached again here.
         /// </summary>
         public void OnAttachedToUI()
         {
             _attached = true;
 
+            UnhookEvents();
+            _content.MouseDown += OnMouseDown;
             Container.MouseEnter += _mouseEnter;
             Container.MouseLeave += _mouseLeave;
         }
@@ -720,6 +723,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             UpdateViewbox();
             _nativeSVGCanvas.Children.Clear();
+            _currSvg = null;
         }
     }
 }
