@@ -1170,6 +1170,7 @@ namespace Infragistics.Controls.Inputs.Implementation
 			{
 				_oldText = Value;
 				_start = GetSelectionStart();
+				_end = GetSelectionEnd();
 			}
 		}
 		#endregion //OnPaste
