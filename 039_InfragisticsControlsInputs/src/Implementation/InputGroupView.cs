@@ -113,26 +113,25 @@ namespace Infragistics.Controls.Inputs.Implementation
             }
         }
         /// <summary>
-        /// Removes only from the content grid; prefix and suffix items stay in their stacks.
+        /// Each input is removed from the panel its kind was placed in.
         /// </summary>
         public void ClearInputs()
         {
             for (int i = 0; i < Model.Inputs.Count; i++)
             {
                 var o = Model.Inputs[i];
-                FrameworkElement ext = o.ExternalObject;
-                _subContentContainer.Children.Remove(ext);
+                this.DetachInput(o);
             }
         }
         /// <summary>
-        /// Builds the visual tree once per container. A null container unhooks events and then
-        /// fails on the cast use below, so callers pass null only after the view is torn down.
+        /// Builds the visual tree once per container. A null container only unhooks events.
         /// </summary>
         public void OnContainerProvided(object container)
         {
             if (container == null)
             {
                 this.UnhookEvents();
+                return;
             }
             this.Container = (Grid)container;
 
@@ -207,8 +206,7 @@ namespace Infragistics.Controls.Inputs.Implementation
             c.Child = _underlineRipple;
             _underline = c;
             this.Container.Children.Add(c);
-            // _attached starts true, so this call hooks nothing on the first build; focus handlers
-            // are hooked only after a detach followed by an attach.
+            // _attached starts false, so this call hooks the focus handlers on the first build.
             this.OnAttachedToUI();
             this.Model.OnViewReady();
         }
@@ -260,7 +258,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         /// <summary>
         /// Guards against hooking or unhooking focus handlers twice.
         /// </summary>
-        bool _attached = true;
+        bool _attached = false;
         public void OnAttachedToUI()
         {
             if (!_attached)
