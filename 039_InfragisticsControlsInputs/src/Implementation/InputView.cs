@@ -99,7 +99,10 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (container == null)
             {
-                this.UnhookEvents();
+                if (_nativeInput != null)
+                    this.UnhookEvents();
+                this.Container = null;
+                return;
             }
             this.Container = (Grid)container;
             var c = Container;
@@ -335,7 +338,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             _attached = true;
             this._nativeInput.TextChanged += _nativeChanging;
-            this._nativeInput.TextInput += _nativeChange;
+            this._nativeInput.AddHandler(UIElement.TextInputEvent, new TextCompositionEventHandler(_nativeChange), true);
             this._nativeInput.GotFocus += _nativeFocus;
             this._nativeInput.LostFocus += _nativeBlur;
             this._nativeInput.MouseEnter += _mouseEnter;
@@ -344,8 +347,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             this._nativeInput.PreviewKeyUp += _nativeKeyUp;
             this._nativeInput.DragEnter += _nativeDragEnter;
             this._nativeInput.DragLeave += _nativeDragLeave;
-            this._nativeInput.MouseDown += _nativeMouseDown;
-            this._nativeInput.MouseUp += _nativeMouseUp;
+            this._nativeInput.AddHandler(UIElement.MouseDownEvent, new MouseButtonEventHandler(_nativeMouseDown), true);
+            this._nativeInput.AddHandler(UIElement.MouseUpEvent, new MouseButtonEventHandler(_nativeMouseUp), true);
         }
         public void OnDetachedFromUI()
         {
@@ -355,7 +358,7 @@ namespace Infragistics.Controls.Inputs.Implementation
         void UnhookEvents()
         {
             this._nativeInput.TextChanged -= _nativeChanging;
-            this._nativeInput.TextInput -= _nativeChange;
+            this._nativeInput.RemoveHandler(UIElement.TextInputEvent, new TextCompositionEventHandler(_nativeChange));
             this._nativeInput.GotFocus -= _nativeFocus;
             this._nativeInput.LostFocus -= _nativeBlur;
             this._nativeInput.MouseEnter -= _mouseEnter;
@@ -364,8 +367,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             this._nativeInput.PreviewKeyUp -= _nativeKeyUp;
             this._nativeInput.DragEnter -= _nativeDragEnter;
             this._nativeInput.DragLeave -= _nativeDragLeave;
-            this._nativeInput.MouseDown -= _nativeMouseDown;
-            this._nativeInput.MouseUp -= _nativeMouseUp;
+            this._nativeInput.RemoveHandler(UIElement.MouseDownEvent, new MouseButtonEventHandler(_nativeMouseDown));
+            this._nativeInput.RemoveHandler(UIElement.MouseUpEvent, new MouseButtonEventHandler(_nativeMouseUp));
         }
         /// <summary>
         /// Only the font parts that are set are applied; a NaN size is skipped and the current size
