@@ -11,7 +11,7 @@ namespace Infragistics.Controls.Inputs
     /// <summary>
     /// Adapter between the shared component layer and a XamButton. One instance holds a single
     /// clicked handler and target, so a second AddHandler for Clicked replaces the stored pair
-    /// while also subscribing the control event again.
+    /// while the control event stays subscribed once.
     /// </summary>
     internal class XamButtonBridge : Infragistics.Controls.NativeUIElementBridge
     {
@@ -35,6 +35,7 @@ namespace Infragistics.Controls.Inputs
                 var XamButton = (XamButton)target;
 
                 // Create event handler and set to private fields.
+                XamButton.Clicked -= XamButtonBridge_Clicked;
                 XamButton.Clicked += XamButtonBridge_Clicked;
                 // The handler must be a NativeUIButtonClickedEventHandler, otherwise the cast
                 // throws after the control event is already subscribed.
