@@ -1629,7 +1629,7 @@ namespace Infragistics.Controls.Inputs
 		{
 			// The comparison uses exact, case-sensitive names. When no push is in progress, the
 			// marker is null, which matches no real property name.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 				return;
 			OnImplementation_PropertyChanged(e.PropertyName);
 		}
