@@ -397,7 +397,7 @@ namespace Infragistics.Controls.Inputs
 		/// </summary>
 		private void OnImplementation_PropertyChangedImpl(object sender, PropertyChangedEventArgs e)
 		{
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }
