@@ -3340,7 +3340,7 @@ namespace Infragistics.Controls.Inputs
 		{
 			// The name is compared against the property currently being pushed. A notice for any
 			// other property, such as an Actual* value that depends on it, still goes through.
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 			{
 				return;
 			}
