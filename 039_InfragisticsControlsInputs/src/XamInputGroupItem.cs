@@ -87,7 +87,7 @@ namespace Infragistics.Controls.Inputs
             // Drops the inner model's echo of the property the wrapper is pushing right now. Only
             // that one name is dropped: other names raised during the same setter still sync. An
             // empty or null name never matches a real name, so a full refresh always gets through.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
                 return;
 
             this.OnImplementation_PropertyChanged(e.PropertyName);
