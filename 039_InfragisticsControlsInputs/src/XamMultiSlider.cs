@@ -267,6 +267,10 @@ namespace Infragistics.Controls.Inputs
                 notify.PropertyChanged += new PropertyChangedEventHandler(this.OnImplementation_PropertyChangedImpl);
             }
 
+            // The engine does not see dependency property defaults, so the Min default is pushed
+            // explicitly to keep both ranges in agreement.
+            XamMultiSlider.SetInnerProperty(this, this.Min, (c, v) => c.Implementation.Min = (double)v, "Min");
+
             // Hooks SizeChanged last, once the engine is attached, so NotifySizeChanged always has
             // an engine to call.
             this.OnCreateImplementation();
