@@ -333,6 +333,7 @@ internal partial class Button : IWidgetInternalObject, INotifyPropertyChanged
 										 case ActualBorderColorPropertyName:
 										 case ActualFocusTextColorPropertyName:
 										 case ActualHoverTextColorPropertyName:
+										 case ActualTextColorPropertyName:
 										case ActualBackgroundColorPropertyName:
 										 case ActualDisabledBackgroundColorPropertyName:
 										 case ActualDisabledBorderColorPropertyName:
@@ -594,7 +595,7 @@ internal partial class Button : IWidgetInternalObject, INotifyPropertyChanged
 								ActualHoverBackgroundColor =  HoverBackgroundColor != null ? HoverBackgroundColor : FabHoverBackgroundColor != null ? FabHoverBackgroundColor : DefaultFabHoverBackgroundColor;
 								ActualCornerRadius= CombineRadius(CornerRadius, CombineRadius(FabCornerRadius, DefaultFabCornerRadius));
 							 ActualBorderWidth = !Double.IsNaN(BorderWidth) ? BorderWidth : (!Double.IsNaN(FabBorderWidth) ? FabBorderWidth : DefaultFabBorderWidth);
-								ActualRippleColor = RippleColor != null ? RippleColor : FabRippleColor != null ? FabRippleColor : DefaultRaisedRippleColor;
+								ActualRippleColor = RippleColor != null ? RippleColor : FabRippleColor != null ? FabRippleColor : DefaultFabRippleColor;
 								ActualFocusBackgroundColor = FocusBackgroundColor != null ? FocusBackgroundColor : FabFocusBackgroundColor != null ? FabFocusBackgroundColor : DefaultFabFocusBackgroundColor;
 								ActualFocusTextColor = FocusTextColor != null ? FocusTextColor : FabFocusTextColor != null ? FabFocusTextColor : DefaultFabFocusTextColor;
 
