@@ -63,13 +63,13 @@ namespace Infragistics.Controls.Inputs
             get
             {
                 // Returns the wrapper already linked to the implementation range, so callers see
-                // the same range instance each time. Throws if the thumb has no range.
-                return (Infragistics.Controls.Inputs.MultiSliderTrackThumbRange)(this.Implementation.Range.ToExternalObject());
+                // the same range instance each time. Null if the thumb has no range.
+                return this.Implementation.Range == null ? null : (Infragistics.Controls.Inputs.MultiSliderTrackThumbRange)(this.Implementation.Range.ToExternalObject());
             }
             set
             {
-                // Assigning null throws here, because FromExternalObject is called on the value.
-                this.Implementation.Range = (Infragistics.Controls.Inputs.Implementation.MultiSliderTrackThumbRange)(value.FromExternalObject());
+                // Assigning null clears the range.
+                this.Implementation.Range = value == null ? null : (Infragistics.Controls.Inputs.Implementation.MultiSliderTrackThumbRange)(value.FromExternalObject());
             }
         }
 
