@@ -107,7 +107,7 @@ namespace Infragistics.Controls.Inputs
 
         private void OnImplementation_PropertyChangedImpl(object sender, System.ComponentModel.PropertyChangedEventArgs e)
         {
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }

@@ -420,7 +420,7 @@ namespace Infragistics.Controls.Inputs
             // Drops change notifications whose property name matches _innerPropertyBeingSet, so a
             // value this control is already pushing into the implementation is not echoed back
             // through OnImplementation_PropertyChanged. Every other property name is forwarded.
-            if( e.PropertyName == this._innerPropertyBeingSet )
+            if( this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet )
             {
                 return;
             }

@@ -2304,7 +2304,7 @@ namespace Infragistics.Controls.Inputs
         {
             // If the property being set is one that we were working with then
             // we need to ignore the event.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
                 return;
 
             // Every other notification from the implementation, including one with an empty or

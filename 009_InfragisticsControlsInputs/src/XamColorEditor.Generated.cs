@@ -395,7 +395,7 @@ namespace Infragistics.Controls.Inputs
         /// </summary>
         private void OnImplementation_PropertyChangedImpl(object sender, global::System.ComponentModel.PropertyChangedEventArgs e)
         {
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }

@@ -278,7 +278,7 @@ namespace Infragistics.Controls.Inputs
 		{
 			// _innerPropertyBeingSet = e.PropertyName - means that we are just reacting to the fact
 			// that the impl's value has changed because we have set it from XamColorEditorPanel
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 				return;
 			
 			this.OnImplementation_PropertyChanged(e.PropertyName);

@@ -1758,7 +1758,7 @@ namespace Infragistics.Controls.Inputs
 		/// </summary>
 		void OnImplementation_PropertyChangedImpl(object sender, System.ComponentModel.PropertyChangedEventArgs e)
 		{
-			if (e.PropertyName == _innerPropertyBeingSet) return;
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet) return;
 			this.OnImplementation_PropertyChanged(e.PropertyName);
 		}
 

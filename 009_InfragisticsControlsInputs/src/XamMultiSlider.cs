@@ -1095,7 +1095,7 @@ namespace Infragistics.Controls.Inputs
         {
             // The comparison is by exact name, so a different property the engine changes as a
             // side effect of the push still flows back to the wrapper.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }

@@ -321,7 +321,7 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
         /// </summary>
         private void OnImplementation_PropertyChangedImpl(object sender, PropertyChangedEventArgs e)
         {
-            bool flag = e.PropertyName == this._innerPropertyBeingSet;
+            bool flag = this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet;
             if (!flag)
             {
                 this.OnImplementation_PropertyChanged(e.PropertyName);

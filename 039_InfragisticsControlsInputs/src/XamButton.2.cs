@@ -220,17 +220,14 @@ namespace Infragistics.Controls.Inputs
         void OnImplementation_PropertyChangedImpl(object sender, PropertyChangedEventArgs e)
         {
             //don't relay it back and cause event loop situation
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
-                // The match is a plain string equality, so an event whose PropertyName is null is
-                // also dropped whenever _innerPropertyBeingSet is null.
                 return;
             }
 
             #region Button OnImplementation_PropertyChanged
 
-            // Reached for every other name, including a null one while _innerPropertyBeingSet
-            // holds a name.
+            // Reached for every other name, including a null one.
             OnImplementation_PropertyChanged(e.PropertyName);
 
             #endregion  // Button OnImplementation_PropertyChanged

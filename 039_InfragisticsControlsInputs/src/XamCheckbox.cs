@@ -1026,7 +1026,7 @@ namespace Infragistics.Controls.Inputs
 			// write. Without this check, the handler would call SetCurrentValue on the property
 			// whose changed callback is still running, and PropertyChanged would fire a second
 			// time.
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 				return;
 
 			this.OnImplementation_PropertyChanged(e.PropertyName);

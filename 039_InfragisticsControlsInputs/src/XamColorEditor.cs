@@ -230,7 +230,7 @@ namespace Infragistics.Controls.Inputs
             // A change notice for the property currently being pushed in through SetInnerProperty
             // is dropped here; without this check the value would be written back with
             // SetCurrentValue while its own change callback is still running.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }

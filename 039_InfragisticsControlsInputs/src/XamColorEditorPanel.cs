@@ -319,7 +319,7 @@ namespace Infragistics.Controls.Inputs
 			// Skips the echo of a property this wrapper is pushing into the implementation right
 			// now, so the change does not bounce back through SetCurrentValue onto the dependency
 			// property that started it.
-			if ( e.PropertyName == _innerPropertyBeingSet )
+			if ( _innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet )
 			{
 				return;
 			}

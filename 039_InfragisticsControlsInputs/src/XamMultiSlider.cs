@@ -1128,7 +1128,7 @@ namespace Infragistics.Controls.Inputs
         {
             // OK, we set our value - since we implement the notification, we do not have to react to our own notification, do a compare
             // since this may be called concurrently
-            if (e.PropertyName == _innerPropertyBeingSet)
+            if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
             {
                 return;
             }
