@@ -276,6 +276,8 @@ namespace Infragistics.Controls.Inputs
 		public override void OnApplyTemplate()
         {
             base.OnApplyTemplate();
+            if (RootContent != null)
+                RootContent.Content = null;
             RootContent = (System.Windows.Controls.ContentControl)GetTemplateChild("PART_CONTENT");
             RootContent.Content = _contentGrid;
         }

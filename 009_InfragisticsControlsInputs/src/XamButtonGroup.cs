@@ -2828,6 +2828,8 @@ namespace Infragistics.Controls.Inputs
 
             // The template is expected to contain a ContentControl named PART_CONTENT. The
             // implementation's grid is shown through that element.
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = this.GetTemplateChild("PART_CONTENT") as System.Windows.Controls.ContentControl;
             // The same grid instance created in OnCreateImplementation is reused. If the template
             // is reapplied, the grid moves into the new template's content host.

@@ -885,6 +885,8 @@ namespace Infragistics.Controls.Inputs
 			base.OnApplyTemplate();
 			// The template must contain a part named PART_CONTENT. The direct cast throws if that
 			// part is some other type.
+			if (RootContent != null)
+				RootContent.Content = null;
 			RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The grid created at construction becomes the content of the template part. When the
 			// template is reapplied, the same grid is moved into the new part.

@@ -493,6 +493,8 @@ namespace Infragistics.Controls.Inputs
 		public override void OnApplyTemplate()
 		{
 			base.OnApplyTemplate();
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			this.RootContent.Content = this._contentGrid;
 		}

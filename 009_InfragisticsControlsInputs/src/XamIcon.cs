@@ -125,6 +125,8 @@ namespace Infragistics.Controls.Inputs
     {
         base.OnApplyTemplate();
 		// This is the element of the template that hosts the engine's drawing surface.
+		if (RootContent != null)
+			RootContent.Content = null;
 		RootContent = (ContentControl)GetTemplateChild("PART_CONTENT");
 		// _contentGrid is the container already given to the engine. The engine keeps drawing into
 		// it whether or not a template has been applied.

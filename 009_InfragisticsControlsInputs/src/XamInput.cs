@@ -1258,6 +1258,8 @@ namespace Infragistics.Controls.Inputs
 
 			// The "as" cast yields null when the part is missing or of another type, and the null
 			// check below then skips placing the grid.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = this.GetTemplateChild("PART_CONTENT") as ContentControl;
 
 			if (this.RootContent != null)

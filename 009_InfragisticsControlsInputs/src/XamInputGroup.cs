@@ -90,6 +90,8 @@ namespace Infragistics.Controls.Inputs
 			// The control template must contain an element named PART_CONTENT that is a
 			// ContentControl. A wrong type makes the cast throw, and a missing part leaves
 			// RootContent null for the next line.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (System.Windows.Controls.ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The grid was already given to the inner model as its container. Here it is only
 			// placed into the template, so a template change re-parents the same grid instead of

@@ -178,6 +178,8 @@ XamInputGroupItem.SetInnerProperty<XamPrefix>((XamPrefix)(object)d, e.NewValue, 
         public override void OnApplyTemplate()
         {
             base.OnApplyTemplate();
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             this.RootContent.Content = this._contentGrid;
         }

@@ -500,6 +500,8 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
         public override void OnApplyTemplate()
         {
             base.OnApplyTemplate();
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             this.RootContent.Content = this._contentGrid;
         }

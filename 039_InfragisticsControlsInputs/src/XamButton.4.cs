@@ -295,6 +295,8 @@ namespace Infragistics.Controls.Inputs
 
             // The template must hold a ContentControl named PART_CONTENT: if the part is absent,
             // the next line throws on null; if it has another type, the cast throws.
+            if (RootContent != null)
+                RootContent.Content = null;
             RootContent = (ContentControl)GetTemplateChild("PART_CONTENT");
             // The shared button's content grid is placed again on every template application, so a
             // restyled control keeps showing it.

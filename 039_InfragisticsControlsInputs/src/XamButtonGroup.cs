@@ -2246,6 +2246,8 @@ namespace Infragistics.Controls.Inputs
 		public override void OnApplyTemplate()
 		{
 			base.OnApplyTemplate();
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The same grid instance is reused every time the template is reapplied, so the engine
 			// keeps drawing into one container across template changes.

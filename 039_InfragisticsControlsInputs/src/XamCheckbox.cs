@@ -981,6 +981,8 @@ namespace Infragistics.Controls.Inputs
 			// The template must contain a ContentControl named PART_CONTENT. If that part is
 			// missing, RootContent is null and the next line throws. If the part has another type,
 			// the cast throws.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			this.RootContent.Content = _contentGrid;
 		}

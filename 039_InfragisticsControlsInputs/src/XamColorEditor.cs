@@ -635,6 +635,8 @@ namespace Infragistics.Controls.Inputs
             // The template must contain a ContentControl named PART_CONTENT. If the part is
             // missing, the property becomes null and the next line throws; if the part is of
             // another type, the cast throws.
+            if (RootContent != null)
+                RootContent.Content = null;
             RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             RootContent.Content = _contentGrid;
         }

@@ -599,6 +599,8 @@ namespace Infragistics.Controls.Inputs
 
 			// The template must contain a ContentControl named "PART_CONTENT"; RootContent.Content
 			// is set on the next line, so the template has to supply that part.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = GetTemplateChild("PART_CONTENT") as ContentControl;
 
 			this.RootContent.Content = this._contentGrid;

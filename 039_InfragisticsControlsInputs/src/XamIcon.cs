@@ -436,6 +436,8 @@ namespace Infragistics.Controls.Inputs
             // The template must contain a ContentControl named PART_CONTENT. If the part is
             // missing, the next line throws a null reference exception. If the part has another
             // type, the cast throws.
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             // Puts the model's container Grid on screen. Until a template is applied, the icon is
             // drawn into a Grid that is not in the visual tree.

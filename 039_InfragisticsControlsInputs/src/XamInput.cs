@@ -1090,6 +1090,8 @@ namespace Infragistics.Controls.Inputs
         public override void OnApplyTemplate()
         {
             base.OnApplyTemplate();
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             // Puts the grid that was given to the core in OnCreateImplementation into the visual
             // tree, so the core's content becomes visible.

@@ -4233,6 +4233,8 @@ namespace Infragistics.Controls.Inputs
 
 			// The template must contain a ContentControl named PART_CONTENT. Any other control
 			// type there fails the cast.
+			if (RootContent != null)
+				RootContent.Content = null;
 			RootContent = (ContentControl)GetTemplateChild("PART_CONTENT");
 			// The grid can only belong to one parent. Putting it in here takes it out of the
 			// content part of any earlier template.

@@ -733,6 +733,8 @@ namespace Infragistics.Controls.Inputs
 
             // The grid is looked up again each time the template is applied, so a replaced
             // template gets the same content grid.
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = this.GetTemplateChild("PART_CONTENT") as ContentControl;
             if (this.RootContent != null)
                 this.RootContent.Content = this._contentGrid; 
