@@ -18,6 +18,7 @@ namespace Infragistics.Controls.Inputs
             switch (ev)
             {
                 case NativeUIBuiltInEvents.NativeUIDropDownSelectedValueChangedEvent:
+                    ((ComboBox)target).SelectionChanged -= ComboboxBridge_Change;
                     ((ComboBox)target).SelectionChanged += ComboboxBridge_Change;
                     _changeHandler = (NativeUIDropDownSelectedValueChangedEventHandler)handler;
                     _changeHandlerTarget = component;

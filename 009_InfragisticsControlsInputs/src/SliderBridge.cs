@@ -18,13 +18,17 @@ namespace Infragistics.Controls.Inputs
             switch (ev)
             {
                 case Infragistics.NativeUIBuiltInEvents.NativeUISliderValueChangingEvent:
+                    ((XamMultiSlider)target).ThumbValueChanging -= new MultiSliderThumbValueChangingEventHandler(Slider_Changing);
                     ((XamMultiSlider)target).ThumbValueChanging += new MultiSliderThumbValueChangingEventHandler(Slider_Changing);
+                    ((XamMultiSlider)target).YValueChanging -= new MultiSliderYValueChangingEventHandler(Slider_YChanging);
                     ((XamMultiSlider)target).YValueChanging += new MultiSliderYValueChangingEventHandler(Slider_YChanging);
                     _changingHandler = (Infragistics.NativeUISliderValueChangedEventHandler)handler;
                     _changingHandlerTarget = component;
                     break;
                 case Infragistics.NativeUIBuiltInEvents.NativeUISliderValueChangedEvent:
+                    ((XamMultiSlider)target).ThumbValueChanged -= new MultiSliderThumbValueChangingEventHandler(Slider_Change);
                     ((XamMultiSlider)target).ThumbValueChanged += new MultiSliderThumbValueChangingEventHandler(Slider_Change);
+                    ((XamMultiSlider)target).YValueChanged -= new MultiSliderYValueChangingEventHandler(Slider_YChange);
                     ((XamMultiSlider)target).YValueChanged += new MultiSliderYValueChangingEventHandler(Slider_YChange);
                     _changeHandler = (Infragistics.NativeUISliderValueChangedEventHandler)handler;
                     _changeHandlerTarget = component;

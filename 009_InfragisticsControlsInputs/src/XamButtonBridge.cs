@@ -29,6 +29,7 @@ namespace Infragistics.Controls.Inputs
 
             if(ev == NativeUIBuiltInEvents.Click)
             {
+                ((XamButton)target).Clicked -= XamButtonBridge_Clicked;
                 ((XamButton)target).Clicked += XamButtonBridge_Clicked;
                 _clickedHandler = (NativeUIButtonClickedEventHandler)handler;
                 _clickedHandlerTarget = component;

@@ -26,6 +26,7 @@ namespace Infragistics.Controls.Inputs
             // replace any earlier registration.
             if(ev == NativeUIBuiltInEvents.SelectionChanged)
             {
+                ((XamButtonGroup)target).SelectionChanged -= XamButtonGroupBridge_SelectionChanged;
                 ((XamButtonGroup)target).SelectionChanged += XamButtonGroupBridge_SelectionChanged;
                 _selectionChangedHandler = (NativeUIButtonGroupSelectionChangedEventHandler)handler;
                 _selectionChangedTarget = component;

@@ -18,6 +18,7 @@ namespace Infragistics.Controls.Inputs
         {
             if (ev == NativeUIBuiltInEvents.CheckChanged)
             {
+                ((XamCheckbox)target).Change -= XamCheckboxBridge_Change;
                 ((XamCheckbox)target).Change += XamCheckboxBridge_Change;
                 _changeHandler = (NativeUICheckboxChangeEventHandler)handler;
                 _changeHandlerTarget = component;

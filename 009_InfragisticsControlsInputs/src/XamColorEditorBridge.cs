@@ -22,11 +22,13 @@ namespace Infragistics.Controls.Inputs
                 // The editor reuses the slider "changing" event id, so the shared layer subscribes
                 // to color changes with slider constants.
                 case Infragistics.NativeUIBuiltInEvents.NativeUISliderValueChangingEvent:
+                    ((XamColorEditor)target).ValueChanging -= new ColorEditorPanelSelectedValueChanged(Slider_Changing);
                     ((XamColorEditor)target).ValueChanging += new ColorEditorPanelSelectedValueChanged(Slider_Changing);
                     _changingHandler = (Infragistics.NativeUIColorEditorValueChangedEventHandler)handler;
                     _changingHandlerTarget = component;
                     break;
                 case Infragistics.NativeUIBuiltInEvents.NativeUISliderValueChangedEvent:
+                    ((XamColorEditor)target).ValueChanged -= new ColorEditorPanelSelectedValueChanged(Slider_Change);
                     ((XamColorEditor)target).ValueChanged += new ColorEditorPanelSelectedValueChanged(Slider_Change);
                     _changeHandler = (Infragistics.NativeUIColorEditorValueChangedEventHandler)handler;
                     _changeHandlerTarget = component;

@@ -136,6 +136,7 @@ namespace Infragistics.Controls.Inputs
 			switch (ev)
 			{
 				case NativeUIBuiltInEvents.Changing:
+					((XamInput)target).Changing -= new InputChangeEventHandler(XamInput_Changing);
 					((XamInput)target).Changing += new InputChangeEventHandler(XamInput_Changing);
 					_changingHandler = (NativeUIInputChangingEventHandler)handler;
 					// The platform-neutral component, not the native control, is passed as the
@@ -143,16 +144,19 @@ namespace Infragistics.Controls.Inputs
 					_changingHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.KeyDown:
+					((XamInput)target).KeyDown -= new KeyEventHandler(XamInput_KeyDown);
 					((XamInput)target).KeyDown += new KeyEventHandler(XamInput_KeyDown);
 					_keyDownHandler = (NativeUIKeyEventHandler)handler;
 					_keyDownHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.MouseDown:
+					((XamInput)target).MouseDown -= new EventHandler<System.Windows.Input.MouseButtonEventArgs>(XamInput_MouseDown);
 					((XamInput)target).MouseDown += new EventHandler<System.Windows.Input.MouseButtonEventArgs>(XamInput_MouseDown);
 					_mouseDownHandler = (NativeUIMouseDownEventHandler)handler;
 					_mouseDownHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.CompositionEnd:
+					((XamInput)target).CompositionEnd -= new InputChangeEventHandler(XamInput_CompositionEnd);
 					((XamInput)target).CompositionEnd += new InputChangeEventHandler(XamInput_CompositionEnd);
 					_compositionEndHandler = (NativeUIInputChangingEventHandler)handler;
 					_compositionEndHandlerTarget = component;
@@ -161,6 +165,7 @@ namespace Infragistics.Controls.Inputs
 					// On first subscription this creates the suffix, so attaching a click handler
 					// alone makes the suffix icon exist.
 					EnsureSuffix(target);
+					((XamIcon)ReturnSuffix(target).Content).PreviewMouseLeftButtonDown -= new System.Windows.Input.MouseButtonEventHandler(XamIcon_Click);
 					((XamIcon)ReturnSuffix(target).Content).PreviewMouseLeftButtonDown += new System.Windows.Input.MouseButtonEventHandler(XamIcon_Click);
 					_suffixClickedHandler = (NativeUIClickedEventHandler)handler;
 					_suffixClickedHandlerTarget = component;

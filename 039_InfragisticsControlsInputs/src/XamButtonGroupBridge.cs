@@ -35,6 +35,7 @@ namespace Infragistics.Controls.Inputs
                 var XamButtonGroup = (XamButtonGroup)target;
 
                 // Create event handler and set to private fields.
+                XamButtonGroup.SelectionChanged -= XamButtonGroupBridge_SelectionChanged;
                 XamButtonGroup.SelectionChanged += XamButtonGroupBridge_SelectionChanged;
                 // Only one selection handler is stored, so a later AddHandler replaces it.
                 _selectionChangedHandler = (NativeUIButtonGroupSelectionChangedEventHandler)handler;

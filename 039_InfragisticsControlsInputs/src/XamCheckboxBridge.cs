@@ -26,6 +26,7 @@ namespace Infragistics.Controls.Inputs
             {
                 var xamCheckbox = (XamCheckbox)target;
 
+                xamCheckbox.Change -= new CheckboxChangeEventHandler(XamCheckboxBridge_Change);
                 xamCheckbox.Change += new CheckboxChangeEventHandler(XamCheckboxBridge_Change);
                 _changeHandler = (NativeUICheckboxChangeEventHandler)handler;
                 _changeHandlerTarget = component;

@@ -112,8 +112,7 @@ namespace Infragistics.Controls.Inputs
 		}
 		/// <summary>
 		/// Only one handler is kept per event kind. Adding a second one overwrites the stored
-		/// delegate, but the native event is subscribed again, so the wrapper then runs once per
-		/// subscription.
+		/// delegate, and the native event stays subscribed once.
 		/// </summary>
 		NativeUIInputChangingEventHandler _changingHandler;
 		object _changingHandlerTarget;
@@ -132,11 +131,13 @@ namespace Infragistics.Controls.Inputs
 			switch (ev)
 			{
 				case NativeUIBuiltInEvents.InputTextChanging:
+					((XamInput)target).Changing -= XamInput_Changing;
 					((XamInput)target).Changing += XamInput_Changing;
 					_changingHandler = (NativeUIInputChangingEventHandler)handler;
 					_changingHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.InputCompositionEnd:
+					((XamInput)target).CompositionEnd -= XamInput_CompositionEnd;
 					((XamInput)target).CompositionEnd += XamInput_CompositionEnd;
 					_compositionEndHandler = (NativeUIInputChangingEventHandler)handler;
 					_compositionEndHandlerTarget = component;
@@ -145,16 +146,19 @@ namespace Infragistics.Controls.Inputs
 					// Clicking is taken from the suffix icon, so a suffix is created even if none
 					// was asked for.
 					EnsureSuffix(target);
+					((XamIcon)ReturnSuffix(target).Content).PreviewMouseLeftButtonDown -= XamIcon_Click;
 					((XamIcon)ReturnSuffix(target).Content).PreviewMouseLeftButtonDown += XamIcon_Click;
 					_suffixClickedHandler = (NativeUIClickedEventHandler)handler;
 					_suffixClickedHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.KeyDown:
+					((XamInput)target).KeyDown -= XamInput_KeyDown;
 					((XamInput)target).KeyDown += XamInput_KeyDown;
 					_keyDownHandler = (NativeUIKeyEventHandler)handler;
 					_keyDownHandlerTarget = component;
 					break;
 				case NativeUIBuiltInEvents.MouseDown:
+					((XamInput)target).MouseDown -= XamInput_MouseDown;
 					((XamInput)target).MouseDown += XamInput_MouseDown;
 					_mouseDownHandler = (NativeUIMouseDownEventHandler)handler;
 					_mouseDownHandlerTarget = component;
