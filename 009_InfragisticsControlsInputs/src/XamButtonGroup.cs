@@ -2304,7 +2304,7 @@ namespace Infragistics.Controls.Inputs
         {
             // If the property being set is one that we were working with then
             // we need to ignore the event.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
                 return;
 
             // Every other notification from the implementation, including one with an empty or
@@ -2828,6 +2828,8 @@ namespace Infragistics.Controls.Inputs
 
             // The template is expected to contain a ContentControl named PART_CONTENT. The
             // implementation's grid is shown through that element.
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = this.GetTemplateChild("PART_CONTENT") as System.Windows.Controls.ContentControl;
             // The same grid instance created in OnCreateImplementation is reused. If the template
             // is reapplied, the grid moves into the new template's content host.

@@ -525,7 +525,7 @@ namespace Infragistics.Controls.Inputs
 			// echo from being copied back with SetCurrentValue, which would re-enter the
 			// property-changed callback and form a feedback loop. Notifications for any other name
 			// still pass through.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 			{
 				return;
 			}
@@ -885,6 +885,8 @@ namespace Infragistics.Controls.Inputs
 			base.OnApplyTemplate();
 			// The template must contain a part named PART_CONTENT. The direct cast throws if that
 			// part is some other type.
+			if (RootContent != null)
+				RootContent.Content = null;
 			RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The grid created at construction becomes the content of the template part. When the
 			// template is reapplied, the same grid is moved into the new part.

@@ -90,6 +90,8 @@ namespace Infragistics.Controls.Inputs
 			// The control template must contain an element named PART_CONTENT that is a
 			// ContentControl. A wrong type makes the cast throw, and a missing part leaves
 			// RootContent null for the next line.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (System.Windows.Controls.ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The grid was already given to the inner model as its container. Here it is only
 			// placed into the template, so a template change re-parents the same grid instead of
@@ -4667,7 +4669,7 @@ namespace Infragistics.Controls.Inputs
 			// dropped. Copying it back would re-enter the same dependency property's change
 			// callback. A null name never matches a non-null property in progress, so refresh-all
 			// still runs during a setter.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 				return;
 			// Every other name, including other properties the model changed as a side effect of
 			// the set, is synced back.

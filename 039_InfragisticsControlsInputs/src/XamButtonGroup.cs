@@ -1629,7 +1629,7 @@ namespace Infragistics.Controls.Inputs
 		{
 			// The comparison uses exact, case-sensitive names. When no push is in progress, the
 			// marker is null, which matches no real property name.
-			if (e.PropertyName == this._innerPropertyBeingSet)
+			if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
 				return;
 			OnImplementation_PropertyChanged(e.PropertyName);
 		}
@@ -2246,6 +2246,8 @@ namespace Infragistics.Controls.Inputs
 		public override void OnApplyTemplate()
 		{
 			base.OnApplyTemplate();
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			// The same grid instance is reused every time the template is reapplied, so the engine
 			// keeps drawing into one container across template changes.

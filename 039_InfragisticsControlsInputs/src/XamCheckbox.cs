@@ -981,6 +981,8 @@ namespace Infragistics.Controls.Inputs
 			// The template must contain a ContentControl named PART_CONTENT. If that part is
 			// missing, RootContent is null and the next line throws. If the part has another type,
 			// the cast throws.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
 			this.RootContent.Content = _contentGrid;
 		}
@@ -1026,7 +1028,7 @@ namespace Infragistics.Controls.Inputs
 			// write. Without this check, the handler would call SetCurrentValue on the property
 			// whose changed callback is still running, and PropertyChanged would fire a second
 			// time.
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 				return;
 
 			this.OnImplementation_PropertyChanged(e.PropertyName);

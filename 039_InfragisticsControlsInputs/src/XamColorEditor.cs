@@ -230,7 +230,7 @@ namespace Infragistics.Controls.Inputs
             // A change notice for the property currently being pushed in through SetInnerProperty
             // is dropped here; without this check the value would be written back with
             // SetCurrentValue while its own change callback is still running.
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }
@@ -635,6 +635,8 @@ namespace Infragistics.Controls.Inputs
             // The template must contain a ContentControl named PART_CONTENT. If the part is
             // missing, the property becomes null and the next line throws; if the part is of
             // another type, the cast throws.
+            if (RootContent != null)
+                RootContent.Content = null;
             RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             RootContent.Content = _contentGrid;
         }

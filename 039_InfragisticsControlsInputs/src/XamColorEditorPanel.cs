@@ -319,7 +319,7 @@ namespace Infragistics.Controls.Inputs
 			// Skips the echo of a property this wrapper is pushing into the implementation right
 			// now, so the change does not bounce back through SetCurrentValue onto the dependency
 			// property that started it.
-			if ( e.PropertyName == _innerPropertyBeingSet )
+			if ( _innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet )
 			{
 				return;
 			}
@@ -599,6 +599,8 @@ namespace Infragistics.Controls.Inputs
 
 			// The template must contain a ContentControl named "PART_CONTENT"; RootContent.Content
 			// is set on the next line, so the template has to supply that part.
+			if (this.RootContent != null)
+				this.RootContent.Content = null;
 			this.RootContent = GetTemplateChild("PART_CONTENT") as ContentControl;
 
 			this.RootContent.Content = this._contentGrid;

@@ -397,7 +397,7 @@ namespace Infragistics.Controls.Inputs
 		/// </summary>
 		private void OnImplementation_PropertyChangedImpl(object sender, PropertyChangedEventArgs e)
 		{
-            if (e.PropertyName == this._innerPropertyBeingSet)
+            if (this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet)
             {
                 return;
             }
@@ -436,6 +436,8 @@ namespace Infragistics.Controls.Inputs
             // The template must contain a ContentControl named PART_CONTENT. If the part is
             // missing, the next line throws a null reference exception. If the part has another
             // type, the cast throws.
+            if (this.RootContent != null)
+                this.RootContent.Content = null;
             this.RootContent = (ContentControl)this.GetTemplateChild("PART_CONTENT");
             // Puts the model's container Grid on screen. Until a template is applied, the icon is
             // drawn into a Grid that is not in the visual tree.

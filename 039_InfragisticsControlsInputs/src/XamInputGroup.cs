@@ -3340,7 +3340,7 @@ namespace Infragistics.Controls.Inputs
 		{
 			// The name is compared against the property currently being pushed. A notice for any
 			// other property, such as an Actual* value that depends on it, still goes through.
-			if (e.PropertyName == _innerPropertyBeingSet)
+			if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
 			{
 				return;
 			}
@@ -4233,6 +4233,8 @@ namespace Infragistics.Controls.Inputs
 
 			// The template must contain a ContentControl named PART_CONTENT. Any other control
 			// type there fails the cast.
+			if (RootContent != null)
+				RootContent.Content = null;
 			RootContent = (ContentControl)GetTemplateChild("PART_CONTENT");
 			// The grid can only belong to one parent. Putting it in here takes it out of the
 			// content part of any earlier template.

@@ -267,6 +267,10 @@ namespace Infragistics.Controls.Inputs
                 notify.PropertyChanged += new PropertyChangedEventHandler(this.OnImplementation_PropertyChangedImpl);
             }
 
+            // The engine does not see dependency property defaults, so the Min default is pushed
+            // explicitly to keep both ranges in agreement.
+            XamMultiSlider.SetInnerProperty(this, this.Min, (c, v) => c.Implementation.Min = (double)v, "Min");
+
             // Hooks SizeChanged last, once the engine is attached, so NotifySizeChanged always has
             // an engine to call.
             this.OnCreateImplementation();
@@ -1124,7 +1128,7 @@ namespace Infragistics.Controls.Inputs
         {
             // OK, we set our value - since we implement the notification, we do not have to react to our own notification, do a compare
             // since this may be called concurrently
-            if (e.PropertyName == _innerPropertyBeingSet)
+            if (_innerPropertyBeingSet != null && e.PropertyName == _innerPropertyBeingSet)
             {
                 return;
             }
