@@ -2,8 +2,8 @@ Imports System.Text
 
 Imports Autodesk.Revit.UI
 
-' The other half of this class stands in TaskDialogueUtility.2.vb; the members that repeat it
-' (ShowErrorDialog, ShowTaskDialog) are kept out below and the .2 copies are built.
+' The other half of this class stands in TaskDialogueUtility.Dialogs.vb; the members that repeat it
+' (ShowErrorDialog, ShowTaskDialog) are kept out below and the copies there are built.
 Partial Friend Class TaskDialogueUtility
 
 #If False Then
