@@ -42,14 +42,14 @@ Public Class CmdCreateCircularDuct
         ' CommandLink1 or any other dialog result continues with the import.
         If importsUtility.GetAllFamiliesValid() = False Then
 
-            Dim taskDialog0 As TaskDialog = New TaskDialog(TitleDialog)
-            Dim Resultat0 As TaskDialogResult = TaskDialogueUtility.ShowImportDialog(taskDialog0, TitleDialog)
-            If Resultat0 = TaskDialogResult.CommandLink1 Then
-            ElseIf Resultat0 = TaskDialogResult.CommandLink2 Then
+            Dim taskDialogAsk As TaskDialog = New TaskDialog(TitleDialog)
+            Dim dialogResult As TaskDialogResult = TaskDialogueUtility.ShowImportDialog(taskDialogAsk, TitleDialog)
+            If dialogResult = TaskDialogResult.CommandLink1 Then
+            ElseIf dialogResult = TaskDialogResult.CommandLink2 Then
                 ' The validity list is shown only if the dialog has a verification checkbox and
                 ' the user ticked it.
-                If taskDialog0.VerificationText IsNot Nothing Then
-                    If taskDialog0.WasVerificationChecked Then
+                If taskDialogAsk.VerificationText IsNot Nothing Then
+                    If taskDialogAsk.WasVerificationChecked Then
                         importsUtility.ListFamiliesValidity(uiApp)
                     End If
                 End If

@@ -777,11 +777,11 @@ Public Class PipePreferencesUtils
     ''' Collects every PipeType element in the document.
     ''' </summary>
     Public Shared Function GetAllPipeTypes(ByVal Doc As Document) As IEnumerable(Of PipeType)
-        Dim intTips1 As New ElementClassFilter(GetType(PipeType))
+        Dim pipeTypeFilter As New ElementClassFilter(GetType(PipeType))
 
         ' récupérer tous les types de réseaux du projet
         Dim fecPipeTypes As New FilteredElementCollector(Doc)
-        fecPipeTypes.WherePasses(intTips1)
+        fecPipeTypes.WherePasses(pipeTypeFilter)
 
         Return fecPipeTypes.ToElements().Cast(Of PipeType)()
     End Function

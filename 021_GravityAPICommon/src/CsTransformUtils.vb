@@ -18,11 +18,11 @@ Public Class CsTransformUtils
         ' measured after the earlier rotations. The returned transform is the one after the Z
         ' pass.
         Dim Tn1 As Transform = Transform.Identity
-        Dim xyz6 As Integer = 0
+        Dim xyzIdx As Integer = 0
         Do
-            Tn1 = SetTransform(Doc, Fis, xyz6, TransformTo)
-            xyz6 += 1
-        Loop Until xyz6 > 2
+            Tn1 = SetTransform(Doc, Fis, xyzIdx, TransformTo)
+            xyzIdx += 1
+        Loop Until xyzIdx > 2
         Return Tn1
     End Function
 

@@ -26,13 +26,13 @@ Namespace Converters
             Dim currentVisibility As Byte = CByte(values)
             ' The parameter is cast on every call, not only when it is used. It must therefore be
             ' castable to Visibility even when value is Hidden or Collapsed.
-            Dim currentVisibility1 As Visibility = CType(parameter, Visibility)
+            Dim parameterVisibility As Visibility = CType(parameter, Visibility)
 
             Dim result As Visibility = CType(currentVisibility, Visibility)
             ' Only Visible is replaced. For example, Visible with parameter Collapsed gives
             ' Collapsed, while Hidden (1) is returned as Hidden whatever the parameter.
             If currentVisibility = 0 Then
-                result = currentVisibility1
+                result = parameterVisibility
             End If
 
             Return result
