@@ -304,7 +304,7 @@ Public Class DuctPreferencesUtils
             For Each MepSize In DuctSizes
                 ' Exact Double comparison: a diameter from another unit conversion that differs in
                 ' the last bit is not found.
-                If CDbl(MepSize.NominalDiameter) = CDbl(NominalDiameter) Then
+                If CDbl(MepSize.NominalDiameter) = NominalDiameter Then
                     ExistDuctSize = True
                 End If
             Next

@@ -97,7 +97,7 @@ Public Module UnitsExtensionMethods
     Public Function XyzToString(e As XYZ, Optional UnitType As UnitDisplayType = UnitDisplayType.Millimeters) As String
         ' Values are rounded to 4 places, but the format shows at most 2. Nothing yields the text
         ' "< null >" instead of throwing. The decimal separator follows the current culture.
-        Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##}, {2:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.X, CType(UnitType, UnitDisplayType)), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Y, CType(UnitType, UnitDisplayType)), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Z, CType(UnitType, UnitDisplayType)), 4)))
+        Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##}, {2:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.X, UnitType), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Y, UnitType), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.Z, UnitType), 4)))
     End Function
     ''' <summary>
     '''   XYZ to internal units
@@ -115,7 +115,7 @@ Public Module UnitsExtensionMethods
     <Runtime.CompilerServices.Extension()>
     Public Function UvToString(e As UV, UnitType As UnitDisplayType) As String
         ' Same rounding, format and null text as XyzToString, for two coordinates.
-        Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.U, CType(UnitType, UnitDisplayType)), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.V, CType(UnitType, UnitDisplayType)), 4)))
+        Return If(e Is Nothing, "< null >", String.Format("({0:0.##}, {1:0.##})", Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.U, UnitType), 4), Math.Round(CsConvertUnitUtils.ConvertValueFromInternalUnits(e.V, UnitType), 4)))
     End Function
 
     ''' <summary>
