@@ -207,8 +207,7 @@ Module ImageExtension
         Dim hBitmap As IntPtr = GrayImage.GetHbitmap()
         Try
 
-            Dim bSorce As BitmapSource = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
-            Return bSorce
+            Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
         Finally
             ' The GDI handle is freed once the BitmapSource has been built from it, and still
             ' freed if that call throws.

@@ -149,8 +149,7 @@ Public Class CmdCreateCircularDuct
         Dim collector As FilteredElementCollector = New FilteredElementCollector(document)
         collector.WherePasses(filter)
 
-        Dim ducttypes As IEnumerable(Of DuctType) = collector.ToElements().Cast(Of DuctType)()
-        Return ducttypes
+        Return collector.ToElements().Cast(Of DuctType)()
 
     End Function
 

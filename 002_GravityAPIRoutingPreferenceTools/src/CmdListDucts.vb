@@ -152,8 +152,7 @@ Public Class CmdListDucts
         collector.WherePasses(filter)
 
 
-        Dim ducttypes As IEnumerable(Of DuctType) = collector.ToElements().Cast(Of DuctType)()
-        Return ducttypes
+        Return collector.ToElements().Cast(Of DuctType)()
 
     End Function
 

@@ -150,8 +150,7 @@ Public Class CmdListPipes
         Dim collector As FilteredElementCollector = New FilteredElementCollector(document)
         collector.WherePasses(filter)
 
-        Dim pipetypes As IEnumerable(Of PipeType) = collector.ToElements().Cast(Of PipeType)()
-        Return pipetypes
+        Return collector.ToElements().Cast(Of PipeType)()
 
     End Function
 

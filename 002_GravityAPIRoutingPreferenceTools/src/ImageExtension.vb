@@ -78,8 +78,7 @@ Module ImageExtension
             data(i + 2) = gray
         Next
 
-        Dim ret = BitmapSource.Create(Source.PixelWidth, Source.PixelHeight, Source.DpiX, Source.DpiY, Source.Format, Nothing, data, stride)
-        Return ret
+        Return BitmapSource.Create(Source.PixelWidth, Source.PixelHeight, Source.DpiX, Source.DpiY, Source.Format, Nothing, data, stride)
     End Function
 
     Public Function ToGrayedSource(Source As Stream) As ImageSource

@@ -84,8 +84,7 @@ Partial Public Class TreeNodeEditor
         Dim parentGrid = CType(TxtBlk.Parent, Grid)
         For Each item As Object In parentGrid.Children
             If TypeOf item Is TextBox Then
-                Dim Txtbox = CType(item, TextBox)
-                Return Txtbox
+                Return CType(item, TextBox)
             End If
         Next
         Return Nothing
@@ -104,8 +103,7 @@ Partial Public Class TreeNodeEditor
         Dim parentGrid = CType(TxtBox.Parent, Grid)
         For Each item As Object In parentGrid.Children
             If TypeOf item Is TextBlock Then
-                Dim Txtblk = CType(item, TextBlock)
-                Return Txtblk
+                Return CType(item, TextBlock)
             End If
         Next
         Return Nothing

@@ -27,8 +27,7 @@ Public Class CircularProgress
 
     Private Shared Function CoerceValue(ByVal depObj As DependencyObject, ByVal baseVal As Object) As Object
         ' Clamped to 0..359.99. At a full 360 the arc's endpoints would coincide and draw nothing.
-        Dim num As Double = Math.Max(Math.Min(CDbl(baseVal), 359.99), 0)
-        Return num
+        Return Math.Max(Math.Min(CDbl(baseVal), 359.99), 0)
     End Function
 
     Protected Overrides ReadOnly Property DefiningGeometry() As Media.Geometry

@@ -29,8 +29,7 @@ Public Class CsSchemaUtils
   Public Shared Function ListSchemaRgy() As List(Of Schema)
 
     ' Proto Test pour avoir une liste des Schéma de la version actuelle
-    Dim SchemaList = Schema.ListSchemas.Where(Function(s) s.VendorId = "RGY_").ToList
-    Return SchemaList
+    Return Schema.ListSchemas.Where(Function(s) s.VendorId = "RGY_").ToList
 
   End Function
   ''' <summary>

@@ -64,8 +64,7 @@ Public Class CsSelectionGeometrieUtils
     ''' cancel is not caught here.
     ''' </summary>
     Public Shared Function SelectElementFromPlanarFace(ByVal uidoc As Autodesk.Revit.UI.UIDocument) As Autodesk.Revit.DB.Reference
-        Dim face As Reference = uidoc.Selection.PickObject(ObjectType.Element, New PlanarFacesSelectionFilter(uidoc.Document), "Sélectionnez une face")
-        Return face
+        Return uidoc.Selection.PickObject(ObjectType.Element, New PlanarFacesSelectionFilter(uidoc.Document), "Sélectionnez une face")
     End Function
 
     ''' <summary>

@@ -410,8 +410,7 @@ Public Class CsSolidAndFaceUtils
 
     Public Shared Function GetInstanceTransform(ByVal El As Element, ByVal Options As Options) As Transform
         ' El must be an Instance, or the cast throws. The Options argument is not used.
-        Dim Tran As Transform = CType(El, Instance).GetTransform()
-        Return Tran
+        Return CType(El, Instance).GetTransform()
     End Function
 
     Public Shared Function GetPlanarFacesFromElement(ByVal El As Element, ByVal options As Options, ByVal InstGeom As Boolean) As List(Of PlanarFace)
@@ -460,8 +459,7 @@ Public Class CsSolidAndFaceUtils
         ' References are not needed here because only area and normal are compared.
         Dim opt As New Options() With {.ComputeReferences = False, .DetailLevel = ViewDetailLevel.Fine, .IncludeNonVisibleObjects = False}
         Dim planarFaces = GetPlanarFacesFromElement(elem, opt, True)
-        Dim matches = planarFaces.Find(Function(Y) Y.Area = area And Y.FaceNormal.IsAlmostEqualTo(normal))
-        Return matches
+        Return planarFaces.Find(Function(Y) Y.Area = area And Y.FaceNormal.IsAlmostEqualTo(normal))
     End Function
 
 End Class

@@ -166,7 +166,6 @@ Public Class CsViewUtils
     Public Shared Function Get3dView(doc As Document) As View3D
         ' First throws InvalidOperationException when no non-template 3D view exists.
         ' GetFirstView3D returns Nothing in that case instead.
-        Dim v3d = (New FilteredElementCollector(doc)).OfClass(GetType(View3D)).Cast(Of View3D).First(Function(v3) Not v3.IsTemplate)
-        Return v3d
+        Return (New FilteredElementCollector(doc)).OfClass(GetType(View3D)).Cast(Of View3D).First(Function(v3) Not v3.IsTemplate)
     End Function
 End Class

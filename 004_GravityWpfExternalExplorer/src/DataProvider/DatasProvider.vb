@@ -263,8 +263,7 @@ Namespace DataProvider
 									GetSousCategories(D, D.Element("CategorieName").Value))
 					Select Categorie
 
-			Dim coll As ObservableCollection(Of Categorie) = New ObservableCollection(Of Categorie)(QCategorie.ToList())
-			Return coll
+			Return New ObservableCollection(Of Categorie)(QCategorie.ToList())
 		End Function
         ''' <summary>
         ''' Creation des Sous Categories
@@ -291,8 +290,7 @@ Namespace DataProvider
             ' SousCategorie objects are therefore new instances built from the same XML values.
             AddXmlDatas(QSous)
 
-            Dim coll As ObservableCollection(Of SousCategorie) = New ObservableCollection(Of SousCategorie)(QSous.ToList())
-            Return coll
+            Return New ObservableCollection(Of SousCategorie)(QSous.ToList())
         End Function
 
         ''' <summary>

@@ -61,8 +61,7 @@ Public Class LabelFolderOpenPath
 
     Public ReadOnly Property DisplayedImagePath() As String
         Get
-            Dim imagePath As String = "/Gravity.WPF;component/Images/Find.png"
-            Return imagePath
+            Return "/Gravity.WPF;component/Images/Find.png"
         End Get
     End Property
 
