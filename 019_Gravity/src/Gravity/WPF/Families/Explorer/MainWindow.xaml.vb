@@ -164,7 +164,7 @@ Partial Public Class MainWindow
         ' Fallback folder listed when Categories mode has no selected category. It is also the one
         ' folder RemovePath refuses to drop.
         Dim _PathFamilies As String = "C:\ProgramData\Gravity"
-        Select Case IsTypeList
+        Select Case TypeList
             Case TypeListExplorer.Categories
                 Dim SelectedItem As CategorieItem = CType(ListCategories.SelectedItem, CategorieItem)
                 If Not SelectedItem Is Nothing Then
@@ -406,19 +406,19 @@ Partial Public Class MainWindow
         End Set
     End Property
 
-    Private m_IsTypeList As TypeListExplorer
+    Private m_TypeList As TypeListExplorer
 
     ''' <summary> Gets or sets the type list explorer. </summary>
     ''' <value> The type list explorer. </value>
-    Public Property IsTypeList As TypeListExplorer
+    Public Property TypeList As TypeListExplorer
         Get
-            Return m_IsTypeList
+            Return m_TypeList
         End Get
         Set(value As TypeListExplorer)
-            m_IsTypeList = value
+            m_TypeList = value
             ' NotifyPropertyChanged also clears the filters and reloads the family list for this
             ' property once the window is loaded.
-            NotifyPropertyChanged("IsTypeList")
+            NotifyPropertyChanged("TypeList")
         End Set
     End Property
 
@@ -525,7 +525,7 @@ Partial Public Class MainWindow
 
 #Region " Categories List "
 
-#Region " IsTypeList "
+#Region " TypeList "
 
     ''' <summary> Categories Selection Changed. </summary>
     ''' <param name="sender"> Source of the event. </param>
@@ -542,7 +542,7 @@ Partial Public Class MainWindow
         ' ListCategories share this handler, and each one acts only in its own mode.
         Select Case True
 
-            Case IsTypeList = TypeListExplorer.Folder And
+            Case TypeList = TypeListExplorer.Folder And
              ControlName = "CbPathFamilies"
                 SelectedItem = CType(sender, ComboBox).SelectedItem
                 If Not SelectedItem Is Nothing Then
@@ -553,7 +553,7 @@ Partial Public Class MainWindow
 
                 End If
 
-            Case IsTypeList = TypeListExplorer.Categories And
+            Case TypeList = TypeListExplorer.Categories And
                  ControlName = "ListCategories"
                 SelectedItem = CType(sender, ListBox).SelectedItem
                 If Not SelectedItem Is Nothing Then
@@ -1122,18 +1122,18 @@ Partial Public Class MainWindow
         Dim Rb As RadioButton = CType(sender, RadioButton)
         Select Case Rb.Name
             Case "RbFolder"
-                ' The IsTypeList setter already clears the filters and reloads the family list
+                ' The TypeList setter already clears the filters and reloads the family list
                 ' once the window is loaded, so the call below loads the list a second time. The
                 ' setter has no equality check, so clicking the button that is already checked
                 ' also reloads.
-                IsTypeList = TypeListExplorer.Folder
+                TypeList = TypeListExplorer.Folder
 
             Case "RbCategory"
-                IsTypeList = TypeListExplorer.Categories
+                TypeList = TypeListExplorer.Categories
 
             ' Any other button name falls back to Categories.
             Case Else
-                IsTypeList = TypeListExplorer.Categories
+                TypeList = TypeListExplorer.Categories
 
         End Select
 
@@ -1149,8 +1149,8 @@ Partial Public Class MainWindow
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Protected Sub NotifyPropertyChanged(propertyName As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
-        ' Only IsTypeList has a side effect. Before the window is loaded it just raises the event.
-        If propertyName = "IsTypeList" Then
+        ' Only TypeList has a side effect. Before the window is loaded it just raises the event.
+        If propertyName = "TypeList" Then
             If IsLoaded Then
                 'Clear filters
                 CtrlListFamilies.ClearFilters()
@@ -1167,7 +1167,7 @@ Partial Public Class MainWindow
     ''' <summary> Values that represent TypeListExplorer. </summary>
     Public Enum TypeListExplorer
         ''' <summary>
-        ''' Categories is 0, the default of m_IsTypeList, which matches RbCategory being checked in
+        ''' Categories is 0, the default of m_TypeList, which matches RbCategory being checked in
         ''' XAML.
         ''' </summary>
         Categories
