@@ -408,13 +408,13 @@ Public Class CmdDisConnectTo
                     nearFitConnector.DisconnectFrom(connectedTo)
                 Else
 
-                    Dim KhdgDisconnect As New TaskDialog("Déconnecte 2 éléments") With {
+                    Dim tdDisconnect As New TaskDialog("Déconnecte 2 éléments") With {
                         .MainIcon = TaskDialogIcon.TaskDialogIconInformation,
                         .MainInstruction = "L'élément est déjà déconnecté !."
                     }
 
 
-                    KhdgDisconnect.Show()
+                    tdDisconnect.Show()
                 End If
 
                 trans.Commit()
