@@ -151,7 +151,7 @@ Partial Public Class RotateFitting
       Return CType(GetValue(ValueContraint_Property), Infragistics.Windows.Editors.ValueConstraint)
     End Get
     Set(ByVal value As Infragistics.Windows.Editors.ValueConstraint)
-      SetValue(ValueContraint_Property, CObj(value))
+      SetValue(ValueContraint_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
     End Set
   End Property

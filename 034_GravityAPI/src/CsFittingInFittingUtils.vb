@@ -124,7 +124,7 @@ Public Class CsFittingInFittingUtils
     Private Shared Function GetParameterString(ByVal SelectedElement As Element, ByVal eType As ElementType, _
                                                ByVal ParameterName As String, ByRef AsValue As Boolean) As String
         Dim Result As String = String.Empty
-        Dim ParaInstance As Autodesk.Revit.DB.Parameter = TryCast(eType, ElementType).LookupParameter(ParameterName)
+        Dim ParaInstance As Autodesk.Revit.DB.Parameter = eType.LookupParameter(ParameterName)
         Dim ParaType As Autodesk.Revit.DB.Parameter = Nothing
         If Not ParaInstance Is Nothing Then
             AsValue = True : Result = ParaInstance.AsString

@@ -376,23 +376,23 @@ Partial Public Class RotateDynamiclyFittings
 
     Public Shared ReadOnly AbsoluAngle_Property As DependencyProperty =
       DependencyProperty.Register("AbsoluAngle", GetType(Boolean), GetType(RotateDynamiclyFittings),
-                                  New FrameworkPropertyMetadata(CBool(False), FrameworkPropertyMetadataOptions.AffectsMeasure, New PropertyChangedCallback(AddressOf OnValueChanged), New CoerceValueCallback(AddressOf OnCoerceTypeAngleValueProperty)), New ValidateValueCallback(AddressOf OnValidateTypeAngleValueProperty))
+                                  New FrameworkPropertyMetadata(False, FrameworkPropertyMetadataOptions.AffectsMeasure, New PropertyChangedCallback(AddressOf OnValueChanged), New CoerceValueCallback(AddressOf OnCoerceTypeAngleValueProperty)), New ValidateValueCallback(AddressOf OnValidateTypeAngleValueProperty))
 
     Public Shared ReadOnly IsConnected_Property As DependencyProperty =
       DependencyProperty.Register("IsConnected", GetType(Boolean), GetType(RotateDynamiclyFittings),
-                                  New FrameworkPropertyMetadata(CBool(False), FrameworkPropertyMetadataOptions.AffectsMeasure))
+                                  New FrameworkPropertyMetadata(False, FrameworkPropertyMetadataOptions.AffectsMeasure))
 
     Public Shared ReadOnly OnlyRelatifAngle_Property As DependencyProperty =
       DependencyProperty.Register("OnlyRelatifAngle", GetType(Boolean), GetType(RotateDynamiclyFittings),
-                                  New FrameworkPropertyMetadata(CBool(False), FrameworkPropertyMetadataOptions.AffectsMeasure))
+                                  New FrameworkPropertyMetadata(False, FrameworkPropertyMetadataOptions.AffectsMeasure))
 
     Public Shared ReadOnly ElementInSelection_Property As DependencyProperty =
       DependencyProperty.Register("ElementInSelection", GetType(Boolean), GetType(RotateDynamiclyFittings),
-                                  New FrameworkPropertyMetadata(CBool(False), FrameworkPropertyMetadataOptions.AffectsMeasure))
+                                  New FrameworkPropertyMetadata(False, FrameworkPropertyMetadataOptions.AffectsMeasure))
 
     Public Shared ReadOnly IsPlumbingFixtures_Property As DependencyProperty =
       DependencyProperty.Register("IsPlumbingFixtures", GetType(Boolean), GetType(RotateDynamiclyFittings),
-                                  New FrameworkPropertyMetadata(CBool(False), FrameworkPropertyMetadataOptions.AffectsMeasure, New PropertyChangedCallback(AddressOf OnValueChanged), New CoerceValueCallback(AddressOf OnCoerceIsPlumbingFixturesProperty)), New ValidateValueCallback(AddressOf OnValidateIsPlumbingFixturesProperty))
+                                  New FrameworkPropertyMetadata(False, FrameworkPropertyMetadataOptions.AffectsMeasure, New PropertyChangedCallback(AddressOf OnValueChanged), New CoerceValueCallback(AddressOf OnCoerceIsPlumbingFixturesProperty)), New ValidateValueCallback(AddressOf OnValidateIsPlumbingFixturesProperty))
 
     Public Shared ReadOnly ValueContraint_Property As DependencyProperty =
  DependencyProperty.Register("ValueContraint", GetType(ValueConstraint), GetType(RotateDynamiclyFittings),
