@@ -280,7 +280,7 @@ Public Class CsClampUpdater : Implements IUpdater
                             ptIs = Result.XYZPoint
                             ' Si la longueur du point jusqu'à la position du parent est identique à celle
                             ' du résultat de la projection on été modifé uniquement le piquage
-                            If CsGeometrieUtils.IsEqual(Result.Parameter, ptInsertDbl) And CsGeometrieUtils.IsZero(Result.Distance, 0.0001) Then IsOK = True
+                            If CsGeometrieUtils.IsEqual(Result.Parameter, ptInsertDbl) And CsGeometrieUtils.IsZero(Result.Distance, CsGeometrieUtils.Tolerance) Then IsOK = True
                         End If
 
                         ' IsOK holds only if the projection parameter equals the straight distance
