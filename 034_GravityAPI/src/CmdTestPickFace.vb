@@ -113,8 +113,7 @@ Public Class CmdTestPickFace
     Private Function GetInstanceTransform(ByVal El As Element, ByVal Options As Options) As Transform
         Dim Inst As Instance = CType(El, Instance)
 
-        Dim Tr As Transform = Inst.GetTransform
-        Return Tr
+        Return Inst.GetTransform
 
     End Function
 

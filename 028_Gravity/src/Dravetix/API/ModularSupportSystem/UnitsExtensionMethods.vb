@@ -112,16 +112,14 @@ Public Module UnitsExtensionMethods
     Public Function ToDegrees(ByVal e As Double, digits As Integer) As Double
 
         ' Example: Math.PI / 2 with 2 digits gives 90.
-        Dim value As Double = Math.Round(e * 180 / Math.PI, digits)
-        Return value
+        Return Math.Round(e * 180 / Math.PI, digits)
 
     End Function
     <System.Runtime.CompilerServices.Extension()>
     Public Function ToRadian(ByVal e As Double, digits As Integer) As Double
 
         ' Rounding radians loses precision: 90 with 2 digits gives 1.57.
-        Dim value As Double = Math.Round(e * Math.PI / 180, digits)
-        Return value
+        Return Math.Round(e * Math.PI / 180, digits)
 
     End Function
     <System.Runtime.CompilerServices.Extension()>

@@ -382,9 +382,7 @@ Namespace Gravity.API.ModularSupportSystem
             myDialog.AddCommandLink(TaskDialogCommandLinkId.CommandLink1, "Continuer...")
             myDialog.AddCommandLink(TaskDialogCommandLinkId.CommandLink2, "Tout Annuler...")
             myDialog.DefaultButton = Autodesk.Revit.UI.TaskDialogResult.CommandLink1
-            Dim result2 As Autodesk.Revit.UI.TaskDialogResult = td.Show()
-
-            Return result2
+            Return td.Show()
         End Function
 
         Private Function ShowErrorDialog(ByVal title As String, ByVal message As String, ByRef td As TaskDialog) As Autodesk.Revit.UI.TaskDialogResult
@@ -403,8 +401,7 @@ Namespace Gravity.API.ModularSupportSystem
             myDialog.AddCommandLink(TaskDialogCommandLinkId.CommandLink2, "Tout Annuler...")
 
             myDialog.DefaultButton = Autodesk.Revit.UI.TaskDialogResult.CommandLink1
-            Dim result2 As Autodesk.Revit.UI.TaskDialogResult = td.Show()
-            Return result2
+            Return td.Show()
         End Function
     End Class ' CmdPlaceFormworkClampFace
 End Namespace
