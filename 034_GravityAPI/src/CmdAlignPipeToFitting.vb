@@ -143,12 +143,12 @@ Public Class CmdAlignPipeToFitting
         TypeId = ePipe.MEPSystem.GetTypeId
         Sysid = ePipe.MEPSystem.Id
 
-        Dim ductTypeName As String = ePipe.MEPSystem.Name
+        Dim pipeSystemName As String = ePipe.MEPSystem.Name
 
 
         SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
         SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, ductTypeName)
+        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
 
         If (instance IsNot Nothing) Then
             ' The fitting and the pipe must be different elements, or the pipe would be moved

@@ -49,7 +49,7 @@ Public Class CmdAlignTwoPipe
         Dim ePipe1 As Plumbing.Pipe
         Dim TypeId As ElementId
         Dim Sysid As ElementId
-        Dim ductTypeName As String
+        Dim pipeSystemName As String
         Dim SystemIds As String
         Dim lNameSystem As ElementId
         Dim coordinates As String = String.Empty
@@ -94,10 +94,10 @@ Public Class CmdAlignTwoPipe
 
         TypeId = ePipe.MEPSystem.GetTypeId
         Sysid = ePipe.MEPSystem.Id
-        ductTypeName = ePipe.MEPSystem.Name
+        pipeSystemName = ePipe.MEPSystem.Name
         SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
         SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, ductTypeName)
+        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
 
         Try
             rPipemep1 = uidoc.Selection.PickObject(ObjectType.Element, New PipeSelectionFilter(), My.Resources.Cls_SelectSecondPipe)

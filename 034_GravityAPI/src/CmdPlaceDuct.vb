@@ -287,12 +287,12 @@ Public Class CmdPlaceDuct
                                            ByVal NameOfFitting As String,
                                            ByVal AddinVersion As String) As List(Of DuctType)
 
-        Dim pipeTypes As New List(Of DuctType)
+        Dim ductTypes As New List(Of DuctType)
         Dim preferencesHelper = New RoutingPreferenceDuctBuilder(doc, AddinVersion)
 
         If preferencesHelper.DuctTypes.Count > 0 Then
-            For Each pipeType As DuctType In preferencesHelper.DuctTypes
-                Dim rpm As RoutingPreferenceManager = pipeType.RoutingPreferenceManager
+            For Each eDuctType As DuctType In preferencesHelper.DuctTypes
+                Dim rpm As RoutingPreferenceManager = eDuctType.RoutingPreferenceManager
                 ' Every rule group in the enum is walked, so groups added later are checked
                 ' without changes here.
                 Dim rpm2 As Array = [Enum].GetValues(GetType(RoutingPreferenceRuleGroupType))
@@ -301,7 +301,7 @@ Public Class CmdPlaceDuct
 
                     If n > 0 Then
                         For j As Integer = 0 To n - 1
-                            Dim rule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(rpm3, j)
+                            Dim rule As RoutingPreferenceRule = eDuctType.RoutingPreferenceManager.GetRule(rpm3, j)
                             ' Segment rules point to pipe segments, not to fitting families,
                             ' so they are left out of the name match.
                             If rpm3 <> RoutingPreferenceRuleGroupType.Segments Then
@@ -310,7 +310,7 @@ Public Class CmdPlaceDuct
                                 ' whose elbow rule and tee rule both use this fitting is added
                                 ' only one time.
                                 If PreferencesUtils.GetFamilyNameById(doc, tpid) = NameOfFitting _
-                                    AndAlso Not pipeTypes.Contains(pipeType) Then pipeTypes.Add(pipeType)
+                                    AndAlso Not ductTypes.Contains(eDuctType) Then ductTypes.Add(eDuctType)
                             End If
                         Next j
                     End If
@@ -319,7 +319,7 @@ Public Class CmdPlaceDuct
         End If
 
         preferencesHelper = Nothing
-        Return pipeTypes
+        Return ductTypes
     End Function
 
     ''' <summary>

@@ -53,8 +53,8 @@ Public Class CsPipeUpdater
 
         '' Effacement li
         For Each id As ElementId In data.GetAddedElementIds()
-            Dim ducT As Pipe = TryCast(m_Doc.GetElement(id), Pipe)
-            AddedPipe(ducT)
+            Dim ePipe As Pipe = TryCast(m_Doc.GetElement(id), Pipe)
+            AddedPipe(ePipe)
         Next
         For Each id As ElementId In data.GetDeletedElementIds()
             DeletePipe(id)
@@ -62,8 +62,8 @@ Public Class CsPipeUpdater
 
         ' mise à jour ici
         For Each id As ElementId In data.GetModifiedElementIds()
-            Dim duct As Pipe = TryCast(m_Doc.GetElement(id), Pipe)
-            InitDataProperties(duct)
+            Dim ePipe As Pipe = TryCast(m_Doc.GetElement(id), Pipe)
+            InitDataProperties(ePipe)
 
             ' Only pipes that carry stored data are updated.
             If m_AsDatas = True Then
@@ -72,34 +72,34 @@ Public Class CsPipeUpdater
                     ' edit touching several parameters at once takes one branch only, and the
                     ' order of the cases sets which one wins.
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_SYSTEM_CLASSIFICATION_PARAM)))
-                        UpdateClampSystemType(duct)
+                        UpdateClampSystemType(ePipe)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.ELEM_TYPE_PARAM)))
-                        UpdateClampSystemType(duct)
+                        UpdateClampSystemType(ePipe)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_OFFSET_PARAM)))
-                        Dim offsetParam As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_OFFSET_PARAM)
-                        UpDatePipe(duct)
+                        Dim offsetParam As Autodesk.Revit.DB.Parameter = ePipe.Parameter(BuiltInParameter.RBS_OFFSET_PARAM)
+                        UpDatePipe(ePipe)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_PIPE_SLOPE)))
-                        Dim slopeParam As Autodesk.Revit.DB.Parameter = duct.Parameter(BuiltInParameter.RBS_PIPE_SLOPE)
-                        UpDatePipe(duct)
+                        Dim slopeParam As Autodesk.Revit.DB.Parameter = ePipe.Parameter(BuiltInParameter.RBS_PIPE_SLOPE)
+                        UpDatePipe(ePipe)
                     ' A size or outer-diameter change matches here and takes no action, and it
                     ' still stops the diameter case below from running for the same edit.
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_CALCULATED_SIZE))),
                          data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_PIPE_OUTER_DIAMETER)))
 
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)))
-                        UpdatePipeDiameter(duct)
-                        UpdateClampSystemType(duct)
+                        UpdatePipeDiameter(ePipe)
+                        UpdateClampSystemType(ePipe)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.CURVE_ELEM_LENGTH)))
-                        UpDatePipe(duct)
+                        UpDatePipe(ePipe)
                     Case data.IsChangeTriggered(id, Element.GetChangeTypeGeometry())
                         ' A geometry change with a length change goes through UpDatePipe. With the
                         ' same length and moved end points, clamps are repositioned and the stored
                         ' data rewritten.
                         If m_PipeLengthChange Then
-                            UpDatePipe(duct)
+                            UpDatePipe(ePipe)
                         Else
-                            UpdateChange(duct)
-                            SetPipeNewLengthAndPoints(duct, m_PipeNewLength)
+                            UpdateChange(ePipe)
+                            SetPipeNewLengthAndPoints(ePipe, m_PipeNewLength)
                         End If
                 End Select
             End If
