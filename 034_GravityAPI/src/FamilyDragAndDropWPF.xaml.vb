@@ -153,7 +153,7 @@ Public Class FamilyDragAndDropWPF
 
         Dim ObjOut As Object = Nothing
 
-        Select Case Me.IsTypeList
+        Select Case Me.TypeList
             Case TypeListExplorer.Categories
                 ObjOut = Me.ListCategories.SelectedItem
                 If Not ObjOut Is Nothing Then
@@ -487,18 +487,18 @@ Public Class FamilyDragAndDropWPF
     Private m_IsInitialised As Boolean
 
     'Folder or Categorie
-    Public Property IsTypeList As TypeListExplorer
+    Public Property TypeList As TypeListExplorer
         Get
-            Return Me.m_IsTypeList
+            Return Me.m_TypeList
         End Get
         Set(value As TypeListExplorer)
-            If value <> Me.m_IsTypeList Then
-                Me.m_IsTypeList = value
-                NotifyPropertyChanged("IsTypeList")
+            If value <> Me.m_TypeList Then
+                Me.m_TypeList = value
+                NotifyPropertyChanged("TypeList")
             End If
         End Set
     End Property
-    Private m_IsTypeList As TypeListExplorer
+    Private m_TypeList As TypeListExplorer
 
     Public Property UsePathList As Boolean
         Get
@@ -988,13 +988,13 @@ Public Class FamilyDragAndDropWPF
             ' The folder combo and the category list both route here, and the control name picks
             ' the branch. A change in the control of the inactive mode only moves its selection.
             ' The "=" comparisons ignore case under Option Compare Text.
-            Case Me.IsTypeList = TypeListExplorer.Folder And CtrlName = "CbPathFamilies"
+            Case Me.TypeList = TypeListExplorer.Folder And CtrlName = "CbPathFamilies"
                 ObjOut = CType(sender, System.Windows.Controls.ComboBox).SelectedItem
                 If ObjOut IsNot Nothing Then
                     Me.PathFamilies = ObjOut.ToString
                     Me.CtrlListFamilies.IncludeSubFolder = False
                 End If
-            Case Me.IsTypeList = TypeListExplorer.Categories And CtrlName = "ListCategories"
+            Case Me.TypeList = TypeListExplorer.Categories And CtrlName = "ListCategories"
                 ObjOut = CType(sender, ListBox).SelectedItem
                 If ObjOut IsNot Nothing Then
                     ' This is set before PathFamilies because assigning PathFamilies reloads the
@@ -1351,12 +1351,12 @@ Public Class FamilyDragAndDropWPF
         Dim CtlName As String = CType(sender, RadioButton).Name
         Select Case CtlName
             Case "RbFolder"
-                Me.IsTypeList = TypeListExplorer.Folder
+                Me.TypeList = TypeListExplorer.Folder
             Case "RbCategory"
-                Me.IsTypeList = TypeListExplorer.Categories
+                Me.TypeList = TypeListExplorer.Categories
             Case Else
                 ' Any other sender falls back to category mode.
-                Me.IsTypeList = TypeListExplorer.Categories
+                Me.TypeList = TypeListExplorer.Categories
         End Select
     End Sub
 
@@ -1376,10 +1376,10 @@ Public Class FamilyDragAndDropWPF
 
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
 
-        ' These side effects run after PropertyChanged is raised. Any assignment to IsTypeList,
+        ' These side effects run after PropertyChanged is raised. Any assignment to TypeList,
         ' PathFamilies or SearchText, including one from code, reloads or refreshes.
         Select Case propertyName
-            Case "IsTypeList"
+            Case "TypeList"
                 UpdateTypeList()
             Case "PathFamilies"
                 ' IsInitialized is the WPF flag, which is separate from IsInitialised set at the
