@@ -1,6 +1,7 @@
 // Stand-in for Infragistics Windows Forms (Infragistics.Win.UltraWinListView): a ListView holding
 // UltraListViewItems (each shown as a plain ListViewItem, its sub-items in the details view's columns),
-// sub-item columns, check states and selection (ItemSelectionChanged after any change of SelectedItems).
+// sub-item columns, check states and selection (ItemSelectionChanged after a change of SelectedItems made from code,
+// and once for the selection a user's click or key leaves).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -323,6 +324,14 @@ namespace Infragistics.Win.UltraWinListView
             var selected = new List<UltraListViewItem>();
             foreach (ListViewItem l in base.SelectedItems) selected.Add((UltraListViewItem)l.Tag);
             m_Selected.Reset(selected);
+            // A user's click deselects the old row, then selects the new one: one event once the list has settled.
+            if (!IsHandleCreated) RaiseUserSelection();
+            else if (!m_UserSelectionPending) { m_UserSelectionPending = true; BeginInvoke((MethodInvoker)RaiseUserSelection); }
+        }
+        private bool m_UserSelectionPending;
+        private void RaiseUserSelection()
+        {
+            m_UserSelectionPending = false;
             if (m_EventManager.AllEventsEnabled && ItemSelectionChanged != null) ItemSelectionChanged(this, new ItemSelectionChangedEventArgs(m_Selected));
         }
         public virtual void BeginInit() { }

@@ -57,4 +57,44 @@ Public Class UnionCommandTests
         Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), joint.AsInteger())
     End Sub
 
+    <Fact>
+    Public Sub ChangeTypeUnionWritesTheRowTheUserClicksAndLeavesOtherFittings()
+        Dim s As New RevitScene()
+        Dim pehd = s.Doc.AddElement(New FamilySymbol With {.Name = "Coude PEHD"})
+        pehd.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_PEHD_Coude90"))
+        pehd.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 5))
+        Dim steel = s.Doc.AddElement(New FamilySymbol With {.Name = "Coude acier"})
+        steel.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_ACIER_Coude"))
+        steel.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 5))
+        Dim joints As New List(Of Autodesk.Revit.DB.Parameter)
+        For Each symbol In {pehd, steel}
+            Dim fitting = s.AddFitting(New XYZ(joints.Count * 5, 0, 0), New XYZ(joints.Count * 5, 0, 0), XYZ.BasisX)
+            fitting.Symbol = symbol : fitting.TypeId = symbol.Id
+            joints.Add(fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", 3)))
+        Next
+        s.UiDoc.Selection.SetElementIds(s.Doc.Elements.OfType(Of FamilyInstance)().Select(Function(f) f.Id).ToList())
+        Using revitWindow As New System.Windows.Forms.Form(), timer As New System.Windows.Forms.Timer With {.Interval = 50}
+            s.Data.Application.MainWindowHandle = revitWindow.Handle
+            Dim clicked As Boolean
+            ' Rows Soudure | Bride: a click on Bride deselects the Windows Forms row Soudure, then selects Bride; OK on a later tick.
+            AddHandler timer.Tick,
+                Sub()
+                    Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFDlgChangeUnion)().FirstOrDefault()
+                    If form Is Nothing OrElse Not form.Visible Then Return
+                    If Not clicked Then
+                        Dim rows = DirectCast(form.Controls.Find("ListView", True).Single(), System.Windows.Forms.ListView).Items
+                        rows(0).Selected = False : rows(1).Selected = True
+                        clicked = True
+                        Return
+                    End If
+                    timer.Stop()
+                    DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
+                End Sub
+            timer.Start()
+            Assert.Equal(Result.Succeeded, s.Run(New CmdChangeTypeUnion()))
+        End Using
+        Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), joints(0).AsInteger())
+        Assert.Equal(3, joints(1).AsInteger())
+    End Sub
+
 End Class
