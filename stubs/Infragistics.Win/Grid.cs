@@ -777,16 +777,17 @@ namespace Infragistics.Win.UltraWinGrid
             {
                 InitializeLayout = l => OnInitializeLayout(new InitializeLayoutEventArgs(l)),
                 InitializeRow = r => OnInitializeRow(new InitializeRowEventArgs(r, false)),
-                RowsRebuilt = () => { m_Selected.Rows.Clear(); m_ActiveRow = null; if (IsRelationMember && base.DataSource != m_Binder.List) base.DataSource = m_Binder.List; }
+                RowsRebuilt = () => { m_Selected.Rows.Clear(); m_ActiveRow = null; if (IsDataSetMember && base.DataSource != m_Binder.List) base.DataSource = m_Binder.List; }
             };
             // The grid has no add-row unless the layout asks for one (AllowAddNew defaults to No).
             AllowUserToAddRows = false;
         }
         /// <summary>
-        /// A "Table.Relation" member: the DataGridView shows the child rows the binder resolved, as Mono's
-        /// related currency manager throws on a parent table that has no rows yet.
+        /// A member of a DataSet: the DataGridView shows the rows the binder resolved, as Mono's currency manager
+        /// throws on a table the designer adds only at the DataSet's EndInit, after the grid's, and on a
+        /// "Table.Relation" whose parent table has no rows yet; a throw there leaves the DataGridView unable to bind.
         /// </summary>
-        private bool IsRelationMember { get { return m_DataSource is System.Data.DataSet && m_DataMember.IndexOf('.') > 0; } }
+        private bool IsDataSetMember { get { return m_DataSource is System.Data.DataSet && m_DataMember.Length > 0; } }
         public UltraGridLayout DisplayLayout { get { return m_Layout; } }
         public new RowsCollection Rows { get { return m_Rows; } }
         public new Selected Selected { get { return m_Selected; } }
@@ -797,7 +798,7 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (m_InInit) return;
             m_Binder.Bind(m_DataSource, m_DataMember);
-            if (IsRelationMember) return;
+            if (IsDataSetMember) return;
             try { base.DataMember = m_DataMember; base.DataSource = m_DataSource; } catch (Exception) { }
         }
         public UltraGridRow ActiveRow
