@@ -19,9 +19,9 @@ Public Class ClampTests
     End Function
 
     ''' <summary>A clamp type as the clamp families give it: pipe accessory, Api_Type CLAMP.</summary>
-    Private Shared Function NewClampSymbol(doc As Document, familyName As String, symbolName As String) As FamilySymbol
+    Private Shared Function NewClampSymbol(doc As Document, familyName As String, symbolName As String, Optional family As Family = Nothing) As FamilySymbol
         Dim cat As New Category(BuiltInCategory.OST_PipeAccessory)
-        Dim family = doc.AddElement(New Family With {.Name = familyName, .FamilyCategory = cat})
+        If family Is Nothing Then family = doc.AddElement(New Family With {.Name = familyName, .FamilyCategory = cat})
         Dim symbol = doc.AddElement(New FamilySymbol With {.Name = symbolName, .FamilyName = familyName, .Family = family, .Category = cat})
         symbol.AddParameter(New Parameter("Api_Type", "CLAMP"))
         Return symbol
@@ -78,11 +78,18 @@ Public Class ClampTests
     Public Sub ListClampWritesTheClampAssignedInTheFormOnOk()
         Dim doc As New Document()
         Dim symbol = NewClampSymbol(doc, "F", "Collier")
+        Dim d400 = NewClampSymbol(doc, "Collier Bora", "D400", NewClampSymbol(doc, "Collier Bora", "D200").Family)
         Dim cd = CommandData(doc)
         Dim message As String = String.Empty
+        ' A click on a grid's cell showing the text makes it the current cell.
+        Dim ClickCell = Sub(form As CFListClampsV2, gridName As String, text As String)
+                            Dim grid = DirectCast(form.Controls.Find(gridName, True).Single(), System.Windows.Forms.DataGridView)
+                            grid.CurrentCell = grid.Rows.Cast(Of System.Windows.Forms.DataGridViewRow)().SelectMany(Function(r) r.Cells.Cast(Of System.Windows.Forms.DataGridViewCell)()).FirstOrDefault(Function(c) text.Equals(c.Value))
+                        End Sub
         Using revitWindow As New System.Windows.Forms.Form(), timer As New System.Windows.Forms.Timer With {.Interval = 50}
             cd.Application.MainWindowHandle = revitWindow.Handle
-            ' The user picks the clamp in the list, assigns it to pipes, turns auto diameter on and confirms.
+            ' The user picks the clamp in the list, assigns it to pipes, turns auto diameter on, assigns a type of the
+            ' second family to ducts and confirms.
             AddHandler timer.Tick,
                 Sub()
                     Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFListClampsV2)().FirstOrDefault()
@@ -96,6 +103,11 @@ Public Class ClampTests
                         Invoke(grid, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 0, 0, 0)})
                     DirectCast(form.Controls.Find("BtnPipeDefault", True).Single(), System.Windows.Forms.Button).PerformClick()
                     DirectCast(form.Controls.Find("CkPipeUseAutoDiameter", True).Single(), System.Windows.Forms.CheckBox).Checked = True
+                    ' On the ducts' tab, the second family, its type D400, and Appliquer.
+                    DirectCast(form.Controls.Find("TabOptions", True).Single(), System.Windows.Forms.TabControl).SelectedTab = DirectCast(form.Controls.Find("TbDucts", True).Single(), System.Windows.Forms.TabPage)
+                    ClickCell(form, "GridFamily", "Collier Bora")
+                    ClickCell(form, "GridFamilySymbol", "D400")
+                    DirectCast(form.Controls.Find("BtnDuctDefault", True).Single(), System.Windows.Forms.Button).PerformClick()
                     DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
                 End Sub
             timer.Start()
@@ -105,6 +117,7 @@ Public Class ClampTests
         Assert.Equal(CInt(symbol.Id.Value), pipes.DefaultFamilySymbolId)
         Assert.Equal(CInt(symbol.Family.Id.Value), pipes.DefaultFamilyId)
         Assert.True(pipes.AutoDiameterOn)
+        Assert.Equal(CInt(d400.Id.Value), New SettingsClamps(doc, BuiltInSettings.Duct).DefaultFamilySymbolId)
     End Sub
 
     <Fact>
