@@ -31,70 +31,61 @@ Public Class UnionCommandTests
         Assert.True(RevitScene.Ends(left)(0).AllRefs.Cast(Of Connector).Any(Function(c) c.Owner.Id <> pipe.Id))
     End Sub
 
-    <Fact>
-    Public Sub ChangeTypeUnionWritesTheRowTheDialogPreselectsWhenTheUserKeepsIt()
-        Dim s As New RevitScene()
-        Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = "Té PEHD"})
-        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_PEHD_TE"))
-        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 4))
-        Dim fitting = s.AddFitting(New XYZ(0, 0, 0), New XYZ(0, 0, 0), XYZ.BasisX)
+    ''' <summary>A fitting at x of a new type with the Api_Type and UnionsMayBe given; returns its X1_TypeUnion.</summary>
+    Private Shared Function AddUnionFitting(s As RevitScene, x As Double, apiType As String, unionsMayBe As Integer, typeUnion As Integer) As Autodesk.Revit.DB.Parameter
+        Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = apiType})
+        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", apiType))
+        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", unionsMayBe))
+        Dim fitting = s.AddFitting(New XYZ(x, 0, 0), New XYZ(x, 0, 0), XYZ.BasisX)
         fitting.Symbol = symbol : fitting.TypeId = symbol.Id
-        Dim joint = fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", 0))
-        s.UiDoc.Selection.SetElementIds(New List(Of ElementId) From {fitting.Id})
+        Return fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", typeUnion))
+    End Function
+
+    ''' <summary>Runs CmdChangeTypeUnion on every fitting, selected; once its dialog shows, the user gives one answer a tick.</summary>
+    Private Shared Function RunChangeTypeUnion(s As RevitScene, ParamArray answers As Action(Of CFDlgChangeUnion)()) As Result
+        s.UiDoc.Selection.SetElementIds(s.Doc.Elements.OfType(Of FamilyInstance)().Select(Function(f) f.Id).ToList())
         Using revitWindow As New System.Windows.Forms.Form(), timer As New System.Windows.Forms.Timer With {.Interval = 50}
             s.Data.Application.MainWindowHandle = revitWindow.Handle
-            ' The dialog opens on its first row (Bride, what UnionsMayBe 4 allows); the user answers OK.
+            Dim given As Integer
             AddHandler timer.Tick,
                 Sub()
                     Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFDlgChangeUnion)().FirstOrDefault()
                     If form Is Nothing OrElse Not form.Visible Then Return
-                    timer.Stop()
-                    DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
+                    given += 1
+                    If given = answers.Length Then timer.Stop()
+                    answers(given - 1)(form)
                 End Sub
             timer.Start()
-            Assert.Equal(Result.Succeeded, s.Run(New CmdChangeTypeUnion()))
+            Return s.Run(New CmdChangeTypeUnion())
         End Using
+    End Function
+
+    Private Shared Sub PressOk(form As CFDlgChangeUnion)
+        DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ChangeTypeUnionWritesTheRowTheDialogPreselectsWhenTheUserKeepsIt()
+        Dim s As New RevitScene()
+        Dim joint = AddUnionFitting(s, 0, "GBT_PEHD_TE", 4, 0)
+        ' The dialog opens on its first row (Bride, what UnionsMayBe 4 allows); the user answers OK.
+        Assert.Equal(Result.Succeeded, RunChangeTypeUnion(s, AddressOf PressOk))
         Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), joint.AsInteger())
     End Sub
 
     <Fact>
     Public Sub ChangeTypeUnionWritesTheRowTheUserClicksAndLeavesOtherFittings()
         Dim s As New RevitScene()
-        Dim pehd = s.Doc.AddElement(New FamilySymbol With {.Name = "Coude PEHD"})
-        pehd.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_PEHD_Coude90"))
-        pehd.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 5))
-        Dim steel = s.Doc.AddElement(New FamilySymbol With {.Name = "Coude acier"})
-        steel.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", "GBT_ACIER_Coude"))
-        steel.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", 5))
-        Dim joints As New List(Of Autodesk.Revit.DB.Parameter)
-        For Each symbol In {pehd, steel}
-            Dim fitting = s.AddFitting(New XYZ(joints.Count * 5, 0, 0), New XYZ(joints.Count * 5, 0, 0), XYZ.BasisX)
-            fitting.Symbol = symbol : fitting.TypeId = symbol.Id
-            joints.Add(fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", 3)))
-        Next
-        s.UiDoc.Selection.SetElementIds(s.Doc.Elements.OfType(Of FamilyInstance)().Select(Function(f) f.Id).ToList())
-        Using revitWindow As New System.Windows.Forms.Form(), timer As New System.Windows.Forms.Timer With {.Interval = 50}
-            s.Data.Application.MainWindowHandle = revitWindow.Handle
-            Dim clicked As Boolean
-            ' Rows Soudure | Bride: a click on Bride deselects the Windows Forms row Soudure, then selects Bride; OK on a later tick.
-            AddHandler timer.Tick,
-                Sub()
-                    Dim form = System.Windows.Forms.Application.OpenForms.OfType(Of CFDlgChangeUnion)().FirstOrDefault()
-                    If form Is Nothing OrElse Not form.Visible Then Return
-                    If Not clicked Then
-                        Dim rows = DirectCast(form.Controls.Find("ListView", True).Single(), System.Windows.Forms.ListView).Items
-                        rows(0).Selected = False : rows(1).Selected = True
-                        clicked = True
-                        Return
-                    End If
-                    timer.Stop()
-                    DirectCast(form.Controls.Find("BtnOk", True).Single(), System.Windows.Forms.Button).PerformClick()
-                End Sub
-            timer.Start()
-            Assert.Equal(Result.Succeeded, s.Run(New CmdChangeTypeUnion()))
-        End Using
-        Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), joints(0).AsInteger())
-        Assert.Equal(3, joints(1).AsInteger())
+        Dim pehd = AddUnionFitting(s, 0, "GBT_PEHD_Coude90", 5, 3)
+        Dim steel = AddUnionFitting(s, 5, "GBT_ACIER_Coude", 5, 3)
+        ' Rows Soudure | Bride: a click on Bride deselects the Windows Forms row Soudure, then selects Bride; OK on a later tick.
+        Dim clickBride = Sub(form As CFDlgChangeUnion)
+                             Dim rows = DirectCast(form.Controls.Find("ListView", True).Single(), System.Windows.Forms.ListView).Items
+                             rows(0).Selected = False : rows(1).Selected = True
+                         End Sub
+        Assert.Equal(Result.Succeeded, RunChangeTypeUnion(s, clickBride, AddressOf PressOk))
+        Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), pehd.AsInteger())
+        Assert.Equal(3, steel.AsInteger())
     End Sub
 
 End Class
