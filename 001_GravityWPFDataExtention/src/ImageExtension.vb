@@ -21,10 +21,11 @@ Module ImageExtension
             Dim mEncoder As New BmpBitmapEncoder()
             mEncoder.Frames.Add(BitmapFrame.Create(Source))
             mEncoder.Save(tStream)
-            Dim bmp As New System.Drawing.Bitmap(tStream)
-            ' The copy keeps the pixels once the stream is disposed; a GDI+ bitmap built on a
-            ' stream needs that stream to stay open.
-            Return New System.Drawing.Bitmap(bmp)
+            Using bmp As New System.Drawing.Bitmap(tStream)
+                ' The copy keeps the pixels once the stream is disposed; a GDI+ bitmap built on a
+                ' stream needs that stream to stay open.
+                Return New System.Drawing.Bitmap(bmp)
+            End Using
         End Using
     End Function
 
@@ -65,6 +66,7 @@ Module ImageExtension
 
         End If
         sImage.Save(m, System.Drawing.Imaging.ImageFormat.Png)
+        m.Position = 0
         bmp.BeginInit()
         bmp.StreamSource = m
         bmp.EndInit()
@@ -109,15 +111,17 @@ Module ImageExtension
 
         ' Working on a copy leaves Source unchanged.
         Dim vSource As New System.Drawing.Bitmap(Source)
-        Dim att As New System.Drawing.Imaging.ImageAttributes
+        Using att As New System.Drawing.Imaging.ImageAttributes
 
         att.SetColorMatrix(colorMatrice)
 
         Using g As Graphics = Graphics.FromImage(vSource)
+            g.CompositingMode = CompositingMode.SourceCopy
 
             g.DrawImage(vSource, New Rectangle(0, 0, vSource.Width, vSource.Height),
             0, 0, vSource.Width, vSource.Height, GraphicsUnit.Pixel, att)
 
+        End Using
         End Using
         Return vSource
     End Function
@@ -131,6 +135,9 @@ Module ImageExtension
 
         ' Stride is the row length in bytes, rounded up to whole bytes; for example 10 pixels at
         ' 32 bits give (320 + 7) \ 8 = 40 bytes.
+        If Source.Format <> PixelFormats.Bgra32 AndAlso Source.Format <> PixelFormats.Bgr32 AndAlso Source.Format <> PixelFormats.Pbgra32 Then
+            Source = New FormatConvertedBitmap(Source, PixelFormats.Bgra32, Nothing, 0)
+        End If
         Dim stride As Integer = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
         Dim pixels(stride * Source.PixelHeight - 1) As Byte
 
@@ -164,7 +171,7 @@ Module ImageExtension
     Public Function ToGrayedSource(Source As IO.Stream) As ImageSource
 
 
-        Dim GrayImage As Bitmap = CType(System.Drawing.Image.FromStream(Source), Bitmap)
+        Using GrayImage As Bitmap = CType(System.Drawing.Image.FromStream(Source), Bitmap)
 
 
         If GrayImage Is Nothing Then
@@ -213,6 +220,7 @@ Module ImageExtension
             ' freed if that call throws.
             DeleteObject(hBitmap)
         End Try
+        End Using
 
     End Function
 
