@@ -66,11 +66,11 @@ Public Class CmdReadPreferences
             Dim filename As String = dlg.FileName
             Dim xml As XDocument
             If (File.Exists(filename)) Then
-                Dim sr As New StreamReader(filename)
-                ' With no resolver, external DTDs or entities named in the file are not fetched
-                ' during loading.
-                xml = XDocument.Load(New XmlTextReader(sr) With {.XmlResolver = Nothing})
-                sr.Close()
+                Using sr As New StreamReader(filename)
+                    ' With no resolver, external DTDs or entities named in the file are not fetched
+                    ' during loading.
+                    xml = XDocument.Load(New XmlTextReader(sr) With {.XmlResolver = Nothing})
+                End Using
                 Dim Response = ""
                 'valide le fichier 
                 '--------------------------------------------------
@@ -248,9 +248,10 @@ Friend Class SchemaValidationHelper
             Throw New Exception("Impossible de trouver la ressource de schéma xml RoutingPreferenceBuilder intégrée.")
         End If
 
-        Dim r As System.IO.StreamReader = New System.IO.StreamReader(schemaStream)
+        Using r As System.IO.StreamReader = New System.IO.StreamReader(schemaStream)
 
-        Return r.ReadToEnd()
+            Return r.ReadToEnd()
+        End Using
     End Function
 End Class
 Friend Class CsRoutingUnitConvert
@@ -264,8 +265,8 @@ Friend Class CsRoutingUnitConvert
     Public Shared Function ConvertValueToFeet(unitValue As Double, document As Document) As Double
         Dim valeurUnite As Double = ConvertValueDocumentUnits(unitValue, document)
         ' cf is the size of one document unit in feet. In a millimetre document, 304.8 converts to
-        ' 92903.04, so cf = 1/304.8 and the result is 1.0 ft. An input of 0 gives 0/0, which is
-        ' NaN.
+        ' 92903.04, so cf = 1/304.8 and the result is 1.0 ft. An input of 0 returns 0 directly.
+        If unitValue = 0 Then Return 0
         Dim cf As Double = unitValue / valeurUnite
         ConvertValueToFeet = unitValue * cf
     End Function
@@ -280,7 +281,7 @@ Friend Class CsRoutingUnitConvert
             Case "DUT_CENTIMETERS"
                 ResultUnit = "autodesk.unit.unit:centimeters-1.0.1"
             Case "DUT_METERS"
-                ResultUnit = "autodesk.unit.unit:meters-1.0.0"
+                ResultUnit = "autodesk.unit.unit:meters-1.0.1"
         End Select
         ' Codes that are not listed pass through unchanged, apart from being lower-cased and
         ' having their spaces removed.
