@@ -74,8 +74,8 @@ Friend Class ImportsUtils
     ' =================================================
     Private WithEvents WpfReport As Gravity.WPF.ListFamiliesValidity
     ''' <summary>
-    ''' Created in the constructor so GetAllFamiliesValid can append without a null check. The
-    ''' setters can replace them.
+    ''' Created in the constructor, so neither is Nothing; GetAllFamiliesValid starts the valid
+    ''' list afresh on each run. The setters can replace them.
     ''' </summary>
     Private m_ListLoadedFamiliesFiles As List(Of String)
     Private m_ListFamiliesValidFiles As List(Of String)
@@ -258,8 +258,11 @@ Friend Class ImportsUtils
         ' XmlResolver Nothing keeps external DTDs and entities from being fetched while parsing.
         ' Malformed XML throws from Load instead of returning False.
         xmlFile = New StreamReader(XmlPreferenceFullFileName)
-        m_RoutingPreferenceBuilderDoc = XDocument.Load(New XmlTextReader(xmlFile) With {.XmlResolver = Nothing})
-        xmlFile.Close()
+        Try
+            m_RoutingPreferenceBuilderDoc = XDocument.Load(New XmlTextReader(xmlFile) With {.XmlResolver = Nothing})
+        Finally
+            xmlFile.Close()
+        End Try
         ' ================================
         ' Autre Schema XSd
         ' ================================
@@ -301,6 +304,7 @@ Friend Class ImportsUtils
         ' Dictionnaire pour mémoriser tous les status de validation 
         ' ---------------------------------------------------------
         FileStatusDictionary = New Dictionary(Of String, ParseFamilyStatus)
+        ListFamiliesValidFiles = New List(Of String)
 
         ' ============================================================
         ' Vérifier que le fichier de préférences de routage (XML) existe
@@ -319,8 +323,11 @@ Friend Class ImportsUtils
             Dim xmlFile As StreamReader
             xmlFile = New StreamReader(xmlFilePath)
             ' Same parse settings as ControlBeforeImport; load errors reach the caller.
-            RoutingPreferenceBuilderDoc = XDocument.Load(New XmlTextReader(xmlFile) With {.XmlResolver = Nothing})
-            xmlFile.Close()
+            Try
+                RoutingPreferenceBuilderDoc = XDocument.Load(New XmlTextReader(xmlFile) With {.XmlResolver = Nothing})
+            Finally
+                xmlFile.Close()
+            End Try
 
             ' Validation du fichier avec le Schémas. 
             Dim RouterBuilderDataErrorMsg As String = String.Empty
@@ -388,12 +395,12 @@ Friend Class ImportsUtils
                     ' Utilisation du répertoire Racine.
                     ' ---------------------------------
                     If IsPathBaseFamiliesOther Then
-                        ' Replace swaps every ".." in the string, not only the leading one.
+                        ' Only the leading ".." is swapped for the base folder.
                         ' Example: "..\Pipe\Elbow.rfa" with base "D:\Fam" becomes
                         ' "D:\Fam\Pipe\Elbow.rfa".
-                        pathFile = pathFile.Replace("..", PathFamiliesAdmin)
+                        pathFile = PathFamiliesAdmin & pathFile.Substring(2)
                     Else
-                        pathFile = pathFile.Replace("..", PathBaseGravityFamilies)
+                        pathFile = PathBaseGravityFamilies & pathFile.Substring(2)
                     End If
                 End If
 
@@ -447,7 +454,7 @@ Friend Class ImportsUtils
                 If Not FileStatusDictionary.ContainsKey(pathFile) Then FileStatusDictionary.Add(pathFile, ParseStatus)
 
                 ' Liste des familles à montrer sous forme d'icone....
-                ListFamiliesValidFiles.Add(pathFile)
+                If IsValideFile Then ListFamiliesValidFiles.Add(pathFile)
             Next
         End If
 
@@ -522,8 +529,7 @@ Friend Class ImportsUtils
         If File.Exists(XmlListLoadedFamiliesFileName) Then
             File.Delete(XmlListLoadedFamiliesFileName)
         End If
-        ' This list also holds families that failed validation, because GetAllFamiliesValid
-        ' appends every path.
+        ' This list holds only the families that passed validation in GetAllFamiliesValid.
         SerializeList.SerializeObject(Me.ListFamiliesValidFiles, XmlListLoadedFamiliesFileName)
 
         '-------------------------------
