@@ -216,6 +216,7 @@ Public Class DuctPreferencesUtils
                     DuctSizeSettings.AddSize(DuctShape.Round, NewSize)
 
                     tr.Commit()
+                    Return True
                 Catch ex As Exception
                     tr.RollBack()
                     System.Windows.MessageBox.Show("Impossible d'ajouter une nouvelle Taille" + ControlChars.NewLine + ControlChars.NewLine + ex.Message, "Erreur", System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
