@@ -114,7 +114,9 @@ Public Class DuctTypeItem
     Public Overrides Function GetHashCode() As Integer
         ' The hash comes from Key alone, so Key should not change while the item is in a hashed
         ' collection.
-        Return m_Key.GetHashCode()
+        Return System.Globalization.CultureInfo.CurrentCulture.CompareInfo.GetHashCode(m_Key,
+            System.Globalization.CompareOptions.IgnoreCase Or System.Globalization.CompareOptions.IgnoreKanaType Or
+            System.Globalization.CompareOptions.IgnoreWidth)
     End Function
 #End Region
 End Class
