@@ -19,8 +19,9 @@ Module ImageExtension
             Dim encoder As New BmpBitmapEncoder()
             encoder.Frames.Add(BitmapFrame.Create(Source))
             encoder.Save(memoryStream)
-            Dim bitmap As New Bitmap(memoryStream)
-            Return New Bitmap(bitmap)
+            Using bitmap As New Bitmap(memoryStream)
+                Return New Bitmap(bitmap)
+            End Using
         End Using
     End Function
 
@@ -49,17 +50,23 @@ Module ImageExtension
         ' Works on a copy, so Source is unchanged; the copy is drawn onto itself through the
         ' matrix.
         Dim bmp As New Bitmap(Source)
-        Dim attributes As New ImageAttributes()
-        attributes.SetColorMatrix(New ColorMatrix(grayMatrix))
+        Using attributes As New ImageAttributes()
+            attributes.SetColorMatrix(New ColorMatrix(grayMatrix))
 
-        Using g As Graphics = Graphics.FromImage(bmp)
-            g.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attributes)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+                g.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attributes)
+            End Using
         End Using
 
         Return bmp
     End Function
 
     Public Function ToGrayedSource(Source As BitmapSource) As BitmapSource
+        ' Other formats are converted first, as the loop below reads 4-byte pixels.
+        If Source.Format <> PixelFormats.Bgra32 AndAlso Source.Format <> PixelFormats.Bgr32 AndAlso Source.Format <> PixelFormats.Pbgra32 Then
+            Source = New FormatConvertedBitmap(Source, PixelFormats.Bgra32, Nothing, 0)
+        End If
         ' Rounds the bits per row up to whole bytes: 10 pixels at 32 bpp give (320 + 7) \ 8 = 40
         ' bytes.
         Dim stride As Integer = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
@@ -113,6 +120,7 @@ Module ImageExtension
             Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(handle, IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
         Finally
             DeleteObject(handle)
+            Bitmap.Dispose()
         End Try
     End Function
 End Module
