@@ -35,7 +35,10 @@ Partial Public Class MainWindow
         PopulateDuctSizeList()
     End Sub
     Private Function GetSelectedSize() As Double
-        Return Double.Parse(Me.ComboBox_PipeSizes.SelectedItem.ToString())
+        Dim sizeText As String = Me.ComboBox_PipeSizes.SelectedItem.ToString()
+        If sizeText.EndsWith("mm") Then sizeText = sizeText.Substring(0, sizeText.Length - 2)
+        ' The list shows millimetres; Revit lengths are in feet (304.8 mm per foot).
+        Return Double.Parse(sizeText) / 304.8
     End Function
 
     ''' <summary>
