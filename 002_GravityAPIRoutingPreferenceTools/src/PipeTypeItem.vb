@@ -1,5 +1,6 @@
 Option Compare Text
 Imports System.Drawing
+Imports System.Globalization
 Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.DB.Plumbing
 Imports Gravity.WIN.Common
@@ -114,7 +115,7 @@ Public Class PipeTypeItem
     Public Overrides Function GetHashCode() As Integer
         ' The hash comes from Key alone, so Key should not change while the item is in a hashed
         ' collection.
-        Return m_Key.GetHashCode()
+        Return CultureInfo.CurrentCulture.CompareInfo.GetHashCode(m_Key, CompareOptions.IgnoreCase Or CompareOptions.IgnoreKanaType Or CompareOptions.IgnoreWidth)
     End Function
 #End Region
 End Class
