@@ -100,8 +100,9 @@ Public Class RoutingPreferenceDuctBuilder
                 ' Every Family element must have a filename attribute.
                 Dim FamilyName = familyXElement.Attribute(XName.Get("filename")).Value
                 Try
-                    ' FamilyNoLoad, FamilyLoadYes and FamilyAlreadyExist continue silently.
-                    ' Only a missing file or a non-.rfa file shows a dialog.
+                    ' FamilyNoLoad, FamilyLoadYes and FamilyAlreadyExist continue here. A missing
+                    ' file or a non-.rfa file shows a dialog; LoadFamilyFromXml shows one itself when
+                    ' loading the file throws.
                     Select Case LoadFamilyFromXml(FamilyName, findFolderUtility, usePathBaseFamilyOther, PathBaseFamilyOther, pathBaseFamilyGravity, StatusMessage)
                         Case ParseFamilyStatus.FamilyFileNoFound
                             ' Gérer Ignorer pour tous les cas
@@ -303,9 +304,9 @@ Public Class RoutingPreferenceDuctBuilder
         ' "..\Coudes\X.rfa" becomes "<base>\Coudes\X.rfa".
         If FamilyPath.StartsWith("..\") Then
             If UsePathBaseFamilyOther = True Then
-                FamilyPath = FamilyPath.Replace("..", PathBaseFamilyOther)
+                FamilyPath = PathBaseFamilyOther & FamilyPath.Substring(2)
             Else
-                FamilyPath = FamilyPath.Replace("..", PathBaseFamilyGravity)
+                FamilyPath = PathBaseFamilyGravity & FamilyPath.Substring(2)
             End If
         End If
 
@@ -343,6 +344,7 @@ Public Class RoutingPreferenceDuctBuilder
             Catch ex As Exception
                 StatusMessage = "Ne peut pas charger la famille " + FamilyName + ": " + ex.ToString()
                 retourEnum = ParseFamilyStatus.FamilyNoLoad
+                ShowErrorDialog(My.Resources.Cls_Tsk_LoadFamily_Title, StatusMessage)
             End Try
         End If
         Return retourEnum
@@ -441,7 +443,7 @@ Public Class RoutingPreferenceDuctBuilder
 
 
     Private Shared Function CreateXmlFromDuctType(DuctType As DuctType) As XElement
-        Dim DuctTypeElement As New XElement(XName.Get("DuctType"))
+        Dim DuctTypeElement As New XElement(XName.Get("PipeType"))
         DuctTypeElement.Add(New XAttribute(XName.Get("name"), DuctType.Name))
         Return DuctTypeElement
     End Function
@@ -611,6 +613,8 @@ Public Class RoutingPreferenceDuctBuilder
             Catch ex As Exception
                 Throw New RoutingPreferenceDataException("Impossible d'obtenir l'attribut maximumSize dans: " + ruleXElement.ToString())
             End Try
+            If maximumSizeAttribute Is Nothing Then _
+                Throw New RoutingPreferenceDataException("Impossible d'obtenir l'attribut maximumSize dans: " + ruleXElement.ToString())
             Dim minimumSize As Double
             Dim maximumSize As Double
             Dim returnMinSize As Boolean = Double.TryParse(minimumSizeAttribute.Value, NumberStyles.Float, CultureInfo.InvariantCulture, minimumSize)
