@@ -4,7 +4,7 @@ Imports System.Xml.Serialization
 Module SerializeList
     Public Sub SerializeObject(ByVal list As List(Of String), ByVal fileName As String)
         Dim ser As XmlSerializer = New XmlSerializer(GetType(List(Of String)))
-        Using writer As FileStream = File.OpenWrite(fileName)
+        Using writer As FileStream = File.Create(fileName)
             ser.Serialize(writer, list)
         End Using
     End Sub
