@@ -58,6 +58,7 @@ Partial Friend Class TaskDialogueUtility
 			sb.AppendLine(text)
 		Next
 
+		dlg1.ExpandedContent = sb.ToString()
 		dlg1.VerificationText = "Voir le rapport des importations de familles..."
 
 		dlg1.Show()
