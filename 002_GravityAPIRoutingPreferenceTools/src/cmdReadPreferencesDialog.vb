@@ -81,13 +81,13 @@ Public Class CmdReadPreferencesDialog
 
             ' DTD processing is ignored and no resolver is set, so loading the file does not fetch
             ' external entities or documents.
-            Dim streamReader = New StreamReader(RoutingPreferencePath)
-            Dim xmlReader = New XmlTextReader(streamReader) With {
-                .DtdProcessing = DtdProcessing.Ignore,
-                .XmlResolver = Nothing
-            }
-            XmlRoutingPreference = XDocument.Load(xmlReader)
-            streamReader.Close()
+            Using streamReader = New StreamReader(RoutingPreferencePath)
+                Dim xmlReader = New XmlTextReader(streamReader) With {
+                    .DtdProcessing = DtdProcessing.Ignore,
+                    .XmlResolver = Nothing
+                }
+                XmlRoutingPreference = XDocument.Load(xmlReader)
+            End Using
 
             Dim errorMessage As String = String.Empty
 
