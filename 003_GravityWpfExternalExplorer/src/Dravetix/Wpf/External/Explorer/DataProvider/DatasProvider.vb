@@ -43,9 +43,13 @@ Public Class DatasProvider
             _XmlTools = New XmlDatasTools(DefaultVersionFamilies.Last)
 
             ' FamilyPaths
-            LoadFamilyPathsDatas(_DatasPath <> String.Empty) ' Charger FamilyPaths
+            Dim FamilyPathsLoaded As Boolean = LoadFamilyPathsDatas(_DatasPath <> String.Empty) ' Charger FamilyPaths
 
             LoadClassificationDatas(_DatasPath <> String.Empty)
+            ' Default nodes are added while the classification is read, so save afterwards.
+            If FamilyPathsLoaded AndAlso _NodesAdd Then
+                _XmlTools.Save()
+            End If
         End If
 
 
@@ -242,10 +246,14 @@ Public Class DatasProvider
         AddHandler Loaded_XmlDataCompleted, AddressOf LoadedXmlDataCompleted
         _XmlDatasClassificationFullFileName = IO.Path.Combine(_DatasPath, "Classification.xml")
         If IO.File.Exists(_XmlDatasClassificationFullFileName) Then
-            ' A malformed file throws here, outside any Try, and the exception reaches the caller
-            ' of New.
-            _XdocClassification = XDocument.Load(_XmlDatasClassificationFullFileName)
-            ' Always True once Load has returned.
+            ' A malformed file leaves the document unset, so the handler falls back to the defaults.
+            Try
+                _XdocClassification = XDocument.Load(_XmlDatasClassificationFullFileName)
+            Catch ex As Exception
+                _XdocClassification = Nothing
+                Messages.WinMessages.ShowMessageError("Une erreur c'est produite lors de la mise en forme des Datas Xml Classification !." & vbCrLf & ex.Message, "Erreur  Datas")
+            End Try
+            ' True only when Load has succeeded.
             Dim Result = _XdocClassification IsNot Nothing
             RaiseEvent Loaded_XmlDataCompleted(Me, New XmlDataCompletedEventArgs(_XdocClassification))
             Return Result
