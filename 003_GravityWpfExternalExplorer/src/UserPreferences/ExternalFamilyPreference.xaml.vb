@@ -132,8 +132,8 @@ Public Class ExternalFamilyPreferences
             Return m_FindCurrentFolder
         End Get
         Set(ByVal value As Boolean)
-            ' The option setters never touch IsPathsChanged. Changing only options does not make
-            ' OK write to the registry, while Apply always does.
+            ' The option setters never touch IsPathsChanged. OK and Apply both write the options
+            ' to the registry.
             m_FindCurrentFolder = value
             Me.NotifyPropertyChanged("FindCurrentFolder")
         End Set
@@ -155,7 +155,7 @@ Public Class ExternalFamilyPreferences
         End Get
         Set(ByVal value As Boolean)
             m_AllowRecordFiltering = value
-            Me.NotifyPropertyChanged("FilterColumn")
+            Me.NotifyPropertyChanged("AllowRecordFiltering")
         End Set
     End Property
 #End Region
@@ -166,8 +166,7 @@ Public Class ExternalFamilyPreferences
         ' exit if no selected
         If Not bCanceled Then
             Dim hold As String = SetPathDatas(PathSr)
-            ' SetPathDatas returns its argument in every branch, so this only rejects an empty
-            ' selection.
+            ' SetPathDatas returns an empty string when the data folder is not usable.
             If hold <> String.Empty Then
                 PathDatas = hold
             End If
@@ -218,10 +217,8 @@ Public Class ExternalFamilyPreferences
     End Function
 
     Private Sub BtnOk_Click(sender As Object, e As RoutedEventArgs)
-        ' All six values are written, but only when a path changed.
-        If IsPathsChanged Then
-            SetValues()
-        End If
+        ' All six values are written.
+        SetValues()
         Me.DialogResult = True
         Me.Close()
     End Sub
@@ -232,8 +229,7 @@ Public Class ExternalFamilyPreferences
     End Sub
 
     Private Sub BtnApply_Click(sender As Object, e As RoutedEventArgs)
-        ' Writes unconditionally and clears the flag, so a following OK writes again only after a
-        ' further path edit.
+        ' Writes unconditionally and clears the flag.
         SetValues()
         Me.IsPathsChanged = False
     End Sub
@@ -258,7 +254,7 @@ Public Class ExternalFamilyPreferences
     Private Function SetPathDatas(ByVal sPathData As String) As String
         ' Three cases: the folder is missing (offer to create it and copy), the folder exists
         ' without the XML data (offer to copy), or both exist (nothing to do).
-        Dim Ret As String = sPathData
+        Dim Ret As String = String.Empty
         ' not exist pathdata and not exist xml datas, ask to create
         If CBool(Not Directory.Exists(sPathData) And Not FileFolderExplorerUtils.ExistXmlDatas(sPathData)) = True Then
             ' case 1
@@ -275,6 +271,8 @@ Public Class ExternalFamilyPreferences
                     Ret = sPathData
                 End If
             End If
+        Else
+            Ret = sPathData
         End If
         Return Ret
     End Function
