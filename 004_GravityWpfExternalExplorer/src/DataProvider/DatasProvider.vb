@@ -72,6 +72,12 @@ Namespace DataProvider
                 LoadFamilyPathsDatas(_DatasPath <> String.Empty)
 
                 LoadClassificationDatas(_DatasPath <> String.Empty)
+
+                ' Default nodes are added while the classification is parsed, so they are saved here
+                ' when the family-path file was loaded.
+                If _NodesAdd AndAlso _XmlTools.XdocFamilyPaths IsNot Nothing Then
+                    _XmlTools.Save()
+                End If
             End If
 
 
@@ -321,9 +327,14 @@ Namespace DataProvider
 			_XmlDatasClassificationFullFileName = Path.Combine(_DatasPath, "Classification.xml")
 
 			If File.Exists(_XmlDatasClassificationFullFileName) Then
-				' XDocument.Load is not wrapped in a Try here. A malformed file throws out of this
-				' method and out of the constructor.
-				_XdocClassification = XDocument.Load(_XmlDatasClassificationFullFileName)
+				' A malformed file leaves _XdocClassification as Nothing, so the handler uses the
+				' defaults.
+				Try
+					_XdocClassification = XDocument.Load(_XmlDatasClassificationFullFileName)
+				Catch ex As XmlException
+					WinMessages.ShowMessageError("Une erreur c'est produite lors de la mise en forme des Datas Xml Classification !." & vbCrLf & ex.Message, "Erreur  Datas")
+					_XdocClassification = Nothing
+				End Try
 
                 LoadClassificationDatas = _XdocClassification IsNot Nothing
 
