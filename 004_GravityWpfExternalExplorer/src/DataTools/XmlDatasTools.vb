@@ -166,11 +166,10 @@ Namespace DataTools
 
                     ' Ajoute les elements du noeuds Datas à l'interieur du Nouveau Noeud 'NodeFamilyPath'
                     DeskAux(0).AddFirst(New XElement(XName.Get("FamilyBasePath"), sFamilyBasePath))
-                    ' Each AddAfterSelf inserts directly after DeskAux(0), so these three end up
-                    ' in reverse call order.
-                    DeskAux(0).AddAfterSelf(New XElement(XName.Get("FamilyVersion"), sFamilyVersion))
-                    DeskAux(0).AddAfterSelf(New XElement(XName.Get("FamilyFolder"), sFamilyFolder))
-                    DeskAux(0).AddAfterSelf(New XElement(XName.Get("FamilyFullPath"), sFamilyFolder))
+                    ' Each Add appends inside DeskAux(0), so these three keep the call order.
+                    DeskAux(0).Add(New XElement(XName.Get("FamilyVersion"), sFamilyVersion))
+                    DeskAux(0).Add(New XElement(XName.Get("FamilyFolder"), sFamilyFolder))
+                    DeskAux(0).Add(New XElement(XName.Get("FamilyFullPath"), Path.Combine(sFamilyBasePath, sFamilyVersion, sFamilyFolder)))
                 End If
 
             Catch ex As Exception
@@ -196,10 +195,10 @@ Namespace DataTools
                 ' C:\ProgramData\Gravity\Libraries\French_INTL. This line is outside the Try, so a
                 ' Nothing version throws to the caller.
                 Dim sNewFamilyFullPath = Path.Combine(Default_BasePath_Families, Default_Version_Families, Default_Folder_Families)
-                Dim NewelementDatas As New XElement(XName.Get("FamilyBasePath"), Default_BasePath_Families,
-                "FamilyVersion", Default_Version_Families,
-                "FamilyFolder", Default_Folder_Families,
-                "FamilyFullPath", sNewFamilyFullPath)
+                Dim NewelementDatas As XElement() = {New XElement(XName.Get("FamilyBasePath"), Default_BasePath_Families),
+                New XElement(XName.Get("FamilyVersion"), Default_Version_Families),
+                New XElement(XName.Get("FamilyFolder"), Default_Folder_Families),
+                New XElement(XName.Get("FamilyFullPath"), sNewFamilyFullPath)}
 
                 ' When the document has no Datas element, First throws; the error is shown in a
                 ' message box.
@@ -213,8 +212,8 @@ Namespace DataTools
                         DeskAux.First.Add(New XElement(XName.Get("NodeFamilyPath"),
                         New XAttribute(XName.Get("Id"), sId)))
 
-                        ' Ajoute un noeud Datas aprés le premier Noeud du noeud 'Datas'
-                        DeskAux(0).FirstNode.AddAfterSelf(NewelementDatas)
+                        ' Ajoute les elements Datas à l'interieur du nouveau Noeud 'NodeFamilyPath'
+                        DeskAux(0).Element(XName.Get("NodeFamilyPath")).Add(NewelementDatas)
                     Else
                         ' Ajoute un nouveau Noeud 'NodeFamilyPath' avant le premier Noeud existant
                         DeskAux(0).AddBeforeSelf(New XElement(XName.Get("NodeFamilyPath"),
