@@ -176,6 +176,7 @@ Namespace UserPreferences
             End Get
             Set(value As Boolean)
                 m_FindCurrentFolder = value
+                IsPathsChanged = True
                 Me.NotifyPropertyChanged("FindCurrentFolder")
             End Set
         End Property
@@ -191,6 +192,7 @@ Namespace UserPreferences
             End Get
             Set(value As Boolean)
                 m_MinimizeImage = value
+                IsPathsChanged = True
                 Me.NotifyPropertyChanged("MinimizeImage")
             End Set
         End Property
@@ -206,7 +208,8 @@ Namespace UserPreferences
             End Get
             Set(value As Boolean)
                 m_AllowRecordFiltering = value
-                Me.NotifyPropertyChanged("FilterColumn")
+                IsPathsChanged = True
+                Me.NotifyPropertyChanged("AllowRecordFiltering")
             End Set
         End Property
 
@@ -222,8 +225,8 @@ Namespace UserPreferences
             PathDatas = FindPaths(InitPath, CancelButton)
             If Not CancelButton Then
                 Dim HoldPath As String = SetPathDatas(PathDatas)
-                ' SetPathDatas returns its argument in every branch, so this only skips an empty
-                ' selection.
+                ' SetPathDatas returns an empty string when the folder or its data is not
+                ' available, so this skips that case and an empty selection.
                 If HoldPath <> String.Empty Then
                     Me.PathDatas = HoldPath
                 End If
@@ -276,8 +279,8 @@ Namespace UserPreferences
         End Function
 
         Private Sub BtnOk_Click(sender As Object, e As RoutedEventArgs)
-            ' Only the three path setters raise the flag. If only the check boxes changed, Ok
-            ' writes nothing, while Apply always writes.
+            ' The path and option setters raise the flag. If nothing changed, Ok writes
+            ' nothing, while Apply always writes.
             If IsPathsChanged Then
                 SetValues()
             End If
@@ -293,7 +296,7 @@ Namespace UserPreferences
         End Sub
         Private Sub BtnApply_Click(sender As Object, e As RoutedEventArgs)
             SetValues()
-            ' Clearing the flag means a later Ok writes again only after another path change.
+            ' Clearing the flag means a later Ok writes again only after another change.
             IsPathsChanged = False
         End Sub
 
@@ -330,6 +333,7 @@ Namespace UserPreferences
             ' the XML data (copy only), or the data is present (no prompt). And evaluates both
             ' sides, so ExistXmlDatas also runs on a missing folder.
             If False = Directory.Exists(sPathData) And False = ExistXmlDatas(sPathData) Then
+                HoldPatH = String.Empty
                 ''question
                 If MessageBoxResult.Yes = ShowMessageQuestionYesNo("Le dossier des datas n'existe pas !." & vbCrLf & vbCrLf & "Voulez-vous créer ce dossier et importer les fichiers datas ?.", "Dossier des datas") Then
                     Dim Msg As String = CreateFolderAndImportDatas(sPathData)
@@ -342,6 +346,7 @@ Namespace UserPreferences
                 End If
 
             ElseIf True = Directory.Exists(sPathData) And False = ExistXmlDatas(sPathData) Then
+                HoldPatH = String.Empty
 
                 If MessageBoxResult.Yes = ShowMessageQuestionYesNo("Les fichiers des datas n'existe pas !." & vbCrLf & vbCrLf & "Voulez-vous importer les fichiers datas ?.", "Importe les fichiers datas") Then
                     Dim Msg As Boolean = ImportFilesDatas(sPathData)
