@@ -62,9 +62,8 @@ Namespace ViewModels
                 Return Me._CategorieName
             End Get
             Set(ByVal Value As String)
-                ' Option Compare Text applies. A name differing only in case is neither stored nor
-                ' notified.
-                If (Me._CategorieName <> Value) Then
+                ' Ordinal comparison. A name differing only in case is stored and notified.
+                If (Not String.Equals(Me._CategorieName, Value, StringComparison.Ordinal)) Then
                     Me._CategorieName = Value
                     OnPropertyChanged("CategorieName")
                 End If
