@@ -61,9 +61,9 @@ Namespace ViewModels
                 Return Me._ClassificationName
             End Get
             Set(ByVal Value As String)
-                ' Case-insensitive under Option Compare Text, so a case-only rename is dropped
-                ' without notification.
-                If (Me._ClassificationName <> Value) Then
+                ' Binary comparison regardless of Option Compare Text, so a case-only rename is
+                ' stored and notified.
+                If (StrComp(Me._ClassificationName, Value, CompareMethod.Binary) <> 0) Then
                     Me._ClassificationName = Value
                     OnPropertyChanged("ClassificationName")
                 End If
