@@ -21,7 +21,7 @@ Namespace ViewModels
 
     ''' <summary>
     ''' View model for the explorer and import grids. Each grid keeps two parallel stores:
-    ''' FamilyItem rows for display and the plain list of paths last passed in.
+    ''' FamilyItem rows for display and the plain list of their paths.
     ''' </summary>
     Public Class GridViewModel
         Inherits ViewModelBase
@@ -50,7 +50,7 @@ Namespace ViewModels
                 End If
 
                 _FamilyPathName = value
-                Me.NotifyPropertyChanged("PathName")
+                Me.NotifyPropertyChanged(NameOf(FamilyPathName))
             End Set
         End Property
 
@@ -166,15 +166,22 @@ Namespace ViewModels
                         Dim srcImage As ImageSource
                         Dim srcBitmap As Bitmap = (iStorage.ThumbnailImage).GetPreviewAsImage()
                         srcImage = srcBitmap.ToImageSource
+                        If srcBitmap IsNot Nothing Then srcBitmap.Dispose()
 
                         Me.ExplorerFields.Add(New FamilyItem() With {.FileName = sFile, .Thumbnail = srcImage, .Format = iStorage.BasicInfo.Format})
                     End If
                 End If
             Next
 
-            ' The caller's list is kept by reference, not copied. Later removals here also change
-            ' the caller's list.
-            Me.ExplorerListFiles = ListeFiles
+            ' When ClearDatas is True or no list is held yet, the caller's list is kept by
+            ' reference, not copied. Later removals here also change that list.
+            If ClearDatas = True OrElse Me.ExplorerListFiles Is Nothing Then
+                Me.ExplorerListFiles = ListeFiles
+            Else
+                Dim mergedFiles As New List(Of String)(Me.ExplorerListFiles)
+                mergedFiles.AddRange(ListeFiles)
+                Me.ExplorerListFiles = mergedFiles
+            End If
         End Sub
 
         ''' <summary>
@@ -186,7 +193,7 @@ Namespace ViewModels
                 Try
                     ' And evaluates both sides, so the path removal runs even when the row was not
                     ' found. The result is True only if both removals succeed.
-                    Return Me.ExplorerFields.Remove(Item) And Me.ExplorerListFiles.Remove(Item.FileName)
+                    Return Me.ExplorerFields.Remove(Item) And Me.ExplorerListFiles.Remove(Item.FileName.Split({vbCrLf}, StringSplitOptions.None)(0))
                 Catch ex As Exception
                     ShowMessageError("Une erreur c'est produite lors de la supression d'un élément !." & vbCrLf & ex.Message, "Erreur  Datas")
                 End Try
@@ -214,20 +221,27 @@ Namespace ViewModels
                         Dim srcImage As ImageSource
                         Dim srcBitmap As Bitmap = (iStorage.ThumbnailImage).GetPreviewAsImage()
                         srcImage = srcBitmap.ToImageSource
+                        If srcBitmap IsNot Nothing Then srcBitmap.Dispose()
 
                         Me.ImportFields.Add(New FamilyItem() With {.FileName = sFile, .Thumbnail = srcImage, .Format = iStorage.BasicInfo.Format})
                     End If
                 End If
             Next
 
-            Me.ImportListFiles = ListeFiles
+            If ClearDatas = True OrElse Me.ImportListFiles Is Nothing Then
+                Me.ImportListFiles = ListeFiles
+            Else
+                Dim mergedFiles As New List(Of String)(Me.ImportListFiles)
+                mergedFiles.AddRange(ListeFiles)
+                Me.ImportListFiles = mergedFiles
+            End If
         End Sub
 
         Public Function DeleteImportDatas(Item As FamilyItem) As Boolean
             If (Me.ImportFields.Count > 0) Then
                 Try
                     ' Both removals always run, as in DeleteExplorerDatas.
-                    Return Me.ImportFields.Remove(Item) And Me.ImportListFiles.Remove(Item.FileName)
+                    Return Me.ImportFields.Remove(Item) And Me.ImportListFiles.Remove(Item.FileName.Split({vbCrLf}, StringSplitOptions.None)(0))
                 Catch ex As Exception
                     ShowMessageError("Une erreur c'est produite lors de la supression d'un élément !." & vbCrLf & ex.Message, "Erreur Datas")
                 End Try
