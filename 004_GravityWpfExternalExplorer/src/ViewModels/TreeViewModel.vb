@@ -92,7 +92,7 @@ Public Class TreeViewModel
         End Get
         Set(ByVal value As ObservableCollection(Of Categorie))
             _Categories = value
-            OnPropertyChanged("Categorie")
+            OnPropertyChanged("Categories")
         End Set
     End Property
 
@@ -102,7 +102,7 @@ Public Class TreeViewModel
         End Get
         Set(ByVal value As ObservableCollection(Of SousCategorie))
             _SousCategories = value
-            OnPropertyChanged("SousCategorie")
+            OnPropertyChanged("SousCategories")
         End Set
     End Property
 #Region "INotifyPropertyChanged Interface"
