@@ -20,7 +20,7 @@ Namespace Converters
         Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
             ' The value is turned into text before the check, so any object is tested through its
             ' ToString result.
-            Dim s As String = value.ToString
+            Dim s As String = If(value Is Nothing, String.Empty, value.ToString)
             ' True means the path cannot be used: an empty string, or a directory that does not
             ' exist. Or evaluates both sides, so Directory.Exists runs even for an empty string.
             Return Not Directory.Exists(s) Or s = String.Empty
