@@ -18,6 +18,7 @@ Namespace Converters
         Function Convert(ByVal values() As Object, ByVal targetType As System.Type, ByVal parameter As Object, ByVal culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IMultiValueConverter.Convert
             ' values(0) must convert to Boolean and values(1) to Integer. The order follows the
             ' child bindings of the MultiBinding.
+            If values(0) Is System.Windows.DependencyProperty.UnsetValue OrElse values(1) Is System.Windows.DependencyProperty.UnsetValue Then Return False
             Dim b As Boolean = values(0)
             Dim i As Integer = values(1)
             ' Enabled only when the flag is set and the count is at least 2. For example, (True,
