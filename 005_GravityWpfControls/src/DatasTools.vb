@@ -124,6 +124,9 @@ Public Class DatasTools
         Catch ex As Exception
             ShowMessageError("Une erreur c'est produite lors de la sauvegarde des Datas !." & vbCrLf & ex.Message, "Sauvegarde les Datas")
 
+        Finally
+            xmlWrt.Dispose()
+
         End Try
 
         Return Ok
