@@ -477,7 +477,7 @@ Public Class ListExplorerPaths
         Dim iSelected As Integer = 0
         _SelectedIndex = PathsListBox.SelectedIndex
         ' From the first item, selection wraps to the last.
-        If PathsListBox.SelectedIndex = 0 Then
+        If PathsListBox.SelectedIndex <= 0 Then
             iSelected = PathsListBox.Items.Count - 1
         Else
             iSelected = _SelectedIndex - 1
@@ -511,7 +511,7 @@ Public Class ListExplorerPaths
         Dim xPath As PathItem = _CollectionView.CurrentItem
         ' The folder dialog starts here unless the current-folder box is checked.
         Dim StartPath As String = "C:\"
-        If CkFindCurrentFolder.IsEnabled = True And CkFindCurrentFolder.IsChecked = True Then
+        If CkFindCurrentFolder.IsEnabled = True And CkFindCurrentFolder.IsChecked = True And PathsListBox.SelectedItem IsNot Nothing Then
             ' When the box is checked, a row must be selected for this cast to yield a folder.
             StartPath = DirectCast(PathsListBox.SelectedItem, PathItem).FamilyFullPath
         End If
@@ -519,7 +519,7 @@ Public Class ListExplorerPaths
         Dim Succes As Boolean = False
         Dim xResult As String = DatasTools.FindPath(Succes, StartPath)
 
-        If Succes = False Then
+        If Succes = False AndAlso xPath IsNot Nothing Then
             If Not CType(_CollectionView.CurrentItem, PathItem).FamilyFullPath = xResult Then
                 _ItemChanged = True
                 _CollectionChangedStatus = ObservedRaisonStatus.OnItemModified
@@ -553,7 +553,7 @@ Public Class ListExplorerPaths
         ' visible entry is removed, and one visible entry is always kept.
         If _CollectionView.Filter Is Nothing Then
             Dim xIndexLast As Integer = PathsListBox.Items.Count - 1
-            _ListItems.RemoveAt(xIndexLast)
+            If xIndexLast >= 0 Then _ListItems.RemoveAt(xIndexLast)
             PathsListBox.SelectedIndex = PathsListBox.Items.Count - 1
         Else
             If _CollectionView.Count > 1 Then
@@ -670,7 +670,7 @@ Public Class ListExplorerPaths
                 _CollectionView.Filter = AddressOf Contains
                 FilterOn = True
             Else
-                FilterOn = False
+                FilterOn = True
             End If
         End If
     End Sub
