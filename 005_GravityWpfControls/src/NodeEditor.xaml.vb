@@ -106,12 +106,12 @@ Public Class NodeEditor
 
     Public Property NodeTitle As String
         Get
-            Return GetValue(NodeTitleProperty).ToString
+            Return CStr(GetValue(NodeTitleProperty))
         End Get
         Set(ByVal value As String)
-            ' Option Compare Text makes this comparison case-insensitive, and VB treats a Nothing
-            ' field as an empty string.
-            If value <> _NodeTitle Then
+            ' The comparison is ordinal against the current value, so a case-only change, an empty
+            ' string or Nothing is still written.
+            If Not String.Equals(value, CStr(GetValue(NodeTitleProperty))) Then
                 SetValue(NodeTitleProperty, value)
             End If
         End Set
@@ -119,10 +119,10 @@ Public Class NodeEditor
 
     Public Property CFC As String
         Get
-            Return GetValue(CFCProperty).ToString
+            Return CStr(GetValue(CFCProperty))
         End Get
         Set(ByVal value As String)
-            If value <> _CFC Then
+            If Not String.Equals(value, CStr(GetValue(CFCProperty))) Then
                 SetValue(CFCProperty, value)
             End If
         End Set
@@ -130,10 +130,10 @@ Public Class NodeEditor
 
     Public Property Description As String
         Get
-            Return GetValue(DescriptionProperty).ToString
+            Return CStr(GetValue(DescriptionProperty))
         End Get
         Set(ByVal value As String)
-            If value <> _Description Then
+            If Not String.Equals(value, CStr(GetValue(DescriptionProperty))) Then
                 SetValue(DescriptionProperty, value)
             End If
         End Set
@@ -141,10 +141,10 @@ Public Class NodeEditor
 
     Public Property Icon As String
         Get
-            Return GetValue(IconProperty).ToString
+            Return CStr(GetValue(IconProperty))
         End Get
         Set(ByVal value As String)
-            If value <> _Icon Then
+            If Not String.Equals(value, CStr(GetValue(IconProperty))) Then
                 SetValue(IconProperty, value)
             End If
         End Set
