@@ -139,8 +139,8 @@ End Class
 
 
 ''' <summary>
-''' Only Add and Remove change item subscriptions. Replace, Move and Reset (such as Clear) leave
-''' existing handlers as they are.
+''' Add, Remove and Replace change item subscriptions, and Clear unhooks every item first. Move
+''' and Reset leave existing handlers as they are.
 ''' </summary>
 Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
     Inherits ObservableCollection(Of T)
@@ -149,7 +149,7 @@ Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
     Private Sub ObservableCollectionEx_CollectionChanged(sender As Object,
       e As System.Collections.Specialized.NotifyCollectionChangedEventArgs) Handles Me.CollectionChanged
         ' Add/remove listener on entity property change
-        If e.Action = Specialized.NotifyCollectionChangedAction.Remove Then
+        If e.Action = Specialized.NotifyCollectionChangedAction.Remove OrElse e.Action = Specialized.NotifyCollectionChangedAction.Replace Then
             For Each item As Object In e.OldItems
                 Dim entity As T = CType(item, T)
                 ' A new delegate still unhooks the earlier one, because delegates compare by
@@ -157,7 +157,8 @@ Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
                 RemoveHandler entity.PropertyChanged,
                 New PropertyChangedEventHandler(AddressOf EntityViewModelPropertyChanged)
             Next
-        ElseIf e.Action = Specialized.NotifyCollectionChangedAction.Add Then
+        End If
+        If e.Action = Specialized.NotifyCollectionChangedAction.Add OrElse e.Action = Specialized.NotifyCollectionChangedAction.Replace Then
             For Each item As Object In e.NewItems
                 Dim entity As T = CType(item, T)
                 AddHandler entity.PropertyChanged,
@@ -165,6 +166,13 @@ Public Class ObservableCollectionEx(Of T As INotifyPropertyChanged)
             Next
         End If
 
+    End Sub
+
+    Protected Overrides Sub ClearItems()
+        For Each entity As T In Me
+            RemoveHandler entity.PropertyChanged, AddressOf EntityViewModelPropertyChanged
+        Next
+        MyBase.ClearItems()
     End Sub
 
     Public Sub EntityViewModelPropertyChanged(ByVal sender As Object,
