@@ -55,7 +55,7 @@ Public Class XmlElementWrapper
             .AppendChild(_ListItems.Document.CreateElement("FamilyBasePath")).InnerText = Items(0)
             .AppendChild(_ListItems.Document.CreateElement("FamilyVersion")).InnerText = Items(1)
             .AppendChild(_ListItems.Document.CreateElement("FamilyFolder")).InnerText = Items(2)
-            .AppendChild(_ListItems.Document.CreateElement("FamilyFullPath")).InnerText = FamilyFullPath
+            .AppendChild(_ListItems.Document.CreateElement("FamilyFullPath")).InnerText = _FamilyFullPath
 
         End With
 
