@@ -3,6 +3,8 @@ Imports Gravity.WIN.Common
 
 Partial Class App
 
+    Private Shared FAppMutex As System.Threading.Mutex
+
 
     <STAThread>
     Private Sub App_Startup(sender As Object, e As StartupEventArgs)
@@ -12,6 +14,7 @@ Partial Class App
         ' LResult is True only when this call creates the named mutex, so a second running copy
         ' sees False and exits before reading settings or opening a window.
         LAppMuxet = New System.Threading.Mutex(True, "fe836baa-9f08-4f8a-b268-01d3603fa3bf", LResult)
+        FAppMutex = LAppMuxet
         If LResult = False Then
             Environment.Exit(0)
         Else
