@@ -784,6 +784,7 @@ Partial Public Class MainWindow
                             Res.Resources.FtpDwn_Status_Msg_ClickFind
 
             Case FtpClientResult.MajFinish
+                ProcessStatus = FtpProcessStatus.Success
                 Select Case ProcessStatus
                     Case FtpProcessStatus.Failed
                         BtnDownload.Content = Res.Resources.FtpDwn_BtnDownload_Text
@@ -895,6 +896,10 @@ Partial Public Class MainWindow
         If Result = FtpClientResult.ValideIdent And lstatus = UpdateProcess.Nothing Then
             SetStatusButtons(StatusButtons.Start)
             Status = Res.Resources.FtpDwn_Status_Msg_ClickFind
+        End If
+
+        If Result = FtpClientResult.CheckedEcheance Or Result = FtpClientResult.CheckedIfUpToUpdate Or Result = FtpClientResult.ErrorVersion Then
+            SetStatusButtons(StatusButtons.Start)
         End If
     End Sub
 
@@ -1204,12 +1209,13 @@ Partial Public Class MainWindow
         End If
 
         m_cts = New CancellationTokenSource()
+        Dim lCts As CancellationTokenSource = m_cts
 
         ' Effectuer la requête de téléchargement de manière asynchrone
         Dim ftpfullPath = Path.Combine(FtpFilePath, FtpFileName).Replace("\", "/")
         Using Ftp = New AsyncFtpClient(Me.m_FtpHost, Me.m_FtpUser, Me.m_FtpPassword)
             Try
-                Await Ftp.Connect(m_cts.Token)
+                Await Ftp.Connect(lCts.Token)
 
                 If Await Ftp.FileExists(ftpfullPath) Then
                     Dim lProgress As New Progress(Of FluentFTP.FtpProgress)(
@@ -1220,15 +1226,17 @@ Partial Public Class MainWindow
                                  ProgressBar.Value = CInt(p.Progress)
                              End If
                          End Sub)
-                    Await Ftp.DownloadFile(LocalPath, ftpfullPath, progress:=lProgress, token:=m_cts.Token)
+                    Await Ftp.DownloadFile(LocalPath, ftpfullPath, progress:=lProgress, token:=lCts.Token)
                 Else
                     Throw New FileNotFoundException("Le fichier " & ftpfullPath & " n'existe pas sur le serveur FTP.")
                 End If
             Catch ex As Exception
                 Throw
             Finally
-                m_cts.Dispose()
-                m_cts = Nothing
+                lCts.Dispose()
+                If m_cts Is lCts Then
+                    m_cts = Nothing
+                End If
             End Try
         End Using
     End Function
@@ -1236,29 +1244,35 @@ Partial Public Class MainWindow
     Private Async Sub BtnDownload20XX_Click(sender As Object, e As RoutedEventArgs)
         DataVersion = New ObservableCollection(Of VersionItem)()
 
-        Dim Ftp = New AsyncFtpClient(Me.m_FtpHost, Me.m_FtpUser, Me.m_FtpPassword)
+        Try
+            Using Ftp = New AsyncFtpClient(Me.m_FtpHost, Me.m_FtpUser, Me.m_FtpPassword)
 
-        Await Ftp.AutoConnect()
+                Await Ftp.AutoConnect()
 
-        For Each item As FtpListItem In (Await Ftp.GetListing("/data/download/LastFull"))
-            If item.Type = FtpObjectType.Directory Then
+                For Each item As FtpListItem In (Await Ftp.GetListing("/data/download/LastFull"))
+                    If item.Type = FtpObjectType.Directory Then
 
-                Dim fileName = String.Empty
-                For Each lFile As FtpListItem In (Await Ftp.GetListing(item.FullName))
+                        Dim fileName = String.Empty
+                        For Each lFile As FtpListItem In (Await Ftp.GetListing(item.FullName))
 
-                    If lFile.Type = FtpObjectType.File Then
-                        fileName = lFile.Name
-                        Exit For
+                            If lFile.Type = FtpObjectType.File Then
+                                fileName = lFile.Name
+                                Exit For
+                            End If
+                        Next
+                        If fileName <> String.Empty Then
+                            DataVersion.Add(New VersionItem With {.FileName = fileName, .FtpPath = item.FullName, .Version = item.Name})
+                        End If
+
                     End If
                 Next
-                If fileName <> String.Empty Then
-                    DataVersion.Add(New VersionItem With {.FileName = fileName, .FtpPath = item.FullName, .Version = item.Name})
-                End If
 
-            End If
-        Next
-
-        Await Ftp.Disconnect()
+                Await Ftp.Disconnect()
+            End Using
+        Catch ex As Exception
+            MessageBox.Show("Erreur FTP : " & ex.Message, "Téléchargement du fichier", MessageBoxButton.OK, MessageBoxImage.Error)
+            Return
+        End Try
 
         Dim DownLoadVersion As VersionItem = Nothing
         If DataVersion.Count = 0 Then
@@ -1313,6 +1327,10 @@ Partial Public Class MainWindow
             lResult = FtpClientResult.ErrorNoData
         Catch ex As Exception
             lResult = FtpClientResult.MajFailed
+            Sb.Append(vbCrLf)
+            Sb.Append("Téléchargement a échoué..")
+            Status = Sb.ToString()
+            MessageBox.Show("Erreur FTP : " & ex.Message, "Téléchargement du fichier", MessageBoxButton.OK, MessageBoxImage.Error)
         End Try
 
         If lResult = FtpClientResult.MajFinish Then
