@@ -108,9 +108,9 @@ Public Class FamilyIfcExportAssigner
                         LineNumber += 1
                         Dim m As Match = Regex.Match(Line, "^\s*$")
                         If m.Success Then Continue Do 'Ligne vide
-                        ' Not anchored, so any line containing an apostrophe, # or * anywhere, not
-                        ' only at the start, is skipped as a comment.
-                        m = Regex.Match(Line, "\s*['#''*'].*")
+                        ' Anchored, so only a line whose first non-blank character is an apostrophe,
+                        ' # or * is skipped as a comment.
+                        m = Regex.Match(Line, "^\s*['#''*'].*")
                         If m.Success Then Continue Do 'Commentaire
                         ' StringSplitOptions.None keeps empty fields, so a row needs exactly five
                         ' tabs: "Walls<TAB><TAB>A-WALL<TAB>3<TAB><TAB>" gives six fields, four of
