@@ -133,6 +133,8 @@ Public Class DatasTools
         Catch ex As Exception
             ShowMessageError("Une erreur c'est produite lors de la sauvegarde des Datas !." & ControlChars.CrLf &
                              ex.Message, "SaveXmlDatas")
+        Finally
+            xmlWrite.Close()
         End Try
 
         Return IsSaved
