@@ -19,6 +19,7 @@ Namespace Gravity.WPF.FilesCleaner.Converter
                 ' Saving as PNG into memory turns the System.Drawing bitmap into bytes WPF can
                 ' decode.
                 CType(value, Bitmap).Save(MemoryStream, System.Drawing.Imaging.ImageFormat.Png)
+                MemoryStream.Position = 0
 
                 Dim PngBitmapEncoder As New System.Windows.Media.Imaging.BitmapImage
 
