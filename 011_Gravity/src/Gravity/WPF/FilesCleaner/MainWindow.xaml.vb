@@ -119,7 +119,7 @@ Public Class MainWindow
         Application.Current.DoEvents()
 
         If CtrlDefaultFilter() Then
-            If CbDefaultFilters.Items.Count >= DefaultFiltersIndex Then
+            If DefaultFiltersIndex >= 0 AndAlso DefaultFiltersIndex < CbDefaultFilters.Items.Count Then
                 ' SelectedIndex must be set before SetDefaultFilter, which reads SelectedItem.
                 CbDefaultFilters.SelectedIndex = DefaultFiltersIndex
                 SetDefaultFilter()
@@ -457,6 +457,11 @@ Public Class MainWindow
 
     Private Sub BtnFindFiles_Click(sender As Object, e As RoutedEventArgs)
 
+        If Not Directory.Exists(StartPath) Then
+            MessageBox.Show($"Le dossier {StartPath} n'existe pas !.", "Recherche", MessageBoxButton.OK, MessageBoxImage.Warning)
+            Return
+        End If
+
         StatusText = "Veuillez patienter, recherche des dossiers selon le filtre... (Peut prendre du temps !.)"
         StatusRight = ""
         EnabledTab = False
@@ -608,8 +613,8 @@ Public Class MainWindow
             FilesToDelete = FoundFiles.ToList()
         End If
 
-        ' The field is set directly, so no change notification is raised for EnabledTab.
-        m_EnabledTab = False
+        ' The property raises a change notification, so the tabs stay disabled during the deletion.
+        EnabledTab = False
         ProgressBar.Visibility = Visibility.Visible
         StatusBarRight.Visibility = Visibility.Hidden
         m_FilesDeleted = 0
@@ -648,7 +653,7 @@ Public Class MainWindow
         Catch ex As Exception
         End Try
 
-        m_EnabledTab = True
+        EnabledTab = True
         ProgressBar.Visibility = Visibility.Hidden
         StatusBarRight.Visibility = Visibility.Visible
 
@@ -724,7 +729,12 @@ Public Class MainWindow
         If ItemsFileExclue.Length = 0 Then
             For Each item In PreList
                 Dim oFileInfo As New FileInfo(item)
-                ItemLW = New FilesListItem(System.Drawing.Icon.ExtractAssociatedIcon(oFileInfo.FullName), oFileInfo.Name, oFileInfo.DirectoryName, oFileInfo.LastWriteTime)
+                Dim Icon As System.Drawing.Icon = Nothing
+                Try
+                    Icon = System.Drawing.Icon.ExtractAssociatedIcon(oFileInfo.FullName)
+                Catch ex As System.Exception
+                End Try
+                ItemLW = New FilesListItem(Icon, oFileInfo.Name, oFileInfo.DirectoryName, oFileInfo.LastWriteTime)
                 ItemList.Add(ItemLW)
             Next
         Else
@@ -818,7 +828,7 @@ Public Class MainWindow
                 End If
             Next
         Catch ex As Exception
-            MessageBox.Show("Erreur SetLwList", ex.Message, MessageBoxButton.OK, MessageBoxImage.Error)
+            MessageBox.Show(ex.Message, "Erreur SetLwList", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             LwRegistredFileTypes.IsEnabled = True
         End Try
@@ -847,7 +857,7 @@ Public Class MainWindow
                 End If
             Next
         Catch ex As Exception
-            MessageBox.Show("Erreur SetLwList", ex.Message, MessageBoxButton.OK, MessageBoxImage.Error)
+            MessageBox.Show(ex.Message, "Erreur SetLwList", MessageBoxButton.OK, MessageBoxImage.Error)
         Finally
             Items.Sort(Function(x, y) String.Compare(x.Name, y.Name))
             LwRegistredFileTypes.IsEnabled = True
@@ -997,8 +1007,9 @@ Public Class MainWindow
 
         If String.IsNullOrEmpty(Item) = False Then
             If IconsInfo(Item) IsNot Nothing Then
-                Dim Ico As System.Drawing.Icon = RegisteredFileType.ExtractIconFromFile(IconsInfo(Item).ToString(), False)
-                If Ico IsNot Nothing Then Result = Ico.ToBitmap()
+                Using Ico As System.Drawing.Icon = RegisteredFileType.ExtractIconFromFile(IconsInfo(Item).ToString(), False)
+                    If Ico IsNot Nothing Then Result = Ico.ToBitmap()
+                End Using
             Else
                 Result = Gravity.WPF.FilesCleaner.Resources.Resources.Filter.ToBitmap
             End If
