@@ -9,10 +9,11 @@ Module ImageExtension
             CType(Source, System.Windows.Media.Imaging.BitmapSource)))
 
             encoder.Save(oMemoryStream)
-            Dim bitmap = New System.Drawing.Bitmap(oMemoryStream)
+            Using bitmap = New System.Drawing.Bitmap(oMemoryStream)
             ' A Bitmap read from a stream needs that stream to stay open. This copy does not, so
             ' it can outlive the disposed MemoryStream.
             Return New System.Drawing.Bitmap(bitmap)
+            End Using
         End Using
 
     End Function
@@ -56,9 +57,10 @@ Module ImageExtension
         Dim rgbImage = New Drawing.Bitmap(Source)
 
 
-        Dim attributes = New System.Drawing.Imaging.ImageAttributes()
+        Using attributes = New System.Drawing.Imaging.ImageAttributes()
         attributes.SetColorMatrix(colorMatrix)
         Using g = System.Drawing.Graphics.FromImage(rgbImage)
+            g.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
             g.DrawImage(
                 rgbImage,
                 New System.Drawing.Rectangle(0, 0, rgbImage.Width, rgbImage.Height),
@@ -68,6 +70,7 @@ Module ImageExtension
                 rgbImage.Height,
                 System.Drawing.GraphicsUnit.Pixel,
                 attributes)
+        End Using
         End Using
         Return rgbImage
     End Function
@@ -79,6 +82,9 @@ Module ImageExtension
     ''' </summary>
     <System.Runtime.CompilerServices.Extension()>
     Public Function ToGrayedSource(Source As System.Windows.Media.Imaging.BitmapSource) As System.Windows.Media.Imaging.BitmapSource
+        If Source.Format <> System.Windows.Media.PixelFormats.Bgra32 AndAlso Source.Format <> System.Windows.Media.PixelFormats.Bgr32 AndAlso Source.Format <> System.Windows.Media.PixelFormats.Pbgra32 Then
+            Source = New System.Windows.Media.Imaging.FormatConvertedBitmap(Source, System.Windows.Media.PixelFormats.Bgra32, Nothing, 0)
+        End If
         ' This rounds the row size up to whole bytes. For example, 10 pixels at 32 bits per pixel
         ' gives (320 + 7) \ 8 = 40 bytes.
         Dim stride = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
@@ -87,7 +93,7 @@ Module ImageExtension
         Source.CopyPixels(data, stride, 0)
 
         ' Stepping by 4 assumes 4 bytes per pixel with blue first, as in Bgra32 or Bgr32. Any
-        ' other format is read wrongly.
+        ' other format has been converted to Bgra32 above.
         For s = 0 To data.Length - 1 Step 4
             ' The weights add up to 1, so gray never goes above 255 and CByte cannot overflow. For
             ' example, r = 200, g = 100, b = 50 gives 42.52 + 71.52 + 3.61 = 117.65, which becomes
@@ -123,7 +129,7 @@ Module ImageExtension
     <System.Runtime.CompilerServices.Extension()>
     Public Function ToGrayedSource(Source As System.IO.Stream) As System.Windows.Media.ImageSource
         'Convert the Stream to the Bitmap
-        Dim src = CType(Drawing.Bitmap.FromStream(Source), Drawing.Bitmap)
+        Using src = CType(Drawing.Bitmap.FromStream(Source), Drawing.Bitmap)
         If src Is Nothing Then Return Nothing
         'Create a Rectangle and BitmapData
         Dim rect = New Drawing.Rectangle(0, 0, src.Width, src.Height)
@@ -170,6 +176,7 @@ Module ImageExtension
             DeleteObject(hBitmap)
         End Try
         Return imgSource
+        End Using
     End Function
 
 End Module
