@@ -25,7 +25,7 @@ Public NotInheritable Class MyHelper
 
     Public Shared Function GetAngle(ByVal value As Double, ByVal maximum As Double, ByVal minimum As Double) As Double
         ' Example: value 50, maximum 100, minimum 0 gives 180 degrees.
-        Dim deg As Double = value / (maximum - minimum) * 360
+        Dim deg As Double = (value - minimum) / (maximum - minimum) * 360
         ' A full turn is kept just below 360, so the start and end of an arc never coincide.
         If (deg = 360) Then
             deg = 359.999
