@@ -24,10 +24,8 @@ Public Class MinMaxValidationRule
 
     Public Overrides Function Validate(ByVal Value As Object, ByVal cultureInfo As System.Globalization.CultureInfo) As System.Windows.Controls.ValidationResult
         Dim dbl As Double
-        ' If parsing fails, dbl stays 0. Unparsable text is then judged as 0 and passes whenever
-        ' the range contains 0.
-        Double.TryParse(Value.ToString, dbl)
-        If dbl < Wrapper.Min OrElse dbl > Wrapper.Max Then
+        ' Unparsable text is judged out of range.
+        If Not Double.TryParse(Value.ToString, dbl) OrElse dbl < Wrapper.Min OrElse dbl > Wrapper.Max Then
             Return New ValidationResult(False, String.Format("Valeur > {0} <= {1}", Wrapper.Min, Wrapper.Max))
         Else
             Return Windows.Controls.ValidationResult.ValidResult
