@@ -5,12 +5,13 @@ Imports System.Windows
 
 Namespace Gravity.WPF.RoutingPreference
 Public Class App
+    Private Shared appMutex As Mutex
     <STAThread()>
     Private Sub App_Startup(sender As System.Object, e As System.Windows.StartupEventArgs)
         Dim createdNew As Boolean
         ' createdNew is False when another running copy already holds this mutex name, so only the
         ' first copy opens a window.
-        Dim appMutex As New Mutex(True, "bdaea57b-dfb2-4130-90cd-6ca82eb1d948", createdNew)
+        appMutex = New Mutex(True, "bdaea57b-dfb2-4130-90cd-6ca82eb1d948", createdNew)
 
         If Not createdNew Then
             'app is already running! Exiting the application
