@@ -13,7 +13,7 @@ Namespace Gravity.WPF.RoutingPreference.Converter
     Public Class ExistFileConverter
         Implements IValueConverter
         Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
-            Dim result As String = value.ToString
+            Dim result As String = If(value Is Nothing, String.Empty, value.ToString)
 
             ' An empty text also yields True, so blank input counts as missing.
             Return Not File.Exists(result) Or result = String.Empty
