@@ -20,7 +20,7 @@ Public Class ExistFileMultiConverter
 
         ' Without a file path nothing is combined, the path stays empty and the result is True.
         If values(1) IsNot Nothing Then
-            strTargetPath = values(0).ToString
+            If values(0) IsNot Nothing Then strTargetPath = values(0).ToString
             strFilePath = values(1).ToString
 
             ' An empty base folder means the file path is tested as given.
