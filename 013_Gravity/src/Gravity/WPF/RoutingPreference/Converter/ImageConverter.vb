@@ -20,6 +20,7 @@ Public Class ImageConverter
             Dim stream As New MemoryStream()
             ' PNG keeps the alpha channel through the conversion.
             DirectCast(value, System.Drawing.Bitmap).Save(stream, ImageFormat.Png)
+            stream.Position = 0
 
             Dim bitmapimage As New BitmapImage()
             bitmapimage.BeginInit()
