@@ -24,10 +24,10 @@ Public Class EqualValueAttribute : Inherits ValidationAttribute
 
 
     'Get the value to compare
-    Dim toCompare = OtherPropertyName
+    Dim toCompare = If(vToValidate.GetType().GetProperty(OtherPropertyName)?.GetValue(vToValidate, Nothing)?.ToString(), String.Empty)
     Dim vTextToValidate = If(value?.ToString(), String.Empty)
 
-    ' This fails when the text equals the constructor argument exactly, which is an ordinal,
+    ' This fails when the text equals the other property's value exactly, which is an ordinal,
     ' case-sensitive match. Nothing compares as an empty string.
     If String.Equals(toCompare, vTextToValidate) Then Return New ValidationResult(GetErrorMessage(validationContext))
 
