@@ -20,11 +20,12 @@ Module ImageExtension
             Dim enc As New BmpBitmapEncoder()
             enc.Frames.Add(BitmapFrame.Create(DirectCast(Source, BitmapSource)))
             enc.Save(outStream)
-            Dim bmp As New Bitmap(outStream)
+            Using bmp As New Bitmap(outStream)
 
             ' The copy no longer depends on outStream, which the Using disposes. A GDI+ bitmap
             ' built from a stream needs that stream open.
             Return New Bitmap(bmp)
+            End Using
         End Using
 
     End Function
@@ -70,6 +71,7 @@ Module ImageExtension
         End If
 
         sImage.Save(memoryS, System.Drawing.Imaging.ImageFormat.Png)
+        memoryS.Position = 0
         bitmapImg.BeginInit()
         bitmapImg.StreamSource = memoryS
         bitmapImg.EndInit()
@@ -121,15 +123,17 @@ Module ImageExtension
 
         ' Works on a copy, so Source is left unchanged.
         Dim Bitmap As New Bitmap(Source)
-        Dim Attributes As New ImageAttributes()
+        Using Attributes As New ImageAttributes()
 
         Attributes.SetColorMatrix(ColorMatrix)
 
         Using G As Graphics = Graphics.FromImage(Bitmap)
+            G.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
             G.DrawImage(Bitmap,
                         New Rectangle(0, 0, Bitmap.Width, Bitmap.Height),
                         0, 0, Bitmap.Width, Bitmap.Height,
                         GraphicsUnit.Pixel, Attributes)
+        End Using
         End Using
 
         Return Bitmap
@@ -141,6 +145,9 @@ Module ImageExtension
     ''' <returns>grayed BitmapSource</returns>
     <Extension>
     Public Function ToGrayedSource(ByVal Source As BitmapSource) As BitmapSource
+        If Source.Format <> PixelFormats.Bgra32 AndAlso Source.Format <> PixelFormats.Bgr32 AndAlso Source.Format <> PixelFormats.Pbgra32 Then
+            Source = New FormatConvertedBitmap(Source, PixelFormats.Bgra32, Nothing, 0)
+        End If
         ' Bytes per row, rounded up to whole bytes: width 10 at 32 bpp gives (320 + 7) \ 8 = 40.
         Dim Stride = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
         Dim Bytes(Stride * Source.PixelHeight - 1) As Byte
@@ -148,7 +155,8 @@ Module ImageExtension
         Source.CopyPixels(Bytes, Stride, 0)
 
         ' Steps 4 bytes per pixel in B,G,R order, so Source must be a 32-bit format such as
-        ' Bgra32. The fourth byte is left as is.
+        ' Bgra32; any other format has been converted to Bgra32 above. The fourth byte is left
+        ' as is.
         For i = 0 To Bytes.Length - 1 Step 4
             Dim Blue = Bytes(i)
             Dim Green = Bytes(i + 1)
@@ -177,7 +185,7 @@ Module ImageExtension
     ''' <returns>grayed png</returns>
     <Extension>
     Public Function ToGrayedSource(ByVal Source As Stream) As ImageSource
-        Dim CImage = CType(System.Drawing.Image.FromStream(Source), Bitmap)
+        Using CImage = CType(System.Drawing.Image.FromStream(Source), Bitmap)
 
         If CImage Is Nothing Then Return Nothing
 
@@ -223,6 +231,7 @@ Module ImageExtension
         Finally
             DeleteObject(bmpHandle)
         End Try
+        End Using
     End Function
 
     ''' <summary>
