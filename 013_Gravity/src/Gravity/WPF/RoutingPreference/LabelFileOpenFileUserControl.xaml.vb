@@ -93,7 +93,10 @@ Public Class LabelFileOpenFile
     Private Sub BtnOpenFile_Click(sender As Object, e As RoutedEventArgs)
         ' UseShellExecute lets Windows open the file with the program tied to its extension. For
         ' example, FilePath "C:\Data" with "a.xml" opens "C:\Data\a.xml".
-        Start(New ProcessStartInfo(Path.Combine(FilePath, FileName)) With {.UseShellExecute = True})
+        Dim fullPath As String = Path.Combine(FilePath, FileName)
+        If File.Exists(fullPath) Then
+            Start(New ProcessStartInfo(fullPath) With {.UseShellExecute = True})
+        End If
     End Sub
 End Class
 End Namespace
