@@ -512,9 +512,10 @@ Public Class ViewModel
                                                   If bRet Then DataChanged = False Else Status = "..."
                                               End If
                                           Catch ex As Exception
-                                              ' Failures reach the debug output only; the window
-                                              ' shows no message.
+                                              ' Failures reach the debug output and are shown to
+                                              ' the user.
                                               Debug.WriteLine(ex.Message)
+                                              MessageBox.Show(ex.Message, "Sauvegarde les Préférences", MessageBoxButton.OK, MessageBoxImage.Error)
                                           End Try
                                       End Sub,        ' La condition pour que la commande soit exécutée 
                                         AddressOf CanApply)
@@ -533,7 +534,10 @@ Public Class ViewModel
         m_CloseCmd = New RelayCommand(Sub(Parameter) ' le Parameter comme type object
                                           Try
                                               'l'action  du Relaycommand              
-                                              If DataChanged Then ApplyService.SaveToRegistre(Me)
+                                              If DataChanged AndAlso Not ApplyService.SaveToRegistre(Me) Then
+                                                  MessageBox.Show("Les valeurs n'ont pas été sauvegardées.", "Sauvegarde les Préférences", MessageBoxButton.OK, MessageBoxImage.Error)
+                                                  Return
+                                              End If
                                               ' The command parameter must be the Window. The cast
                                               ' runs before either branch, so any other parameter
                                               ' ends in the catch and the window stays open.
@@ -693,8 +697,9 @@ Public Class ViewModel
             ' dès que LocalPath change les chemins d'accès sont modifiés
             If e.PropertyName = "LocalPath" Then
                 SupportCurrentPath = If(LocalPath, SupportLocal, SupportReseau)
-                ' Only the routing preference path is rebuilt when the support changes.
+                ' The routing preference and additional family paths are rebuilt when the support changes.
                 XmlRoutingPreferenceFilePath = CombinePath(SupportCurrentPath, DirRoutingPreference)
+                XmlAdditionalFamilyPathsFilePath = CombinePath(SupportCurrentPath, DirRoutingPreference)
             End If
             If e.PropertyName = "Error" Then
                 ' Status shows the current validation error, or "..." when there is none.
