@@ -642,8 +642,10 @@ Public Class ViewModel
                                                      ' A positive result from the service is shown as an
                                                      ' error; the return value is not checked further.
                                                      If m_ObjUpgrade.UpgradeFiles(Me) > 0 Then Status = "Error..."
-                                                     UpgradeProcess = False
                                                  Catch ex As Exception
+                                                     Status = "Error..."
+                                                 Finally
+                                                     UpgradeProcess = False
                                                  End Try
                                              End Sub, AddressOf CanUpgradeFilesCmd)
         m_FindFilesCmd = New RelayCommand(Sub(Parameter As Object)
