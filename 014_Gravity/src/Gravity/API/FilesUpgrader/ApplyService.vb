@@ -289,6 +289,14 @@ Public Class ApplyService
                 fi.FilePath = Path.GetDirectoryName(FullFileName)
                 fi.RvtFormat = structuredStorage.BasicInfo.Format
                 fi.Status = "..."
+            Else
+                fi.Thumbnail = Resources.Resources.Smile_N_32x32.ToImageSource
+                fi.Img = Resources.Resources.Upload.ToImageSource
+                fi.FileFullName = FullFileName
+                fi.FileName = Path.GetFileName(FullFileName)
+                fi.FilePath = Path.GetDirectoryName(FullFileName)
+                fi.RvtFormat = "Inconnu"
+                fi.Status = "*** (Fichier illisible) ***"
             End If
         End If
 
