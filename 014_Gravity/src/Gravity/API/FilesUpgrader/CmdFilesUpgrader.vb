@@ -43,8 +43,9 @@ Public Class CmdFilesUpgrader
             unwrappedParent.Owner = hWndRevit
             WndUpgrader.WindowStartupLocation = System.Windows.WindowStartupLocation.CenterOwner
             ' The height follows the first document pane, minus 50. If no pane is found, the
-            ' resulting exception is caught below and shown in a TaskDialog.
-            WndUpgrader.Height = LayoutDocumentPaneControlS.FirstOrDefault().ActualHeight - 50
+            ' window keeps its default height.
+            Dim FirstPane = LayoutDocumentPaneControlS.FirstOrDefault()
+            If FirstPane IsNot Nothing Then WndUpgrader.Height = FirstPane.ActualHeight - 50
             WndUpgrader.ShowDialog()
         Catch exception As Exception
             TaskDialog.Show("Une erreur c'est produite lors des mise à niveau de fichiers !.", exception.ToString())
