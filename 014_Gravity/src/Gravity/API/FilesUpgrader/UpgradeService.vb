@@ -124,11 +124,11 @@ Public Class UpgradeService
                         End Select
 
                         item.Status = Status
-                        ' Items that were not processed keep their old path, format and extra
+                        ' Items that were not upgraded keep their old path, format and extra
                         ' info.
-                        If UpgradeStatus <> UpgradeStatus.None Then
+                        If UpgradeStatus = UpgradeStatus.Success Then
                             item.OtherInfos = OtherInfo
-                            item.FilePath = Vm.FolderCible
+                            item.FilePath = dirTo
                             item.RvtFormat = Vm.AddInVersion
 
                         End If
