@@ -461,8 +461,8 @@ Public Class ViewModel
     ''' <summary>
     ''' Fills ListAdditionalFamilyPaths from the pathname attribute of each FamilyPath child of the
     ''' root. A missing file, or one that cannot be opened, leaves the list empty. A FamilyPath
-    ''' without pathname is skipped by the inner Catch. Malformed XML throws from Load, outside any
-    ''' Try, and during construction that reaches the caller.
+    ''' without pathname is skipped by the inner Catch. Malformed XML throws from Load after the
+    ''' reader is closed, and during construction that reaches the caller.
     ''' </summary>
     Private Sub GetAdditionalFamilyPaths(AddinVersion As String)
         ListAdditionalFamilyPaths.Clear()
@@ -479,6 +479,7 @@ Public Class ViewModel
 
         End Try
         If reader Is Nothing Then Exit Sub
+        Try
         ' XmlResolver set to Nothing stops the reader from fetching external DTDs or entities
         ' named in the file.
         Dim xml = XDocument.Load(New XmlTextReader(reader) With {.XmlResolver = Nothing})
@@ -492,7 +493,9 @@ Public Class ViewModel
             End Try
 
         Next
-        reader.Close()
+        Finally
+            reader.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Uses the local library folder when LocalPath is True, otherwise the network one, always
@@ -558,8 +561,8 @@ Public Class ViewModel
         m_ApplyCmd = New RelayCommand(
         Sub(Parameter As Object)
 
-            ' Any exception from the dialog or the save is swallowed, which leaves DataChanged and
-            ' Status as they were.
+            ' Any exception from the dialog or the save is shown to the user, which leaves
+            ' DataChanged and Status as they were.
             Try
                 Dim drep = ApplyValuesMessage()
                 If drep Then
@@ -574,7 +577,7 @@ Public Class ViewModel
                 End If
 
             Catch ex As Exception
-
+                Forms.MessageBox.Show(ex.Message, "Sauvegarde les Préférences", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error)
             End Try
 
         End Sub, AddressOf CanApply)
@@ -602,9 +605,13 @@ Public Class ViewModel
         Sub(Parameter As Object)
 
             Try
-                ' Close saves without the confirmation Apply asks for. It then closes the window
-                ' whatever SaveToRegistre returns.
+                ' Close saves without the confirmation Apply asks for. It closes the window only
+                ' when SaveToRegistre succeeds.
                 Dim resu = ApplyService.SaveToRegistre(Me)
+                If Not resu Then
+                    Forms.MessageBox.Show("Les préférences n'ont pas été sauvegardées.", "Sauvegarde les Préférences", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error)
+                    Exit Sub
+                End If
 
 
                 ' DirectCast runs before the branch, so a non-Nothing Parameter that is not a
@@ -612,7 +619,7 @@ Public Class ViewModel
                 Dim paramWindow = DirectCast(Parameter, Window)
                 If Application.Current IsNot Nothing Then
                     ' Single throws unless exactly one open window has this view model as
-                    ' DataContext. The Catch swallows that exception, and the window stays open.
+                    ' DataContext. The Catch reports that exception, and the window stays open.
                     Dim window = Application.Current.Windows.Cast(Of Window)().[Single](Function(w) w.DataContext Is Me)
                     window.Close()
                 Else
@@ -621,7 +628,7 @@ Public Class ViewModel
 
 
             Catch ex As Exception
-
+                Forms.MessageBox.Show(ex.Message, "Sauvegarde les Préférences", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error)
             End Try
 
         End Sub, AddressOf CanClose)
@@ -748,10 +755,11 @@ Public Class ViewModel
         If e.PropertyName = "LocalPath" Then
             ' SupportCurrentPath raises no notification, so this does not re-enter the handler.
             ' The setters below do re-enter it, but their property names pass both tests.
-            ' XmlAdditionalFamilyPathsFilePath is not refreshed here and keeps its value from load
-            ' time.
+            ' XmlAdditionalFamilyPathsFilePath is rebuilt with the routing preference path, as at
+            ' load time.
             SupportCurrentPath = If(LocalPath, SupportLocal, SupportReseau)
             XmlRoutingPreferenceFilePath = CombinePath(SupportCurrentPath, DirRoutingPreference)
+            XmlAdditionalFamilyPathsFilePath = CombinePath(SupportCurrentPath, DirRoutingPreference)
             XmlAutoParameterFilePath = CombinePath(SupportCurrentPath, DirAutoParameter)
             GetAdditionalFamilyPaths(AddinVersion)
             GetListAutoParameterFiles()
