@@ -46,6 +46,7 @@ Public Class CmdLoadCustomList
                     LoadFamilies(doc, ListLoad)
 
                 Catch ex As Exception
+                    message = ex.Message
                     Return Result.Failed
                 End Try
             End If
@@ -77,6 +78,7 @@ Public Class CmdLoadCustomList
                     t.Commit()
                 Catch ex As Exception
                     t.RollBack()
+                    Throw
                 End Try
 
             End Using
@@ -115,9 +117,11 @@ Public Class CmdLoadCustomList
             xmlDoc = New XmlDocument()
             xmlDoc.Load(FileName)
             xmlRoot = xmlDoc.GetElementsByTagName("root")(0)
-            For Each valueSource As XmlNode In xmlRoot.ChildNodes
-                ListFams.Add(valueSource.InnerText)
-            Next
+            If xmlRoot IsNot Nothing Then
+                For Each valueSource As XmlNode In xmlRoot.ChildNodes
+                    ListFams.Add(valueSource.InnerText)
+                Next
+            End If
         End If
 
         Return ListFams
@@ -189,7 +193,7 @@ Public Class CmdLoadCustomList
             .Multiselect = False
             .Filter = "Exl files (*.exl)|*.exl|All files (*.*)|*.*"
             .InitialDirectory = InitialDirectory
-            .CheckFileExists = False
+            .CheckFileExists = True
             .AddExtension = True
             ' ShowDialog returns a nullable Boolean, so a closed dialog counts as cancelled.
             If .ShowDialog() Then
