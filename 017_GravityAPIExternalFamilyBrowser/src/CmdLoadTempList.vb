@@ -34,6 +34,7 @@ Public Class CmdLoadTempList
                     LoadFamilies(doc, ListLoad)
 
                 Catch ex As Exception
+                    message = ex.Message
                     Return Result.Failed
                 End Try
             End If
@@ -63,6 +64,7 @@ Public Class CmdLoadTempList
                     t.Commit()
                 Catch ex As Exception
                     t.RollBack()
+                    Throw
                 End Try
 
             End Using
