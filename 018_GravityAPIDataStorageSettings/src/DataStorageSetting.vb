@@ -214,7 +214,7 @@ Public Class SettingsStorage
                 Dim setting8 As IDictionary(Of String, String) = SettingEntity.Get(Of IDictionary(Of String, String))(FieldName & "8")
                 Dim setting9 As IDictionary(Of String, String) = SettingEntity.Get(Of IDictionary(Of String, String))(FieldName & "9")
 
-                BisType = New BuiltInSettingType(BuiltInSettings.DIVERSE)
+                BisType = New BuiltInSettingType(Bis)
                 With BisType
                     .VersionSchema = SchemaVersion
                     .VersionAddin = AddinVersion
@@ -246,7 +246,7 @@ Public Class SettingsStorage
             DsFound = True
         End If
 
-        If DsFound = False And SettingDs IsNot Nothing Then
+        If DsFound = False Then
             ShowMessageDialog("Création des Settings document", "Une erreur c'est produite lors de la création des Settings du document !.", TaskDialogIcon.TaskDialogIconError)
         End If
 
@@ -291,6 +291,7 @@ Public Class SettingsStorage
                 TransGroup.Commit()
             End Using
         Catch ex As Exception
+            settingsDs = Nothing
             'Signale une erreur!
             If ShowErrorMessage = True Then
                 ShowErrorDialog("Création des Settings document", "Une erreur c'est produite lors de la création des Settings du document !.", ex)
