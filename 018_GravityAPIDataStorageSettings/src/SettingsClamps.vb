@@ -433,6 +433,17 @@ Public Class SettingsClamps
         If _FieldsDataStoreDictionary IsNot Nothing AndAlso _FieldsDataStoreDictionary.Count > 0 Then
             ReadPropertiesFromDictionary()
         Else
+            Me.DefaulFamilyName = Nothing
+            Me.DefaultFamilyId = 0
+            Me.DefaultFamilySymbolName = Nothing
+            Me.DefaultFamilySymbolId = 0
+            Me.LoockOn = False
+            Me.AutoDiameterUpFamilyId = 0
+            Me.AutoDiameterDwFamilyId = 0
+            Me.AutoDiameterUpFamilySymbolId = 0
+            Me.AutoDiameterDwFamilySymbolId = 0
+            Me.AutoDiameterOn = False
+            Me.AutoBigDiameter = 0
             InitDefaultValues()
             WritePropertiesToDictionary()
         End If
