@@ -5,6 +5,8 @@ Imports System.Windows
 Namespace Gravity.WPF.Families.Explorer
 Public Class App
 
+    Private Shared _instanceMutex As Mutex
+
     ''' <summary>
     ''' A named mutex allows one instance. When another process holds it, createdNew is False and
     ''' this process exits before creating a window.
@@ -16,6 +18,7 @@ Public Class App
         Dim createdNew As Boolean
         ' Create Mutex with Name its GUID.
         m = New Mutex(True, "c7939407-57f3-4453-b49d-eaa1c8a83f26", createdNew)
+        _instanceMutex = m
         ' If already created, exit App.
         If createdNew = False Then
             Environment.Exit(0)
