@@ -42,7 +42,9 @@ Public Class LoadXmlDatasCategorie
         Dim smile As String = IO.Path.Combine(LocationImagesCategorie, "Smile_N 32x32.png")
         ' If the file is not on disk, the image packed in the shared assembly is used instead.
         If IO.File.Exists(smile) Then
-            CategorieImage = System.Drawing.Image.FromFile(smile).ToBitmapImage
+            Using smileImage = System.Drawing.Image.FromFile(smile)
+                CategorieImage = smileImage.ToBitmapImage
+            End Using
         Else
             CategorieImage = New BitmapImage(New Uri("pack://application:,,,/Gravity.WPF.Shared;component/Images Categorie/Smile_N 32x32.png"))
         End If
@@ -82,7 +84,7 @@ Public Class LoadXmlDatasCategorie
             Else
                 ' An empty folder gets a starter file with one placeholder category, so the list
                 ' holds at least one name.
-                Me.NewXmlCategorieFile(XmlFullFileName)
+                Me.NewXmlCategorieFile(IO.Path.GetFileName(XmlFullFileName))
                 XmlCategoriesCollection.Add(IO.Path.GetFileNameWithoutExtension(XmlFullFileName))
             End If
         Catch ex As Exception
