@@ -80,6 +80,7 @@ Module ImageExtension
         End If
 
         sImage.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+        ms.Position = 0
 
         bimg.BeginInit()
         bimg.StreamSource = ms
@@ -136,8 +137,9 @@ Module ImageExtension
         attrs.SetColorMatrix(x)
         ' apply the modified rule 
         Using g As Graphics = Graphics.FromImage(copybitm)
-            ' The copy is redrawn through the matrix, and Source is left untouched.
-            g.DrawImage(copybitm, New System.Drawing.Rectangle(0, 0, copybitm.Width, copybitm.Height), 0, 0, copybitm.Width, copybitm.Height, GraphicsUnit.Pixel, attrs)
+            ' Source is drawn onto the copy through the matrix, and Source is left untouched.
+            g.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
+            g.DrawImage(Source, New System.Drawing.Rectangle(0, 0, copybitm.Width, copybitm.Height), 0, 0, copybitm.Width, copybitm.Height, GraphicsUnit.Pixel, attrs)
         End Using
         Return copybitm
     End Function
@@ -153,10 +155,14 @@ Module ImageExtension
     <System.Runtime.CompilerServices.Extension()>
     Public Function ToGrayedSource(Source As BitmapSource) As BitmapSource
 
+        Dim src As BitmapSource = Source
+        If src.Format <> PixelFormats.Bgra32 AndAlso src.Format <> PixelFormats.Bgr32 AndAlso src.Format <> PixelFormats.Pbgra32 Then
+            src = New FormatConvertedBitmap(Source, PixelFormats.Bgra32, Nothing, 0)
+        End If
         ' Bytes per row, rounded up to whole bytes: 100 px at 32 bpp gives (3200 + 7) \ 8 = 400.
-        Dim stride As Integer = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
-        Dim pixels As Byte() = New Byte(stride * Source.PixelHeight - 1) {}
-        Source.CopyPixels(pixels, stride, 0)
+        Dim stride As Integer = (src.PixelWidth * src.Format.BitsPerPixel + 7) \ 8
+        Dim pixels As Byte() = New Byte(stride * src.PixelHeight - 1) {}
+        src.CopyPixels(pixels, stride, 0)
         ' Expects 4 bytes per pixel in B, G, R, alpha order, and the alpha byte is left as is.
         For p As Integer = 0 To pixels.Length - 1 Step 4
             Dim blue As Byte = pixels(p)
@@ -169,8 +175,8 @@ Module ImageExtension
             pixels(p + 1) = gray
             pixels(p + 2) = gray
         Next
-        ' The result keeps the original size, DPI and format, with no palette.
-        Return BitmapSource.Create(Source.PixelWidth, Source.PixelHeight, Source.DpiX, Source.DpiY, Source.Format, Nothing, pixels, stride)
+        ' The result keeps the original size and DPI, in a 32-bit BGR format, with no palette.
+        Return BitmapSource.Create(src.PixelWidth, src.PixelHeight, src.DpiX, src.DpiY, src.Format, Nothing, pixels, stride)
     End Function
 
     ''' <summary>
@@ -211,6 +217,7 @@ Module ImageExtension
         img.UnlockBits(bmData)
 
         Dim ipt As IntPtr = img.GetHbitmap()
+        img.Dispose()
         Dim returnImageSource As ImageSource
 
         Try
