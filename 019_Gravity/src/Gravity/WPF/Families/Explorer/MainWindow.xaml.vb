@@ -173,8 +173,10 @@ Partial Public Class MainWindow
                 End If
 
             Case TypeListExplorer.Folder
-                ' Folder mode needs a selected path in CbPathFamilies here.
-                _PathFamilies = CbPathFamilies.SelectedItem.ToString
+                ' Folder mode uses the selected path in CbPathFamilies when there is one.
+                If CbPathFamilies.SelectedItem IsNot Nothing Then
+                    _PathFamilies = CbPathFamilies.SelectedItem.ToString
+                End If
 
         End Select
 
@@ -609,12 +611,15 @@ Partial Public Class MainWindow
                     'Datas
                     DataCategorie = .LoadDatas
 
+                    'Handle the Changed event 
+                    AddHandler DataCategorie.CollectionChanged, AddressOf CategorieCollectionChanged
+
                     'Select first item for the Categories selector
                     If ListCategories.HasItems Then
                         Dim Count = ListCategories.Items.Count
                         ListCategories.SelectedIndex = 0
                         Dim SelectedItem As CategorieItem = CType(ListCategories.SelectedItem, CategorieItem)
-                        PathFamilies = SelectedItem.DisplayMember
+                        PathFamilies = SelectedItem.RootFolder
                     End If
 
                 End If
@@ -814,7 +819,7 @@ Partial Public Class MainWindow
     ''' <param name="e">      Routed event information. </param>
     Private Sub BtnRefreshFolder_Click(sender As Object, e As RoutedEventArgs)
 
-        If IsLoaded Then
+        If IsLoaded AndAlso CbPathFamilies.SelectedItem IsNot Nothing Then
             'Refresh files list
             ' ==================
             ' Get list path 
@@ -974,7 +979,9 @@ Partial Public Class MainWindow
                     .ImageName = Dialog._Vm.ImageName
                     ' System.Drawing.Image.FromFile throws when the file is missing, so ImageName
                     ' must name a file in LocationImagesCategorie.
-                    .Image = System.Drawing.Image.FromFile(Path.Combine(LocationImagesCategorie, .ImageName)).ToBitmapImage
+                    Using DrawingImage As System.Drawing.Image = System.Drawing.Image.FromFile(Path.Combine(LocationImagesCategorie, .ImageName))
+                        .Image = DrawingImage.ToBitmapImage
+                    End Using
                 End With
 
                 ' Editing an item in place raises no CollectionChanged on DataCategorie, so the
