@@ -49,7 +49,9 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
             ' When the named picture is missing, a packaged default is shown and ImageName is kept
             ' unchanged.
             If IO.File.Exists(PathNameImage) Then
-                CategorieImage = ImageExtension.ToBitmapImage(System.Drawing.Image.FromFile(PathNameImage))
+                Using Img As System.Drawing.Image = System.Drawing.Image.FromFile(PathNameImage)
+                    CategorieImage = ImageExtension.ToBitmapImage(Img)
+                End Using
             Else
                 CategorieImage = New BitmapImage(New Uri("pack://application:,,,/Gravity.WPF.Shared;component/Images Categorie/Smile_N 32x32.png"))
             End If
@@ -106,11 +108,14 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
 
             m_FindImageCmd = New Gravity.WPF.Shared.RelayCommand(
              Sub(Parameter)
+                 Dim PreviousImageName As String = ImageName
                  Try
-                     ' Browse errors are swallowed so the dialog stays open. Fields already
-                     ' assigned before the error keep their new values.
+                     ' Browse errors are reported and the dialog stays open. The previous
+                     ' picture name is restored.
                      FindImage()
                  Catch ex As Exception
+                     ImageName = PreviousImageName
+                     MessageBox.Show(ex.Message, "Choisir une image de type png", MessageBoxButton.OK, MessageBoxImage.Error)
                  End Try
              End Sub, Function(p) Me.CanFindImage(p))
 
@@ -454,7 +459,9 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
                 ImageName = Path.GetFileName(PathNameImage)
                 Dim FullPathNameImage As String = IO.Path.Combine(LocationImagesCategorie, ImageName)
                 If IO.File.Exists(FullPathNameImage) Then
-                    CategorieImage = ImageExtension.ToBitmapImage(System.Drawing.Image.FromFile(FullPathNameImage))
+                    Using Img As System.Drawing.Image = System.Drawing.Image.FromFile(FullPathNameImage)
+                        CategorieImage = ImageExtension.ToBitmapImage(Img)
+                    End Using
                 Else
                     Dim Question As String = $"L'image {ImageName} n'existe pas dans le dossier {LocationImagesCategorie}" & vbCrLf & vbCrLf &
                                              $"Voulez-vous copier l'image dans le dossier {LocationImagesCategorie} ?."
@@ -462,7 +469,9 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
                     If MessageBox.Show(Question, "Choisir une image de type png", MessageBoxButton.YesNo, MessageBoxImage.Warning) = MessageBoxResult.Yes Then
                         Dim OverWrite As Boolean = True
                         File.Copy(PathNameImage, FullPathNameImage, OverWrite)
-                        CategorieImage = ImageExtension.ToBitmapImage(System.Drawing.Image.FromFile(FullPathNameImage))
+                        Using Img As System.Drawing.Image = System.Drawing.Image.FromFile(FullPathNameImage)
+                            CategorieImage = ImageExtension.ToBitmapImage(Img)
+                        End Using
                     End If
                 End If
             End If
