@@ -923,8 +923,10 @@ Namespace MVVM
                         If m_ObjUpgrade.UpgradeFiles(Me) > 0 Then
                             Status = "Error..."
                         End If
-                        UpgradeProcess = False
                     Catch ex As Exception
+                        Status = "Error..."
+                    Finally
+                        UpgradeProcess = False
                     End Try
                 End Sub,
                 AddressOf CanUpgradeFilesCmd)
