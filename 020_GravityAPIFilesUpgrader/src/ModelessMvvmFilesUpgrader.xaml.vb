@@ -213,8 +213,8 @@ Public Class ModelessMvvmFilesUpgrader
             Dim monitorInfo As New MONITORINFO()
             GetMonitorInfo(monitor, monitorInfo)
 
-            Dim rcWorkArea As Rect = monitorInfo.rcWork
-            Dim rcMonitorArea As Rect = monitorInfo.rcMonitor
+            Dim rcWorkArea As RECT = monitorInfo.rcWork
+            Dim rcMonitorArea As RECT = monitorInfo.rcMonitor
             mmi.ptMaxPosition.X = CInt(Math.Abs(rcWorkArea.Left - rcMonitorArea.Left))
             mmi.ptMaxPosition.Y = CInt(Math.Abs(rcWorkArea.Top - rcMonitorArea.Top))
             mmi.ptMaxSize.X = CInt(Math.Abs(rcWorkArea.Right - rcWorkArea.Left))
@@ -224,15 +224,27 @@ Public Class ModelessMvvmFilesUpgrader
         Marshal.StructureToPtr(mmi, lParam, True)
     End Sub
 
+    <StructLayout(LayoutKind.Sequential)>
     Public Class MONITORINFO
         ''' <summary>
         ''' cbSize must hold the structure size before GetMonitorInfo is called.
         ''' </summary>
         Public cbSize As Integer = Marshal.SizeOf(GetType(MONITORINFO))
-        Public rcMonitor As Rect = New Rect()
-        Public rcWork As Rect = New Rect()
+        Public rcMonitor As RECT = New RECT()
+        Public rcWork As RECT = New RECT()
         Public dwFlags As Integer = 0
     End Class
+
+    ''' <summary>
+    ''' Field order must match the Win32 RECT layout of four 32-bit integers.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential)>
+    Public Structure RECT
+        Public Left As Integer
+        Public Top As Integer
+        Public Right As Integer
+        Public Bottom As Integer
+    End Structure
 
     ''' <summary>
     ''' Field order must match the Win32 layout; each Point is two 32-bit integers like POINT.
