@@ -240,6 +240,7 @@ Public Class CsConnectorUtils
                             If TypeOf Conn.Owner Is Pipe Then
                                 T = TryCast(Conn.Owner, Pipe)
                                 DiametrePipeAttaché = T.Parameter(CsConnectorUtils.BipDiameter)
+                                fisConnectedToPipe = True
                             Else
                                 fisConnectedToPipe = False
                                 Exit While
@@ -320,6 +321,7 @@ Public Class CsConnectorUtils
                             If TypeOf Conn.Owner Is Duct Then
                                 T = TryCast(Conn.Owner, Duct)
                                 DiametrePipeAttaché = T.Parameter(CType(-1114103, BuiltInParameter))
+                                fisConnectedToPipe = True
                             Else
                                 fisConnectedToPipe = False
                                 Exit While
@@ -357,6 +359,7 @@ Public Class CsConnectorUtils
                          Conn.ConnectorType = ConnectorType.Physical Then
                             If TypeOf Conn.Owner Is FamilyInstance Then
                                 Fis = TryCast(Conn.Owner, FamilyInstance)
+                                fisConnectedToPipe = True
                             Else
                                 fisConnectedToPipe = False
                                 Exit While
@@ -527,7 +530,7 @@ Public Class CsConnectorUtils
                                 ' units: a radius of 0.05 gives 0.1 before conversion to
                                 ' millimetres.
                                 message = message & vbCrLf & "Diamètre : " & CsConvertUnitUtils.ConvertValueFromInternalUnits((Conn.Radius * 2), UnitDisplayType.Millimeters).ToString & "mm"
-                                message = message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertValueFromInternalUnits(Conn.Angle, UnitDisplayType.Millimeters).ToString & "°"
+                                message = message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertRadianToDegrees(Conn.Angle).ToString & "°"
                                 Dim lp As LocationPoint = TryCast(Instance.Location, LocationPoint)
                                 message = message & vbCrLf & "Origine : " & CsConvertUnitUtils.ConvertOriginToString(lp.Point, Conn.Origin, UnitDisplayType.Millimeters)
                             End If
@@ -555,7 +558,7 @@ Public Class CsConnectorUtils
                             message = message & vbCrLf & "Connecteur est connecté à : " & Conn.Owner.Name
                             message = message & vbCrLf & "Type de Connection est : " & Conn.ConnectorType.ToString()
                             message = message & vbCrLf & "Diamètre : " & CsConvertUnitUtils.ConvertValueFromInternalUnits((Conn.Radius * 2), UnitDisplayType.Millimeters).ToString & "mm"
-                            message = message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertValueFromInternalUnits(Conn.Angle, UnitDisplayType.Millimeters).ToString & "°"
+                            message = message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertRadianToDegrees(Conn.Angle).ToString & "°"
                             Dim lp As LocationPoint = TryCast(Instance.Location, LocationPoint)
                             message = message & vbCrLf & "Origine : " & CsConvertUnitUtils.ConvertOriginToString(lp.Point, Conn.Origin, UnitDisplayType.Millimeters)
                         End If
@@ -1018,8 +1021,9 @@ Public Class CsConnectorUtils
         Dim e2 As Element = doc.GetElement(PickedTo.ElementId)
 
         ' CSelectedFrom is Nothing unless PickedFrom lies on one of the categories
-        ' SelNearConnector handles. GetIsConnectedAt then dereferences it.
+        ' SelNearConnector handles. In that case the sub returns without any change.
         Dim CSelectedFrom As Connector = CsConnectorUtils.SelNearConnector(PickedFrom, uidoc)
+        If CSelectedFrom Is Nothing Then Return
         Dim OutConnector As Connector = CsConnectorUtils.GetIsConnectedAt(CSelectedFrom)
 
         If OutConnector IsNot Nothing Then
@@ -1109,16 +1113,16 @@ Public Class CsConnectorUtils
             If TypeOf selectedElement Is FamilyInstance Then
                 Dim Fis As FamilyInstance = TryCast(selectedElement, FamilyInstance)
 
-                ' Option Compare Text makes this category-name comparison case-insensitive.
+                ' The category is matched by id, so the test does not depend on the display language.
                 ' The second pass uses the same test with <> to exclude equipment.
-                If Fis.Symbol.Family.FamilyCategory.Name = "Mechanical Equipment" Then
+                If Fis.Symbol.Family.FamilyCategory.Id.Value = CLng(BuiltInCategory.OST_MechanicalEquipment) Then
                     connectors = Fis.MEPModel.ConnectorManager.Connectors.ForwardIterator
                     ' Exit While only leaves this connector loop and not the selection loop.
                     ' When several equipment instances are selected, the last one with an
                     ' outgoing supply-air connector sets both connectorEq and levelId.
                     While connectors.MoveNext
                         Dim conx As Connector = TryCast(connectors.Current, Connector)
-                        If conx.Direction = FlowDirectionType.Out AndAlso conx.DuctSystemType = DuctSystemType.SupplyAir Then
+                        If conx.Domain = Domain.DomainHvac AndAlso conx.Direction = FlowDirectionType.Out AndAlso conx.DuctSystemType = DuctSystemType.SupplyAir Then
                             levelId = selectedElement.LevelId
                             connectorEq = conx
                             Exit While
@@ -1134,7 +1138,7 @@ Public Class CsConnectorUtils
             If TypeOf selectedElement Is FamilyInstance Then
                 Dim Fis As FamilyInstance = TryCast(selectedElement, FamilyInstance)
 
-                If Fis.Symbol.Family.FamilyCategory.Name <> "Mechanical Equipment" Then
+                If Fis.Symbol.Family.FamilyCategory.Id.Value <> CLng(BuiltInCategory.OST_MechanicalEquipment) AndAlso Fis.MEPModel?.ConnectorManager IsNot Nothing Then
                     connectors = Fis.MEPModel.ConnectorManager.Connectors.ForwardIterator
                     While connectors.MoveNext
                         If targetConnector Is Nothing AndAlso connectorEq IsNot Nothing Then
@@ -1155,7 +1159,7 @@ Public Class CsConnectorUtils
 
         Dim res As Duct = Nothing
 
-        If connectorEq IsNot Nothing AndAlso targetConnector IsNot Nothing AndAlso levelId IsNot ElementId.InvalidElementId Then
+        If connectorEq IsNot Nothing AndAlso targetConnector IsNot Nothing AndAlso levelId <> ElementId.InvalidElementId Then
             Dim ductTypes As New FilteredElementCollector(uiDocument.Document)
             ductTypes.OfClass(GetType(DuctType))
 

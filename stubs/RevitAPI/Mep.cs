@@ -36,6 +36,7 @@ namespace Autodesk.Revit.DB
         public string Description { get; set; } = string.Empty;
         public FlowDirectionType Direction { get; set; }
         public Mechanical.DuctSystemType DuctSystemType { get; set; }
+        public Domain Domain { get; set; }
         public MEPSystem MEPSystem { get; set; }
         public ConnectorManager ConnectorManager { get; internal set; }
         public MEPConnectorInfo Info { get; set; }
