@@ -9,9 +9,9 @@ Public Enum LogicalOperator
     NotEqual
     <Description(">")>
     Greater
-    <Description("<")>
-    GreaterOrEqual
     <Description(">=")>
+    GreaterOrEqual
+    <Description("<")>
     Lower
     <Description("<=")>
     LowerOrEqual
