@@ -350,9 +350,9 @@ Public Class CsSelectionPipeOrDuctUtils
         Return m_Element
     End Function
     ''' <summary>
-    ''' Returns the point on the pipe axis that lies at the same straight-line distance from end
-    ''' point 0 as the picked point. Example: start (0,0,0), end (10,0,0) and picked point (3,4,0)
-    ''' give a distance of 5, so the result is (5,0,0).
+    ''' Returns the point on the pipe axis closest to the picked point, its projection on the
+    ''' axis. Example: start (0,0,0), end (10,0,0) and picked point (3,4,0) give a projected
+    ''' distance of 3, so the result is (3,0,0).
     ''' </summary>
     Private Function GetPipeMedianLinePoint(ByVal Picked As Reference, ByVal ePipe As Autodesk.Revit.DB.Plumbing.Pipe) As XYZ
         Dim PP As XYZ = Picked.GlobalPoint
@@ -371,7 +371,7 @@ Public Class CsSelectionPipeOrDuctUtils
         Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(ductDirection, pickToEnd)
 
         ' Calculates picking line parameter
-        Dim param As Double = ductStart.DistanceTo(PP)
+        Dim param As Double = pickToEnd.DotProduct(ductDirection.Normalize())
         ' Gets the closest point on the duct median line to the picking line
         Dim projectPoint As XYZ = ductStart + param * ductDirection.Normalize()
         projectPoint.PointToString(UnitDisplayType.Centimeters)
@@ -397,7 +397,7 @@ Public Class CsSelectionPipeOrDuctUtils
         Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(ductDirection, pickToEnd)
 
         ' Calculates picking line parameter
-        Dim param As Double = ductStart.DistanceTo(PP)
+        Dim param As Double = pickToEnd.DotProduct(ductDirection.Normalize())
         ' Gets the closest point on the duct median line to the picking line
         Dim projectPoint As XYZ = ductStart + param * ductDirection.Normalize()
         projectPoint.PointToString(UnitDisplayType.Centimeters)
@@ -518,6 +518,7 @@ Public Class CsSelectionClampUtils
         Dim pickclampRef As Reference = Nothing
         Dim ClampElement As Autodesk.Revit.DB.Element
         Dim ClampFis As Autodesk.Revit.DB.FamilyInstance = Nothing
+        m_IsCanceled = False
 
         ' The check and the default go through the property, which writes the same field that
         ' PickObject reads below.
