@@ -173,6 +173,7 @@ Public Class CsSelectionDuctUtils
     Public Function SelectDuct() As Duct
         Dim eDoc As Document = m_uidoc.Document
         Dim ePickobj As Reference = Nothing
+        m_IsCanceled = False
         ' In VB a Nothing string also equals String.Empty, so a null message gets this prompt
         ' too. The default is stored and is reused by later calls.
         If m_SelectionMessage = String.Empty Then
@@ -242,6 +243,7 @@ Public Class CsSelectionDuctUtils
 
         End If
 
+        If IsCanceled Then Return Nothing
         CsConnectorUtils.IsConnectedToFamilyInstance(m_NearConnector)
 
         Return Duct
@@ -249,8 +251,8 @@ Public Class CsSelectionDuctUtils
 
 
     ''' <summary>
-    ''' Lays the start-to-pick distance along the duct axis from the start point. For example,
-    ''' start (0,0,0), end (10,0,0) and pick (3,4,0) give distance 5 and the result (5,0,0).
+    ''' Places a point on the duct axis by projecting the pick onto the axis from the start point. For
+    ''' example, start (0,0,0), end (10,0,0) and pick (3,4,0) give distance 3 and the result (3,0,0).
     ''' </summary>
     Private Function GetDuctMedianLinePoint(Picked As Reference, eDuct As Duct) As XYZ
 
@@ -275,7 +277,7 @@ Public Class CsSelectionDuctUtils
 
         Dim b As Boolean = CsGeometrieUtils.IsParallel(eRefence, eSelection)
 
-        Dim eDistance = eOrigin.DistanceTo(eVector)
+        Dim eDistance = eSelection.DotProduct(eRefence.Normalize())
         Dim eFinalPoint As XYZ = eStartPoint + eDistance * eRefence.Normalize()
 
         Dim eString2 As String = eFinalPoint.PointToString(UnitDisplayType.Centimeters)
