@@ -181,6 +181,7 @@ Public Class CsSelectionPipeUtils
         If m_SelectionMessage = String.Empty Then
             m_SelectionMessage = "Sélectionnez le tuyau..."
         End If
+        m_IsCanceled = False
 
         Try
             ePickobj = m_uidoc.Selection.PickObject(ObjectType.Element, New PipeSelectionFilter(), m_SelectionMessage)
@@ -239,6 +240,7 @@ Public Class CsSelectionPipeUtils
 
         End If
 
+        If IsCanceled Then Return Nothing
         CsConnectorUtils.IsConnectedToFamilyInstance(m_NearConnector)
 
         Return Pipe
@@ -246,9 +248,9 @@ Public Class CsSelectionPipeUtils
 
 
     ''' <summary>
-    ''' Places a point on the pipe axis at the start-to-pick distance from the start point. For
-    ''' example, start (0,0,0), end (0,8,0) and pick (6,8,0) give distance 10 and the result
-    ''' (0,10,0), beyond the end point.
+    ''' Places a point on the pipe axis by projecting the pick onto the axis from the start point. For
+    ''' example, start (0,0,0), end (0,8,0) and pick (6,8,0) give distance 8 and the result
+    ''' (0,8,0).
     ''' </summary>
     Private Function GetPipeMedianLinePoint(Picked As Reference, ePipe As Pipe) As XYZ
 
@@ -273,7 +275,7 @@ Public Class CsSelectionPipeUtils
 
         Dim b As Boolean = CsGeometrieUtils.IsParallel(eRefence, eSelection)
 
-        Dim eDistance = eOrigin.DistanceTo(eVector)
+        Dim eDistance = eSelection.DotProduct(eRefence.Normalize())
         Dim eFinalPoint As XYZ = eStartPoint + eDistance * eRefence.Normalize()
 
         Dim eString2 As String = eFinalPoint.PointToString(UnitDisplayType.Centimeters)
