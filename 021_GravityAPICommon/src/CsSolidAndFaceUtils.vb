@@ -100,7 +100,13 @@ Public Class CsSolidAndFaceUtils
         Dim eListOfFaces As New List(Of Face)
         Dim eArrayFace As FaceArray
 
-        For Each pGeometryObject As GeometryObject In eElement.Geometry(eOptions)
+        Dim eGeometryElement As GeometryElement = eElement.Geometry(eOptions)
+
+        If eGeometryElement Is Nothing Then
+            Return Nothing
+        End If
+
+        For Each pGeometryObject As GeometryObject In eGeometryElement
 
             Dim eSolid As Solid = TryCast(pGeometryObject, Solid)
             If eSolid IsNot Nothing Then
@@ -315,6 +321,7 @@ Public Class CsSolidAndFaceUtils
         ' The fallback search runs only when no candidate survived the first search. Unlike the
         ' first search, it enforces the MaxProximity limit.
         If eElement Is Nothing Then
+            valueFaceResult = Nothing
             Dim listCatIntersect = New List(Of BuiltInCategory) From
                     {
                         CType(-2000032, Autodesk.Revit.DB.BuiltInCategory),
