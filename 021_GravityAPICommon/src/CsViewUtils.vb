@@ -45,10 +45,10 @@ Public Class CsViewUtils
             rtrVw = TryCast(itorView.Current, View)
             ' Equals is an ordinal, case-sensitive comparison. Option Compare Text does not affect
             ' it, unlike the = comparisons in GetViews.
-            If rtrVw.Name.Equals(name) Then Exit While
+            If rtrVw.Name.Equals(name) Then Return rtrVw
         End While
 
-        Return rtrVw
+        Return Nothing
     End Function
 
     Public Shared Function View3DExist(doc As Document) As Boolean
