@@ -52,12 +52,12 @@ Public Class ClampSelectionFilter : Implements ISelectionFilter
             IsClampType = (p.AsString = "CLAMP")
         End If
 
-        ' When the first lookup fails, every parameter is scanned for one named "ApiType" and its
+        ' When the first lookup fails, every parameter is scanned for one named "Api_Type" and its
         ' display string (AsValueString) is compared instead. There is no Exit For, so the last
         ' parameter with that name decides.
         If Not IsClampType Then
             For Each p2 As Parameter In paramSet
-                If p2.Definition.Name = "ApiType" Then
+                If p2.Definition.Name = "Api_Type" Then
                     IsClampType = (p2.AsValueString = "CLAMP")
                 End If
             Next
