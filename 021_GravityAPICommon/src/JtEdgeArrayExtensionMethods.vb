@@ -9,6 +9,7 @@ Public Module JtEdgeArrayExtensionMethods
   ''' tessellation is added. The final point repeats the first and is removed, e.g. four two-point
   ''' edges give 4 corners. An empty array throws at the final RemoveAt.
   ''' </summary>
+  <Extension()>
   Function GetPolygon(ea As EdgeArray) As List(Of XYZ)
     Dim n As Integer = ea.Size()
     Dim pts As List(Of XYZ) = New List(Of XYZ)(n)
