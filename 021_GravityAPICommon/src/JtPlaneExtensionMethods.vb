@@ -12,7 +12,7 @@ Public Module JtPlaneExtensionMethods
   <Extension()>
   Function ProjectOnto(plane As Autodesk.Revit.DB.Plane, p As XYZ) As XYZ
     Dim d = SignedDistanceTo(plane, p)
-    Return p + d * plane.Normal
+    Return p - d * plane.Normal
   End Function
 
   <Extension()>
