@@ -28,14 +28,14 @@ Public Class CmdFileUpgrader
         Try
             ' Get a handle for use as the parent window when we call the ShowDialog method.        
             Dim handle As IntPtr = uiApp.MainWindowHandle
-            Dim controler As New CFUpgrader(commandData, addinVersion, handle)
+            Using controler As New CFUpgrader(commandData, addinVersion, handle)
             controler.ShowDialog(New WindowHandle(handle))
             ' Retry is the dialog's signal that the user asked to open an upgraded file.
             If (controler.DialogResult = DialogResult.Retry) Then
                 bTchek = True
                 sNameFile = controler.OpenFileName
             End If
-            controler = Nothing
+            End Using
 
         Catch ex As Exception
             TaskDialog.Show("Une erreur c'est produite lors des mise à niveau de fichiers !.", ex.ToString())
