@@ -11,14 +11,14 @@ Imports System.Runtime.InteropServices
 ''' Sequential layout keeps the fields in their declared order when the structure is marshalled
 ''' to native code.
 ''' </summary>
-<StructLayout(LayoutKind.Sequential)>
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
 Friend Structure SHFILEINFO
     Public hIcon As IntPtr
-    Public iIcon As IntPtr
+    Public iIcon As Integer
     Public dwAttributes As Integer
-    <MarshalAs(UnmanagedType.LPTStr)>
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)>
     Public szDisplayName As String
-    <MarshalAs(UnmanagedType.LPTStr)>
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)>
     Public szTypeName As String
 End Structure
 
