@@ -9,10 +9,10 @@ Public Class ByteToImageConverter
         If value Is Nothing Then
             Return ToBitmapImage(My.Resources.smile)
         End If
-        ' A stream built over a byte array starts at position 0, so no rewind is needed.
-        Dim memStream As MemoryStream = New MemoryStream(ConvertBase64ToByteArray(value.ToString))
         Dim img As BitmapImage = New BitmapImage()
         Try
+            ' A stream built over a byte array starts at position 0, so no rewind is needed.
+            Dim memStream As MemoryStream = New MemoryStream(ConvertBase64ToByteArray(value.ToString))
             ' EndInit reads the stream, so data that is not a readable picture throws here and
             ' falls back to the smiley.
             img.BeginInit()
