@@ -15,7 +15,7 @@ Public Class TextToBinaryConverter
 
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
 
-        Dim Data As Byte() = Encoding.UTF8.GetBytes(value.ToString())
+        Dim Data As Byte() = Encoding.UTF8.GetBytes(If(value, String.Empty).ToString())
 
         ' Empty text gives no bytes, so no image is built and the binding gets Nothing.
         If Data.Length = 0 Then
@@ -59,7 +59,7 @@ Public Class TextToBinaryConverter
         ' The upper bound is Length minus one, so Length 10 gives indices 0 to 9.
         Dim bytes = New Byte(CInt(stream.Length) - 1) {}
 
-        Using binaryReader As New BinaryReader(stream)
+        Using binaryReader As New BinaryReader(stream, Encoding.UTF8, True)
 
             binaryReader.Read(bytes, 0, CInt(stream.Length))
 
