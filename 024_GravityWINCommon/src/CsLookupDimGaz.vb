@@ -205,7 +205,7 @@ Public Class CsLookupDimGaz
                         'la colonne sera des double float
                         oType = Type.GetType("System.Double")
 
-                    Case "##Number##general"
+                    Case "##Number##"
                         If sHeaderName = "IsGaz" Then
                             'la colonne sera des entier Int32
                             oType = Type.GetType("System.Int32")
@@ -258,13 +258,13 @@ Public Class CsLookupDimGaz
                 m_DimGazCollection.Add(
                     New ItemDimGaz With {
                     .Diameter = dr("Diameter").ToString(),
-                    .d = Convert.ToDouble(dr("d")),
-                    .Type = Convert.ToInt32(dr("Type")),
-                    .di = Convert.ToDouble(dr("di")),
-                    .de = Convert.ToDouble(dr("de")),
-                    .lg = Convert.ToDouble(dr("lg")),
-                    .DN = Convert.ToDouble(dr("DN")),
-                    .IsGaz = Convert.ToInt32(dr("IsGaz")) = 1
+                    .d = If(dr.IsNull("d"), 0.0, Convert.ToDouble(dr("d"))),
+                    .Type = If(dr.IsNull("Type"), 0, Convert.ToInt32(dr("Type"))),
+                    .di = If(dr.IsNull("di"), 0.0, Convert.ToDouble(dr("di"))),
+                    .de = If(dr.IsNull("de"), 0.0, Convert.ToDouble(dr("de"))),
+                    .lg = If(dr.IsNull("lg"), 0.0, Convert.ToDouble(dr("lg"))),
+                    .DN = If(dr.IsNull("DN"), 0.0, Convert.ToDouble(dr("DN"))),
+                    .IsGaz = Not dr.IsNull("IsGaz") AndAlso Convert.ToInt32(dr("IsGaz")) = 1
                     })
             End While
         End Using
