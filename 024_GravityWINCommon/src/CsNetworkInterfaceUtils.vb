@@ -39,8 +39,10 @@ Public Class CsNetworkInterfaceUtils
 
     Public Shared Function GetDeviceType(ByVal ipAddress As String) As String
 
-        Dim searcher As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
-        For Each logicalDisk As ManagementObject In searcher.Get()
+        Using searcher As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
+        Using results As ManagementObjectCollection = searcher.Get()
+        For Each logicalDisk As ManagementObject In results
+            Try
             ' IPAddress is Nothing for adapters without addresses. The match is exact, so the
             ' address text must equal the WMI form.
             Dim IpAddresstest As String() = DirectCast(logicalDisk("IPAddress"), String())
@@ -60,7 +62,12 @@ Public Class CsNetworkInterfaceUtils
                     Return "Smart TV"
                 End If
             End If
+            Finally
+                logicalDisk.Dispose()
+            End Try
         Next
+        End Using
+        End Using
 
         Return "Unknown"
 
@@ -138,8 +145,8 @@ Public Class CsNetworkInterfaceUtils
 
             'récupération en utilisant System.Management
 
-            Dim mc As New ManagementClass("Win32_NetworkAdapterConfiguration")
-            Dim moc As ManagementObjectCollection = mc.GetInstances
+            Using mc As New ManagementClass("Win32_NetworkAdapterConfiguration")
+            Using moc As ManagementObjectCollection = mc.GetInstances
             For Each mo As ManagementObject In moc
                 Dim IPEnabled As Boolean = CBool(mo("IPEnabled"))
                 Dim objValue As Object = mo("MacAddress")
@@ -150,6 +157,8 @@ Public Class CsNetworkInterfaceUtils
                 End If
                 mo.Dispose()
             Next
+            End Using
+            End Using
 
         Catch ex As Exception
             Throw New InvalidOperationException("Une erreur c'est produite lors de l'obtention de la MACAddress de la carte réseau..")
