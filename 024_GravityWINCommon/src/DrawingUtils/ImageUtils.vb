@@ -13,8 +13,9 @@ Public Class ImageUtils
     Public Shared Function Compositing(ByVal ImageFond As Image, ByVal ImageOver As Image) As Image
         Dim Newimage As Image = CType(ImageFond.Clone, Image)
 
-        Dim g As Graphics = Graphics.FromImage(Newimage)
-        g.DrawImage(ImageOver, New Rectangle(0, 0, ImageOver.Width, ImageOver.Height))
+        Using g As Graphics = Graphics.FromImage(Newimage)
+            g.DrawImage(ImageOver, New Rectangle(0, 0, ImageOver.Width, ImageOver.Height))
+        End Using
         ImageFond.Dispose()
         ImageOver.Dispose()
         Return Newimage
