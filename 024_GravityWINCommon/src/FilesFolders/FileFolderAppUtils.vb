@@ -145,17 +145,20 @@ Namespace FilesFolders
 
             ' The resolver is cleared so external entities are not fetched. Malformed XML throws
             ' from Load and is not caught here.
-            Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("FamilyPath")
-            For Each xNode In xMC
-                Try
-                    ' An element without the attribute makes Value fail on Nothing; it is
-                    ' swallowed and the element skipped.
-                    Dim strKey As String = xNode.Attribute(XName.Get("PathName")).Value
-                    AllPaths.Add(strKey)
-                Catch ex As Exception
-                End Try
-            Next
-            xReader.Close()
+            Try
+                Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("FamilyPath")
+                For Each xNode In xMC
+                    Try
+                        ' An element without the attribute makes Value fail on Nothing; it is
+                        ' swallowed and the element skipped.
+                        Dim strKey As String = xNode.Attribute(XName.Get("PathName")).Value
+                        AllPaths.Add(strKey)
+                    Catch ex As Exception
+                    End Try
+                Next
+            Finally
+                xReader.Close()
+            End Try
 
             Return AllPaths
         End Function
@@ -178,15 +181,18 @@ Namespace FilesFolders
                 Return AllPaths
             End Try
 
-            Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("AdditionalGravityPaths")
-            For Each xNode In xMC
-                Try
-                    Dim strKey As String = xNode.Attribute(XName.Get("Paths")).Value
-                    AllPaths.Add(strKey)
-                Catch ex As Exception
-                End Try
-            Next
-            xReader.Close()
+            Try
+                Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("AdditionalGravityPaths")
+                For Each xNode In xMC
+                    Try
+                        Dim strKey As String = xNode.Attribute(XName.Get("Paths")).Value
+                        AllPaths.Add(strKey)
+                    Catch ex As Exception
+                    End Try
+                Next
+            Finally
+                xReader.Close()
+            End Try
 
             Return AllPaths
         End Function
