@@ -304,9 +304,10 @@ Namespace FilesFolders
 			Try
 
 				If Path IsNot Nothing AndAlso Path <> "" Then
-					' One pass only. Three backslashes in a row become two, and a leading "\\" of
-					' a UNC path becomes "\".
+					' One pass only. Three backslashes in a row become two. A leading "\\" of a
+					' UNC path is kept.
 					RetVal = Path.Replace("/", "\").Replace("\\", "\")
+					If Path.Replace("/", "\").StartsWith("\\") Then RetVal = "\" + RetVal
 				End If
 
 			Catch ex As Exception
@@ -345,7 +346,11 @@ Namespace FilesFolders
 
 				For i As Integer = 0 To ArrayList1.Count - 1
 
-					arrRootFiles = IO.Directory.GetFiles(ArrayList1(i), searchPattern)
+					Try
+						arrRootFiles = IO.Directory.GetFiles(ArrayList1(i), searchPattern)
+					Catch exFolder As Exception
+						Continue For
+					End Try
 
 					If arrRootFiles.Length > 0 Then
 						If RetVal Is Nothing Then
@@ -526,8 +531,8 @@ Namespace FilesFolders
 			' refills it, so a caller must copy it before calling GetFolders again.
 			_ArrayListDossier.Clear()
 
-			' If a subfolder cannot be listed, the exception is swallowed here and Sort is
-			' skipped. The caller then gets the folders found so far, unsorted.
+			' A folder that cannot be listed is skipped in GetSubFolders and the scan goes on.
+			' Without FindSubFolders, a root that cannot be listed throws and is swallowed here.
 			Try
 
 
@@ -561,9 +566,15 @@ Namespace FilesFolders
 		''' <remarks></remarks>
 		Private Shared Sub GetSubFolders(SubFolder As String)
 			Dim sDossier As String
+			Dim arrDossiers() As String
+			Try
+				arrDossiers = IO.Directory.GetDirectories(SubFolder)
+			Catch ex As Exception
+				Return
+			End Try
 			' Depth first: each folder is added before its own subfolders. The Sort in GetFolders
 			' puts the whole list in order afterwards.
-			For Each sDossier In IO.Directory.GetDirectories(SubFolder)
+			For Each sDossier In arrDossiers
 				SubFolder = sDossier
 				_ArrayListDossier.Add(SubFolder)
 				GetSubFolders(SubFolder)
