@@ -37,8 +37,8 @@ Public Class CsMruFileFolder
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function GetPathMru() As String
-        ' Same three-step fallback, here for the MRU folder. CsMruXmlListPath does not call this
-        ' method and always uses the ProgramData path.
+        ' Same three-step fallback, here for the MRU folder. CsMruXmlListPath uses this method
+        ' to locate its file.
         Dim DirToCheck1 As String = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\MRU"
         If Not Directory.Exists(DirToCheck1) Then
             DirToCheck1 = "\\NAS-SELRILIN.example\Data\Selrilin\Revit Gravity\Revit Gravity\Common Datas\FamiliesExplorer\MRU"
@@ -322,12 +322,12 @@ Public Class CsMruXmlListPath
     ''' <remarks></remarks>
     Public Sub New(ByVal XmlFileName As String)
 
-        ' The folder is fixed and does not come from GetPathMru. If XmlFileName is rooted,
+        ' The folder comes from GetPathMru. If XmlFileName is rooted,
         ' Path.Combine returns it unchanged and the folder is ignored.
-        m_XmlFullFileName = Path.Combine("C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\MRU", XmlFileName)
+        m_XmlFullFileName = Path.Combine(CsMruFileFolder.GetPathMru(), XmlFileName)
         ' Construction reads the file, drops folders that no longer exist and writes the result
-        ' straight back, so creating an instance rewrites the file. If the MRU folder itself is
-        ' missing, the write throws out of the constructor.
+        ' straight back, so creating an instance rewrites the file. If the chosen folder cannot
+        ' be written, the write throws out of the constructor.
         m_MruList = GetListMru()
         SetMruList(m_MruList)
     End Sub
