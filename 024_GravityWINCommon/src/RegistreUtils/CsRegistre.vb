@@ -744,9 +744,14 @@ Public Class CsRegistre
         Dim RetArray As New ArrayList
         ' A missing key or an error gives an empty list, never Nothing. Entries follow the order
         ' GetValueNames reports, and each is read as text with "" as its default.
-        Dim sFullKeyName As String = RegKeyCombine(GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, sAddinVersion), sKeyName)
+        Dim sFullKeyName As String = RegKeyCombine(GetRegAppRacine(RootKey, sAddinVersion), sKeyName)
         Try
-            oRegKey = Registry.CurrentUser.OpenSubKey(sFullKeyName, False)
+            Select Case RootKey
+                Case RegRootKey.HKEY_CURRENT_USER
+                    oRegKey = Registry.CurrentUser.OpenSubKey(sFullKeyName, False)
+                Case RegRootKey.HKEY_LOCAL_MACHINE
+                    oRegKey = Registry.LocalMachine.OpenSubKey(sFullKeyName, False)
+            End Select
             If (Not oRegKey Is Nothing) Then
                 Dim VariableLUArray As String() = oRegKey.GetValueNames
                 If (VariableLUArray.Length > 0) Then
@@ -904,7 +909,12 @@ Public Class CsRegistre
         Dim VariableLUArray1 As New ArrayList
         Dim sFullKeyName As String = RegKeyCombine(GetRegAppRacine(RootKey, sAddinVersion), sKeyName)
         Try
-            oRegKey = Registry.CurrentUser.OpenSubKey(sFullKeyName, True)
+            Select Case RootKey
+                Case RegRootKey.HKEY_CURRENT_USER
+                    oRegKey = Registry.CurrentUser.OpenSubKey(sFullKeyName, True)
+                Case RegRootKey.HKEY_LOCAL_MACHINE
+                    oRegKey = Registry.LocalMachine.OpenSubKey(sFullKeyName, True)
+            End Select
             If (Not oRegKey Is Nothing) Then
                 Dim VariableLUArray As String() = oRegKey.GetValueNames
                 Dim stri As String
