@@ -335,6 +335,7 @@ Public Class CFAddParameter
         Dim Box As CheckedListBox = CkBoxGroupShared
 
         GroupChecked.Clear()
+        GroupCheckedItem.Clear()
 
         If Box.Items.Count > 0 AndAlso Box.CheckedItems.Count > 0 Then
             For Each item As Integer In CkBoxGroupShared.CheckedIndices
@@ -406,6 +407,7 @@ Public Class CFAddParameter
                                    "Voulez-vous spécifier ce dossier des fichiers paramètres par défaut ?.", _
                                    "Dossier des fichiers paramètres", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                     ChpParametersFolder.Text = Path
+                    m_PathSharedParametersFiles = Path
                 End If
             End If
 
@@ -511,9 +513,9 @@ Public Class CFAddParameter
                 ' Blank or whitespace-only lines are skipped.
                 LineMatch = Regex.Match(Line, "^\s*$")
                 If Not LineMatch.Success Then
-                    ' The pattern is not anchored, so any line that holds ', # or * anywhere is
-                    ' skipped, not only lines that start with one.
-                    LineMatch = Regex.Match(Line, "\s*['#''*'].*")
+                    ' The pattern is anchored, so only lines that start with ', # or * (after
+                    ' optional whitespace) are skipped.
+                    LineMatch = Regex.Match(Line, "^\s*['#''*'].*")
                     If Not LineMatch.Success Then
                         ' Runs of tabs count as one separator. A line that starts with a tab gives
                         ' an empty first field and is never taken as a GROUP line.
@@ -621,19 +623,19 @@ Public Class CFAddParameter
     Private Sub CkBoxGroupShared_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles CkBoxGroupShared.ItemCheck
         ' This ignores check changes made while the form is still loading.
         If m_FormLoaded Then
-            BtnAppliquer.Enabled = True
+            BtnAppliquer.Enabled = m_AddinVersion <> String.Empty
         End If
     End Sub
 
     Private Sub CkFamilyParameters_CheckedChanged(sender As Object, e As EventArgs) Handles CkFamilyParameters.CheckedChanged
         If m_FormLoaded Then
-            BtnAppliquer.Enabled = True
+            BtnAppliquer.Enabled = m_AddinVersion <> String.Empty
         End If
     End Sub
 
     Private Sub CkSharedParameter_CheckedChanged(sender As Object, e As EventArgs) Handles CkSharedParameter.CheckedChanged
         If m_FormLoaded Then
-            BtnAppliquer.Enabled = True
+            BtnAppliquer.Enabled = m_AddinVersion <> String.Empty
         End If
     End Sub
 
