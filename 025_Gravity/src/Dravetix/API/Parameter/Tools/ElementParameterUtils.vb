@@ -281,8 +281,9 @@ Namespace Gravity.API.Parameter.Tools
                     End If
 
                     ' Without a digit 1 to 9 at the expected position, the name is not treated as
-                    ' a variable and the type goes back to NONE.
-                    If vType <> CsFittingParameterEnum.TypeVariable.NONE AndAlso Value.Length > 1 Then
+                    ' a variable and the type goes back to NONE. A bare K1 or K2 has no character
+                    ' there: its type stays, but Index stays -1, so the caller skips it as well.
+                    If vType <> CsFittingParameterEnum.TypeVariable.NONE AndAlso Value.Length > vIndex Then
                         If AsIndex(Value, vIndex) Then
                             Index = GetIndex(Value, vIndex)
                         Else
@@ -440,7 +441,7 @@ Namespace Gravity.API.Parameter.Tools
                     Dim vDouble As Double = UnitUtils.ConvertFromInternalUnits(param.AsDouble(), param.GetUnitTypeId())
 
                     ' Only a bare two-character name is stored under the plain type name.
-                    If vName.Length = 2 And vName = vType.ToString() & vIndex.ToString() Then
+                    If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
                         vBranchItem.SetValue(vType.ToString(), vDouble)
                     ElseIf vName.StartsWith(vType.ToString() & vIndex.ToString() & "_") Then
@@ -458,7 +459,7 @@ Namespace Gravity.API.Parameter.Tools
                 Case StorageType.Integer
                     Dim vInt As Integer = param.AsInteger()
 
-                    If vName.Length = 2 And vName = vType.ToString() & vIndex.ToString() Then
+                    If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
                         vBranchItem.SetValue(vType.ToString(), vInt)
 
@@ -551,9 +552,11 @@ Namespace Gravity.API.Parameter.Tools
                 Dim f As ParameterElement = CType(Doc.GetElement(param), ParameterElement)
 
                 pParam = Fis.Parameter(f.GetDefinition)
-                Dim d = pParam.Definition
-                Dim n As String = pParam.Definition.Name
-                Dim v As Double = UnitsExtensionMethods.FeetToMilimeter(pParam.AsDouble)
+                If pParam IsNot Nothing Then
+                    Dim d = pParam.Definition
+                    Dim n As String = pParam.Definition.Name
+                    Dim v As Double = UnitsExtensionMethods.FeetToMilimeter(pParam.AsDouble)
+                End If
             End If
 
             Return pParam
