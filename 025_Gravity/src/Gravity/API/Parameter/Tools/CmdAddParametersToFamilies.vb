@@ -167,6 +167,7 @@ Public Class CmdAddParametersToFamilies
                 m_FamiliesFilesInfo = CF.FamiliesFilesInfo
                 m_IncludeSubFolders = CF.IncludeSubFolders
             End If
+            CF.Dispose()
             CF = Nothing
 
         End If
@@ -232,13 +233,14 @@ Public Class CmdAddParametersToFamilies
 
     ''' <summary>
     ''' Opens each family file, imports the parameters in one transaction, then saves and closes it.
-    ''' Returns Cancelled once any file is rejected.
+    ''' Returns Cancelled once any file is rejected or any message was buffered.
     ''' </summary>
     Private Function ImportParametersToFamilies(ByVal Files As FileInfo()) As Result
         Dim result As Result
         Dim ListSelectedFiles As New List(Of String)
 
         result = Result.Succeeded
+        Dim activeDoc As Document = m_doc
 
         Try
             ' result is never reset inside the loop. After the first read-only or non-family file,
@@ -250,9 +252,11 @@ Public Class CmdAddParametersToFamilies
                     MessageManager.MessageBuff.Append("Fichier famille : " & FamilyFile.FullName & " est en lecture seule. Impossible d'ajouter des paramètres." & vbCrLf)
                 End If
                 Dim filePath As String = FamilyFile.FullName
-                ' m_doc is replaced by each opened family, so the document captured in Execute is
-                ' no longer referenced from here on.
-                m_doc = m_app.OpenDocumentFile(filePath)
+                ' m_doc is replaced by each opened family, so from here on it no longer refers to
+                ' the document captured in Execute.
+                If result = Result.Succeeded Then
+                    m_doc = m_app.OpenDocumentFile(filePath)
+                End If
 
 
                 If result = Result.Succeeded Then
@@ -326,7 +330,14 @@ Public Class CmdAddParametersToFamilies
         Catch ex As Exception
             ' An exception ends the whole loop. Families saved before it keep their changes.
             MessageManager.MessageBuff.Append("Erreur : " & vbCrLf & ex.Message)
+            If m_doc IsNot Nothing AndAlso m_doc IsNot activeDoc AndAlso m_doc.IsValidObject Then
+                m_doc.Close(False)
+            End If
         End Try
+
+        If MessageManager.MessageBuff.Length > 0 Then
+            result = Result.Cancelled
+        End If
 
 
         Return result
