@@ -85,7 +85,7 @@ Public Class CmdAddParametersToFamily
 
                         Return ImportResult
 
-                    Case Result.Cancelled
+                    Case Result.Cancelled, Result.Failed
                         If (MessageManager.MessageBuff.ToString() <> String.Empty) Then
                             TaskDialog.Show("Importe des paramètres", MessageManager.MessageBuff.ToString())
                         End If
@@ -160,6 +160,7 @@ Public Class CmdAddParametersToFamily
                 m_GroupCheckedItem = CF.GroupCheckedItem
 
             End If
+            CF.Dispose()
             CF = Nothing
         End If
 
@@ -262,6 +263,8 @@ Public Class CmdAddParametersToFamily
                         Throw ex
                     End Try
                 End Using
+            Else
+                result = Result.Failed
             End If
         End If
 
