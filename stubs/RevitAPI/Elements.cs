@@ -241,6 +241,7 @@ namespace Autodesk.Revit.DB
         public IList<Element> ToElements() => _elements.ToList();
         public ICollection<ElementId> ToElementIds() => _elements.Select(e => e.Id).ToList();
         public Element FirstElement() => _elements.FirstOrDefault();
+        public int GetElementCount() => _elements.Count();
         public IEnumerator<Element> GetEnumerator() => _elements.ToList().GetEnumerator();
         IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
         public void Dispose() { }

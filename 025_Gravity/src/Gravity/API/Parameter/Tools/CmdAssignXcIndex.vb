@@ -28,7 +28,7 @@ Public Class CmdAssignXcIndex
         Dim filter = New ElementClassFilter(GetType(ConnectorElement))
         Dim Collector = New FilteredElementCollector(doc)
         Collector.WherePasses(filter)
-        If Not Collector Is Nothing Then
+        If Collector.GetElementCount() > 0 Then
             ' NodeCount counts every ConnectorElement in the family. It bounds both the slot scans
             ' below and the 1..NodeCount range the dialog accepts.
             NodeCount = Collector.Count
