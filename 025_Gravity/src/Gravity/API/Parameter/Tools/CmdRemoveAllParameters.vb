@@ -63,7 +63,7 @@ Namespace Gravity.API.Parameter.Tools
                                 .CommonButtons = TaskDialogCommonButtons.Yes Or TaskDialogCommonButtons.No,
                                 .DefaultButton = TaskDialogResult.No
                             }.Show
-                If answer = TaskDialogResult.No Then
+                If answer <> TaskDialogResult.Yes Then
                     Return Result.Cancelled
                 End If
             End If
