@@ -88,12 +88,13 @@ Public Class CmdRetrieveElementParameters
       End If
 
 
-      Dim MyForm As New PropertiesForm(MyParaListString.ToArray)
+      Using MyForm As New PropertiesForm(MyParaListString.ToArray)
       With MyForm
         .ElementName = ElementMessage
         .StartPosition = FormStartPosition.CenterParent
         .ShowDialog()
       End With
+      End Using
       ' Succeeded is set only after the dialog has closed.
       MyExecuteResult = Result.Succeeded
     Else
