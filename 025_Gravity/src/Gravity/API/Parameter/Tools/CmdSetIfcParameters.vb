@@ -68,6 +68,7 @@ Public Class CmdSetIfcParameters
                 t.Commit()
 
             Catch ex As Exception
+                Message = ex.Message
                 t.RollBack()
                 Return Result.Failed
 
