@@ -99,8 +99,10 @@ Namespace Gravity.API.Parameter.Tools
                     m_TableDim_NewFormula = FamilyParameters.TableDim_Expression
                 Else
                     ' Cancelling returns before the transaction, so the document is unchanged.
+                    FamilyParameters.Dispose()
                     Return Result.Cancelled
                 End If
+                FamilyParameters.Dispose()
                 FamilyParameters = Nothing
             End If
             Using t = New Transaction(m_doc)
@@ -108,13 +110,14 @@ Namespace Gravity.API.Parameter.Tools
                     t.Start("Assigne des paramètres X")
                     ' Each OverWriteParameter result is read by the SetFormula call right after
                     ' it, so each pair must stay together and in this order.
-                    m_ApplyFormula = OverWriteParameter(UnionsMayBe_ParameterName, m_UnionsMayBe_HoldFormula, m_UnionsMayBe_NewFormula)
+                    If AsUnionsMayBe() Then m_ApplyFormula = OverWriteParameter(UnionsMayBe_ParameterName, m_UnionsMayBe_HoldFormula, m_UnionsMayBe_NewFormula)
                     SetFormula(m_Manager.Parameter(UnionsMayBe_ParameterName), m_UnionsMayBe_NewFormula)
-                    m_ApplyFormula = OverWriteParameter(TableDim_ParameterName, m_TableDim_HoldFormula, m_TableDim_NewFormula)
+                    If AsTableDim() Then m_ApplyFormula = OverWriteParameter(TableDim_ParameterName, m_TableDim_HoldFormula, m_TableDim_NewFormula)
                     SetFormula(m_Manager.Parameter(TableDim_ParameterName), m_TableDim_NewFormula)
                     t.Commit()
                 Catch ex As Exception
-                    ' Only exceptions outside SetFormula get here, and they undo both assignments.
+                    ' Any exception, including a rejected formula in SetFormula, gets here and undoes both assignments.
+                    Message = ex.Message
                     t.RollBack()
                     Return Result.Failed
                 End Try
@@ -211,13 +214,13 @@ Namespace Gravity.API.Parameter.Tools
                     OverWrite = True
                 End If
                 ' A formula is written when the parameter has none or overwriting was chosen. A
-                ' failed SetFormula is ignored and not counted.
+                ' failed SetFormula is passed on to the caller and not counted.
                 If fParam.CanAssignFormula() AndAlso (fParam.Formula Is Nothing Or OverWrite) Then
                     Try
                         m_Manager.SetFormula(fParam, Expression)
                         m_AssignedCount += 1
                     Catch ex As Exception
-
+                        Throw
                     End Try
                 End If
             End If
@@ -324,7 +327,7 @@ Namespace Gravity.API.Parameter.Tools
             fsmgr = Autodesk.Revit.DB.FamilySizeTableManager.GetFamilySizeTableManager(m_doc, curFamily.Id)
             ' Only the first size table becomes m_LookupTableName. Without tables, the list and
             ' the name keep their previous values.
-            If fsmgr.NumberOfSizeTables > 0 Then
+            If fsmgr IsNot Nothing AndAlso fsmgr.NumberOfSizeTables > 0 Then
                 m_LookupTable_list = fsmgr.GetAllSizeTableNames()
                 m_LookupTableName = m_LookupTable_list(0)
                 famSizeTable = fsmgr.GetSizeTable(m_LookupTableName)
