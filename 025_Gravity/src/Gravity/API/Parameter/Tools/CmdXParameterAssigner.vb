@@ -166,6 +166,7 @@ Public Class CmdXParameterAssigner
                 End If
                 t.Commit()
             Catch ex As Exception
+                message = ex.Message
                 t.RollBack()
                 Return Result.Failed
             End Try
@@ -211,6 +212,7 @@ Public Class CmdXParameterAssigner
         ' ou Largeur et Hauteur (cela détermine que c'est un cable Tray ou une Gaine)
         Dim ParaName = String.Empty
         Dim connParameter As Autodesk.Revit.DB.Parameter = ConnElement.get_Parameter(Bic)
+        If connParameter Is Nothing Then Return ParaName
         Dim fParam As FamilyParameter
         For Each fParam In m_doc.FamilyManager.Parameters
             If fParam.AssociatedParameters.Size > 0 Then
@@ -255,8 +257,7 @@ Public Class CmdXParameterAssigner
                     Catch ex As Exception
                         ShowErrorDialog("Erreur de formule", Expression)
                     End Try
-                End If
-                If Not fParam.Formula Is Nothing And [Override] = True Then
+                ElseIf [Override] = True Then
                     Try
                         m_Manager.SetFormula(fParam, Expression)
                         m_OverrideCount += 1
