@@ -65,13 +65,13 @@ Public Class CmdXcUnionParameterAssigner
     If IdsShowIds.Count > 0 Then
       For Each SingleId As ElementId In IdsShowIds
         Dim el As Element = DocumentActive.GetElement(SingleId)
-        Dim eType As ElementType = TryCast(el, ElementType)
+        Dim eType As ElementType = TryCast(DocumentActive.GetElement(el.GetTypeId()), ElementType)
         Dim fi = TryCast(el, FamilyInstance)
         Dim fs = fi.Symbol
         Dim ParaXcU As Autodesk.Revit.DB.Parameter = Nothing
         ' Only elements that carry XC_UNION are collected. Every picked element still counts
         ' toward the total in the report, so it can read "2 sur 5".
-        If AsParameterXcUnion(el, eType, "XC_UNION", ParaXcU) Then
+        If AsParameterXcUnion(el, Nothing, "XC_UNION", ParaXcU) OrElse AsParameterXcUnion(el, eType, "XC_UNION", ParaXcU) Then
           ParaXcUnion.Add(ParaXcU)
         End If
       Next
@@ -110,17 +110,19 @@ Public Class CmdXcUnionParameterAssigner
 
 
     ' All values are written in one transaction. If any Set throws, RollBack undoes the earlier
-    ' ones and the command returns Failed. AssignedCount counts the Set calls made.
+    ' ones and the command returns Failed. AssignedCount counts the Set calls that succeed.
     If ParaXcUnion.Count > 0 Then
       Using MyTransaction As New Transaction(DocumentActive)
         Try
           MyTransaction.Start("Assigne le Paramètre XC_UNION")
           For Each ParameterXcU In ParaXcUnion
-            ParameterXcU.Set(Rtt)
-            AssignedCount += 1
+            If ParameterXcU.Set(Rtt) Then
+              AssignedCount += 1
+            End If
           Next
           MyTransaction.Commit()
         Catch ex As Exception
+          Message = ex.Message
           MyTransaction.RollBack()
           Return Autodesk.Revit.UI.Result.Failed
         End Try
