@@ -158,7 +158,7 @@ Public Class ElementParameters
         End Get
         Set(ByVal value As List(Of ElementBranchItem))
             _BranchColl = value
-            _AsBranch = _BranchCount > 0
+            _AsBranch = value IsNot Nothing AndAlso value.Count > 0
         End Set
     End Property
 
@@ -797,18 +797,18 @@ Public Class ElementBranchItem
                 p.SetValue(Me, Value)
                 Exit Sub
             ElseIf mType = p.PropertyType.IsEnum Then
-                p.SetValue(Me, Value)
+                p.SetValue(Me, [Enum].Parse(p.PropertyType, Value))
             End If
         End If
     End Sub
 
     ''' <summary>
     ''' Reached through IEquatable even though it is Protected, and Equals(Object) forwards here.
-    ''' Key is compared with = under Option Compare Text.
+    ''' Key is compared ordinally, ignoring case.
     ''' </summary>
     Protected Overloads Function Equals(ByVal eqItem As ElementBranchItem) As Boolean Implements IEquatable(Of ElementBranchItem).Equals
         If eqItem Is Nothing Then Return False
-        Return Me._Key = eqItem.Key
+        Return String.Equals(Me._Key, eqItem.Key, StringComparison.OrdinalIgnoreCase)
     End Function
 
     Public Overrides Function Equals(ByVal eqItem As Object) As Boolean
@@ -827,7 +827,7 @@ Public Class ElementBranchItem
     ''' Must stay in step with Equals, since both rest on Key.
     ''' </summary>
     Public Overrides Function GetHashCode() As Integer
-        Return Me._Key.GetHashCode()
+        Return StringComparer.OrdinalIgnoreCase.GetHashCode(Me._Key)
     End Function
 End Class
 
