@@ -246,10 +246,9 @@ Friend Class FamilyParameterAssigner
                 End If
 
                 ' test line for # or '
-                m = Regex.Match(line, "\s*['#''*'].*")
+                m = Regex.Match(line, "^\s*['#''*'].*")
 
-                ' The pattern is not anchored, so any line containing ', # or * anywhere is
-                ' skipped, not only lines that start with them.
+                ' The pattern is anchored, so only lines that start with ', # or * are skipped.
                 If m.Success Then
                     Continue While
                 End If
@@ -784,21 +783,25 @@ Public Class CmdRemoveParameter
         Dim trans As Transaction = New Autodesk.Revit.DB.Transaction(commandData.Application.ActiveUIDocument.Document, "Purge les paramètres partagés")
         trans.Start()
         Try
+            Dim toRemove As New List(Of Definition)
             While it.MoveNext
 
                 Dim key As Definition = it.Key
 
                 If key.Name.Equals("NoEAN") Then
-                    myObj.Remove(key)
+                    toRemove.Add(key)
                 End If
 
             End While
+            For Each key As Definition In toRemove
+                myObj.Remove(key)
+            Next
         Catch ex As Exception
             trans.RollBack()
             TaskDialog.Show("Erreur", ex.Message)
             Return Result.Failed
         Finally
-            trans.Commit()
+            If trans.GetStatus() = TransactionStatus.Started Then trans.Commit()
         End Try
 
         Return Result.Succeeded
