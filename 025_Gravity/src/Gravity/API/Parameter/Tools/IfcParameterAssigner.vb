@@ -108,7 +108,7 @@ Public Class IfcParameterAssigner
     ''' </summary>
     Public Function AddSharedParameter(ByVal SharedParameterFile As DefinitionFile) As Boolean
         'Gestion des fichiers partagés
-        If IO.File.Exists(SharedFullFileName) AndAlso SharedParameterFile Is Nothing Then
+        If SharedParameterFile Is Nothing Then
             m_MessageBuff.AppendLine(SharedFileName & " à un format invalide !.")
             Return False
         End If
@@ -192,8 +192,9 @@ Public Class IfcParameterAssigner
                             Case "IfcExportAs"
                                 m_IfcExportAs_Exist = True
                                 m_IfcExportAs = bStr
-                                m_ApplyFormula = OverWriteParameter("IfcExportAs", holdFormula, "IfcPipeFitting")
-                                SetFormula(familyParam, GetIFC_ExportAs())
+                                Dim exportAsValue As String = GetIFC_ExportAs()
+                                m_ApplyFormula = OverWriteParameter("IfcExportAs", holdFormula, exportAsValue)
+                                SetFormula(familyParam, exportAsValue)
                             Case "IfcExportType"
                                 m_IfcExportType_Exist = True
                                 m_IfcExportType = bStr
