@@ -268,6 +268,7 @@ Public Class FtpUtils
         m_IdentRow = Nothing
         ' Reset first so a failed lookup leaves both rows Nothing.
         m_CodesRow = Nothing
+        m_IdentFound = False
         If Ident = String.Empty Then Ident = m_Ident
         Dim bResult As Boolean
         Try
