@@ -8,7 +8,8 @@ Public Module IdentFormat
     ' 01EL25 -- 700609
     Public Function FormatKey(ByVal sKey As String, Optional ByVal Sep As String = "-") As String
         ' Keeps the text before the second separator: "01-EL-25-70" with "-" gives "01-EL-".
-        Dim sValue As String = Left(sKey, InStr(InStr(sKey, Sep) + 1, sKey, Sep) - 1)
+        Dim iPos As Integer = InStr(InStr(sKey, Sep) + 1, sKey, Sep)
+        Dim sValue As String = Left(sKey, If(iPos > 0, iPos - 1, Len(sKey)))
         If Not sValue.EndsWith(Sep) Then sValue += Sep
         Return sValue
     End Function
