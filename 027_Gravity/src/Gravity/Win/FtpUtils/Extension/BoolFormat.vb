@@ -10,7 +10,7 @@ Module BoolFormat
     '***
     '*** Retourne la valeur de l'entier correspondant sous la bdd
     Public Function BooleanToInteger(ByVal BoolValue As Boolean) As Integer
-        Return IIf(BoolValue = True, True, False)
+        Return IIf(BoolValue = True, 1, 0)
     End Function
 
 End Module
