@@ -13,9 +13,9 @@ Public Class CsUpdaterUtils
     ''' StableRepresentation, or Nothing if none matches. Any exception also gives Nothing.
     ''' </summary>
     Public Shared Function GetFace(ByVal doc As Document, ByVal eElement As Element, StableRepresentation As String) As Face
-        Dim parsedReference = Reference.ParseFromStableRepresentation(doc, StableRepresentation)
         Dim FaceResult As Face = Nothing
         Try
+            Dim parsedReference = Reference.ParseFromStableRepresentation(doc, StableRepresentation)
             ' Without ComputeReferences, Face.Reference is Nothing and no face could ever match.
             Dim opt As New Options With {.ComputeReferences = True}
             Dim geo As GeometryElement = eElement.Geometry(opt)
@@ -85,7 +85,9 @@ Public Class CsUpdaterUtils
         While (geomObjIter.MoveNext())
             Dim geomObj As GeometryObject = geomObjIter.Current()
             If (TypeOf geomObj Is GeometryInstance) Then
-                For Each geomObj2 As Solid In (CType(geomObj, GeometryInstance)).GetSymbolGeometry()
+                For Each symObj As GeometryObject In (CType(geomObj, GeometryInstance)).GetSymbolGeometry()
+                    Dim geomObj2 As Solid = TryCast(symObj, Solid)
+                    If geomObj2 Is Nothing Then Continue For
                     For Each face As Face In geomObj2.Faces
                         Dim generatingElementIds As ICollection(Of ElementId) = eElement.GetGeneratingElementIds(face)
                         ' the floor agains itself adds its ID, too. 
@@ -193,8 +195,8 @@ Public Class CsUpdaterUtils
 
                 ' The fresh projection distance is preferred over the stored positions. Both are
                 ' in internal feet, and a zero distance leaves L_Fix unchanged.
-                If TempDistWinCeil > 0 Then
-                    eClamp.LookupParameter("L_Fix").Set(TempDistWinCeil)
+                If TempDistWinCeil > 0 AndAlso par IsNot Nothing AndAlso Not par.IsReadOnly Then
+                    par.Set(TempDistWinCeil)
                 Else
                     If TempDist > 0 Then eClamp.LookupParameter("L_Fix").Set(TempDist)
 
@@ -211,8 +213,8 @@ Public Class CsUpdaterUtils
 
         Dim origin As XYZ = iFace.Evaluate(centerUV)
         iFace.ComputeDerivatives(centerUV)
-        Dim planarFace = DirectCast(iFace, PlanarFace)
-        Dim revOrig As XYZ = planarFace.Origin
+        Dim planarFace = TryCast(iFace, PlanarFace)
+        Dim revOrig As XYZ = If(planarFace IsNot Nothing, planarFace.Origin, Nothing)
 
         Return origin
 
