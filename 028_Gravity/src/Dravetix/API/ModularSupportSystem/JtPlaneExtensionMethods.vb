@@ -20,7 +20,7 @@ Public Module JtPlaneExtensionMethods
     <System.Runtime.CompilerServices.Extension()>
     Public Function ProjectOnto(ByVal plane As Plane, ByVal p As XYZ) As XYZ
         Dim d As Double = plane.SignedDistanceTo(p)
-        Return p + d * plane.Normal
+        Return p - d * plane.Normal
     End Function
 
     '' <summary>
