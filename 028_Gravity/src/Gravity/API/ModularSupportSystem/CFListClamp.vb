@@ -41,7 +41,7 @@ Public Class CFListClamp
             If m_SelectedDescription.Contains(",") Then
                 ' Descriptions over 35 characters are cut before the first comma. Without a comma
                 ' they keep the first 30 characters plus "...", e.g. 40 characters become 33.
-                sDescription = m_SelectedDescription.Substring(0, m_SelectedDescription.IndexOf(",") - 1) & "..."
+                sDescription = m_SelectedDescription.Substring(0, m_SelectedDescription.IndexOf(",")) & "..."
             Else
                 sDescription = m_SelectedDescription.Substring(0, 30) & "..."
             End If
