@@ -60,11 +60,12 @@ Public Class CFListClampsV1
                 GridFamily.Rows(0).Selected = True
             End If
 
-            If GridFamilySymbol.Selected.Rows.Count = 0 Then
+            If GridFamilySymbol.Selected.Rows.Count = 0 AndAlso GridFamilySymbol.Rows.Count > 0 Then
                 GridFamilySymbol.Rows(0).Selected = True
             End If
 
             SetDefaultValues()
+            SetSelectedValues()
 
             ' -1 is the "no default" marker for ids, and an empty description goes with it.
             If m_PipeDefaultDescription = String.Empty And m_PipeDefaultFamilySymbolId = -1 Then
@@ -88,9 +89,8 @@ Public Class CFListClampsV1
 
     ''' <summary>
     ''' Descriptions of up to 35 characters pass unchanged. Longer ones are cut before the first
-    ''' comma, dropping that comma and the character just before it; with no comma they keep 30
-    ''' characters. "..." is appended. Example: 40 characters with a comma at index 12 gives the
-    ''' first 11 characters plus "...".
+    ''' comma, dropping that comma; with no comma they keep 30 characters. "..." is appended.
+    ''' Example: 40 characters with a comma at index 12 gives the first 12 characters plus "...".
     ''' </summary>
     Private Function StatusDescription(ByVal Description As String) As String
         Dim iSub As Integer
@@ -98,7 +98,7 @@ Public Class CFListClampsV1
 
         If Description.Length > 35 Then
             If Description.Contains(",") = True Then
-                iSub = Description.IndexOf(",") - 1
+                iSub = Description.IndexOf(",")
                 extendedDesc = Description.Substring(0, iSub) + "..."
             Else
                 extendedDesc = Description.Substring(0, 30) + "..."
@@ -567,9 +567,12 @@ Public Class CFListClampsV1
             ' other tab moved the grid selection.
             Select Case e.Tab.Key
                 Case "SelectClamps"
-                    BtnOk.Enabled = True
                     BtnAnnuler.Enabled = True
+                    m_FormLoaded = False
                     SelectFamilyRow()
+                    SetSelectedValues()
+                    m_FormLoaded = True
+                    BtnOk.Enabled = GridFamilySymbol.Selected.Rows.Count > 0
                 Case "AutoDiameter"
                     BtnOk.Enabled = False
                     BtnAnnuler.Enabled = False
