@@ -64,7 +64,7 @@ Partial Public Class CFListClampsV2
                 ' the project default ids match nothing, so OK can still return a selection.
                 GridFamily.Rows(0).Selected = True
             End If
-            If GridFamilySymbol.Selected.Rows.Count = 0 Then
+            If GridFamilySymbol.Selected.Rows.Count = 0 AndAlso GridFamilySymbol.Rows.Count > 0 Then
                 GridFamilySymbol.Rows(0).Selected = True
             End If
 
@@ -98,13 +98,13 @@ Partial Public Class CFListClampsV2
     'Réduction de la longueur de la description affichée dans la barre d'état
     Private Function StatusDescription(ByVal Description As String) As String
         ' Shortens text for the status bar and expects a non-Nothing string. Text of 35 characters
-        ' or fewer is returned as is. Longer text with a comma keeps the characters up to the one
-        ' just before the first comma, so a comma at index 20 gives 19 characters plus "...".
+        ' or fewer is returned as is. Longer text with a comma keeps the characters before the
+        ' first comma, so a comma at index 20 gives 20 characters plus "...".
         ' Longer text without a comma gives its first 30 characters plus "...".
         Dim ShortDescription As String = Description
         If Description.Length > 35 Then
             If Description.Contains(",") Then
-                ShortDescription = Description.Substring(0, Description.IndexOf(",") - 1) & "..."
+                ShortDescription = Description.Substring(0, Description.IndexOf(",")) & "..."
             Else
                 ShortDescription = Description.Substring(0, 30) & "..."
             End If
