@@ -45,6 +45,7 @@ Public Class CmdClampToFace
         ' Calculer la ligne entre le tuyau et la face support
         Dim oPlanarDuctFace As Line = CalculateLinePlanarFace(uiDoc, oPipeToSearch, sError)
         If oPlanarDuctFace Is Nothing Then
+            If String.IsNullOrEmpty(sError) Then Return Result.Cancelled ' Sélection de la Face annulée
             Dim oMessageBoxSup As New TaskDialog("Calcule une Face")
             oMessageBoxSup.MainInstruction = "Impossible de placer un collier sur cette Face !."
             oMessageBoxSup.MainContent = sError
@@ -57,12 +58,12 @@ Public Class CmdClampToFace
         Try
             tx.Start("Place Clamp")
         Catch ex As Exception
-            tx.RollBack()
+            If tx.GetStatus() = TransactionStatus.Started Then tx.RollBack()
             message += ex.ToString()
             Return Result.Failed
         Finally
             ' Close Transaction
-            tx.Commit()
+            If tx.GetStatus() = TransactionStatus.Started Then tx.Commit()
         End Try
 
         Return Result.Succeeded
