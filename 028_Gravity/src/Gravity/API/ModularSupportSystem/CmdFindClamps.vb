@@ -51,6 +51,7 @@ Public Class CmdFindClamps
                     Trans.Commit()
                 End Using
             Catch ex As Exception
+                message = ex.Message
                 Return Result.Failed ' on ne continue pas la procédure
             End Try
         Else
@@ -135,7 +136,11 @@ Public Class CmdFindClamps
                     Dim listeSelection As List(Of ElementId) = New List(Of ElementId) From {eClamp.Id}
                     uidoc.Selection.SetElementIds(listeSelection)
 
-                    GetInfosClamps(doc, AddinVersion, sBuilder, ePipe, eClamp, Intersection)
+                    If GetInfosClamps(doc, AddinVersion, sBuilder, ePipe, eClamp, Intersection) = Result.Failed Then
+                        t.RollBack()
+                        message = sBuilder
+                        Return Result.Failed
+                    End If
 
                     ' GetInfosClamps sets Intersection through ByRef when the user picks the stop
                     ' link. The remaining clamps are skipped, but updates already made are still
@@ -204,7 +209,7 @@ Public Class CmdFindClamps
 
     ''' <summary>
     ''' Casts an element-target ray from the pipe start along its axis and drops the pipe itself.
-    ''' Hits are kept in the order Find returns them, with no de-duplication, and then filtered by
+    ''' Hits are kept in the order Find returns them, once per element, and then filtered by
     ''' IsClamp.
     ''' </summary>
     Private Function GetClampOnPipe(ByVal doc As Document, ByVal boundLine As Line, ByVal ePipe As Pipe, View3D As View3D) As List(Of FamilyInstance)
@@ -222,7 +227,7 @@ Public Class CmdFindClamps
             Dim LinkedElem As Element = doc.GetElement(r)
             If Not LinkedElem.Id = ePipe.Id Then
                 '---Distance de la référence...
-                If boundLine.Distance(r.GlobalPoint) < 0.000000001 Then
+                If boundLine.Distance(r.GlobalPoint) < 0.000000001 AndAlso Not R_p.Any(Function(e As Element) e.Id = LinkedElem.Id) Then
                     R_p.Add(LinkedElem)
                 End If
             End If
