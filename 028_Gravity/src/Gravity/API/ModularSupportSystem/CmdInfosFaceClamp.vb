@@ -142,7 +142,7 @@ Namespace Gravity.API.ModularSupportSystem
 
                 _IntersectionResult.Distance.FeetToUnit(UnitDisplayType.Metric, 4)
                 'Does the projected point to lie within the face's boundaries?
-                If _clampFace.IsInside(New UV(pt.X, pt.Y), _IntersectionResult) Then
+                If _clampFace.IsInside(_IntersectionResult.UVPoint, _IntersectionResult) Then
                     ' Both branches only report to the user; nothing is written to the model.
                     MyFace = New TaskDialog(Cls_TaskDialog_Projection_Title)
                     MyFace.MainIcon = Autodesk.Revit.UI.TaskDialogIcon.TaskDialogIconInformation
@@ -193,6 +193,8 @@ Namespace Gravity.API.ModularSupportSystem
                 Case Else
 
             End Select
+
+            Call TaskDialog.Show(_prompt, _msg)
 
             Using _timerTransaction1 As New Transaction(commandData.Application.ActiveUIDocument.Document, Cls_Trans_CmdInfosFaceClamp_Title)
                 Call _timerTransaction1.Start()
