@@ -108,6 +108,11 @@ Namespace Gravity.API.ModularSupportSystem
                 ' A Revit cancellation raised while the form is open ends the command as
                 ' Cancelled, without saving.
                 Return Result.Cancelled
+            Finally
+                If m_ObjListClamp IsNot Nothing Then
+                    m_ObjListClamp.Dispose()
+                    m_ObjListClamp = Nothing
+                End If
             End Try
 
             'End bind to datagrid
