@@ -41,7 +41,9 @@ Public Class CmdListClamps
             Dim objFamilyItem As New Gravity.WPF.FamilyClampItem
             objFamilyItem.IdFamily = dr.Family.Id.Value
             objFamilyItem.FamilyName = dr.Family.Name
-            objFamilyItem.Thumbnail = ToBitmapImage(dr.GetPreviewImage(New System.Drawing.Size(200, 200)))
+            Using preview As System.Drawing.Bitmap = dr.GetPreviewImage(New System.Drawing.Size(200, 200))
+                objFamilyItem.Thumbnail = ToBitmapImage(preview)
+            End Using
             ' A family is added only once, so its thumbnail comes from the first symbol seen;
             ' later symbols of that family only add a symbol item.
             If (Not CollFamilyItem.Contains(CollFamilyItem.Where(Function(e) e.IdFamily = dr.Family.Id.Value).FirstOrDefault())) Then CollFamilyItem.Add(objFamilyItem)
