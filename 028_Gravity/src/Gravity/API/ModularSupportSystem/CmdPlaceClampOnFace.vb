@@ -109,7 +109,7 @@ Public Class CmdPlaceClampOnFace
                 ' 80 mm.
                 Dim dDistanceMax As Double = ((oListPipeOrDuct.DiameterInmm / 2) + 30)
                 ' Récupérer le Transform...
-                Dim oTransformFace As Transform = familyInstance.GetTransform()
+                Dim oTransformFace As Transform = If(bIsFamilyInstance, familyInstance.GetTransform(), Transform.Identity)
                 Dim vPickPtOnFaceSync As XYZ = oTransformFace.OfPoint(PointOnProjectFace)
                 vProjectionPoint = CsPlaceClampUtils.GetOrthogonalProjection(oListPipeOrDuct, PointOnProjectFace)
                 Dim strProjectionPoint As String = PointToString(vProjectionPoint, UnitDisplayType.Centimeters)
@@ -255,7 +255,7 @@ Step_PlaceClamp:
         Dim FamInstance As FamilyInstance = TryCast(Elm, FamilyInstance)
         ' False means the face belongs to shared symbol geometry in family coordinates, so the
         ' instance transform is needed to map it into the model.
-        Dim UsesInstanceGeometry As Boolean = ExporterIFCUtils.UsesInstanceGeometry(FamInstance) 'IsFamilyInstance
+        Dim UsesInstanceGeometry As Boolean = (FamInstance Is Nothing) OrElse ExporterIFCUtils.UsesInstanceGeometry(FamInstance) 'IsFamilyInstance
         If Not UsesInstanceGeometry Then
             ' On a une FacePlane de forme primaire : Extrusion
             Dim FaceTransform As Transform = FamInstance.GetTransform()
