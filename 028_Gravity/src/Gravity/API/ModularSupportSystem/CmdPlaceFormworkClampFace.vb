@@ -55,6 +55,7 @@ Namespace Gravity.API.ModularSupportSystem
                         ts.Commit()
                     End Using
                 Catch ex As Exception
+                    message = ex.Message
                     Return Result.Failed
                 End Try
             Else
@@ -95,9 +96,9 @@ Namespace Gravity.API.ModularSupportSystem
             Dim InsTransform As Transform = Nothing
             ' Only unmodified family instances go through the transform-based face match. For
             ' other elements, pFace stays as read directly from the reference.
-            If GetType(FamilyInstance) Is El.[GetType]() Then
+            If TypeOf El Is FamilyInstance Then
                 Dim fInst As FamilyInstance = CType(El, FamilyInstance)
-                If fInst IsNot Nothing And Not fInst.HasModifiedGeometry() Then
+                If fInst IsNot Nothing And Not fInst.HasModifiedGeometry() AndAlso pFace IsNot Nothing Then
                     InsTransform = GetInstanceTransform(doc.GetElement(iRef))
                     pFace = CsPlaceClampUtils.FindPlanarFaceMatching(doc.GetElement(iRef), pFace, pFace.Id, InsTransform)
                 End If
@@ -225,6 +226,7 @@ Namespace Gravity.API.ModularSupportSystem
                     }
                         dxs.SetDataExtention(RefFace, clampInstance, PointRef, l1, DataExternal)
                         If (dxs.WriteDatasSuccess = False) Then
+                            t.RollBack()
                             Return Autodesk.Revit.UI.Result.Failed
                         End If
                     End If
