@@ -62,9 +62,9 @@ Namespace Gravity.API.ModularSupportSystem
                            }
 
 
-            ' This is an exact type match, so classes derived from FamilyInstance skip the
+            ' This is a type test, so classes derived from FamilyInstance also get the
             ' remapping below.
-            If GetType(FamilyInstance) = iAnchor.[GetType]() Then
+            If TypeOf iAnchor Is FamilyInstance Then
                 Dim iFI As FamilyInstance = TryCast(iAnchor, FamilyInstance)
 
                 ' On an unmodified instance, geometry from a reference comes from the shared
@@ -246,7 +246,10 @@ Namespace Gravity.API.ModularSupportSystem
                            }
 
                             iDataExt.SetDataExtention(iAnchorFaceStableRepresentation, iClamp, pAnchorIntersection, iRefFace, status)
-                            If iDataExt.WriteDatasSuccess = False Then Return Result.Failed
+                            If iDataExt.WriteDatasSuccess = False Then
+                                iTransDoc.RollBack()
+                                Return Result.Failed
+                            End If
 
 
                             ' The selection type decides whether duct or pipe system parameters
@@ -268,6 +271,8 @@ Namespace Gravity.API.ModularSupportSystem
                         iTransDoc.RollBack()
                         message = message & ex.ToString()
                         Return Result.Failed
+                    Finally
+                        iTransDoc.Dispose()
                     End Try
                     Count += 1
                 Loop
