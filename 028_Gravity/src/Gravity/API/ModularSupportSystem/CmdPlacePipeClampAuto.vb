@@ -44,6 +44,7 @@ Public Class CmdPlacePipeClampAuto
                     tG.Commit()
                 End Using
             Catch ex As Exception
+                message = message & ex.ToString()
                 Return Result.Failed
             End Try
         Else
@@ -134,11 +135,15 @@ Public Class CmdPlacePipeClampAuto
             ' The hit wall or floor element is recorded as the anchor.
             If PipeDuct.PipeElement IsNot Nothing OrElse PipeDuct.DuctElement IsNot Nothing Then
                 ' Gestion des données étendues
-                Dim listIds As New List(Of ElementId) From {
-                    clampRef.ElementId
-                }
+                Dim listIds As New List(Of ElementId)
+                If clampRef IsNot Nothing Then
+                    listIds.Add(clampRef.ElementId)
+                End If
                 clampDataExtention.SetDataExtention(stableRepresentation, mClampInst, point, listIds, space)
-                If Not clampDataExtention.WriteDatasSuccess Then Return Autodesk.Revit.UI.Result.Failed
+                If Not clampDataExtention.WriteDatasSuccess Then
+                    t.RollBack()
+                    Return Autodesk.Revit.UI.Result.Failed
+                End If
             End If
 
             t.Commit()
