@@ -55,6 +55,7 @@ Namespace Gravity.API.ModularSupportSystem
                         trans.Commit()
                     End Using
                 Catch ex As Exception
+                    message &= ex.ToString
                     Return Result.Failed
                 End Try
             Else
@@ -180,11 +181,14 @@ Namespace Gravity.API.ModularSupportSystem
 
 
                     ' Links are saved for ducts as well as pipes here. The wall or floor element
-                    ' id is passed as a one-item list.
+                    ' id is passed as a one-item list, empty when the search gave no reference.
                     If (PipeSel.PipeElement IsNot Nothing) OrElse (PipeSel.DuctElement IsNot Nothing) Then
-                        Dim LstIdStableRepresentationAboveFloor As New List(Of ElementId) From {StablestableRepresentation.ElementId}
+                        Dim LstIdStableRepresentationAboveFloor As New List(Of ElementId)
+                        If StablestableRepresentation IsNot Nothing Then LstIdStableRepresentationAboveFloor.Add(StablestableRepresentation.ElementId)
                         MyDataExtentionClamp.SetDataExtention(StrStablestableRepresentation, FamInst, PositionOfStartElement, LstIdStableRepresentationAboveFloor, StrErrorText)
                         If Not MyDataExtentionClamp.WriteDatasSuccess Then
+                            Trans3.RollBack()
+                            Trans3.Dispose()
                             Return Result.Failed
                         End If
                     End If
