@@ -77,7 +77,7 @@ Public Class CmdUpdateAllDuct
 
 
             ' The loop variable is typed Duct, so each collected element is cast as it is read.
-            For Each eDuct In FilColl
+            For Each eDuct In lstDucts
                 ECData = New CsDataDuctsUtils(Doc, RevitVersion, "2.0", "B9B82BF7-569E-4B6E-B436-0B54EA871BDB", eDuct)
                 If ECData.AsData Then
                     ECData.GetDatasExtention()
@@ -109,6 +109,10 @@ Public Class CmdUpdateAllDuct
                 sdg.Increment()
             Next
         End Using
+
+        If Counter > 0 Then
+            TaskDialog.Show("Mise à jour des gaines", Counter.ToString & " gaine(s) n'ont pas pu être mise(s) à jour...")
+        End If
 
         Return Result.Succeeded
     End Function
@@ -165,6 +169,7 @@ Public Class CmdUpdateAllDuct
                 ' DirectCast throws if the element is not a FamilyInstance. Any exception here
                 ' rolls back the whole duct.
                 Dim eClamp As FamilyInstance = DirectCast(doc.GetElement(ClampId), FamilyInstance)
+                If eClamp Is Nothing Then Continue For
 
                 Dim ClampSchema_Guid_V2 As String = "85779B6F-992E-4212-877A-E596EF5F3FD6"
                 Dim ClampData_V2 As New CsDataClampsUtils(doc, doc.Application.VersionNumber, "2.0", ClampSchema_Guid_V2, eClamp)
