@@ -78,7 +78,7 @@ Public Class CmdUpdateAllPipe
 
 
             ' The loop variable is typed Pipe, so each collected element is cast as it is read.
-            For Each ePipe In FilColl
+            For Each ePipe In lstPipes
                 sCabData = New CsDataPipesUtils(Doc, RevitVersion, "2.0", "3768B191-8490-4ED0-BB6E-175DC6E4E68E", ePipe)
                 If sCabData.AsData Then
 
@@ -111,6 +111,10 @@ Public Class CmdUpdateAllPipe
                 sdg.Increment()
             Next
         End Using
+
+        If Counter > 0 Then
+            TaskDialog.Show("Mise à jour des canalisations", Counter.ToString & " tuyau(x) n'ont pas pu être mis à jour...")
+        End If
 
         Return Result.Succeeded
     End Function
@@ -167,6 +171,7 @@ Public Class CmdUpdateAllPipe
                 ' DirectCast throws if the element is not a FamilyInstance. Any exception here
                 ' rolls back the whole pipe.
                 Dim eClamp As FamilyInstance = DirectCast(doc.GetElement(ClampId), FamilyInstance)
+                If eClamp Is Nothing Then Continue For
 
                 Dim ClampSchema_Guid_V2 As String = "85779B6F-992E-4212-877A-E596EF5F3FD6"
                 Dim ClampData_V2 As New CsDataClampsUtils(doc, doc.Application.VersionNumber, "2.0", ClampSchema_Guid_V2, eClamp)
