@@ -147,8 +147,8 @@ Namespace Gravity.API.ModularSupportSystem
 
             Dim tLoc = ePipe.Location
 
-            ' Exceptions raised in this block end the clamp loop and are not passed on. Execute
-            ' then commits, so clamps handled before the error keep their changes.
+            ' Exceptions raised in this block end the clamp loop and are passed on, so Execute
+            ' rolls back the changes made to clamps handled before the error.
             Try
                 Dim ClampIds = New List(Of ElementId)
                 ' AndAlso keeps m_PipeEntity from being read when the schema is not registered. An
@@ -232,7 +232,7 @@ Namespace Gravity.API.ModularSupportSystem
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
@@ -381,7 +381,7 @@ Namespace Gravity.API.ModularSupportSystem
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End Sub
