@@ -256,6 +256,7 @@ Public Class CsPlaceClampUtils
         Dim LengthMinAxeToFace As Double
         ' SelectedFace is ByRef, so the picked face is handed back to the caller.
         SelectedFace = CsSelectionGeometrieUtils.SelectFace(uidoc, eReference, String.Empty, esc)
+        If esc Then Return LineAboveFace
 
         Dim faceBox As BoundingBoxUV = SelectedFace.GetBoundingBox()
         ' The centre of the face is taken as the middle of its UV box. For example, Min (0,0) and
@@ -688,6 +689,7 @@ Public Class CsPlaceClampUtils
             End With
             ' SetEntity changes the element, so it must run inside an open transaction.
             eClamp.SetEntity(entity)
+            isSaved = True
         End If
 
         Return isSaved
@@ -863,9 +865,8 @@ Public Class CsPlaceClampUtils
         Dim selectedFace As PlanarFace = TryCast(geoObject, PlanarFace)
         Dim resultFace As Face = selectedFace
 
-        ' The type test is exact, so subclasses of FamilyInstance keep the face from the
-        ' reference.
-        If TypeOf geoObject Is PlanarFace AndAlso GetType(FamilyInstance) Is SelectedElement.GetType Then
+        ' The type test also accepts subclasses of FamilyInstance, such as curtain panels.
+        If TypeOf geoObject Is PlanarFace AndAlso TypeOf SelectedElement Is FamilyInstance Then
             Dim famInst As FamilyInstance = TryCast(SelectedElement, FamilyInstance)
             ' Only instances without modified geometry are resolved through instance geometry. The
             ' face is then taken in model coordinates by matching its Id.
