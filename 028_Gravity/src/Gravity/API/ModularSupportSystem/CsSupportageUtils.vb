@@ -317,6 +317,11 @@ Public Class CsSupportageUtils
         ' instance in the geometry are filtered below.
         For Each eGeoObject In geoElement
             geoInstance = TryCast(eGeoObject, GeometryInstance)
+            If geoInstance Is Nothing Then
+                Dim eDirectSolid = TryCast(eGeoObject, Solid)
+                If eDirectSolid IsNot Nothing Then InstanceGeometrySolids.Add(eDirectSolid)
+                Continue For
+            End If
             Dim eSymbolGeometryProperty = geoInstance.SymbolGeometry
             eSymbolGeometry = geoInstance.GetSymbolGeometry()
             Dim eInstanceGeometry = geoInstance.GetInstanceGeometry
@@ -470,6 +475,11 @@ Public Class CsSupportageUtils
         For Each eGe In gelem
 
             Dim eGeoInstance As GeometryInstance = TryCast(eGe, GeometryInstance)
+            If eGeoInstance Is Nothing Then
+                Dim eDirectSolid = TryCast(eGe, Solid)
+                If eDirectSolid IsNot Nothing Then AllSolids.Add(eDirectSolid)
+                Continue For
+            End If
             Dim geoElement1 = eGeoInstance.SymbolGeometry()
             AllSolids = (From J In geoElement1 Where J.[GetType]() = GetType(Solid) Select J, S = DirectCast(J, Solid)).Select(Function(a) a.S).ToList()
 
@@ -529,9 +539,9 @@ Public Class CsSupportageUtils
 
         Dim StablePath As String = String.Empty
         Dim eReference As Autodesk.Revit.DB.Reference = eFace.Reference
-        Dim eElement As Element = doc.GetElement(eReference)
 
         If eReference IsNot Nothing Then
+            Dim eElement As Element = doc.GetElement(eReference)
             StablePath = eReference.ConvertToStableRepresentation(doc)
         End If
 
