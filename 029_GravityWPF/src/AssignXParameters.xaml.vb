@@ -286,7 +286,7 @@ Namespace Gravity.WPF
                 .AssignX_TypesUnion = True
                 .AssignX_UnionMayBe = True
                 .AssignX_UnionWith = True
-                .X_Diameter_Value = "dx"
+                .X_Diameter_Value = "d(x)"
                 .X_TypesUnion_Value = 0
                 .X_UnionMayBe_Value = 0
                 .X_UnionWith_Value = 0
