@@ -25,18 +25,18 @@ Partial Public Class ComboBoxCheckBox
         End If
 
 
-        ' Loaded runs once, but the activation handler below replaces this selection whenever the
-        ' window is activated.
+        ' Loaded runs once, and the activation handler below keeps this selection when the
+        ' window is activated again.
         CbListTest.SelectedIndex = 2
        
     End Sub
 
     ''' <summary>
-    ''' Activation happens each time the window regains focus, so the drop-down always returns to
-    ''' the first entry and the user's choice is lost.
+    ''' Activation happens each time the window regains focus, so the drop-down only falls back to
+    ''' the first entry when nothing is selected, and the user's choice is kept.
     ''' </summary>
     Private Sub Window_Activated(sender As Object, e As EventArgs)
-        CbListTest.SelectedIndex = 0
+        If CbListTest.SelectedIndex < 0 Then CbListTest.SelectedIndex = 0
         Dim i As Integer = CbListTest.SelectedIndex
     End Sub
 
@@ -112,9 +112,9 @@ Public Class ViewModel
             Return _DatasEntry
         End Get
         Set(value As String)
-            ' Option Compare Text makes this test ignore case, and Nothing equals an empty string,
-            ' so "abc" to "ABC" raises no notification.
-            If _DatasEntry <> value Then
+            ' An ordinal comparison keeps case differences and tells Nothing from an empty string,
+            ' so "abc" to "ABC" raises a notification.
+            If Not String.Equals(_DatasEntry, value, System.StringComparison.Ordinal) Then
                 _DatasEntry = value
                 OnPropertyChanged("DatasEntry")
             End If
