@@ -21,7 +21,7 @@ Public Class InLineToMultiLine
         Dim Resultat As Object
         Dim FormatReturn As String = "..."
 
-        Dim stringValue As String = value.ToString
+        Dim stringValue As String = If(value Is Nothing, String.Empty, value.ToString)
         If stringValue <> String.Empty Then
 
             ' Each comma, with or without one following space, becomes a line break. "a, b,c"
