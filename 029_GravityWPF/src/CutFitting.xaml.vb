@@ -140,7 +140,7 @@ Partial Public Class CutFitting
                 m_ObjProperties.Status = "..."
             Case MessageStatus.ValidValue
                 ' Rebuilt on every call, so the text follows the current MaxCut.
-                m_ObjProperties.Status = "Encoder une valeur entre 0 et " + m_ObjProperties.MaxCut.ToString + "..."
+                m_ObjProperties.Status = "Encoder une valeur entre " + m_ObjProperties.MinCut.ToString + " et " + m_ObjProperties.MaxCut.ToString + "..."
             Case MessageStatus.InValidValue
                 m_ObjProperties.Status = "Valeur invalid..."
         End Select
