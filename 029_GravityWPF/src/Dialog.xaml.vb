@@ -28,7 +28,9 @@ Partial Public Class Dialog
         ' one.
         Application.Current.Resources.MergedDictionaries.Clear()
         ' lang must match a file name, e.g. "fr-FR" gives "Ressources xaml/Dictionary-fr-FR.xaml".
+        ' An empty lang, the stored default, gives the base "Ressources xaml/Dictionary.xaml".
         Dim ricu As New Uri(String.Format("Ressources xaml/Dictionary-{0}.xaml", lang), UriKind.Relative)
+        If lang = String.Empty Then ricu = New Uri("Ressources xaml/Dictionary.xaml", UriKind.Relative)
         Dim rd As New ResourceDictionary() With {
             .Source = ricu
             }
