@@ -111,7 +111,7 @@ Friend Module ImageExtension
                 )
 
         Dim Result = New Bitmap(Source)
-        Dim attributes = New ImageAttributes()
+        Using attributes = New ImageAttributes()
 
         attributes.SetColorMatrix(gm)
 
@@ -130,10 +130,16 @@ Friend Module ImageExtension
 
         End Using
 
+        End Using
+
         Return Result
     End Function
 
     Public Function ToGrayedSource(ByVal Source As BitmapSource) As BitmapSource
+
+        If Source.Format <> PixelFormats.Bgra32 Then
+            Source = New FormatConvertedBitmap(Source, PixelFormats.Bgra32, Nothing, 0)
+        End If
 
         ' Get stride and allocate buffer.
         Dim RawStride = (Source.PixelWidth * Source.Format.BitsPerPixel + 7) \ 8
@@ -241,6 +247,7 @@ Friend Module ImageExtension
                                                                  BitmapSizeOptions.FromEmptyOptions())
         Finally
             DeleteObject(Result)
+            Bitmap.Dispose()
         End Try
 
     End Function
