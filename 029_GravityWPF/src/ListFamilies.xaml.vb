@@ -352,7 +352,7 @@ Namespace Gravity.WPF
                 End If
             Next
             ' Set the width of the resizable column to fill the remaining space.
-            TryCast(lvList.View, GridView).Columns(resizableColumnIndex).Width = If(totalAvailableWidth >= 0, totalAvailableWidth - 30, 0)
+            TryCast(lvList.View, GridView).Columns(resizableColumnIndex).Width = If(totalAvailableWidth >= 30, totalAvailableWidth - 30, 0)
 
         End Sub
 
