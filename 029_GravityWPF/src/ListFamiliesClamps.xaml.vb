@@ -222,7 +222,7 @@ Namespace Global.Gravity.WPF
 			Next
 
 			' On donne la largeur restante à la dernière colonne
-			TryCast(listView.View, GridView).Columns(lastColumnIndex).Width = If(width >= 0, width - 10, 0)
+			TryCast(listView.View, GridView).Columns(lastColumnIndex).Width = If(width >= 10, width - 10, 0)
 
 		End Sub
 
