@@ -339,7 +339,7 @@ Public Class ListFamiliesValidity
 
         ' The last column takes the width left by the others, minus 30. For example, 850 wide with
         ' columns of 64, 200 and 120 gives 850 − 384 − 30 = 436. A negative remainder gives 0.
-        TryCast(listView.View, GridView).Columns(indexOfColumnToShrink).Width = If(totalWidth >= 0, totalWidth - 30, 0)
+        TryCast(listView.View, GridView).Columns(indexOfColumnToShrink).Width = If(totalWidth >= 30, totalWidth - 30, 0)
     End Sub
 
 #Region "Implements INotifyPropertyChanged (Ajout, Edition, Suppression)"
