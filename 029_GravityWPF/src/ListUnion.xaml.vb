@@ -15,7 +15,7 @@ Partial Public Class ListUnion
     ''' Holds the object whose Status the status line shows through the ObjProperties.Status
     ''' binding.
     ''' </summary>
-    Private m_ObjProperties As ListUnionVm
+    Private m_ObjProperties As New ListUnionVm
     Private m_SelectedUnion As UnionItem
     Private m_LimitPreference As Boolean
     Private m_Status As String
