@@ -64,9 +64,9 @@ Partial Public Class NumericDialog
     Private Sub NumberValidationTextBox(sender As Object, e As TextCompositionEventArgs)
         Dim m_NumberTextBox = TryCast(sender, TextBox)
         Dim looksLikeNumber As New Regex(NUMBER_REGEX, RegexOptions.IgnoreCase)
-        ' Tests the text as it would read with the typed characters inserted at the caret. Marking
+        ' Tests the text as it would read with the selection replaced by the typed characters. Marking
         ' the event handled drops the keystroke.
-        e.Handled = Not looksLikeNumber.IsMatch(m_NumberTextBox.Text.Insert(m_NumberTextBox.SelectionStart, e.Text))
+        e.Handled = Not looksLikeNumber.IsMatch(m_NumberTextBox.Text.Remove(m_NumberTextBox.SelectionStart, m_NumberTextBox.SelectionLength).Insert(m_NumberTextBox.SelectionStart, e.Text))
     End Sub
     Public Function UseRegex(input As String) As Boolean
         Dim looksLikeNumber As New Regex(NUMBER_REGEX, RegexOptions.IgnoreCase)
