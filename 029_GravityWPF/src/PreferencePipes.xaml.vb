@@ -62,7 +62,7 @@ Public Class PreferencePipes
         End Get
         Set(ByVal Value As System.Collections.Generic.List(Of PipeIdTypeItem))
             m_ListPipes = Value
-            Me.NotifyPropertyChanged("ListElbowPipes")
+            Me.NotifyPropertyChanged("ListPipes")
         End Set
     End Property
     Private m_ListPipes As System.Collections.Generic.List(Of PipeIdTypeItem)
