@@ -62,7 +62,7 @@ Namespace Gravity.WPF
 			End Get
 			Set(ByVal value As System.String)
 				SetValue([Formula_Property], value)
-				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Name))
+				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Formula"))
 			End Set
 		End Property
 		Public Property Value() As System.String
@@ -71,7 +71,7 @@ Namespace Gravity.WPF
 			End Get
 			Set(ByVal value As System.String)
 				SetValue([Value_Property], value)
-				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Name))
+				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
 			End Set
 		End Property
 
@@ -219,10 +219,11 @@ Namespace Gravity.WPF
 		Public Sub InitValues()
 
 			' The count reflects the list at the moment of the call.
-			m_NbParameter = m_ListAssociatedParameterName.Count
+			Dim lList As List(Of String) = New List(Of String)(m_ListAssociatedParameterName)
+			m_NbParameter = lList.Count
 			If m_NbParameter > 0 Then
-				For I As Int32 = 0 To m_NbParameter - 1
-					Me.SetPropertyValueByName(Me, "X" & (I + 1).ToString, m_ListAssociatedParameterName(I))
+				For I As Int32 = 0 To 3
+					Me.SetPropertyValueByName(Me, "X" & (I + 1).ToString, If(I < m_NbParameter, lList(I), String.Empty))
 				Next
 			End If
 
