@@ -58,7 +58,7 @@ Namespace Gravity.WPF
 			End Get
 			Set(ByVal value As String)
 				SetValue(Formula_Property, value)
-				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Name))
+				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Formula"))
 			End Set
 		End Property
 		Public Property Value() As Int32
@@ -67,7 +67,7 @@ Namespace Gravity.WPF
 			End Get
 			Set(ByVal pValue As Int32)
 				SetValue(Value_Property, pValue)
-				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Name))
+				RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
 			End Set
 		End Property
 
@@ -83,8 +83,8 @@ Namespace Gravity.WPF
 		''' </summary>
 		Public Sub InitValues()
 			With m_ObjProperties
-				' (Value And 0) is always 0, so None is set to True on every call.
-				.None = ((Value And 0) = 0)
+				' None is ticked only while Value is 0.
+				.None = (Value = 0)
 				.Solder = ((Value And 1) = 1)
 				.ElectricMuff = ((Value And 2) = 2)
 				.BridleTr = ((Value And 3) = 3)
