@@ -53,7 +53,7 @@ Public Class X_UnionMayBe
         End Get
         Set(ByVal Value As String)
             SetValue(Formula_Property, Value)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(Name))
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("Formula"))
         End Set
     End Property
     '						VALUE PROPERTY
@@ -68,7 +68,7 @@ Public Class X_UnionMayBe
         End Get
         Set(ByVal Value As Integer)
             SetValue(Value_Property, Value)
-            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(Name))
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs("Value"))
         End Set
     End Property
 
@@ -83,7 +83,7 @@ Public Class X_UnionMayBe
     ''' </summary>
     Public Sub InitValues()
         With m_ObjProperties
-            .None = (Value And 0) = 0
+            .None = (Value = 0)
             .Solder = (Value And 1) = 1
             .ElectricMuff = (Value And 2) = 2
             .BridleTr = (Value And 4) = 4
