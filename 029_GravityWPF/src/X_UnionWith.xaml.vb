@@ -88,7 +88,7 @@ Partial Public Class X_UnionWith
 
         Set(value As String)
             SetValue(Formula_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Formula"))
         End Set
         Get
             Return CType(GetValue(Formula_Property), String)
@@ -98,7 +98,7 @@ Partial Public Class X_UnionWith
     Public Property Value As Integer
         Set(value As Integer)
             SetValue(Value_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
         End Set
         Get
             Return CType(GetValue(Value_Property), Integer)
@@ -121,7 +121,7 @@ Partial Public Class X_UnionWith
         ' Check Value
         With m_ObjProperties
 
-            .None = (Me.Value And 0) = 0
+            .None = (Me.Value = 0)
             .Solder = (Me.Value And 1) = 1
             .ElectricMuff = (Me.Value And 2) = 2
             .BridleTr = (Me.Value And 4) = 4
