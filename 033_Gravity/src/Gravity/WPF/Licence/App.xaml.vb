@@ -14,6 +14,7 @@ Namespace Gravity.WPF.Licence
     Class App
         Inherits Application
 
+        Private mtx As Mutex
 
         <STAThread>
         Private Sub App_Startup(sender As Object, e As StartupEventArgs)
@@ -21,7 +22,7 @@ Namespace Gravity.WPF.Licence
             Dim IsNewInstance As Boolean
             ' Owned on creation; without a "Global\" prefix the name is per session, so a second
             ' start there exits.
-            Dim mtx As New Mutex(True, "504bf4e2-9c92-4ed9-bbfc-fa5733a2baf8", IsNewInstance)
+            mtx = New Mutex(True, "504bf4e2-9c92-4ed9-bbfc-fa5733a2baf8", IsNewInstance)
             'gestion du message si pas seule instance
             If IsNewInstance = False Then
                 Environment.Exit(0)
