@@ -23,7 +23,7 @@ Public Class NotEqualAttribute
         Dim otherPropertyValue = validationContext.ObjectType.GetProperty(OtherPropertyName).GetValue(validationContext.ObjectInstance)
         ' Values are compared by their text form, so the integer 5 and the string "5" count as
         ' equal.
-        If value.ToString().Equals(otherPropertyValue.ToString()) Then
+        If value IsNot Nothing AndAlso otherPropertyValue IsNot Nothing AndAlso value.ToString().Equals(otherPropertyValue.ToString()) Then
             Return New ValidationResult($"{validationContext.MemberName} should not be equal to {OtherPropertyName}.")
         Else
             Return ValidationResult.Success
