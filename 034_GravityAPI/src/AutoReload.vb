@@ -65,7 +65,6 @@ Public Class AutoReload
           New FileInfo(_path).LastWriteTime
 
         If creation_time.CompareTo(data._creation_time) > 0 Then
-            data._creation_time = creation_time
 
             ' Loading from bytes leaves the file free to be rebuilt while Revit runs. Each
             ' reload adds another assembly to the AppDomain.
@@ -76,9 +75,13 @@ Public Class AutoReload
                 If t.IsClass AndAlso t.FullName = _class_full_name Then
                     ' TryCast yields Nothing when the type does not implement
                     ' IExternalCommand.
-                    data._instance =
+                    Dim instance As Autodesk.Revit.UI.IExternalCommand =
                       TryCast(System.Activator.CreateInstance(t),
                         Autodesk.Revit.UI.IExternalCommand)
+                    If instance IsNot Nothing Then
+                        data._instance = instance
+                        data._creation_time = creation_time
+                    End If
 
                     Exit For
                 End If
@@ -87,6 +90,10 @@ Public Class AutoReload
 
         ' When no type matched, the instance from an earlier load is kept, or Nothing on the
         ' first load.
+        If data._instance Is Nothing Then
+            message = "The command class could not be loaded."
+            Return Result.Failed
+        End If
         Return data._instance.Execute(commandData,
           message, elements)
     End Function
