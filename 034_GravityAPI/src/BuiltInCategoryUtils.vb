@@ -186,12 +186,12 @@ Public Class BuiltInCategoryItemNameComparer
     Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem)
 
     Public Overloads Function Equals(ByVal x As BuiltInCategoryItem, ByVal y As BuiltInCategoryItem) As Boolean Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem).Equals
-        ' Option Compare Text makes this = a case-insensitive comparison.
-        Return x.Name = y.Name
+        ' This is a case-insensitive comparison.
+        Return String.Equals(x.Name, y.Name, System.StringComparison.CurrentCultureIgnoreCase)
     End Function
 
     Public Overloads Function GetHashCode(ByVal obj As BuiltInCategoryItem) As Integer Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem).GetHashCode
-        Return obj.Name.GetHashCode
+        Return System.StringComparer.CurrentCultureIgnoreCase.GetHashCode(obj.Name)
     End Function
 End Class
 Public Class BuiltInCategoryItemIsCheckedComparer
@@ -211,11 +211,11 @@ End Class
 Public Class BuiltInCategoryItemAllComparer
     Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem)
     Public Overloads Function Equals(ByVal x As BuiltInCategoryItem, ByVal y As BuiltInCategoryItem) As Boolean Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem).Equals
-        Return (x.Name = y.Name AndAlso x.Category = y.Category AndAlso x.IsChecked = y.IsChecked)
+        Return (String.Equals(x.Name, y.Name, System.StringComparison.CurrentCultureIgnoreCase) AndAlso x.Category = y.Category AndAlso x.IsChecked = y.IsChecked)
     End Function
 
     Public Overloads Function GetHashCode(obj As BuiltInCategoryItem) As Integer Implements System.Collections.Generic.IEqualityComparer(Of BuiltInCategoryItem).GetHashCode
-        Return obj.Name.GetHashCode() Xor obj.Category.GetHashCode() Xor obj.IsChecked.GetHashCode()
+        Return System.StringComparer.CurrentCultureIgnoreCase.GetHashCode(obj.Name) Xor obj.Category.GetHashCode() Xor obj.IsChecked.GetHashCode()
     End Function
 End Class
 Public Class BuiltInCategoryItemNameComparerAsc
