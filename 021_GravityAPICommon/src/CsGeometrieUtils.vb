@@ -90,10 +90,11 @@ Public Class CsGeometrieUtils
         Return UnitsExtensionMethods.PointToString(p, UnitType)
     End Function
 
-    ''' <summary>Reads "x,y,z" (three numbers in the current culture, as the dialogs store them).</summary>
+    ''' <summary>Reads "x,y,z" (three numbers in the invariant culture, as the dialogs store them).</summary>
     Public Shared Function PointStringToXYZ(s As String) As XYZ
         Dim parts() As String = s.Split(","c)
-        Return New XYZ(CDbl(parts(0)), CDbl(parts(1)), CDbl(parts(2)))
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        Return New XYZ(Double.Parse(parts(0), inv), Double.Parse(parts(1), inv), Double.Parse(parts(2), inv))
     End Function
 
     ''' <summary>A point given in centimetres, in internal units.</summary>
