@@ -146,12 +146,14 @@ Public Class CFDlgChangeUnion
 
         Dim comboBox As UltraListView = CType(sender, UltraListView)
 
+        If (e.SelectedItems.Count = 0) Then Return
+
         m_SelectedItem = New UnionItem()
 
         With m_SelectedItem
             ' Reads back the TypesUnion that SetList stored in Tag.
             .TypeUnion = CType(e.SelectedItems.First.Tag, CsFittingParameterEnum.TypesUnion)
-            .Title = e.SelectedItems.First.Key
+            .Title = m_ItemsUnion(e.SelectedItems.First.Index).Title
         End With
 
     End Sub
