@@ -541,6 +541,7 @@ Partial Class CFGetConnectors
         Me.UltraLabel9.Size = New System.Drawing.Size(50, 20)
         Me.UltraLabel9.TabIndex = 57
         Me.UltraLabel9.Text = "Basis X"
+        Me.UltraLabel9.Visible = False
         '
         'UltraLabel10
         '
@@ -553,6 +554,7 @@ Partial Class CFGetConnectors
         Me.UltraLabel10.Size = New System.Drawing.Size(143, 20)
         Me.UltraLabel10.TabIndex = 56
         Me.UltraLabel10.Text = "Vecteur de direction XYZ"
+        Me.UltraLabel10.Visible = False
         '
         'ChpRadius_1
         '
