@@ -477,6 +477,7 @@ Public Class CFListFamilySymbol
                 Case Windows.Forms.DialogResult.Cancel
 
             End Select
+            FormFilter.Dispose()
             FormFilter = Nothing
         End If
         
