@@ -37,7 +37,7 @@ Public Class CFListFamilySymbolFilter
     ''' <remarks></remarks>
     Private Sub Form_Closing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' With CloseReason None only an OK result prompts. For a user close, None or OK prompts
-        ' and Cancel skips. After BtnOk, SaveXmlData has already cleared DataChanged, so
+        ' and Cancel skips. After BtnOk, a successful SaveXmlData has already cleared DataChanged, so
         ' DataModified shows nothing.
         Select Case e.CloseReason
             Case CloseReason.None
@@ -82,6 +82,12 @@ Public Class CFListFamilySymbolFilter
             ' through CategoryToFilter to its current row. Moving the position chooses which
             ' category's filters appear.
             Dim Index As Integer = BdsFilter.Find("CategoryName", m_CategoryName)
+            If Index < 0 Then
+                Dim Row As DataRow = DataSet.Tables("TableCategory").NewRow
+                Row.Item("CategoryName") = m_CategoryName
+                DataSet.Tables("TableCategory").Rows.Add(Row)
+                Index = BdsFilter.Find("CategoryName", m_CategoryName)
+            End If
             BdsFilter.Position = Index
             ' Clearing the flag here also disables Apply until a change is flagged.
             DataChanged = False
@@ -122,7 +128,7 @@ Public Class CFListFamilySymbolFilter
             ' from prompting.
             Case "BtnAnnuler"
                 Me.Close()
-            ' BtnOk also carries DialogResult OK. Saving before Close leaves DataChanged False, so
+            ' BtnOk also carries DialogResult OK. A successful save before Close leaves DataChanged False, so
             ' the closing prompt does not appear a second time.
             Case "BtnOk"
                 SaveXmlData()
@@ -492,10 +498,10 @@ Public Class CFListFamilySymbolFilter
         Try
             DataSet.WriteXml(PathXmlDataFile)
             DataSet.WriteXml(PathXmlDataFileDoctorData)
+            DataChanged = False
         Catch ex As Exception
             MessageBox.Show("Une Erreur c'est produite lors de la sauvegarde de la liste des filtres!." & vbCrLf & vbCrLf & ex.Message, "Liste des filtres", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        DataChanged = False
     End Sub
     ''' <summary>
     ''' Importe les data venant du dataset extérieur
