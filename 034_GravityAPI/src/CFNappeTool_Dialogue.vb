@@ -70,7 +70,7 @@ Public Class CFNappeTool_Dialogue
         End If
 
         ' With zero or one elbow there is nothing to choose, so the combo stays disabled.
-        Cb_ListElbows.Enabled = m_ListPipeElbow.Count > 1
+        Cb_ListElbows.Enabled = m_ListPipeElbow IsNot Nothing AndAlso m_ListPipeElbow.Count > 1
 
         Call Me.SetValues()
 
@@ -79,7 +79,7 @@ Public Class CFNappeTool_Dialogue
 
     Private Sub Btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnCancel.Click, BtnOk.Click
 
-        Dim NewElbow As PipeElbowItem = Cb_ListElbows.SelectedItem.DataValue
+        Dim NewElbow As PipeElbowItem = If(Cb_ListElbows.SelectedItem Is Nothing, Nothing, Cb_ListElbows.SelectedItem.DataValue)
 
         If Cb_ListElbows.SelectedIndex = 0 Then
             m_SelectedElbow = -1
@@ -388,14 +388,15 @@ Public Class CFNappeTool_Dialogue
         ' Option 0 is the plain perpendicular offset, so the angle is forced to 90°.
         If m_CheckedIndex = 0 Then
             m_AngleElbow = 90.0
-        Else
-            m_AngleElbow = OptAngleElbow.Value
         End If
 
         ' The custom editor is filled before the index is restored. A ValueChanged raised for
         ' "Autre" then reads the value just written.
         ChpOtherAngle.Value = m_AngleElbow
         OptAngleElbow.CheckedIndex = m_CheckedIndexAngle
+        If m_CheckedIndex <> 0 AndAlso m_CheckedIndexAngle <> 5 Then
+            m_AngleElbow = OptAngleElbow.Value
+        End If
         ChpOtherAngle.Enabled = m_CheckedIndexAngle = 5
 
         GrpOptAngleElbows.Enabled = m_CheckedIndex <> 0
