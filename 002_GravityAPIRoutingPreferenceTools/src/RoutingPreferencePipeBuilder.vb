@@ -177,7 +177,7 @@ Public Class RoutingPreferencePipeBuilder
                                        PathBaseFamilyGravity As String, ByRef StatusMessage As String) As ParseFamilyStatus
         Dim FamilyPath As String = FamilyName
         If FamilyPath.StartsWith("..\") Then
-            FamilyPath = FamilyPath.Replace("..", If(UsePathBaseFamilyOther, PathBaseFamilyOther, PathBaseFamilyGravity))
+            FamilyPath = If(UsePathBaseFamilyOther, PathBaseFamilyOther, PathBaseFamilyGravity) & FamilyPath.Substring(2)
         End If
 
         If Not System.IO.File.Exists(FamilyPath) Then
