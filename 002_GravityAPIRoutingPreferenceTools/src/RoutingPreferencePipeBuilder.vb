@@ -213,6 +213,7 @@ Public Class RoutingPreferencePipeBuilder
             Return ParseFamilyStatus.FamilyLoadYes
         Catch ex As Exception
             StatusMessage = "Ne peut pas charger la famille " + FamilyName + ": " + ex.ToString()
+            ShowErrorDialog(My.Resources.Cls_Tsk_LoadFamily_Title, StatusMessage)
             Return ParseFamilyStatus.FamilyNoLoad
         End Try
     End Function
