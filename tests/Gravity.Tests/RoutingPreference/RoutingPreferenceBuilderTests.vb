@@ -123,6 +123,35 @@ Namespace RoutingPreference
         End Sub
 
         <Fact>
+        Public Sub AFileInMetresImportsIntoAProjectInMetres()
+            Dim doc = NewProject()
+            Dim units = doc.GetUnits()
+            For Each spec In {SpecTypeId.PipeSize, SpecTypeId.PipingRoughness}
+                units.SetFormatOptions(spec, New FormatOptions(UnitTypeId.Meters))
+            Next
+            doc.SetUnits(units)
+            Dim InMeters = XDocument.Parse("<RoutingPreferenceBuilder pipeSizeUnits=""DUT_METERS"" pipeRoughnessUnits=""DUT_METERS""><PipeType name=""PE-HD"" /></RoutingPreferenceBuilder>")
+
+            Assert.Equal(ImportSytemStatus.Success, New RoutingPreferencePipeBuilder(doc, Version).ParseAllPipingPoliciesFromXml(Nothing, InMeters))
+            Assert.Equal(2, New FilteredElementCollector(doc).OfClass(GetType(PipeType)).Count())
+        End Sub
+
+        <Fact>
+        Public Sub ARuleFromSizeZeroTakesTheSizesUpToItsMaximum()
+            Dim doc = NewProject()
+            Dim FromZero = Xml("<PipeType name=""PE-HD"" /><PipeScheduleType name=""SDR11"" />" &
+                               "<PipeSegment materialName=""PE"" pipeScheduleTypeName=""SDR11"" roughness=""0.007"">" &
+                               "<MEPSize nominalDiameter=""110"" innerDiameter=""90"" outerDiameter=""110"" usedInSizeLists=""true"" usedInSizing=""true"" /></PipeSegment>" &
+                               "<RoutingPreferenceManager pipeTypeName=""PE-HD"" preferredJunctionType=""Tee"">" &
+                               "<RoutingPreferenceRule description="""" ruleGroup=""Segments"" partName=""PE - SDR11"" minimumSize=""0"" maximumSize=""160"" /></RoutingPreferenceManager>")
+
+            Call New RoutingPreferencePipeBuilder(doc, Version).ParseAllPipingPoliciesFromXml(Nothing, FromZero)
+
+            Dim Manager = New FilteredElementCollector(doc).OfClass(GetType(PipeType)).Cast(Of PipeType)().Single(Function(t) t.Name = "PE-HD").RoutingPreferenceManager
+            Assert.Equal(110 / 304.8, Analyzer.GetAvailablePipeSegmentSizes(Manager, doc).Single(), 9)
+        End Sub
+
+        <Fact>
         Public Sub DuctBuilderMakesTheDuctTypeAndItsRules()
             FamilyFile("Coude Spiro.rfa", BuiltInCategory.OST_DuctFitting, "Standard")
             Dim doc = NewProject()
