@@ -167,5 +167,16 @@ Namespace RoutingPreference
             Assert.Equal("Coude Spiro", DirectCast(doc.GetElement(Rule.MEPPartId), FamilySymbol).Family.Name)
         End Sub
 
+        <Fact>
+        Public Sub DuctRuleWithAMinimumButNoMaximumIsADataError()
+            FamilyFile("Coude Spiro.rfa", BuiltInCategory.OST_DuctFitting, "Standard")
+            Dim doc = NewProject()
+            Dim NoMaximum = Xml("<Family filename=""..\Coude Spiro.rfa"" /><PipeType name=""Spiro"" />" &
+                                "<RoutingPreferenceManager pipeTypeName=""Spiro"" preferredJunctionType=""Tee"">" &
+                                "<RoutingPreferenceRule description="""" ruleGroup=""Elbows"" partName=""Coude Spiro Standard"" minimumSize=""100"" /></RoutingPreferenceManager>")
+
+            Assert.Throws(Of RoutingPreferenceDataException)(Function() New RoutingPreferenceDuctBuilder(doc, Version).ParseAllPipingPoliciesFromXml(New Autodesk.Revit.UI.UIApplication(doc.Application), NoMaximum))
+        End Sub
+
     End Class
 End Namespace
