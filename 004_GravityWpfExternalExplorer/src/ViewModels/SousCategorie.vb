@@ -47,8 +47,8 @@ Namespace ViewModels
                 Return Me._SousCategorieName
             End Get
             Set(ByVal Value As String)
-                ' Case-only renames are ignored the same way.
-                If (Me._SousCategorieName <> Value) Then
+                ' Ordinal comparison, as for the category name: a case-only rename is stored.
+                If (Not String.Equals(Me._SousCategorieName, Value, StringComparison.Ordinal)) Then
                     Me._SousCategorieName = Value
                     OnPropertyChanged("SousCategorieName")
                 End If
