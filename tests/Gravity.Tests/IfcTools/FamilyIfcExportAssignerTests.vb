@@ -48,5 +48,14 @@ Namespace IfcTools
             Assert.Empty(Missing.DataIfc)
             Assert.EndsWith("exportlayers-ifc-IAI.txt", Missing.FullFileName)
         End Sub
+
+        <Fact>
+        Public Sub KeepsARowWhoseNameHoldsAnApostrophe()
+            Dim A = Parse("T" & Guid.NewGuid().ToString("N"),
+                          "Appareils d'éclairage" & vbTab & vbTab & "IfcLightFixture" & vbTab & "4" & vbTab & vbTab & vbLf)
+            Assert.True(A.Success)
+            Assert.Single(A.DataIfc)
+            Assert.Equal("Appareils d'éclairage", A.DataIfc(0).CategoryName)
+        End Sub
     End Class
 End Namespace
