@@ -46,6 +46,27 @@ Namespace ExternalFamilyBrowser
             End Try
         End Sub
 
+        <Fact>
+        Public Sub CmdLoadTempListReportsABatchRolledBackAsFailed()
+            Dim Work = Path.Combine(Path.GetTempPath(), "T" & Guid.NewGuid().ToString("N"))
+            Dim Families = MakeFamilies(Work, "Coude")
+            Dim ListFolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Gravity\Common Datas\ExternalExplorer\ListImport")
+            Dim ListFile = Path.Combine(ListFolder, "TempListFiles.elx")
+            Directory.CreateDirectory(ListFolder)
+            ' The empty entry makes LoadFamily throw, so the transaction of the whole list is rolled back.
+            File.WriteAllText(ListFile, "<root><file>" & Families(0) & "</file><file></file></root>")
+            Try
+                Dim Doc As New Document()
+                Dim UiApp As New UIApplication(Doc.Application) With {.ActiveUIDocument = New UIDocument(Doc)}
+                Dim Message As String = ""
+                Assert.Equal(Result.Failed, New CmdLoadTempList().Execute(New ExternalCommandData(UiApp), Message, New ElementSet()))
+                Assert.NotEmpty(Message)
+            Finally
+                File.Delete(ListFile)
+                Directory.Delete(Work, True)
+            End Try
+        End Sub
+
         ''' <summary>
         ''' CmdLoadCustomList.Execute asks for the list through WPF's OpenFileDialog, which does not run
         ''' under Mono: its loading (LoadFamilies) is run on the paths of a list instead.
