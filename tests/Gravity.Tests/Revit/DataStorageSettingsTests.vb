@@ -35,6 +35,19 @@ Public Class DataStorageSettingsTests
     End Sub
 
     <Fact>
+    Public Sub ReadingAnEntryWithNothingStoredGivesItsDefaults()
+        Dim doc As New Document()
+        Dim clamps As New SettingsClamps(doc, BuiltInSettings.Pipe)
+        clamps.DefaultFamilyId = 1234
+        clamps.AutoBigDiameter = 50
+        Assert.True(clamps.WriteSettings())
+        ' Nothing is stored for ducts: the pipe values read before must not stay.
+        clamps.ReadSettings(BuiltInSettings.Duct)
+        Assert.Equal(-1, clamps.DefaultFamilyId)
+        Assert.Equal(35.0, clamps.AutoBigDiameter)
+    End Sub
+
+    <Fact>
     Public Sub WriteDocumentSettingsCreatesTheStorageOnce()
         Dim doc As New Document()
         Dim uiApp As New UIApplication(doc.Application) With {.ActiveUIDocument = New UIDocument(doc)}
