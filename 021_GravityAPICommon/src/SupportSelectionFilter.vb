@@ -27,7 +27,7 @@ Public Class SupportSelectionFilter : Implements ISelectionFilter
     End Function
 
     ''' <summary>
-    ''' Api_Type is read first. When it is missing or not SUPX, parameters named ApiType are
+    ''' Api_Type is read first. When it is missing or not SUPX, parameters named Api_Type are
     ''' scanned, and the last one decides. Comparisons ignore case under Option Compare Text.
     ''' </summary>
     Private Function IsSupportType(Fis As FamilySymbol) As Boolean
@@ -44,7 +44,7 @@ Public Class SupportSelectionFilter : Implements ISelectionFilter
 
         If Not _bl Then
             For Each pf As Parameter In vParameterSet
-                If pf.Definition.Name = "ApiType" Then
+                If pf.Definition.Name = "Api_Type" Then
                     _bl = (pf.AsValueString() = "SUPX")
                 End If
             Next
