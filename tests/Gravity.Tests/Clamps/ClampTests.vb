@@ -180,6 +180,23 @@ Public Class ClampTests
     End Sub
 
     <Fact>
+    Public Sub APickOnThePipeSurfaceGivesTheAxisPointUnderIt()
+        Dim doc As New Document()
+        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
+        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level,
+            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
+        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        ' The click lands on the top of the pipe, 3 ft from its start; the clamp commands place the clamp at MedianLinePoint.
+        Dim uiDoc As New UIDocument(doc)
+        uiDoc.Selection.Picks.Enqueue(New Reference(pipe) With {.GlobalPoint = New XYZ(3, 0, 4.125)})
+        Dim picked As New CsSelectionPipeOrDuctUtils(uiDoc, String.Empty)
+        picked.SelectPipeOrDuct()
+        Assert.True(CsGeometrieUtils.IsEqual(New XYZ(3, 0, 4), picked.MedianLinePoint))
+    End Sub
+
+    <Fact>
     Public Sub PlacePipeClampAutoHangsTheClampFromTheCeilingFaceAboveThePipe()
         Dim doc As New Document()
         doc.AddElement(New View3D())
