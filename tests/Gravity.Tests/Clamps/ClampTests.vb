@@ -197,6 +197,15 @@ Public Class ClampTests
     End Sub
 
     <Fact>
+    Public Sub FindClampsCancelsWhenThePipePickIsEscaped()
+        Dim doc As New Document()
+        doc.AddElement(New View3D())
+        Dim message As String = String.Empty
+        ' No pick is queued: the user presses Esc.
+        Assert.Equal(Result.Cancelled, New CmdFindClamps().Execute(CommandData(doc), message, New ElementSet()))
+    End Sub
+
+    <Fact>
     Public Sub PlacePipeClampAutoHangsTheClampFromTheCeilingFaceAboveThePipe()
         Dim doc As New Document()
         doc.AddElement(New View3D())
