@@ -34,6 +34,21 @@ Namespace Win.Common
         End Sub
 
         <Fact>
+        Public Sub ReadsARowWithABlankLengthAndAnIsGazWrittenAsADecimal()
+            Dim FileName As String = Path.GetTempFileName()
+            File.WriteAllText(FileName, Csv & "1/2,21.3,1,,21.3,,15,1.0" & vbLf)
+            Try
+                Dim Items = New CsLookupDimGaz(FileName, "2025").DimGazCollection
+                Assert.Equal(3, Items.Count)
+                Assert.Equal(0.0, Items(2).di)
+                Assert.Equal(15.0, Items(2).DN)
+                Assert.True(Items(2).IsGaz)
+            Finally
+                File.Delete(FileName)
+            End Try
+        End Sub
+
+        <Fact>
         Public Sub FindsRacGazUnderTheFamilyBasePathWhenTheGivenCsvIsMissing()
             Dim Version As String = "T" & Guid.NewGuid().ToString("N")
             Dim BasePath As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Version)).FullName
