@@ -17,6 +17,11 @@ Namespace Win.Common
         End Sub
 
         <Fact>
+        Public Sub ConvertPathKeepsTheDoubleBackslashThatStartsAShare()
+            Assert.Equal("\\server\share\Gravity\Data", FileFolderWinUtils.ConvertPath("\\server\share\Gravity\\Data"))
+        End Sub
+
+        <Fact>
         Public Sub PrefixIsSwappedOnlyForAnExistingFolderAndBackupsAreRecognised()
             Dim Root As String = Path.GetTempPath()
             Assert.Equal(Root & "\Fam", FileFolderWinUtils.SubsPrefixToPath("..\Fam", Root))
