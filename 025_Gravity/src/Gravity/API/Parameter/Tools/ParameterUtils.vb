@@ -300,6 +300,8 @@ Namespace Gravity.API.Parameter.Tools
             Dim v_connectorParameter = DirectCast(ConnElement, Element).Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)
 
             Dim v_FamilyParaDiameter As FamilyParameter = Nothing
+            ' A duct or cable tray connector has no pipe diameter parameter.
+            If v_connectorParameter Is Nothing Then Return v_FamilyParaDiameter
 
             For Each familyParameter As FamilyParameter In Doc.FamilyManager.Parameters
 
@@ -389,11 +391,11 @@ Namespace Gravity.API.Parameter.Tools
 
                     Dim InElementConnector As New InfosElementConnectorItem()
                     Dim i = GetConnectorAssociatedDiameterParameter(Doc, ConElement)
+                    ' i is Nothing when the connector's diameter is not linked to a family
+                    ' parameter, or when it has none (duct or cable tray); it is then left out.
+                    If i Is Nothing Then Continue For
                     InElementConnector.ElementConnectorId = DirectCast(ConElement, Element).Id
                     InElementConnector.ParameterName = DirectCast(ConElement, Element).Name
-                    ' i is Nothing when the connector's diameter is not linked to a family
-                    ' parameter. Every connector returned by GetConnectorElement must therefore
-                    ' have its diameter associated.
                     InElementConnector.ParameterAssociatedName = i.Definition.Name
                     InElementConnector.ParameterAssociatedId = i.Id
                     listItems.Add(InElementConnector)
