@@ -87,5 +87,16 @@ Namespace ParameterTools
             Assert.Equal("DN", ParameterUtils.GetAssociatedParameter(doc, Connector, BuiltInParameter.RBS_PIPE_DIAMETER_PARAM))
         End Sub
 
+        <Fact>
+        Public Sub XParameterAssignerListsTheRaccordConnectorsBesideADuctConnector()
+            ' CmdXParameterAssigner first lists the "Raccord" connectors; a duct connector has no pipe diameter.
+            Dim doc = FamilyDocument()
+            Dim Pipe = doc.AddElement(New ConnectorElement() With {.Name = "Raccord"})
+            doc.AddElement(New ConnectorElement() With {.Name = "Raccord", .Domain = Domain.DomainHvac})
+            Dim Dn = ParameterUtils.AddFamilyParameter(doc, "DN", GroupTypeId.Graphics, SpecTypeId.Length, False)
+            Dn.AssociatedParameters.Append(Pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.1)))
+            Assert.Equal("DN", ParameterUtils.ListElementsConnector(doc).Single().ParameterAssociatedName)
+        End Sub
+
     End Class
 End Namespace
