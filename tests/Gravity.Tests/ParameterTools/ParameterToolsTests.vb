@@ -98,5 +98,18 @@ Namespace ParameterTools
             Assert.Equal("DN", ParameterUtils.ListElementsConnector(doc).Single().ParameterAssociatedName)
         End Sub
 
+        <Fact>
+        Public Sub ElementParametersAreReadFromAFittingWithABareK1Parameter()
+            ' What the properties pane reads of a picked fitting: K1 alone carries no branch index.
+            Dim doc As New Document()
+            Dim Symbol = doc.AddElement(New FamilySymbol With {.Name = "PEHD", .Family = doc.AddElement(New Family With {.Name = "Coude"})})
+            Symbol.AddParameter(New Parameter("Api_Type", "GBT_PEHD_Coude90"))
+            Dim Fitting = doc.AddElement(New FamilyInstance With {.Symbol = Symbol, .TypeId = Symbol.Id})
+            Fitting.AddParameter(New Parameter("K1", 0.5))
+            Dim Read = New ElementParametersUtils(Fitting).ElementParameters
+            Assert.Equal("GBT_PEHD_Coude90", Read.ApiType)
+            Assert.False(Read.AsBranch)
+        End Sub
+
     End Class
 End Namespace
