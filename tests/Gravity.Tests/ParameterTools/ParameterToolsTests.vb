@@ -111,5 +111,13 @@ Namespace ParameterTools
             Assert.False(Read.AsBranch)
         End Sub
 
+        <Fact>
+        Public Sub SetXParametersRunsInAFamilyWithoutSizeTables()
+            ' CmdSetXParameters in a family that has neither a lookup table nor UnionsMayBe / Table_Dim: nothing to assign.
+            Dim doc = FamilyDocument()
+            Dim Data As New Autodesk.Revit.UI.ExternalCommandData(New Autodesk.Revit.UI.UIApplication(doc.Application) With {.ActiveUIDocument = New Autodesk.Revit.UI.UIDocument(doc)})
+            Assert.Equal(Autodesk.Revit.UI.Result.Succeeded, New CmdSetXParameters().Execute(Data, String.Empty, New ElementSet()))
+        End Sub
+
     End Class
 End Namespace
