@@ -306,9 +306,9 @@ Public Class CmdAlignTwoPipeFitting
 
         Dim Rslt As TaskDialogResult = Dig.Show()
 
-        ' Answering No creates no pipe and returns Nothing, but the caller still commits the
-        ' alignment.
-        If (Rslt = TaskDialogResult.No) Then
+        ' Any answer but Yes (No, Esc or the close button) creates no pipe and returns Nothing,
+        ' but the caller still commits the alignment.
+        If (Rslt <> TaskDialogResult.Yes) Then
             Return MyPipe
         End If
 
