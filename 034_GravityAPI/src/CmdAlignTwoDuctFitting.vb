@@ -241,7 +241,7 @@ Public Class CmdAlignTwoDuctFitting
 
     ''' <summary>
     ''' Asks whether to place a duct between the two connectors. Returns Nothing when the user
-    ''' answers No or when the radii differ.
+    ''' does not answer Yes or when the radii differ.
     ''' </summary>
     Private Function InsertDuct(ByVal uiapp As UIApplication, ByVal Con1 As Connector, ByVal Con2 As Connector, ByVal LevelId As ElementId, ByVal Fis As FamilyInstance) As Duct
         Dim uidoc As UIDocument = uiapp.ActiveUIDocument
@@ -255,7 +255,7 @@ Public Class CmdAlignTwoDuctFitting
         Dlg.CommonButtons = TaskDialogCommonButtons.No Or TaskDialogCommonButtons.Yes
         Dlg.DefaultButton = TaskDialogResult.Yes
 
-        If Dlg.Show() = TaskDialogResult.No Then
+        If Dlg.Show() <> TaskDialogResult.Yes Then
             Return Duct
         End If
         ' A duct is only created when both connectors have the same radius; otherwise a warning is
