@@ -66,10 +66,12 @@ Namespace Gravity.API.ModularSupportSystem
             Dim OnSolid As XYZ = XYZ.Zero
 
             ' Fills HostFace, the face reference and OnSolid through ByRef arguments. On Nothing,
-            ' StrErrorText holds the reason and nothing has been created yet.
+            ' StrErrorText holds the reason (empty when the face pick was cancelled) and nothing has
+            ' been created yet.
             Dim LineFace As Line = CsPlaceClampUtils.CalculateLinePlanarFace(uidoc, PipeSel, HostFace, StablestableRepresentation, OnSolid, StrErrorText)
 
             If LineFace Is Nothing Then
+                If String.IsNullOrEmpty(StrErrorText) Then Return Result.Cancelled ' Sélection de la Face annulée
                 Dim Task As New TaskDialog("Place sur un Tuyau 1 collier ancré sur une face...")
                 Task.MainInstruction = "Impossible de placer un collier sur cette Face !."
                 Task.MainContent = StrErrorText

@@ -117,6 +117,7 @@ Namespace Gravity.API.ModularSupportSystem
                 ' a failed face pick changes nothing in the model.
                 Dim LineOverFloor As Line = CsPlaceClampUtils.CalculateLinePlanarFace(uidoc, CurrentPipe, FamilyInst, HostFace, OnSolid, ErrorMessage1)
                 If LineOverFloor Is Nothing Then
+                    If String.IsNullOrEmpty(ErrorMessage1) Then Return Result.Cancelled ' Sélection de la Face annulée
                     Dim Task As New TaskDialog("Replace un collier sur une face...")
                     Task.MainInstruction = "Impossible de placer un collier sur cette Face !."
                     Task.MainContent = ErrorMessage1
