@@ -38,6 +38,7 @@ Namespace Gravity.API.ModularSupportSystem
                         t.Commit()
                     End Using
                 Catch ex As Exception
+                    message = ex.Message
                     Return Autodesk.Revit.UI.Result.Failed
                 End Try
             End If
