@@ -206,6 +206,34 @@ Public Class ClampTests
     End Sub
 
     <Fact>
+    Public Sub PlacePipeClampFaceCancelsQuietlyWhenTheFacePickIsEscaped()
+        Dim doc As New Document()
+        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
+        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level,
+            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
+        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        Dim symbol = NewClampSymbol(doc, "F", "Collier")
+        Assert.True(New SettingsClamps(doc, BuiltInSettings.ForClampAndAnchor) With {.DefaultFamilySymbolId = CInt(symbol.Id.Value)}.WriteSettings())
+
+        ' The user picks the pipe, then presses Escape instead of picking the anchor face.
+        Dim cd = CommandData(doc)
+        cd.Application.ActiveUIDocument.Selection.Picks.Enqueue(New Reference(pipe) With {.GlobalPoint = New XYZ(3, 0, 4)})
+        Dim message As String = String.Empty
+        Dim shown As New StringWriter()
+        Dim console0 = Console.Out
+        Console.SetOut(shown)
+        Try
+            Assert.Equal(Result.Cancelled, New CmdPlacePipeClampFace().Execute(cd, message, New ElementSet()))
+        Finally
+            Console.SetOut(console0)
+        End Try
+        Assert.DoesNotContain("Impossible de placer", shown.ToString())
+        Assert.Empty(New FilteredElementCollector(doc).OfClass(GetType(FamilyInstance)))
+    End Sub
+
+    <Fact>
     Public Sub PlacePipeClampAutoHangsTheClampFromTheCeilingFaceAboveThePipe()
         Dim doc As New Document()
         doc.AddElement(New View3D())
