@@ -346,4 +346,35 @@ Public Class ClampTests
         Assert.Equal("Eau froide", clamp.LookupParameter("Type System Dependency").AsString())
         Assert.False(other.GetEntity(pipeSchema).IsValid())
     End Sub
+
+    <Fact>
+    Public Sub UpdateAllPipeStillUpdatesAPipeOneOfWhoseClampsWasDeleted()
+        Dim doc As New Document()
+        Dim pipeSchema = New SchemaV2Constructor(AppId, SchemaType.PipeSchema).Schema
+        doc.AddElement(New View3D())
+        Dim system = doc.AddElement(New MEPSystem())
+        system.AddParameter(New Parameter("Type", "Eau froide"))
+        Dim pipe = doc.AddElement(New Pipe With {.Location = New LocationCurve With {.Curve = Line.CreateBound(XYZ.Zero, New XYZ(10, 0, 0))}, .MEPSystem = system})
+        pipe.AddParameter(New Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        Dim clamp = doc.AddElement(New FamilyInstance With {.Location = New LocationPoint With {.Point = New XYZ(5, 0, 0)}})
+        clamp.AddParameter(New Parameter("Type System Dependency", ""))
+        Dim deleted = doc.AddElement(New FamilyInstance With {.Location = New LocationPoint With {.Point = New XYZ(2, 0, 0)}})
+        Dim data As New CsDataPipesUtils(doc, "2024", "2.0", SchemaGuid.SchemaV2_PipeFull, pipe) With {.PipeLength = 0}
+        data.ClampIds = New List(Of ElementId) From {deleted.Id, clamp.Id}
+        Assert.True(data.SetDatasExtention())
+        ' The user deletes the first clamp; its id stays in the pipe's data.
+        doc.Delete(deleted.Id)
+
+        Dim message As String = String.Empty
+        Using revitWindow As New System.Windows.Forms.Form()
+            Dim cd = CommandData(doc)
+            cd.Application.MainWindowHandle = revitWindow.Handle
+            Assert.Equal(Result.Succeeded, New CmdUpdateAllPipe().Execute(cd, message, New ElementSet()))
+        End Using
+
+        Dim read As New CsDataPipesUtils(doc, "2024", "2.0", SchemaGuid.SchemaV2_PipeFull, pipe)
+        Assert.True(read.GetDatasExtention())
+        Assert.Equal(304.8, read.PipeLength, 6)
+        Assert.Equal("Eau froide", clamp.LookupParameter("Type System Dependency").AsString())
+    End Sub
 End Class
