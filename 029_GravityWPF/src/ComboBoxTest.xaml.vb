@@ -91,9 +91,9 @@ Public Class ConnectionViewModel
             Return _phonebookEntry
         End Get
         Set(value As String)
-            ' The comparison ignores case and treats Nothing as "", so only a real change of text
-            ' notifies.
-            If _phonebookEntry <> value Then
+            ' An ordinal comparison keeps case differences and tells Nothing from an empty string,
+            ' so "abc" to "ABC" raises a notification.
+            If Not String.Equals(_phonebookEntry, value, System.StringComparison.Ordinal) Then
                 _phonebookEntry = value
                 OnPropertyChanged("PhonebookEntry")
             End If
