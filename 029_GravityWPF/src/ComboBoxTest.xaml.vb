@@ -29,8 +29,8 @@ Public Class ComboBoxTest
 
     Private Sub Window_Activated(sender As Object, e As EventArgs)
         ' With SelectedValuePath "Name", index 2 writes "test3" into PhonebookEntry through the
-        ' two-way SelectedValue binding, and this repeats on every activation.
-        CbListTest.SelectedIndex = 2
+        ' two-way SelectedValue binding while nothing is selected; the user's choice then stays.
+        If CbListTest.SelectedIndex < 0 Then CbListTest.SelectedIndex = 2
         Dim i As Integer = CbListTest.SelectedIndex
     End Sub
 
