@@ -105,7 +105,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Double)
       SetValue(AngleValue_Property, CDbl(value))
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("AngleValue"))
     End Set
   End Property
 
@@ -115,7 +115,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Boolean)
       SetValue(RelativeAngle_Property, CBool(value))
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("RelativeAngle"))
     End Set
   End Property
 
@@ -128,7 +128,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Boolean)
       SetValue(IsConnected_Property, CBool(value))
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsConnected"))
     End Set
   End Property
 
@@ -138,7 +138,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Boolean)
       SetValue(IsPlumbingFixtures_Property, CBool(value))
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsPlumbingFixtures"))
     End Set
   End Property
 
@@ -152,7 +152,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Infragistics.Windows.Editors.ValueConstraint)
       SetValue(ValueContraint_Property, value)
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ValueContraint"))
     End Set
   End Property
 
@@ -162,7 +162,7 @@ Partial Public Class RotateFitting
     End Get
     Set(ByVal value As Integer)
       SetValue(ElementCount_Property, CInt(value))
-      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+      RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ElementCount"))
     End Set
   End Property
 
