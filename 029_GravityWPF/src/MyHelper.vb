@@ -21,8 +21,8 @@ Namespace Gravity.WPF
   End Function
 
   Public Shared Function GetAngle(ByVal value As Double, ByVal maximum As Double, ByVal minimum As Double) As Double
-    ' Value is not offset by minimum. For example, value 50 with range 0..100 gives 180.
-    Dim angle As Double = (value / (maximum - minimum)) * 360
+    ' The value is offset by minimum. For example, value 50 with range 0..100 gives 180.
+    Dim angle As Double = ((value - minimum) / (maximum - minimum)) * 360
 
     If angle = 360 Then
       ' A full range is pulled just below 360 so it stays distinct from zero.

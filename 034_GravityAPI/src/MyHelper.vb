@@ -39,7 +39,7 @@ Public NotInheritable Class MyHelper
     ''' <summary>
     ''' Converts the minimum and maximum values in the appropriate angles
     ''' </summary>
-    Dim _Angle = (value / (maximum - minimum)) * 360
+    Dim _Angle = ((value - minimum) / (maximum - minimum)) * 360
     ' A value equal to the full range gives 359.999 rather than 360. Example: value 50, maximum
     ' 100, minimum 0 gives 180.
     If _Angle = 360 Then _Angle = 359.999
