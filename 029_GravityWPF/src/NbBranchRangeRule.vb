@@ -12,10 +12,9 @@ Public Class MinMaxValidationRule
     Public Overloads Overrides Function Validate(ByVal Value As Object,
     ByVal cultureInfo As CultureInfo) As ValidationResult
         Dim d As Double
-        ' A failed parse leaves d at 0, so non-numeric text is judged as 0 against the range.
-        Double.TryParse(Value.ToString, d)
+        ' Non-numeric text is judged out of range.
         ' Wrapper must be set before validation runs. Both bounds are inclusive.
-        If d < Me.Wrapper.Min OrElse d > Me.Wrapper.Max Then
+        If Not Double.TryParse(Value.ToString, d) OrElse d < Me.Wrapper.Min OrElse d > Me.Wrapper.Max Then
             Return New ValidationResult(False,
                 String.Format("Valeur > {0} <= {1}",
                     Me.Wrapper.Min, Me.Wrapper.Max))

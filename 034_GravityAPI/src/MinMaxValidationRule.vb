@@ -24,13 +24,11 @@ Public Class MinMaxValidationRule
     Public Overrides Function Validate(ByVal Value As Object, ByVal cultureInfo As CultureInfo) As ValidationResult
         Dim inputedValue As Double
 
-        ' If the parse fails, the value stays 0, so non-numeric text passes whenever 0 lies
-        ' within the range. The parse uses the current culture, not cultureInfo.
-        Double.TryParse(Value.ToString(), inputedValue)
-
+        ' Non-numeric text is judged out of range. The parse uses the current culture, not
+        ' cultureInfo.
         ' Both bounds are inclusive. For example, with Min 0 and Max 360, the value 360 passes
         ' and 360.5 fails.
-        If inputedValue < Wrapper.Min OrElse inputedValue > Wrapper.Max Then
+        If Not Double.TryParse(Value.ToString(), inputedValue) OrElse inputedValue < Wrapper.Min OrElse inputedValue > Wrapper.Max Then
             Return New ValidationResult(False, String.Format("Valeur > {0} <= {1}", Wrapper.Min, Wrapper.Max))
         Else
             Return ValidationResult.ValidResult
