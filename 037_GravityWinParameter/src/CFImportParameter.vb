@@ -916,9 +916,9 @@ Public Class CFImportParameter
         Regex.Match(Line, "^\s*$")
 
         If Not Myregex1.Success Then
-          ' The pattern is not anchored. A quote, # or * anywhere in the line marks the whole line
-          ' as a comment, and the line is skipped.
-          Myregex1 = Regex.Match(Line, "\s*['#''*'].*")
+          ' The pattern is anchored: only a line that starts with a quote, # or * (after optional
+          ' whitespace) is a comment, and the line is skipped.
+          Myregex1 = Regex.Match(Line, "^\s*['#''*'].*")
           If Not Myregex1.Success Then
             Dim SplitLine() As String
             ' A run of tabs counts as one separator, so empty fields between tabs vanish instead
