@@ -751,8 +751,9 @@ Public Class CFImportParameter
       ' profile is not selected. The folder comparison ignores case under Option Compare Text.
       If Not (PathName = Me.ChpParametersFolder.Text Or WhereIsOtherFileName) Then
         If MessageBox.Show("Le dossier des paramètres n'est pas le même que celui spécifié ci-dessus !." & vbCrLf & vbCrLf & "Voulez-vous spécifier ce dossier des fichiers paramètres par défaut ?.", "Dossier des fichiers paramètres", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-          ' Only the text box changes here. The field follows on the next GetValues.
+          ' The field changes too, as SetValues below shows the folder from the field.
           Me.ChpParametersFolder.Text = PathName
+          m_PathParametersFiles = PathName
         End If
       End If
 
