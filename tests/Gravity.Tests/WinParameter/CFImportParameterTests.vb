@@ -48,5 +48,31 @@ Namespace WinParameter
                 Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELRILIN\GRAVITY\" & Version, False)
             End Try
         End Sub
+
+        ''' <summary>
+        ''' A GROUP line whose name holds an apostrophe is listed like any other: only a line that
+        ''' starts with ', # or * is a comment.
+        ''' </summary>
+        <Fact>
+        Public Sub GroupNameWithAnApostropheIsListed()
+            Dim Params As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "WinParameterApostrophe")).FullName
+            File.WriteAllText(Path.Combine(Params, "DataProfileParameter.xml"),
+                "<ImportParamtersProfil><ListProfil><ProfilName>Gaz</ProfilName><TxtFileName>Family Parameter Gaz.txt</TxtFileName><Design>Gaz</Design></ListProfil></ImportParamtersProfil>")
+            File.WriteAllText(Path.Combine(Params, "Family Parameter Gaz.txt"), "")
+            File.WriteAllText(Path.Combine(Params, "Shared Parameter Gravity.txt"),
+                "# Revit shared parameters" & vbCrLf & "*GROUP" & vbTab & "ID" & vbTab & "NAME" & vbCrLf &
+                "GROUP" & vbTab & "1" & vbTab & "Communs" & vbCrLf & "GROUP" & vbTab & "2" & vbTab & "Raccords d'isolation" & vbCrLf)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "PathParametersFiles", Params)
+            Try
+                Using Dialog As New CFImportParameter(Version)
+                    Dialog.OnlyFamilyFile = True
+                    Dialog.Show()
+                    Application.DoEvents()
+                    Assert.Equal({"Communs", "Raccords d'isolation"}, Dialog.ListGroup.Where(Function(g, i) i Mod 3 = 2))
+                End Using
+            Finally
+                Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELRILIN\GRAVITY\" & Version, False)
+            End Try
+        End Sub
     End Class
 End Namespace
