@@ -16,7 +16,7 @@ Public Class ElementExplorerFilter
   Public Shared Function IsClampType(Fis As FamilySymbol) _
                           As Boolean
     ' Api_Type, read as text, is checked first. Only when it is missing or differs are all
-    ' parameters scanned for ApiType, compared by its display string. Option Compare Text makes
+    ' parameters scanned for Api_Type, compared by its display string. Option Compare Text makes
     ' both comparisons case-insensitive.
     Dim FindCat As Boolean = False
     Dim pSet As ParameterSet = Fis.Parameters
@@ -27,9 +27,9 @@ Public Class ElementExplorerFilter
 
     If Not FindCat Then
       For Each p As Parameter In pSet
-        ' The loop does not stop on a match, so the last ApiType parameter found decides the
+        ' The loop does not stop on a match, so the last Api_Type parameter found decides the
         ' result.
-        If p.Definition.Name = "ApiType" Then
+        If p.Definition.Name = "Api_Type" Then
           FindCat = (p.AsValueString = BuiltInApiType.CLAMP.ToString)
         End If
       Next
@@ -56,7 +56,7 @@ Public Class ElementExplorerFilter
 
     If Not FindCat Then
       For Each p As Parameter In pSet
-        If p.Definition.Name = "ApiType" Then
+        If p.Definition.Name = "Api_Type" Then
           FindCat = (p.AsValueString = BuiltInApiType.ELM_CONSTRUCTION.ToString)
         End If
       Next
