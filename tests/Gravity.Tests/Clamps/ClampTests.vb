@@ -27,6 +27,17 @@ Public Class ClampTests
         Return symbol
     End Function
 
+    ''' <summary>A 10 ft pipe of diameter 0.25 ft on level "Niveau 1", along X at a height of 4 ft, with its two end connectors.</summary>
+    Private Shared Function NewPipeAlongX(doc As Document) As Pipe
+        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
+        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level,
+            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
+        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
+        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        Return pipe
+    End Function
+
     <Fact>
     Public Sub LoadClampsLoadsTheFamiliesOfTheClampFolderTheDocumentLacks()
         Dim Version As String = "T" & Guid.NewGuid().ToString("N")
@@ -182,12 +193,7 @@ Public Class ClampTests
     <Fact>
     Public Sub APickOnThePipeSurfaceGivesTheAxisPointUnderIt()
         Dim doc As New Document()
-        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
-        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level,
-            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
-        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
-        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
-        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        Dim pipe = NewPipeAlongX(doc)
         ' The click lands on the top of the pipe, 3 ft from its start; the clamp commands place the clamp at MedianLinePoint.
         Dim uiDoc As New UIDocument(doc)
         uiDoc.Selection.Picks.Enqueue(New Reference(pipe) With {.GlobalPoint = New XYZ(3, 0, 4.125)})
@@ -208,12 +214,7 @@ Public Class ClampTests
     <Fact>
     Public Sub PlacePipeClampFaceCancelsQuietlyWhenTheFacePickIsEscaped()
         Dim doc As New Document()
-        Dim level = doc.AddElement(New Level With {.Name = "Niveau 1"})
-        Dim pipe = doc.AddElement(New Pipe With {.Category = New Category(BuiltInCategory.OST_PipeCurves), .LevelId = level.Id, .ReferenceLevel = level,
-            .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 0, 4), New XYZ(10, 0, 4))}})
-        pipe.AddParameter(New Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, 0.25))
-        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(0, 0, 4), XYZ.BasisX.Negate()))
-        pipe.ConnectorManager.Connectors.Insert(New Connector(pipe, New XYZ(10, 0, 4), XYZ.BasisX))
+        Dim pipe = NewPipeAlongX(doc)
         Dim symbol = NewClampSymbol(doc, "F", "Collier")
         Assert.True(New SettingsClamps(doc, BuiltInSettings.ForClampAndAnchor) With {.DefaultFamilySymbolId = CInt(symbol.Id.Value)}.WriteSettings())
 
@@ -327,10 +328,13 @@ Public Class ClampTests
         clamp.AddParameter(New Parameter("Type System Dependency", ""))
         ' A pipe without data is left alone.
         Dim other = doc.AddElement(New Pipe With {.Location = New LocationCurve With {.Curve = Line.CreateBound(XYZ.Zero, New XYZ(0, 4, 0))}, .MEPSystem = system})
+        Dim deleted = doc.AddElement(New FamilyInstance With {.Location = New LocationPoint With {.Point = New XYZ(2, 0, 0)}})
 
         Dim data As New CsDataPipesUtils(doc, "2024", "2.0", SchemaGuid.SchemaV2_PipeFull, pipe) With {.PipeLength = 0}
-        data.ClampIds = New List(Of ElementId) From {clamp.Id, ElementId.InvalidElementId}
+        data.ClampIds = New List(Of ElementId) From {deleted.Id, clamp.Id, ElementId.InvalidElementId}
         Assert.True(data.SetDatasExtention())
+        ' The user deletes the first clamp; its id stays in the pipe's data.
+        doc.Delete(deleted.Id)
 
         Dim message As String = String.Empty
         ' The progress dialog is owned by Revit's main window; a form stands in for it.
@@ -345,36 +349,5 @@ Public Class ClampTests
         Assert.Equal(304.8, read.PipeLength, 6)
         Assert.Equal("Eau froide", clamp.LookupParameter("Type System Dependency").AsString())
         Assert.False(other.GetEntity(pipeSchema).IsValid())
-    End Sub
-
-    <Fact>
-    Public Sub UpdateAllPipeStillUpdatesAPipeOneOfWhoseClampsWasDeleted()
-        Dim doc As New Document()
-        Dim pipeSchema = New SchemaV2Constructor(AppId, SchemaType.PipeSchema).Schema
-        doc.AddElement(New View3D())
-        Dim system = doc.AddElement(New MEPSystem())
-        system.AddParameter(New Parameter("Type", "Eau froide"))
-        Dim pipe = doc.AddElement(New Pipe With {.Location = New LocationCurve With {.Curve = Line.CreateBound(XYZ.Zero, New XYZ(10, 0, 0))}, .MEPSystem = system})
-        pipe.AddParameter(New Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
-        Dim clamp = doc.AddElement(New FamilyInstance With {.Location = New LocationPoint With {.Point = New XYZ(5, 0, 0)}})
-        clamp.AddParameter(New Parameter("Type System Dependency", ""))
-        Dim deleted = doc.AddElement(New FamilyInstance With {.Location = New LocationPoint With {.Point = New XYZ(2, 0, 0)}})
-        Dim data As New CsDataPipesUtils(doc, "2024", "2.0", SchemaGuid.SchemaV2_PipeFull, pipe) With {.PipeLength = 0}
-        data.ClampIds = New List(Of ElementId) From {deleted.Id, clamp.Id}
-        Assert.True(data.SetDatasExtention())
-        ' The user deletes the first clamp; its id stays in the pipe's data.
-        doc.Delete(deleted.Id)
-
-        Dim message As String = String.Empty
-        Using revitWindow As New System.Windows.Forms.Form()
-            Dim cd = CommandData(doc)
-            cd.Application.MainWindowHandle = revitWindow.Handle
-            Assert.Equal(Result.Succeeded, New CmdUpdateAllPipe().Execute(cd, message, New ElementSet()))
-        End Using
-
-        Dim read As New CsDataPipesUtils(doc, "2024", "2.0", SchemaGuid.SchemaV2_PipeFull, pipe)
-        Assert.True(read.GetDatasExtention())
-        Assert.Equal(304.8, read.PipeLength, 6)
-        Assert.Equal("Eau froide", clamp.LookupParameter("Type System Dependency").AsString())
     End Sub
 End Class

@@ -8,6 +8,19 @@ Namespace WinParameter
         Private Const Version As String = "2098"
 
         ''' <summary>
+        ''' The parameters folder: the profile "Gaz" with its family parameter file, and the shared
+        ''' parameter file with the groups "Communs" and SecondGroup.
+        ''' </summary>
+        Private Shared Sub WriteParameterFiles(Params As String, SecondGroup As String)
+            File.WriteAllText(Path.Combine(Params, "DataProfileParameter.xml"),
+                "<ImportParamtersProfil><ListProfil><ProfilName>Gaz</ProfilName><TxtFileName>Family Parameter Gaz.txt</TxtFileName><Design>Gaz</Design></ListProfil></ImportParamtersProfil>")
+            File.WriteAllText(Path.Combine(Params, "Family Parameter Gaz.txt"), "")
+            File.WriteAllText(Path.Combine(Params, "Shared Parameter Gravity.txt"),
+                "# Revit shared parameters" & vbCrLf & "*GROUP" & vbTab & "ID" & vbTab & "NAME" & vbCrLf &
+                "GROUP" & vbTab & "1" & vbTab & "Communs" & vbCrLf & "GROUP" & vbTab & "2" & vbTab & SecondGroup & vbCrLf)
+        End Sub
+
+        ''' <summary>
         ''' The dialog reads the profiles file and the shared parameter file of the folder kept in
         ''' the registry, selects the last profile, counts the families; OK keeps the choice.
         ''' </summary>
@@ -16,12 +29,7 @@ Namespace WinParameter
             Dim Root As String = Path.Combine(Path.GetTempPath(), "WinParameterTest")
             Dim Params As String = Directory.CreateDirectory(Path.Combine(Root, "Params")).FullName
             Dim Families As String = Directory.CreateDirectory(Path.Combine(Root, "Familles")).FullName
-            File.WriteAllText(Path.Combine(Params, "DataProfileParameter.xml"),
-                "<ImportParamtersProfil><ListProfil><ProfilName>Gaz</ProfilName><TxtFileName>Family Parameter Gaz.txt</TxtFileName><Design>Gaz</Design></ListProfil></ImportParamtersProfil>")
-            File.WriteAllText(Path.Combine(Params, "Family Parameter Gaz.txt"), "")
-            File.WriteAllText(Path.Combine(Params, "Shared Parameter Gravity.txt"),
-                "# Revit shared parameters" & vbCrLf & "*GROUP" & vbTab & "ID" & vbTab & "NAME" & vbCrLf &
-                "GROUP" & vbTab & "1" & vbTab & "Communs" & vbCrLf & "GROUP" & vbTab & "2" & vbTab & "Cotes" & vbCrLf)
+            WriteParameterFiles(Params, "Cotes")
             File.WriteAllText(Path.Combine(Families, "Bride.rfa"), "")
             CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "PathParametersFiles", Params)
             CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "LastProfilParameter", "Gaz")
@@ -56,12 +64,7 @@ Namespace WinParameter
         <Fact>
         Public Sub GroupNameWithAnApostropheIsListed()
             Dim Params As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "WinParameterApostrophe")).FullName
-            File.WriteAllText(Path.Combine(Params, "DataProfileParameter.xml"),
-                "<ImportParamtersProfil><ListProfil><ProfilName>Gaz</ProfilName><TxtFileName>Family Parameter Gaz.txt</TxtFileName><Design>Gaz</Design></ListProfil></ImportParamtersProfil>")
-            File.WriteAllText(Path.Combine(Params, "Family Parameter Gaz.txt"), "")
-            File.WriteAllText(Path.Combine(Params, "Shared Parameter Gravity.txt"),
-                "# Revit shared parameters" & vbCrLf & "*GROUP" & vbTab & "ID" & vbTab & "NAME" & vbCrLf &
-                "GROUP" & vbTab & "1" & vbTab & "Communs" & vbCrLf & "GROUP" & vbTab & "2" & vbTab & "Raccords d'isolation" & vbCrLf)
+            WriteParameterFiles(Params, "Raccords d'isolation")
             CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "PathParametersFiles", Params)
             Try
                 Using Dialog As New CFImportParameter(Version)
