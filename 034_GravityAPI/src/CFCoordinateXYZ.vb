@@ -73,9 +73,10 @@ Public Class CFCoordinateXYZ
     ''' typed.
     ''' </summary>
     Private Sub SetRegValues()
-        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 1", CDbl(Chp_Pt1_X.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt1_Y.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt1_Z.Value).ToString(System.Globalization.CultureInfo.InvariantCulture), False)
-        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 2", CDbl(Chp_Pt2_X.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt2_Y.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt2_Z.Value).ToString(System.Globalization.CultureInfo.InvariantCulture), False)
-        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 3", CDbl(Chp_Pt3_X.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt3_Y.Value).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CDbl(Chp_Pt3_Z.Value).ToString(System.Globalization.CultureInfo.InvariantCulture), False)
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 1", CDbl(Chp_Pt1_X.Value).ToString(inv) & "," & CDbl(Chp_Pt1_Y.Value).ToString(inv) & "," & CDbl(Chp_Pt1_Z.Value).ToString(inv), False)
+        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 2", CDbl(Chp_Pt2_X.Value).ToString(inv) & "," & CDbl(Chp_Pt2_Y.Value).ToString(inv) & "," & CDbl(Chp_Pt2_Z.Value).ToString(inv), False)
+        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, m_AddinVersion, "ELEMENTALIGN", "Point 3", CDbl(Chp_Pt3_X.Value).ToString(inv) & "," & CDbl(Chp_Pt3_Y.Value).ToString(inv) & "," & CDbl(Chp_Pt3_Z.Value).ToString(inv), False)
     End Sub
 
     Private Sub GetRegValues()
