@@ -72,6 +72,7 @@ Partial Public Class CFRollingOffset
 
         ' Missing values fall back to option 0 and to plane display off.
         GetRegValues()
+        Me.CkShowPlane.Checked = m_ShowPlane
 
         SetOption()
 
@@ -107,17 +108,17 @@ Partial Public Class CFRollingOffset
     ''' </summary>
     Private Sub Btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BtnOk.Click, BtnCancel.Click
 
-        Dim Elbow As PipeElbowItem = Me.Cb_ListElbows.SelectedItem.DataValue
+        Dim Elbow As PipeElbowItem = If(Me.Cb_ListElbows.SelectedItem Is Nothing, Nothing, Me.Cb_ListElbows.SelectedItem.DataValue)
 
         ' Index 0, the first elbow in the list, means keep the original fitting. Any other index
         ' means a specific one.
         If Me.Cb_ListElbows.SelectedIndex = 0 Then
 
-            m_SelectedElbow = ChangeElbowType.Original
+            m_ChangeElbowType = ChangeElbowType.Original
 
         Else
 
-            m_SelectedElbow = ChangeElbowType.Specific
+            m_ChangeElbowType = ChangeElbowType.Specific
 
         End If
 
@@ -129,7 +130,7 @@ Partial Public Class CFRollingOffset
     Private Sub Cb_ListElbows_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cb_ListElbows.SelectionChanged
 
         ' Selection changes made before the form has loaded are ignored.
-        If m_FormLoaded = True Then
+        If m_FormLoaded = True AndAlso Me.Cb_ListElbows.SelectedItem IsNot Nothing Then
 
             Dim Elbow As PipeElbowItem = Me.Cb_ListElbows.SelectedItem.DataValue
 
@@ -515,6 +516,10 @@ Partial Public Class CFRollingOffset
             Case 0, 1, 3
 
                 Me.Cb_ListElbows.Enabled = False
+
+            Case 2
+
+                Me.Cb_ListElbows.Enabled = Me.Cb_ListElbows.Items.Count > 1
 
         End Select
 
