@@ -76,22 +76,23 @@ Public Class CFRollingOffset_Dialogue
     Private Sub Btn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCancel.Click, BtnOk.Click
         ' The local m_SelectedElbow hides the field of the same name, so the field is reached
         ' through Me.
-        Dim m_SelectedElbow As PipeElbowItem = Me.Cb_ListElbows.SelectedItem.DataValue
+        Dim m_SelectedElbow As PipeElbowItem = If(Me.Cb_ListElbows.SelectedItem Is Nothing, Nothing, Me.Cb_ListElbows.SelectedItem.DataValue)
 
-        ' Index 0 is the first elbow returned by the routing rules and maps to Undefined. Any
-        ' other index maps to ReplaceSymbol.
-        If Cb_ListElbows.SelectedIndex = 0 Then
+        ' Index 0 is the first elbow returned by the routing rules and maps to Undefined, as does
+        ' an empty list (-1). Any other index maps to ReplaceSymbol.
+        If Cb_ListElbows.SelectedIndex <= 0 Then
             Me.m_SelectedElbow = ChangeElbowType.Undefined
         Else
             Me.m_SelectedElbow = ChangeElbowType.ReplaceSymbol
         End If
+        Me.m_ChangeElbowType = Me.m_SelectedElbow
 
         Me.Close()
     End Sub
 
     Private Sub Cb_ListElbows_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cb_ListElbows.SelectionChanged
         ' Selection changes during designer setup are ignored until Form_Load has finished.
-        If m_FormLoaded Then
+        If m_FormLoaded AndAlso Me.Cb_ListElbows.SelectedItem IsNot Nothing Then
             Dim item As PipeElbowItem = Me.Cb_ListElbows.SelectedItem.DataValue
             Me.m_SelectedIndexRule = item.IndexRule
             Me.m_ChangeElbowType = ChangeElbowType.ReplaceSymbol
