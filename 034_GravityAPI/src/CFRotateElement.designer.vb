@@ -98,7 +98,7 @@ Partial Class CFRotateElement
         'Chp_Angle
         '
         Me.Chp_Angle.Location = New System.Drawing.Point(174, 12)
-        Me.Chp_Angle.MaskInput = "nnn.nn"
+        Me.Chp_Angle.MaskInput = "-nnn.nn"
         Me.Chp_Angle.MaxValue = 360
         Me.Chp_Angle.MinValue = -360
         Me.Chp_Angle.Name = "Chp_Angle"
