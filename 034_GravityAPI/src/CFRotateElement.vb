@@ -98,18 +98,18 @@ Public Class CFRotateElement
 
 #Region "Interface Privée"
     ''' <summary>
-    ''' Settings live under LocalMachine keyed by add-in version, so each version keeps its own.
+    ''' Settings live under CurrentUser keyed by add-in version, so each version keeps its own.
     ''' </summary>
     Private Sub SetRegValues()
-        CsRegistre.SetRegDouble(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "RotationAngle", m_Angle, False)
-        CsRegistre.SetRegDword(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "Direction", cb_DirVector.SelectedIndex, False)
-        CsRegistre.SetRegBool(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "UsePointXYZ", Ck_UsePoint.Checked, False)
+        CsRegistre.SetRegDouble(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "RotationAngle", m_Angle, False)
+        CsRegistre.SetRegDword(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "Direction", cb_DirVector.SelectedIndex, False)
+        CsRegistre.SetRegBool(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "UsePointXYZ", Ck_UsePoint.Checked, False)
     End Sub
 
     Private Sub GetRegValues()
-        m_Angle = CsRegistre.GetRegDouble(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "RotationAngle", 0, False)
-        m_IndexBasis = CsRegistre.GetRegDword(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "Direction", 0, False)
-        Ck_UsePoint.Checked = CsRegistre.GetRegBool(RegRootKey.LocalMachine, m_AddinVersion, "ELEMENTROTATE", "UsePointXYZ", False)
+        m_Angle = CsRegistre.GetRegDouble(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "RotationAngle", 0, False)
+        m_IndexBasis = CsRegistre.GetRegDword(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "Direction", 0, False)
+        Ck_UsePoint.Checked = CsRegistre.GetRegBool(RegRootKey.CurrentUser, m_AddinVersion, "ELEMENTROTATE", "UsePointXYZ", False)
     End Sub
 
     Private Sub SetValues()
