@@ -321,7 +321,7 @@ Partial Class CFRotateElementOnBasis
         '
         'PictureBox1
         '
-        Me.PictureBox1.InitialImage = Global.Gravity.API.My.Resources.Resources.Rotate_XYZ
+        Me.PictureBox1.Image = Global.Gravity.API.My.Resources.Resources.Rotate_XYZ
         Me.PictureBox1.Location = New System.Drawing.Point(232, 22)
         Me.PictureBox1.Name = "PictureBox1"
         Me.PictureBox1.Size = New System.Drawing.Size(75, 75)
