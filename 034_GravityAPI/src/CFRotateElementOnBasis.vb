@@ -176,9 +176,17 @@ Partial Public Class CFRotateElementOnBasis
         ChpAngleBasisY.Value = m_Angle_BasisY
         ChpAngleBasisZ.Value = m_Angle_BasisZ
 
-        CkBasisX.Checked = m_Check_BasisX
-        CkBasisY.Checked = m_Check_BasisY
-        CkBasisZ.Checked = m_Check_BasisZ
+        Dim checkX As Boolean = m_Check_BasisX
+        Dim checkY As Boolean = m_Check_BasisY
+        Dim checkZ As Boolean = m_Check_BasisZ
+
+        CkBasisX.Checked = checkX
+        CkBasisY.Checked = checkY
+        CkBasisZ.Checked = checkZ
+
+        m_Check_BasisX = checkX
+        m_Check_BasisY = checkY
+        m_Check_BasisZ = checkZ
 
         BtnOk.Enabled = m_Check_BasisX Or m_Check_BasisY Or m_Check_BasisZ
     End Sub
