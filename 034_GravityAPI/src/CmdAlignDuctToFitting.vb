@@ -86,12 +86,14 @@ Public Class CmdAlignDuctToFitting
             Return Result.Cancelled
         End Try
 
-        Dim _systTypeId As ElementId = ductToAlign.MEPSystem.GetTypeId
-        Dim _systId As ElementId = ductToAlign.MEPSystem.Id
+        If Not ductToAlign.MEPSystem Is Nothing Then
+            Dim _systTypeId As ElementId = ductToAlign.MEPSystem.GetTypeId
+            Dim _systId As ElementId = ductToAlign.MEPSystem.Id
 
-        Dim _systnameDuct As String = DuctUtils.GetSystemDuct(revitDoc, _systId)
-        Dim _systnameTypeName As String = DuctUtils.GetSystemDuct(revitDoc, _systTypeId)
-        Dim _systNamedDuct As ElementId = DuctUtils.GetNamedSystemDuct(revitDoc, ductToAlign.MEPSystem.Name)
+            Dim _systnameDuct As String = DuctUtils.GetSystemDuct(revitDoc, _systId)
+            Dim _systnameTypeName As String = DuctUtils.GetSystemDuct(revitDoc, _systTypeId)
+            Dim _systNamedDuct As ElementId = DuctUtils.GetNamedSystemDuct(revitDoc, ductToAlign.MEPSystem.Name)
+        End If
 
         ' Make sure we didn't select the same element twice.
         If Not FamilyElement Is Nothing AndAlso FamilyElement.Id.Equals(ductToAlign.Id) Then
@@ -234,8 +236,8 @@ Public Class CmdAlignDuctToFitting
         Dim t As Transform = Con.CoordinateSystem
 
         Dim p0 As XYZ = Con.Origin
-        Dim pz As XYZ = t.OfPoint(Con.Origin + t.BasisZ)
-        Dim px As XYZ = t.OfPoint(Con.Origin + t.BasisX)
+        Dim pz As XYZ = Con.Origin + t.BasisZ
+        Dim px As XYZ = t.BasisX
 
         Try
 
