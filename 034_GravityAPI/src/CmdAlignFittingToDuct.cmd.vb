@@ -48,8 +48,8 @@ Imports Gravity.API.Common
 
         Dim RefPlaneTrans As Transform = Con.CoordinateSystem
         Dim RefPlaneOrigin As XYZ = Con.Origin
-        Dim pnt2 As XYZ = RefPlaneTrans.OfPoint((Con.Origin + RefPlaneTrans.BasisZ))
-        Dim pnt1 As XYZ = RefPlaneTrans.OfPoint((Con.Origin + RefPlaneTrans.BasisX))
+        Dim pnt2 As XYZ = Con.Origin + RefPlaneTrans.BasisZ
+        Dim pnt1 As XYZ = RefPlaneTrans.BasisX
 
         Dim reference As Reference
         Try
@@ -114,13 +114,15 @@ Imports Gravity.API.Common
             Return Result.Cancelled
         End Try
 
-        systemTypeId = Duc.MEPSystem.GetTypeId()
-        systemId = Duc.MEPSystem.Id
+        If Not Duc.MEPSystem Is Nothing Then
+            systemTypeId = Duc.MEPSystem.GetTypeId()
+            systemId = Duc.MEPSystem.Id
 
-        UseSys1 = DuctUtils.GetSystemDuct(uiDoc, systemId)
-        UseSys = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
+            UseSys1 = DuctUtils.GetSystemDuct(uiDoc, systemId)
+            UseSys = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
 
-        namedSystemetyp = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+            namedSystemetyp = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+        End If
 
         Try
             Dim GetFittingRef As Reference = uiDoc.Selection.PickObject(ObjectType.Element, New _
