@@ -60,11 +60,13 @@ Public Class CmdAlignFittingToPipe
             Return Result.Cancelled
         End Try
         'On obtient le type du system de la tuyauterie
-        InitPipeTypeId = Pipe.MEPSystem.GetTypeId
-        InitSystemId = Pipe.MEPSystem.Id
-        Initial = PipeUtils.GetSystemPipe(uiDoc, InitSystemId)
-        Initial = PipeUtils.GetSystemPipe(uiDoc, InitPipeTypeId)
-        Initial = PipeUtils.GetNamedSystemPipe(uiDoc, Pipe.MEPSystem.Name)
+        If Not Pipe.MEPSystem Is Nothing Then
+            InitPipeTypeId = Pipe.MEPSystem.GetTypeId
+            InitSystemId = Pipe.MEPSystem.Id
+            Initial = PipeUtils.GetSystemPipe(uiDoc, InitSystemId)
+            Initial = PipeUtils.GetSystemPipe(uiDoc, InitPipeTypeId)
+            Initial = PipeUtils.GetNamedSystemPipe(uiDoc, Pipe.MEPSystem.Name)
+        End If
 
         'RACCORD
         Try
@@ -197,8 +199,8 @@ Public Class CmdAlignFittingToPipe
 
         curTransform = Con.CoordinateSystem
         curPt = Con.Origin
-        ptEndA = curTransform.OfPoint(Con.Origin + curTransform.BasisZ)
-        ptEndB = curTransform.OfPoint(Con.Origin + curTransform.BasisX)
+        ptEndA = Con.Origin + curTransform.BasisZ
+        ptEndB = curTransform.BasisX
         Try
             RefAlign = doc.Create.NewReferencePlane(curPt, ptEndA, ptEndB, doc.ActiveView)
             curRef = RefAlign.GetReference
