@@ -26,7 +26,12 @@ Public Class CmdAlignInstance
         Dim Document As Document = uiDoc.Document
 
         ' Demande à l'utilisateur de sélectionner l'élément
-        Dim ref1 As Reference = uiDoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Dim ref1 As Reference = Nothing
+        Try
+            ref1 = uiDoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
+            ref1 = Nothing
+        End Try
 
         If ref1 IsNot Nothing Then
             Dim familyInstance As FamilyInstance = CType(Document.GetElement(ref1.ElementId), FamilyInstance)
