@@ -245,19 +245,19 @@ Public Class CmdAlignInstances
                         ' Picks the connector of the moved instance whose axis is parallel to the
                         ' pipe direction. If several match, the last one wins.
                         Dim Conn = GetPrimaryConnector(fisl1.GetFisConnectors, p2l2 - p1l2)
-                        Dim orthoPipeL2 As XYZ = GetCloserPoint(Conn.Origin, pipel2PointsTessellate)
-                        Dim furtherPipeL2 As XYZ = GetFurtherPoint(Conn.Origin, pipel2PointsTessellate)
-
-                        Dim isCollinearResult As Boolean = IsCollinear(p2l2 - p1l2, Conn.Origin - p1l2)
-                        Dim angleFamilyInstance As Double
-                        If IsCollinear(p2l2 - p1l2, Conn.Origin - p1l2, angleFamilyInstance) Then
-                            Call RotateFamilyInstanceOnBasis(fisl1, angleFamilyInstance, XYZ.BasisZ)
-                        End If
-
-
-                        ' Redraws the pipe from the connector origin to its point farthest from
-                        ' it, so the near end lands on the fitting before connecting.
                         If Conn IsNot Nothing Then
+                            Dim orthoPipeL2 As XYZ = GetCloserPoint(Conn.Origin, pipel2PointsTessellate)
+                            Dim furtherPipeL2 As XYZ = GetFurtherPoint(Conn.Origin, pipel2PointsTessellate)
+
+                            Dim isCollinearResult As Boolean = IsCollinear(p2l2 - p1l2, Conn.Origin - p1l2)
+                            Dim angleFamilyInstance As Double
+                            If IsCollinear(p2l2 - p1l2, Conn.Origin - p1l2, angleFamilyInstance) Then
+                                Call RotateFamilyInstanceOnBasis(fisl1, angleFamilyInstance, XYZ.BasisZ)
+                            End If
+
+
+                            ' Redraws the pipe from the connector origin to its point farthest from
+                            ' it, so the near end lands on the fitting before connecting.
                             CType(pipel2.Location, LocationCurve).Curve = Line.CreateBound(Conn.Origin, furtherPipeL2)
                             Connect(Conn.Origin, pipel2, fisl1)
                         End If
