@@ -70,13 +70,15 @@ Imports Gravity.API.Common
             Return Result.Cancelled
         End Try
 
-        systemTypeId = Duc.MEPSystem.GetTypeId()
-        systemId = Duc.MEPSystem.Id
+        If Duc.MEPSystem IsNot Nothing Then
+            systemTypeId = Duc.MEPSystem.GetTypeId()
+            systemId = Duc.MEPSystem.Id
 
-        UseSys1 = DuctUtils.GetSystemDuct(uiDoc, systemId)
-        UseSys = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
+            UseSys1 = DuctUtils.GetSystemDuct(uiDoc, systemId)
+            UseSys = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
 
-        namedSystemetyp = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+            namedSystemetyp = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+        End If
 
         Try
             Dim GetDuctRef2 As Reference = uiDoc.Selection.PickObject(ObjectType.Element, New DuctSelectionFilter(), My.
