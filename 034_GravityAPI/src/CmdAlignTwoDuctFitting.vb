@@ -9,9 +9,9 @@ Imports Gravity.API.Common.UnitsExtensionMethods
 Imports Gravity.API.RoutingPreference
 Imports Gravity.API.RoutingPreference.Tools
 ''' <summary>
-''' Duct command: picks two round connectors, then turns, resizes and moves the first fitting onto
-''' the second, and can place a duct between them. Manual transaction mode means Execute opens and
-''' commits its own transaction.
+''' Duct command: picks two round connectors, then turns, resizes and moves the first fitting to
+''' face the second along its axis, and can place a duct between them. Manual transaction mode means
+''' Execute opens and commits its own transaction.
 ''' </summary>
 <Transaction(TransactionMode.Manual)> _
 <Regeneration(RegenerationOption.Manual)> _
@@ -50,6 +50,11 @@ Public Class CmdAlignTwoDuctFitting
                 CsGeometrieUtils.PointToString(Pt)
                 FirstElt = doc.GetElement(Ref.ElementId)
                 FirstFitting = TryCast(FirstElt, FamilyInstance)
+                If FirstFitting Is Nothing Then
+                    Message = "Le premier élément doit être un raccord !."
+                    TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
+                    Return Result.Failed
+                End If
 
                 Dim eFitMEP As MEPModel = FirstFitting.MEPModel
                 If TypeOf eFitMEP Is MechanicalFitting Then
@@ -120,6 +125,10 @@ Public Class CmdAlignTwoDuctFitting
                         Dim DuctSecond As Duct = TryCast(SecondElt, Duct)
 
                         ConSecond = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetDuctConnectors(DuctSecond), PtSecond)
+                        If Not ConSecond.Shape = ConnectorProfileType.Round Then
+                            TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
+                            Return Result.Failed
+                        End If
                         SecondLevelId = DuctSecond.LevelId
                         ' A duct may report no LevelId, so its start level parameter is used
                         ' instead.
@@ -216,10 +225,11 @@ Public Class CmdAlignTwoDuctFitting
                     ' pre-resize position without this call.
                     doc.Regenerate()
 
-                    ' The move carries the first connector to a point Diameter below the second
-                    ' connector. For example, first at (0,0,0), second at (3,0,0), Diameter 3: the
-                    ' move is (3,0,-3).
-                    Dim NewPt As New XYZ(ConFirst.Origin.X, ConFirst.Origin.Y, ConFirst.Origin.Z + Diameter)
+                    ' The move carries the first connector onto the second connector's axis,
+                    ' Diameter in front of it, so the two face each other and InsertDuct can join
+                    ' them. For example, first at (0,0,0), second at (3,0,0) facing +Y, Diameter 3:
+                    ' the move is (3,3,0).
+                    Dim NewPt As XYZ = ConFirst.Origin - DirY * Diameter
                     Dim NPt As XYZ = ConSecond.Origin - NewPt
                     ElementTransformUtils.MoveElement(doc, FirstElt.Id, NPt)
 
