@@ -271,7 +271,7 @@ Public Class CmdAlignTwoPipeFitting
                     ' rotation and resizing first.
                     doc.Regenerate()
 
-                    Dim offsetVector As XYZ = fitting2.Origin - New XYZ(fitting1.Origin.X, fitting1.Origin.Y, fitting1.Origin.Z + dOffset)
+                    Dim offsetVector As XYZ = fitting2.Origin.Add(z2.Multiply(dOffset)).Subtract(fitting1.Origin)
                     ElementTransformUtils.MoveElement(doc, element1.Id, offsetVector)
 
                     ' Création de la gaine entre les deux connecteurs
