@@ -172,6 +172,7 @@ Public Class CmdChangeConnector
 
                 CurrentForm.ShowDialog()
                 Dim StartForm As DialogResult = CurrentForm.DialogResult
+                Return Result.Cancelled
             End If
         End If
 
