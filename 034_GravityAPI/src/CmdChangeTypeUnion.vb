@@ -72,6 +72,7 @@ Public Class CmdChangeTypeUnion
                         ' Fittings whose Api_Type starts with none of these four prefixes, or that
                         ' lack UnionsMayBe, are skipped without notice.
                         If (ApiTypeFound = True And ApiType IsNot Nothing AndAlso (ApiType.StartsWith("GBT_PEDB20") Or ApiType.StartsWith("GBT_PE_DB20") Or ApiType.StartsWith("GBT_PEHD") Or ApiType.StartsWith("GBT_PE_HD"))) Then
+                            UnionMayBeTypeFound = False
                             UnionMayBeValue = GetParameterInteger(SelectedElement, elementType, "UnionsMayBe", UnionMayBeTypeFound)
                             If (UnionMayBeTypeFound = True) Then
                                 ' Choices build up across all kept fittings, so the dialog lists
