@@ -50,7 +50,7 @@ Public Class CmdConnectFitting
 						' While stops only the connector scan, so a later qualifying fitting in
 						' the selection replaces an earlier one.
 						If portCon.Direction = FlowDirectionType.Out Then
-							If portCon.DuctSystemType = Mechanical.DuctSystemType.SupplyAir Then
+							If portCon.Domain = Domain.DomainHvac AndAlso portCon.DuctSystemType = Mechanical.DuctSystemType.SupplyAir Then
 								' The new duct is placed on the level of the fitting that supplied
 								' the start connector.
 								levelId = el.LevelId
@@ -70,7 +70,7 @@ Public Class CmdConnectFitting
 
 				Dim family = TryCast(el, FamilyInstance)
 
-				If family.Symbol.Family.FamilyCategory.Name <> "Raccords de canalisation" Then
+				If family.MEPModel IsNot Nothing AndAlso family.MEPModel.ConnectorManager IsNot Nothing AndAlso family.Symbol.Family.FamilyCategory.Name <> "Raccords de canalisation" Then
 
 					connectors = family.MEPModel.ConnectorManager.Connectors.ForwardIterator
 
@@ -83,7 +83,7 @@ Public Class CmdConnectFitting
 							' Only the Y coordinates are compared, within 0.001 internal units.
 							' The first match is kept, and later connectors are skipped once
 							' SecondCon is set.
-							If Math.Abs(portCon.Origin.Y - FirstCon.Origin.Y) < 0.001 Then
+							If FirstCon IsNot Nothing AndAlso Math.Abs(portCon.Origin.Y - FirstCon.Origin.Y) < 0.001 Then
 								SecondCon = portCon
 								Exit While
 							End If
@@ -109,7 +109,11 @@ Public Class CmdConnectFitting
 			Dim e1 As DuctType = ductResult.Cast(Of DuctType).FirstOrDefault
 
 			If e1 IsNot Nothing Then
-				Dim curDuct As Element = Autodesk.Revit.DB.Mechanical.Duct.Create(doc, e1.Id, levelId, FirstCon, SecondCon)
+				Using ductTr As New Transaction(doc, "Connect élément")
+					ductTr.Start()
+					Dim curDuct As Element = Autodesk.Revit.DB.Mechanical.Duct.Create(doc, e1.Id, levelId, FirstCon, SecondCon)
+					ductTr.Commit()
+				End Using
 
 			End If
 
@@ -125,11 +129,11 @@ Public Class CmdConnectFitting
 
 
 		Catch ex As Exception
-			tr.RollBack()
+			If tr.GetStatus() = TransactionStatus.Started Then tr.RollBack()
 			message = message + ex.ToString()
 			Return Autodesk.Revit.UI.Result.Failed
 		Finally
-			tr.Commit()
+			If tr.GetStatus() = TransactionStatus.Started Then tr.Commit()
 		End Try
 
 		Return Autodesk.Revit.UI.Result.Succeeded
