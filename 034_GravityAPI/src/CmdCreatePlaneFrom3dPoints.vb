@@ -28,8 +28,8 @@ Imports Gravity.API.Common
         Dim PointXyzLst As IList(Of XYZ) = New List(Of XYZ)
 
         Try
-            ' No selection filter here: any element can be picked, but each one is read as having
-            ' a point location, an offset and a level.
+            ' No selection filter here: any element can be picked. One without a point location
+            ' ends the command as Failed; each other one is read as having an offset and a level.
             Dim ListRefLoad As IList(Of Reference) = uiDoc.Selection.PickObjects(ObjectType.Element, "Sélectionnez 3 éléments")
             If Not ListRefLoad Is Nothing Then
                 For Each Ref In ListRefLoad
@@ -45,7 +45,12 @@ Imports Gravity.API.Common
         If SelecElementIds.Count = 3 Then
             For Each ElementId_ As ElementId In SelecElementIds
                 Dim elem As Element = cDoc.GetElement(ElementId_)
-                Dim ptXyz As XYZ = TryCast(elem.Location, LocationPoint).Point
+                Dim locPt As LocationPoint = TryCast(elem.Location, LocationPoint)
+                If locPt Is Nothing Then
+                    message = "Create Named Reference Plane..." & vbCrLf & "Sélectionnez seulement des éléments ponctuels"
+                    Return Autodesk.Revit.UI.Result.Failed
+                End If
+                Dim ptXyz As XYZ = locPt.Point
                 ' 1. Récupérer le paramètre d'élévation
                 Dim para1 As Autodesk.Revit.DB.Parameter = elem.Parameter(CType(-1001358, BuiltInParameter))
                 ' 2. Récupérer sa valeur (en unités internes - feet)
@@ -77,6 +82,7 @@ Imports Gravity.API.Common
             Catch ex As Exception
                 _Tr.RollBack()
                 TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, ex.Message)
+                Return Result.Failed
             End Try
         End Using
         Return Result.Succeeded
