@@ -138,6 +138,10 @@ Public Class CmdCutFittings
             LinkedConnector = GetConnectorClosestTo(Elem2, locationPoint1.Point, vect1)
             If LinkedConnector IsNot Nothing Then
                 Dim msc As New CsConnectorFitting(doc, Elem2, Fitting2, LinkedConnector)
+            Else
+                Message = "Les éléments doivent être connectés ou proche !."
+                TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
+                Return Result.Cancelled
             End If
 
             ' Check if fittings are colllinear
@@ -300,7 +304,8 @@ Public Class CmdCutFittings
             End Using
 
         Catch ex As Exception
-            ' Any other exception ends the command as Failed without showing a dialog.
+            ' Any other exception ends the command as Failed and passes its message back to Revit.
+            Message = ex.Message
             Return Result.Failed
         End Try
     End Function
