@@ -141,7 +141,7 @@ Public Class CmdExtendDuctToFitting
         If Duct.LevelId.Value = -1 Then
             StMepLevel = Duct.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM).AsElementId
         End If
-        Dim Diam0 As Double = Duct.Parameter(_BipDiameter).AsDouble
+        Dim Diam0 As Double = If(Duct.Parameter(_BipDiameter)?.AsDouble(), 0.0)
 
         Dim val As Double = 22.0
 
@@ -164,8 +164,9 @@ Public Class CmdExtendDuctToFitting
         vector = XYZ.Zero
 
         ' After the loop, vector holds the origin of the duct's other end, which is the fixed
-        ' start of the new curve. It stays XYZ.Zero if every connector coincides with the moving
+        ' end of the new curve. It stays XYZ.Zero if every connector coincides with the moving
         ' end.
+        CM = Duct.ConnectorManager
         Connectors = CM.Connectors
         If Connectors.Size > 0 Then
             For Each conn As Connector In Connectors
@@ -208,15 +209,20 @@ Public Class CmdExtendDuctToFitting
             Dim fiPointString As String = UnitsExtensionMethods.PointToString(FittingConnector.CoordinateSystem.Origin, UnitDisplayType.LongValue)
             Dim othPointString As String = UnitsExtensionMethods.PointToString(vector, UnitDisplayType.LongValue)
 
-            ' The duct is redrawn from its fixed end to the fitting's connector, which puts the
-            ' moving end onto the fitting.
-            CType(Duct.Location, LocationCurve).Curve = Line.CreateBound(vector, ReferenceConnector.Origin)
+            ' The duct is redrawn between its fixed end and the fitting's connector, in its own
+            ' direction, which puts the moving end onto the fitting.
+            Dim DuctCurve As Curve = CType(Duct.Location, LocationCurve).Curve
+            If DuctCurve.GetEndPoint(0).DistanceTo(FittingConnector.Origin) < DuctCurve.GetEndPoint(1).DistanceTo(FittingConnector.Origin) Then
+                CType(Duct.Location, LocationCurve).Curve = Line.CreateBound(ReferenceConnector.Origin, vector)
+            Else
+                CType(Duct.Location, LocationCurve).Curve = Line.CreateBound(vector, ReferenceConnector.Origin)
+            End If
 
             ' Connector origins reflect the new curve only after regeneration, and ConnectTo
             ' depends on those origins.
             doc.Regenerate()
 
-            If FittingConnector Is Nothing Then
+            If FittingConnector Is Nothing OrElse Not FittingConnector.IsValidObject Then
                 FittingConnector = GetConnectorFromId(Refid, CM)
             End If
 
