@@ -166,6 +166,7 @@ Public Class CmdExtendPipeToFitting
         ' connectors the loop leaves exactly one candidate.
         Dim dist As Double = CnPipe.Origin.DistanceTo(CnFitting.Origin)
         Dim pp As XYZ = XYZ.Zero
+        cmPipe = SelectedPipe.ConnectorManager
         Dim csCnPipe As ConnectorSet = cmPipe.Connectors
         If csCnPipe.Size > 0 Then
             For Each Cn As Connector In csCnPipe
@@ -215,7 +216,13 @@ Public Class CmdExtendPipeToFitting
             UnitsExtensionMethods.PointToString(pp, UnitDisplayType.Meters)
 
             ' Modification de l'extrémité du tuyau
-            Dim ln As Line = Line.CreateBound(pp, CnFitting.Origin)
+            Dim p0 As XYZ = TryCast(SelectedPipe.Location, LocationCurve).Curve.GetEndPoint(0)
+            Dim ln As Line
+            If CnPipe.Origin.DistanceTo(p0) < pp.DistanceTo(p0) Then
+                ln = Line.CreateBound(CnFitting.Origin, pp)
+            Else
+                ln = Line.CreateBound(pp, CnFitting.Origin)
+            End If
             TryCast(SelectedPipe.Location, LocationCurve).Curve = ln
             ' Regeneration is manual, so connector positions reflect the new curve only after this
             ' call, and ConnectTo needs them.
@@ -224,7 +231,7 @@ Public Class CmdExtendPipeToFitting
             '  Si la connecteur  ID a disparaître Il faut le réinstitué 
             ' Retrouvez Connecteur par Id !.
             ' Récupère le Connecteur De l'ID stocké.
-            If CnPipe Is Nothing Then
+            If CnPipe Is Nothing OrElse Not CnPipe.IsValidObject Then
                 CnPipe = GetConnectorFromId(IdConnectorToDisconnect, cmPipe)
             End If
             '  Valide l'existance du Connecteur transmis à la suite de l'opération
@@ -444,6 +451,7 @@ Public Class CmdSettings
         If cfs.DialogResult = System.Windows.Forms.DialogResult.OK Then
             GravityApplication.ShowPreviewImage = cfs.ShowPreviewImage
         End If
+        cfs.Dispose()
         cfs = Nothing
 
         Return Autodesk.Revit.UI.Result.Succeeded
@@ -549,7 +557,7 @@ Public Class CmdTestView
     End Function
 
     Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
-        Return True
+        Return applicationData.ActiveUIDocument IsNot Nothing
     End Function
 End Class
 #End Region
