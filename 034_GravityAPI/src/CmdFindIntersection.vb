@@ -38,10 +38,16 @@ Public Class CmdFindIntersection
 		}
 		Dim geomElem As GeometryElement = f1.get_Geometry(opt)
 		Dim soptCle As Solid = Nothing
-		' Only the first top-level Solid is used; geometry nested inside a GeometryInstance is not
-		' looked at.
+		' Only the first Solid is used; geometry nested inside a GeometryInstance is looked at
+		' when the object itself is not a Solid.
 		For Each geomObj As GeometryObject In geomElem
 			soptCle = TryCast(geomObj, Solid)
+			If soptCle Is Nothing AndAlso TypeOf geomObj Is GeometryInstance Then
+				For Each instObj As GeometryObject In DirectCast(geomObj, GeometryInstance).GetInstanceGeometry()
+					soptCle = TryCast(instObj, Solid)
+					If Not soptCle Is Nothing Then Exit For
+				Next
+			End If
 			If Not soptCle Is Nothing Then Exit For
 		Next
 
