@@ -29,7 +29,7 @@ Public Class CmdGetAngleConnectors
         Dim conSecond As Connector = Nothing
         Dim vMsg As String
         Dim vView As View = uidoc.ActiveView
-        ' 3D views pick whole elements; elevations and sections pick points on elements. Other
+        ' 3D and plan views pick whole elements; elevations and sections pick points on elements. Other
         ' view types fall through to ObjectType.Nothing.
         Dim ePick As ObjectType = GetViewType(vView)
 
@@ -107,8 +107,8 @@ Public Class CmdGetAngleConnectors
         End If
 
         ' Angle
-        Dim Agr As Double = conFirst.CoordinateSystem.BasisY.AngleTo(conSecond.CoordinateSystem.BasisY)
-        ' AngleTo between the BasisY vectors is unsigned, in the range 0 to π, so the direction of
+        Dim Agr As Double = conFirst.CoordinateSystem.BasisZ.AngleTo(conSecond.CoordinateSystem.BasisZ)
+        ' AngleTo between the BasisZ vectors is unsigned, in the range 0 to π, so the direction of
         ' the turn is lost. For example, perpendicular connectors report 1.5708 rad, or 90°,
         ' either way round.
         message = "l'angle en degrée est de : " & Agr.ToDegrees(4).ToString & "°" & vbCrLf &
@@ -120,7 +120,7 @@ Public Class CmdGetAngleConnectors
     Private Function GetViewType(view As View) As ObjectType
         Dim vType = ObjectType.[Nothing]
         Select Case view.ViewType
-            Case ViewType.ThreeD : vType = ObjectType.Element
+            Case ViewType.ThreeD, ViewType.FloorPlan, ViewType.CeilingPlan : vType = ObjectType.Element
             Case ViewType.Elevation, ViewType.Section : vType = ObjectType.PointOnElement
         End Select
         Return vType
