@@ -73,6 +73,7 @@ Public Class CmdGetInfosElement
                 ' Each selected instance gives its own pair of dialogs, one after the other.
                 TaskDialog.Show("BuiltInParameter : FAMILY_RFA_PATH_PSEUDO_PARAM = ", TEST_PARAM)
                 TaskDialog.Show("Family PathName", famDoc.PathName)
+                famDoc.Close(False)
             End If
         Next
 
@@ -86,7 +87,7 @@ Public Class CmdGetInfosElement
     Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
         ' Same rule as the other commands: enabled only while a sheet is the active graphical
         ' view.
-        If TypeOf applicationData.ActiveUIDocument.ActiveGraphicalView Is ViewSheet Then Return True
+        If applicationData.ActiveUIDocument IsNot Nothing AndAlso TypeOf applicationData.ActiveUIDocument.ActiveGraphicalView Is ViewSheet Then Return True
         Return False
     End Function
 
@@ -111,6 +112,7 @@ Public Class CmdGetInfosElement
                 Next
                 TaskDialog.Show("Revit", msg)
             End If
+            If famDoc IsNot Nothing Then famDoc.Close(False)
         End If
     End Sub
 
