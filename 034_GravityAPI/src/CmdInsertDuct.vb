@@ -115,10 +115,11 @@ Public Class CmdInsertDuct
             If Duct Is Nothing Then
                 ' The reference duct only supplies the duct type and level for the new duct.
                 Duct = PickDuct(Uidoc)
+                If Duct Is Nothing Then Return Result.Cancelled
                 Dim PipeSystemType = (New FilteredElementCollector(Doc).OfClass(GetType(PipingSystemType))).OfType(Of PipingSystemType).FirstOrDefault(Function(st As PipingSystemType) st.SystemClassification = MEPSystemClassification.SupplyHydronic)
             End If
 
-            ' Without a reference duct nothing is created and the command still returns Succeeded.
+            ' Without a reference duct the command has already returned Cancelled.
             If Duct IsNot Nothing Then
                 t.Start("Insère un Tuyau")
                 Try
@@ -176,7 +177,7 @@ Public Class CmdInsertDuct
 
 
     ''' <summary>
-    ''' Returns Nothing on cancel or on any error, since the Catch swallows everything.
+    ''' Returns Nothing on cancel; other errors propagate to the caller.
     ''' </summary>
     Private Function PickDuct(uidoc As UIDocument) As Duct
         Dim doc As Document = uidoc.Document
@@ -198,7 +199,7 @@ Public Class CmdInsertDuct
                 End Select
 
             End If
-        Catch ex As Exception
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
 
         End Try
         Return duct
