@@ -112,6 +112,7 @@ Public Class CmdInsertPipeBetweenTwoPipe
             Dim TOZTrans = New Transaction(CommandData.Application.ActiveUIDocument.Document, "Place un Tuyau")
             If SelThirdPipe Is Nothing Then
                 SelThirdPipe = PickPipe(UiDoc)
+                If SelThirdPipe Is Nothing Then Return Autodesk.Revit.UI.Result.Cancelled
                 Dim sysTypes = New FilteredElementCollector(Doc).OfClass(GetType(Plumbing.PipingSystemType)).OfType(Of Plumbing.PipingSystemType)()
                 Dim sysType = sysTypes.FirstOrDefault(Function(st As Plumbing.PipingSystemType) st.SystemClassification = MEPSystemClassification.SupplyHydronic)
             End If
@@ -176,8 +177,8 @@ Public Class CmdInsertPipeBetweenTwoPipe
 #Region "Private Methods"
 
     ''' <summary>
-    ''' Returns Nothing for fittings, accessories and fixtures, and also when the pick is cancelled
-    ''' or any exception occurs. Every exception is swallowed here.
+    ''' Returns Nothing for fittings, accessories and fixtures, and also when the pick is cancelled;
+    ''' other exceptions propagate to the caller.
     ''' </summary>
     Private Function PickPipe(uidoc As UIDocument) As Autodesk.Revit.DB.Plumbing.Pipe
         Dim doc As Document = uidoc.Document
@@ -200,7 +201,7 @@ Public Class CmdInsertPipeBetweenTwoPipe
 
             End If
 
-        Catch Ex As Exception
+        Catch Ex As Autodesk.Revit.Exceptions.OperationCanceledException
             ' Ne rien faire
         End Try
         Return ThirdPipe
@@ -273,8 +274,8 @@ Public Class CmdInsertPipeBetweenTwoPipe
         If CsGeometrieUtils.IsParallel(Cn1.CoordinateSystem.BasisZ, Cn2.CoordinateSystem.BasisZ) Then
             ret = True
         End If
-        If (Math.Abs(Cn1.CoordinateSystem.Origin.X) - Math.Abs(Cn2.CoordinateSystem.Origin.X) < _eps) And
-           (Math.Abs(Cn1.CoordinateSystem.Origin.Y) - Math.Abs(Cn2.CoordinateSystem.Origin.Y) < _eps) Then
+        If (Math.Abs(Cn1.CoordinateSystem.Origin.X - Cn2.CoordinateSystem.Origin.X) < _eps) And
+           (Math.Abs(Cn1.CoordinateSystem.Origin.Y - Cn2.CoordinateSystem.Origin.Y) < _eps) Then
             ret = True
         End If
         Return ret
