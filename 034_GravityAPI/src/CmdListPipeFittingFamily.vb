@@ -41,11 +41,12 @@ Friend Class CmdListPipeFittingFamily
                         If -2008049 = category.Id.IntegerValue Then
                             ' Option Compare Text makes these name comparisons
                             ' case-insensitive, so a differently cased legacy name is renamed
-                            ' too. Both legacy names map to the same new name.
-                            If family.Name = "MAPI_RAC" Then
+                            ' too. Both legacy names map to the same new name; a rename is
+                            ' skipped while a family already holds that name.
+                            If family.Name = "MAPI_RAC" AndAlso Not FamilyNameInUse(doc, "MAPI_CMP_MULTI_P") Then
                                 family.Name = "MAPI_CMP_MULTI_P"
                             End If
-                            If family.Name = "MAPI_CMP_MULTI" Then
+                            If family.Name = "MAPI_CMP_MULTI" AndAlso Not FamilyNameInUse(doc, "MAPI_CMP_MULTI_P") Then
                                 family.Name = "MAPI_CMP_MULTI_P"
                             End If
                             For Each idFam As ElementId In lstFam
@@ -69,6 +70,14 @@ Friend Class CmdListPipeFittingFamily
 
         Return Result.Succeeded
     End Function
+
+    Private Shared Function FamilyNameInUse(ByVal doc As Document, ByVal name As String) As Boolean
+        For Each f As Element In New FilteredElementCollector(doc).OfClass(GetType(Family))
+            If f.Name = name Then Return True
+        Next
+        Return False
+    End Function
+
     ''' <summary>
     ''' Available only when a document is open and it is not a family document.
     ''' </summary>
