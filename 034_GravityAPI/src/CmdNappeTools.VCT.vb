@@ -199,6 +199,10 @@ Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                 Dim pipes2 As CsPipeRollingsCreator = pipes
 
                 ' Make the tee:
+                If Not TeeFamSymb.IsActive Then
+                    TeeFamSymb.Activate()
+                    doc.Regenerate()
+                End If
                 Dim ftee As FamilyInstance = doc.Create.NewFamilyInstance(XYZ.Zero, TeeFamSymb, Level1, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
 
                 ' Regenerate so the new tee's parameters and connectors can be read and
@@ -291,7 +295,11 @@ Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
 
 
                 ' Make the led in elbow:
-                Dim movement2 As New XYZ(pipes2.q1.X, pipes2.q1.Y, pipes2.q1.Z - Level2.ProjectElevation)
+                Dim movement2 As New XYZ(pipes2.q1.X, pipes2.q1.Y, pipes2.q1.Z - Level1.ProjectElevation)
+                If Not RollPipeFamSymb.IsActive Then
+                    RollPipeFamSymb.Activate()
+                    doc.Regenerate()
+                End If
                 Dim fboden As FamilyInstance = doc.Create.NewFamilyInstance(movement2, RollPipeFamSymb, Level1, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
 
                 doc.Regenerate()
