@@ -506,7 +506,7 @@ Public Class CmdNappeTools_Dialogue
                 ' --------------------------------------------------------------------------------------------
                 With pipeRolling
                     ' Place a family instance at tranformed origin
-                    Dim q1 As XYZ = New XYZ(.q1.X, .q1.Y, .q1.Z - level_2.ProjectElevation)
+                    Dim q1 As XYZ = New XYZ(.q1.X, .q1.Y, .q1.Z - level_1.ProjectElevation)
                     fis_coude = doc.Create _
                                    .NewFamilyInstance(q1, _
                                                       coude_NewFamilySymbol, _
