@@ -122,8 +122,8 @@ Public Class CmdPlaceCrossDuct
                 Dim tTransform As Transform = Transform.Identity
 
                 ' The fitting's X basis points from the duct start toward the picked point.
-                Dim vVectX As XYZ = MedianPoint - StartPoint
-                Dim vVectZ As XYZ = vVectX.CrossProduct(MedianPoint - StartPoint).Negate
+                Dim vVectX As XYZ = (MedianPoint - StartPoint).Normalize()
+                Dim vVectZ As XYZ = vVectX.CrossProduct(XYZ.BasisZ.CrossProduct(vVectX)).Normalize()
                 Dim vVectY As XYZ = vVectZ.CrossProduct(vVectX)
 
                 tTransform.BasisX = vVectX
@@ -134,6 +134,10 @@ Public Class CmdPlaceCrossDuct
                 ' The Z coordinate is made relative to the level's project elevation before the
                 ' fitting is placed on that level.
                 Dim vLocation As New XYZ(MedianPoint.X, MedianPoint.Y, MedianPoint.Z - lvl.ProjectElevation)
+                If Not eFamilySymbol.IsActive Then
+                    eFamilySymbol.Activate()
+                    doc.Regenerate()
+                End If
                 Dim fisConduite As FamilyInstance = doc.Create.NewFamilyInstance(vLocation, eFamilySymbol, lvl, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
                 Dim sPoint2 As String = PointToString(CType(fisConduite.Location, LocationPoint).Point, UnitDisplayType.UseDocumentsUnit)
 
@@ -284,7 +288,7 @@ Public Class CmdPlaceCrossDuct
             Dim sLevelInformation As String = "L'élément est basé sur un niveau."
             Dim nLevelId As ElementId = eElement.LevelId
             Dim lvl As Level = TryCast(eElement.Document.GetElement(nLevelId), Level)
-            Dim dElevation As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(lvl.Elevation, UnitDisplayType.UseDocumentsUnit)
+            Dim dElevation As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(lvl.Elevation, UnitDisplayType.UseDocumentsUnit)
             sLevelInformation = sLevelInformation & (vbLf & "Le nom du niveau est:") & lvl.Name
             sLevelInformation = sLevelInformation & (vbLf & "L'élévation du niveau est:  ") & dElevation.ToString & "cm"
             TaskDialog.Show("Revit", sLevelInformation)
