@@ -139,8 +139,8 @@ Public Class CmdPlaceCrossFitting
                 CoordsTr = Transform.Identity
                 CoordsTr = Transform.Identity
 
-                Dim vecteurX As XYZ = thPoint - startPoint
-                Dim vecteurZ As XYZ = vecteurX.CrossProduct(thPoint - startPoint).Negate
+                Dim vecteurX As XYZ = (thPoint - startPoint).Normalize()
+                Dim vecteurZ As XYZ = vecteurX.CrossProduct(vecteurX.CrossProduct(XYZ.BasisZ)).Negate
                 Dim vecteurY As XYZ = vecteurZ.CrossProduct(vecteurX)
 
                 CoordsTr.BasisX = vecteurX
@@ -152,6 +152,10 @@ Public Class CmdPlaceCrossFitting
                 ' 2 ft.
                 Dim crossStartPoint As New XYZ(thPoint.X, thPoint.Y, thPoint.Z - basepipeLevel.ProjectElevation)
 
+                If Not fsCross.IsActive Then
+                    fsCross.Activate()
+                    doc.Regenerate()
+                End If
                 Dim fisCross As FamilyInstance = doc.Create.NewFamilyInstance(crossStartPoint, fsCross, basepipeLevel, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
 
                 Dim pointCross = TryCast(fisCross.Location, LocationPoint).Point.PointToString(UnitDisplayType.cm)
@@ -262,7 +266,8 @@ Public Class CmdPlaceCrossFitting
                     End If
                 End If
             End With
-        Else
+        End If
+        If Not Sucess Then
             ErrorMessage = "Pas de paramètre d'occurence de diamètre correspondant trouvé !." & vbCrLf &
                     "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1,d2 ou d3"
         End If
@@ -291,7 +296,7 @@ Public Class CmdPlaceCrossFitting
             TaskDialog.Show("Revit", "L'élément n'est pas basé sur un niveau.")
         Else
             Dim prLevel As Level = TryCast(eElement.Document.GetElement(eElement.LevelId), Level)
-            Dim prElevation As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(prLevel.Elevation, UnitDisplayType.cm)
+            Dim prElevation As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(prLevel.Elevation, UnitDisplayType.cm)
             Dim contenu As String = "L'élément est basé sur un niveau."
             contenu += vbLf & "Le nom du niveau est:" & prLevel.Name
             contenu += vbLf & "L'élévation du niveau est:  " + prElevation.ToString() & "cm"
