@@ -174,13 +174,14 @@ Public Class CmdPlaceDuct
                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, e.Message)
                     Return Result.Failed
                 Finally
-                    trans.Commit()
+                    If trans.GetStatus() = TransactionStatus.Started Then trans.Commit()
                 End Try
 
             End If
 
             Return Result.Succeeded
         Catch ex As Exception
+            Message = ex.Message
             Return Result.Failed
         End Try
     End Function
@@ -233,11 +234,11 @@ Public Class CmdPlaceDuct
     Private Function GetSystemDuct(ByVal uidoc As UIDocument, ByVal Id As ElementId) As String
         Dim sys As String = String.Empty
         Dim doc As Document = uidoc.Document
-        Dim Elements As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
+        Dim Elements As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(MechanicalSystemType)).ToElements()
         For Each elm As Element In Elements
-            Dim de As PipingSystemType = CType(elm, PipingSystemType)
-            If de.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse
-               de.SystemClassification = MEPSystemClassification.ReturnHydronic Then
+            Dim de As MechanicalSystemType = CType(elm, MechanicalSystemType)
+            If de.SystemClassification = MEPSystemClassification.SupplyAir OrElse
+               de.SystemClassification = MEPSystemClassification.ReturnAir Then
                 If Id = de.Id Then Return de.Name
             End If
         Next
@@ -250,11 +251,11 @@ Public Class CmdPlaceDuct
     Private Function GetNamedSystemDuct(ByVal uidoc As UIDocument, ByVal SystemName As String) As ElementId
         Dim SysId As ElementId = ElementId.InvalidElementId
         Dim doc As Document = uidoc.Document
-        Dim Elements As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
+        Dim Elements As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(MechanicalSystemType)).ToElements()
         For Each sys As Element In Elements
-            Dim de As PipingSystemType = CType(sys, PipingSystemType)
-            If de.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse
-               de.SystemClassification = MEPSystemClassification.ReturnHydronic Then
+            Dim de As MechanicalSystemType = CType(sys, MechanicalSystemType)
+            If de.SystemClassification = MEPSystemClassification.SupplyAir OrElse
+               de.SystemClassification = MEPSystemClassification.ReturnAir Then
                 If SystemName = sys.Name Then Return sys.Id
             End If
         Next
@@ -271,8 +272,8 @@ Public Class CmdPlaceDuct
     ''' </summary>
     Private Function IsXYAligned(ByVal Cn1 As Connector, ByVal Cn2 As Connector) As Boolean
         If CsGeometrieUtils.IsParallel(Cn1.CoordinateSystem.BasisZ, Cn2.CoordinateSystem.BasisZ) Then Return True
-        If Math.Abs(Cn1.CoordinateSystem.Origin.X) - Math.Abs(Cn2.CoordinateSystem.Origin.X) < _eps _
-        And Math.Abs(Cn1.CoordinateSystem.Origin.Y) - Math.Abs(Cn2.CoordinateSystem.Origin.Y) < _eps Then Return True
+        If Math.Abs(Cn1.CoordinateSystem.Origin.X - Cn2.CoordinateSystem.Origin.X) < _eps _
+        And Math.Abs(Cn1.CoordinateSystem.Origin.Y - Cn2.CoordinateSystem.Origin.Y) < _eps Then Return True
         Return False
     End Function
     ''' <summary>
