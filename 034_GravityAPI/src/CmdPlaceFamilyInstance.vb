@@ -105,9 +105,11 @@ Class CmdPlaceFamilyInstance
                  ' If the unique id matches no element, FamSym is Nothing and both placement
                  ' and the count report are skipped.
                  FamSym = uidoc.Document.GetElement(FamSymbForm.UniqueId)
+                 .Dispose()
 
 
              Else
+                 .Dispose()
                  Return Autodesk.Revit.UI.Result.Cancelled
              End If
 
@@ -126,10 +128,11 @@ Class CmdPlaceFamilyInstance
                  uidoc.PromptForFamilyInstancePlacement(FamSym)
              Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
                  ' ignore if operation cancelled by user
+             Finally
+                 ' This line is reached after normal completion, a caught cancel or any other
+                 ' exception from the prompt, so the handler never stays attached.
+                 RemoveHandler app.DocumentChanged, AddressOf OnDocumentChanged
              End Try
-             ' This line is reached after normal completion or a caught cancel. Any other
-             ' exception from the prompt propagates and leaves the handler attached.
-             RemoveHandler app.DocumentChanged, AddressOf OnDocumentChanged
 
              Dim placed As Integer = 0
              ' The ids include everything the placement added, and only FamilyInstance elements
