@@ -216,7 +216,9 @@ Public Class CmdPlacePipe
                     TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, ex.Message)
                     Return Autodesk.Revit.UI.Result.Failed
                 Finally
-                    trans.Commit()
+                    If trans.GetStatus() = TransactionStatus.Started Then
+                        trans.Commit()
+                    End If
                 End Try
 
             End If
@@ -225,7 +227,8 @@ Public Class CmdPlacePipe
             Return Result.Succeeded
 
         Catch ex As Exception
-            ' Any other error ends the command as Failed, with Message left unset.
+            ' Any other error ends the command as Failed, with its text in Message.
+            Message = ex.Message
             Return Result.Failed
         End Try
 
@@ -329,8 +332,8 @@ Public Class CmdPlacePipe
         ' Parallel Z axes are enough on their own. Otherwise the function returns False by default
         ' unless the origin test passes.
         If IsParallel(Cn1.CoordinateSystem.BasisZ, Cn2.CoordinateSystem.BasisZ) Then Return True
-        If ((Math.Abs(Cn1.CoordinateSystem.Origin.X) - Math.Abs(Cn2.CoordinateSystem.Origin.X)) < _eps _
-            And (Math.Abs(Cn1.CoordinateSystem.Origin.Y) - Math.Abs(Cn2.CoordinateSystem.Origin.Y)) < _eps) Then Return True
+        If (Math.Abs(Cn1.CoordinateSystem.Origin.X - Cn2.CoordinateSystem.Origin.X) < _eps _
+            And Math.Abs(Cn1.CoordinateSystem.Origin.Y - Cn2.CoordinateSystem.Origin.Y) < _eps) Then Return True
     End Function
     ''' <summary>
     ''' Obtenir la liste des Types de tuyaux utilisables par cette famille
@@ -416,7 +419,7 @@ Public Class CmdGetInfosConnector
         Dim selRef As Reference
 
         Dim activeView As View = uiDoc.ActiveView
-        ' 3D views pick whole elements, while sections and elevations pick a point on an element.
+        ' 3D views and plans pick whole elements, while sections and elevations pick a point on an element.
         ' Every other view type gets ObjectType.Nothing.
         Dim selectionType As ObjectType = GetViewType(activeView)
 
@@ -492,8 +495,11 @@ Public Class CmdGetInfosConnector
                 Dim FamilyName As String = fis.Symbol.FamilyName
                 message &= FamilyName
                 'Le Paramètre associé
-                associeParam = GetAssociatedParameter(doc, fis, eConnector).Definition.Name
-                message &= vbCrLf & "Le diamètre est associé au paramtètre : " & associeParam
+                Dim associe As Autodesk.Revit.DB.Parameter = GetAssociatedParameter(doc, fis, eConnector)
+                If associe IsNot Nothing Then
+                    associeParam = associe.Definition.Name
+                    message &= vbCrLf & "Le diamètre est associé au paramtètre : " & associeParam
+                End If
             Case Else
                 message &= eConnector.Owner.Name
         End Select
@@ -558,7 +564,7 @@ Public Class CmdGetInfosConnector
     Private Function GetViewType(activeView As View) As ObjectType
         Dim objType As ObjectType = ObjectType.[Nothing]
         Select Case activeView.ViewType
-            Case ViewType.ThreeD
+            Case ViewType.ThreeD, ViewType.FloorPlan, ViewType.CeilingPlan
                 objType = ObjectType.Element
             Case ViewType.Section, ViewType.Elevation
                 objType = ObjectType.PointOnElement
@@ -580,7 +586,8 @@ Public Class CmdGetInfosConnector
         If associeId = ElementId.InvalidElementId Then
             associeId = mepfci.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_RADIUS))
         End If
-        Dim associeProps As ParameterElement = DirectCast(doc.GetElement(associeId), ParameterElement)
+        Dim associeProps As ParameterElement = TryCast(doc.GetElement(associeId), ParameterElement)
+        If associeProps Is Nothing Then Return Nothing
         Dim associeParam As Autodesk.Revit.DB.Parameter = Fis.Parameter(associeProps.GetDefinition)
         Dim DefName As String = associeParam.Definition.Name
         Dim Diameter = FeetToMilimeter(associeParam.AsDouble)
