@@ -97,7 +97,9 @@ Friend Class CmdPlacePipeAccessory : Implements IExternalCommand, IExternalComma
                 ' The chosen type is found again through the UniqueId left in the dialog; if
                 ' no element matches, nothing is placed and the command still reports success.
                 FamilySymbolToPlace = uidoc.Document.GetElement(ListFamilySymbol.UniqueId)
+                .Dispose()
             Else
+                .Dispose()
                 Return Autodesk.Revit.UI.Result.Cancelled
             End If
         End With
