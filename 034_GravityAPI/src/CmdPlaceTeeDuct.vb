@@ -129,9 +129,8 @@ Public Class CmdPlaceTeeDuct
                 If .DialogResult.Value Then
                     ' With no row selected, this falls back to the first duct-fitting symbol
                     ' whose family name contains the first list item's Key. It is a substring
-                    ' match in collector order. A Nothing result reaches NewFamilyInstance
-                    ' inside the Try, and the resulting exception rolls back and returns
-                    ' Failed.
+                    ' match in collector order. A Nothing result throws inside the Try, and
+                    ' the exception rolls back and returns Failed.
                     If .SelectedIndex = -1 Then
                         tapStartType = (From e As FamilySymbol In New FilteredElementCollector(Doc).OfClass(GetType(FamilySymbol)).OfCategory(BuiltInCategory.OST_DuctFitting) _
                                        Where e.Family.Name.Contains(tapName)).FirstOrDefault()
@@ -163,8 +162,8 @@ Public Class CmdPlaceTeeDuct
                 Dim tf As Transform = Transform.Identity
                 ' Basis X points from the picked point back toward the duct start.
                 Dim Xx As XYZ = ptStart.Subtract(pLoc1)
-                Dim Yx As XYZ = Xx.CrossProduct(pLoc1.Subtract(ptStart))
-                Dim Zx As XYZ = Yx.CrossProduct(Xx)
+                Dim Yx As XYZ = XYZ.BasisZ.CrossProduct(Xx)
+                Dim Zx As XYZ = Xx.CrossProduct(Yx)
 
                 ' normalize the axes
                 Xx = Xx.Normalize()
@@ -181,6 +180,10 @@ Public Class CmdPlaceTeeDuct
                 ' 12.0 ft on a level with ProjectElevation 10.0 ft gives an insertion Z of 2.0
                 ' ft.
                 Dim ptInsert As XYZ = New XYZ(pLoc1.X, pLoc1.Y, (pLoc1.Z - ductLevel.ProjectElevation))
+                If Not tapStartType.IsActive Then
+                    tapStartType.Activate()
+                    Doc.Regenerate()
+                End If
                 Dim Newfis = Doc.Create.NewFamilyInstance(ptInsert, tapStartType, ductLevel, StructuralType.NonStructural)
 
                 Dim ptFinal As XYZ = DirectCast(Newfis.Location, LocationPoint).Point
@@ -298,7 +301,8 @@ Public Class CmdPlaceTeeDuct
                     bReturn = True
                 End If
             End With
-        Else
+        End If
+        If Not bReturn Then
             ErrorMessage = ("Pas de paramètre d'occurence de diamètre correspondant trouvé !." & vbCrLf) _
                 + "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
 
@@ -328,7 +332,7 @@ Public Class CmdPlaceTeeDuct
         Else
             'Hosted on level get the level information 
             Dim lvl As Level = TryCast(eElement.Document.GetElement(eElement.LevelId), Level)
-            Dim lvlElev As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(lvl.Elevation, UnitDisplayType.CentiMeter)
+            Dim lvlElev As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(lvl.Elevation, UnitDisplayType.CentiMeter)
             Dim dialogText As String = "L'élément est basé sur un niveau."
             dialogText += vbLf + "Le nom du niveau est:" + lvl.Name
             dialogText += vbLf + "L'élévation du niveau est:  " + lvlElev.ToString() + "cm"
@@ -503,8 +507,8 @@ Public Class CmdPlaceUnionsDuct
 
                 Dim tf As Transform = Transform.Identity
                 Dim Xx As XYZ = ptStart.Subtract(pLoc1)
-                Dim Yx As XYZ = Xx.CrossProduct(pLoc1.Subtract(ptStart))
-                Dim Zx As XYZ = Yx.CrossProduct(Xx)
+                Dim Yx As XYZ = XYZ.BasisZ.CrossProduct(Xx)
+                Dim Zx As XYZ = Xx.CrossProduct(Yx)
 
                 ' normalize the axes
                 Xx = Xx.Normalize()
@@ -519,6 +523,10 @@ Public Class CmdPlaceUnionsDuct
                 ' Z is passed as height above the level, for example picked Z 12.0 ft on a
                 ' level at 10.0 ft gives 2.0 ft.
                 Dim ptInsert As XYZ = New XYZ(pLoc1.X, pLoc1.Y, (pLoc1.Z - ductLevel.ProjectElevation))
+                If Not unionType.IsActive Then
+                    unionType.Activate()
+                    Doc.Regenerate()
+                End If
                 Dim Newfis = Doc.Create.NewFamilyInstance(ptInsert, unionType, ductLevel, StructuralType.NonStructural)
 
                 Dim ptFinal As XYZ = DirectCast(Newfis.Location, LocationPoint).Point
@@ -616,7 +624,8 @@ Public Class CmdPlaceUnionsDuct
                     bReturn = True
                 End If
             End With
-        Else
+        End If
+        If Not bReturn Then
             ErrorMessage = ("Pas de paramètre d'occurence de diamètre correspondant trouvé !." & vbCrLf) _
                 + "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
 
