@@ -136,6 +136,12 @@ Public Class CmdPlaceTeeFitting
                 End If
             End With
 
+            If FamilySymbol Is Nothing Then
+                message = "Piquage sur un Tuyau pour placer un té..." & vbCrLf &
+                          "Ne trouve pas de Té approprié pour ce type de tuyau..."
+                Return Result.Failed
+            End If
+
             Using ts As New Transaction(commandData.Application.ActiveUIDocument.Document)
                 Try
                     ts.Start("Place Tee")
@@ -149,8 +155,9 @@ Public Class CmdPlaceTeeFitting
                     ' pipe start towards that point.
                     Dim DirectionWS As XYZ = MedianLinePoint - Start
 
-                    Dim nz As XYZ = DirectionWS
-                    Dim nx As XYZ = nz.CrossProduct(MedianLinePoint - Start).Negate
+                    Dim nz As XYZ = DirectionWS.Normalize
+                    Dim RefAxis As XYZ = If(Math.Abs(nz.DotProduct(XYZ.BasisZ)) > 0.999, XYZ.BasisX, XYZ.BasisZ)
+                    Dim nx As XYZ = nz.CrossProduct(nz.CrossProduct(RefAxis)).Normalize.Negate
                     Dim ny As XYZ = nx.CrossProduct(nz)
 
                     et.BasisX = nz
@@ -162,6 +169,10 @@ Public Class CmdPlaceTeeFitting
                     Dim OrigineTEE = New XYZ(MedianLinePoint.X, MedianLinePoint.Y, MedianLinePoint.Z - OldLevel.ProjectElevation)
                     ' The Z was lowered by the host level's project elevation, so the point is
                     ' given relative to that level.
+                    If Not FamilySymbol.IsActive Then
+                        FamilySymbol.Activate()
+                        doc.Regenerate()
+                    End If
                     Dim fi As FamilyInstance = doc.Create.NewFamilyInstance(OrigineTEE, FamilySymbol, OldLevel, StructuralType.NonStructural)
                     SelectedLinePoint = CType(fi.Location, LocationPoint).Point.PointToString(Gravity.API.Common.UnitDisplayType.DisplayUnit)
                     ' Regeneration updates the new instance's location and connectors before they
@@ -295,9 +306,13 @@ Public Class CmdPlaceTeeFitting
                 Result = True
             End If
             End With
+            If Not Result Then
+                ErrorMessage = "Pas de paramètre d'occurence de diamètre correspondant trouvé !." & vbCrLf &
+                                "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
+            End If
         Else
-            ' ErrorMessage is written only for non-Permanent types. In Permanent mode a family
-            ' with none of d, d1 or d2 returns False and leaves ErrorMessage as it was.
+            ' ErrorMessage is always written for non-Permanent types. In Permanent mode it is
+            ' written only when none of d, d1 or d2 exists.
             ErrorMessage = "Pas de paramètre d'occurence de diamètre correspondant trouvé !." & vbCrLf &
                             "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
         End If
@@ -326,7 +341,7 @@ Public Class CmdPlaceTeeFitting
             Return
         End If
         Dim CurrentLevel As Level = TryCast(eElement.Document.GetElement(eElement.LevelId), Level)
-        Dim ElevationInFeet As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(CurrentLevel.Elevation, UnitDisplayType.DisplayUnit)
+        Dim ElevationInFeet As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(CurrentLevel.Elevation, UnitDisplayType.DisplayUnit)
         Dim messageString As String = "L'élément est basé sur un niveau."
         messageString += ControlChars.Lf & "Le nom du niveau est:" & CurrentLevel.Name
         messageString += ControlChars.Lf & "L'élévation du niveau est:  " & ElevationInFeet.ToString() & "cm"
