@@ -36,6 +36,10 @@ Public Class CmdPlaceUnionFitting
 
         'get pipe
         Dim selectedPipe As Autodesk.Revit.DB.Plumbing.Pipe = TryCast(doc.GetElement(Ref1.ElementId), Autodesk.Revit.DB.Plumbing.Pipe)
+        If selectedPipe Is Nothing Then
+            message = "L'élément sélectionné n'est pas un tuyau"
+            Return Autodesk.Revit.UI.Result.Failed
+        End If
         Dim pipeCurve As Curve = TryCast(selectedPipe.Location, LocationCurve).Curve
 
         ' The halves are built relative to the world origin and moved into place afterwards. End2
