@@ -124,8 +124,8 @@ Public Class CmdPlaceUnionsFitting
                 Dim TransformOrientation As Transform = Transform.Identity
                 Dim TransformOrientationWay As Transform = Transform.Identity
                 ' The X axis follows the pipe from its start toward the picked point.
-                Dim vectorX As XYZ = pipeLocationMedianPoint - pipeParentStart
-                Dim vectorY As XYZ = vectorX.CrossProduct(pipeLocationMedianPoint - pipeParentStart).Negate()
+                Dim vectorX As XYZ = (pipeLocationMedianPoint - pipeParentStart).Normalize()
+                Dim vectorY As XYZ = vectorX.CrossProduct(vectorX.CrossProduct(If(vectorX.CrossProduct(XYZ.BasisZ).IsZeroLength(), XYZ.BasisY, XYZ.BasisZ))).Normalize().Negate()
                 Dim vectorZ As XYZ = vectorY.CrossProduct(vectorX)
                 TransformOrientationWay.BasisX = vectorX
                 TransformOrientationWay.BasisY = vectorZ
@@ -134,6 +134,10 @@ Public Class CmdPlaceUnionsFitting
                 TransformOrientationWay.Origin = pipeLocationMedianPoint
                 'Place la famille fiting union a partir du niveau du parent
                 Dim LocatePipeZ As XYZ = New XYZ(pipeLocationMedianPoint.X, pipeLocationMedianPoint.Y, pipeLocationMedianPoint.Z - LevelFromPipe.ProjectElevation)
+                If Not FamilySymbol.IsActive Then
+                    FamilySymbol.Activate()
+                    doc.Regenerate()
+                End If
                 Dim newUnionFitting As FamilyInstance = doc.Create.NewFamilyInstance(LocatePipeZ, FamilySymbol, LevelFromPipe, StructuralType.NonStructural)
                 MessageMedianLinePoint = TryCast(newUnionFitting.Location, LocationPoint).Point.PointToString(UnitDisplayType.Meters)
                 'recale le fitting
@@ -223,6 +227,10 @@ Public Class CmdPlaceUnionsFitting
                         SetDiameters = True
                     End If
                 End With
+                If Not SetDiameters Then
+                    ErrorMessage = "Pas de paramètre d'occurence de diamètre correspondant trouvé !." & Chr(13) & Chr(10) &
+                        "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
+                End If
             Case Else
                 ErrorMessage = "Pas de paramètre d'occurence de diamètre correspondant trouvé !." & Chr(13) & Chr(10) &
                     "Contrôler les paramètres de diamètres de la famille pour qu'il correspondent à d,d1 ou d2"
