@@ -209,8 +209,8 @@ Public Class CmdPlaceXYZ_Connector
 
 #Region "Private Methods"
     ''' <summary>
-    ''' Ceiling plans and all other view types return ObjectType.Nothing and leave PickObjectMessage
-    ''' empty.
+    ''' Ceiling plans and all other view types use the same whole-element pick and prompt as floor
+    ''' plans.
     ''' </summary>
     Private Function GetViewType(ByVal activeView As View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
 
@@ -225,7 +225,9 @@ Public Class CmdPlaceXYZ_Connector
                 ObjectType_ = Autodesk.Revit.UI.Selection.ObjectType.PointOnElement
                 PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
 
-            Case ViewType.CeilingPlan
+            Case Else
+                ObjectType_ = Autodesk.Revit.UI.Selection.ObjectType.Element
+                PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur..."
 
         End Select
         Return ObjectType_
