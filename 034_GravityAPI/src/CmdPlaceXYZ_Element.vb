@@ -45,7 +45,8 @@ Public Class CmdPlaceXYZ_Element
             ' retourner ViewType de la vue active
             Dim C_view As View = uiDoc.ActiveView
             ' The returned object type drives the second pick: Element in floor plans and 3D
-            ' views, PointOnElement in elevations and sections, and None in every other view.
+            ' views, PointOnElement in elevations and sections, and Nothing in every other view,
+            ' where the second pick takes whole elements.
             Dim C_vType As ObjectType = Me.GetViewType(C_view, PickObjectMessage)
 
             ' Sélectionner le LocationPoint d'un Raccord
@@ -70,7 +71,7 @@ Public Class CmdPlaceXYZ_Element
             ' Sélectionner l'élément cible
             PickObjectMessage = "Sélectionnez un élément..."
             Try
-                C_IRef = uiDoc.Selection.PickObject(C_vType, PickObjectMessage)
+                C_IRef = uiDoc.Selection.PickObject(If(C_vType = ObjectType.Nothing, ObjectType.Element, C_vType), PickObjectMessage)
                 If C_IRef IsNot Nothing Then
 
                     Dim sPoint As String = C_IRef.GlobalPoint.PointToString(UnitDisplayType.Metric)
