@@ -34,6 +34,10 @@ Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExterna
         ' The preview comes from the element's type, not from the instance.
         Dim elementType As ElementId = element_.GetTypeId()
         Dim TypeGeneric As ElementType = TryCast(doc.GetElement(elementType), ElementType)
+        If TypeGeneric Is Nothing Then
+            message = "L'élément choisi n'a pas de type."
+            Return Result.Failed
+        End If
 
         ' Requests a 600 by 600 pixel preview.
         Dim size As New Drawing.Size(600, 600)
@@ -46,6 +50,7 @@ Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExterna
         ' Only this PNG encoder is written to disk.
         Dim encode As PngBitmapEncoder = New PngBitmapEncoder
         encode.Frames.Add(BitmapFrame.Create(ConvertBitmapToBitmapSource(bmp)))
+        bmp.Dispose()
 
         Dim dialogResults As Forms.DialogResult = Forms.DialogResult.No
         ' dialogResults is set by reference. The returned name is empty unless the user confirmed.
@@ -66,10 +71,19 @@ Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExterna
 
     End Function
 
+    <System.Runtime.InteropServices.DllImport("gdi32.dll")> _
+    Private Shared Function DeleteObject(hObject As IntPtr) As Boolean
+    End Function
+
     Private Shared Function ConvertBitmapToBitmapSource(bmp As Drawing.Bitmap) As BitmapSource
         ' Converts the GDI+ bitmap into a WPF BitmapSource so the WPF encoders and controls can
         ' use it.
-        Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(bmp.GetHbitmap(), IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
+        Dim hBitmap As IntPtr = bmp.GetHbitmap()
+        Try
+            Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
+        Finally
+            DeleteObject(hBitmap)
+        End Try
     End Function
 
     ''' <summary>
@@ -82,7 +96,9 @@ Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExterna
         Dim size As New Drawing.Size(200, 200)
         Dim bitmap__1 As Drawing.Bitmap = t.GetPreviewImage(size)
 
-        Return ConvertBitmapToBitmapSource(bitmap__1)
+        Dim source As BitmapSource = ConvertBitmapToBitmapSource(bitmap__1)
+        bitmap__1.Dispose()
+        Return source
     End Function
 
     Public Shared Function GetPreviewImage(eType As ElementType) As BitmapSource
@@ -90,7 +106,9 @@ Public Class CmdPreviewImage : Implements IExternalCommand : Implements IExterna
         Dim size As New Drawing.Size(200, 200)
         Dim bitmap__1 As Drawing.Bitmap = eType.GetPreviewImage(size)
 
-        Return ConvertBitmapToBitmapSource(bitmap__1)
+        Dim source As BitmapSource = ConvertBitmapToBitmapSource(bitmap__1)
+        bitmap__1.Dispose()
+        Return source
     End Function
 
     Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
