@@ -42,8 +42,12 @@ Friend Class CmdPreviewImage32
         ' get element type of the selected element
         '
         Dim typeId As DB.ElementId = selected_elmt.GetTypeId()
-        ' Assumes the picked element has an ElementType; the preview below is read from it.
+        ' The preview below is read from the picked element's ElementType.
         Dim elType As DB.ElementType = TryCast(doc.GetElement(typeId), DB.ElementType)
+        If elType Is Nothing Then
+            message = "L'élément choisi n'a pas de type."
+            Return Autodesk.Revit.UI.Result.Failed
+        End If
 
         ' Pixel size of the saved image.
         Dim imageSize As New System.Drawing.Size(32, 32)
@@ -104,8 +108,15 @@ Friend Class CmdPreviewImage32
     '
     Private Shared Function ConvertBitmapToBitmapSource(bmp As System.Drawing.Bitmap) As System.Windows.Media.Imaging.BitmapSource
         ' Int32Rect.Empty converts the whole bitmap.
-        Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(bmp.GetHbitmap(), IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
+        Dim hBitmap As IntPtr = bmp.GetHbitmap()
+        Try
+            Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
+        Finally
+            DeleteObject(hBitmap)
+        End Try
     End Function
+
+    Private Declare Function DeleteObject Lib "gdi32.dll" (hObject As IntPtr) As Boolean
 
     ''' <summary>
     ''' 200x200 preview of the element's type for WPF display; the element must have an ElementType.
