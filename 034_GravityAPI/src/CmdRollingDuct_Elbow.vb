@@ -293,7 +293,7 @@ Public Class CmdRollingDuct_Elbow
       Return 90
     Else
       If StartAngle = 0 Then
-        Return parSymbAnuglar.AsDouble
+        Return parSymbAnuglar.AsDouble * 180 / Math.PI
       Else
         Return StartAngle
       End If
