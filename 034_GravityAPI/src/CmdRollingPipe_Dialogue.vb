@@ -412,7 +412,7 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
             Return 90.0
         End If
         If StartAngle = 0 Then
-            Return angleParam.AsDouble
+            Return angleParam.AsDouble * 180 / Math.PI
         End If
         Return StartAngle
     End Function
