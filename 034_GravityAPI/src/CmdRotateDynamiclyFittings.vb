@@ -17,10 +17,11 @@ Public Class CmdRotateDynamiclyFittings
 
         Try
             ' The panel is opened through the application-level object. Any exception it raises
-            ' ends the command as Failed, with no message shown.
+            ' ends the command as Failed, with its message returned to Revit.
             GravityApplication.m_GravityApp.ShowRdfDlg(CType(commandData.Application, UIApplication))
 
         Catch ex As Exception
+            message = ex.Message
             Return Result.Failed
         End Try
 
