@@ -200,6 +200,7 @@ Public Class CmdRotateFitting
             End If
 
         Catch ex As Exception
+            Message = ex.Message
             Return Result.Failed
         End Try
 
