@@ -88,7 +88,7 @@ Imports Autodesk.Revit.UI.Selection
                     ' Prompt to pick point on plane
                     point_in_3d = uidoc.Selection.PickPoint("Veuillez choisir un point dans le plan défini par la face sélectionnée")
 
-                Catch ex As OperationCanceledException
+                Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
                     ' Do nothing on escape
                 End Try
 
@@ -101,7 +101,7 @@ Imports Autodesk.Revit.UI.Selection
     End Function
 
     Public Function IsCommandAvailable(ByVal applicationData As UIApplication, ByVal selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
-        Return True
+        Return applicationData.ActiveUIDocument IsNot Nothing
     End Function
 
 End Class
