@@ -46,7 +46,7 @@ Public Class CmdSelectFitting
                 ' The radius is doubled before conversion, so a radius of 0.05 internal units is
                 ' reported as the converted value of 0.1.
                 Message = Message & vbCrLf & "Diamètre : " & CsConvertUnitUtils.ConvertValueFromInternalUnits(ConnectorNearToPickPoint.Radius * 2).ToString() & "mm"
-                Message = Message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertValueFromInternalUnits(ConnectorNearToPickPoint.Angle).ToString() & "°"
+                Message = Message & vbCrLf & "Angle : " & CsConvertUnitUtils.ConvertRadianToDegrees(ConnectorNearToPickPoint.Angle).ToString() & "°"
                 Message = Message & vbCrLf & "Origine : " & ConnectorNearToPickPoint.Origin.PointToString()
 
                 TaskDialog.Show("Infos connecteur le plus proche", Message)
@@ -55,6 +55,7 @@ Public Class CmdSelectFitting
             Return Result.Succeeded
 
         Catch ex As Exception
+            Message = ex.Message
             Return Result.Failed
         End Try
 
