@@ -26,6 +26,10 @@ Public Class CmdTestPickFace
         Dim grGeomObj As GeometryObject = selectedElement.GetGeometryObjectFromReference(faceRef)
 
         Dim grFace As PlanarFace = TryCast(grGeomObj, PlanarFace)
+        If grFace Is Nothing Then
+            message = "The selected face is not planar."
+            Return Result.Failed
+        End If
         Dim grOptions As New Options
         grOptions.ComputeReferences = True
         grOptions.DetailLevel = ViewDetailLevel.Fine
