@@ -82,7 +82,7 @@ Public Class CmdTestTaskDialog
     Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
         ' Available only while the active graphical view is a sheet. In any other view the command
         ' is greyed out.
-        If TypeOf applicationData.ActiveUIDocument.ActiveGraphicalView Is ViewSheet Then Return True
+        If applicationData.ActiveUIDocument IsNot Nothing AndAlso TypeOf applicationData.ActiveUIDocument.ActiveGraphicalView Is ViewSheet Then Return True
         Return False
     End Function
 End Class
