@@ -23,11 +23,13 @@ Public Class CmdTestTransformRotation
 
         Dim eRef As Reference = uiDoc.Selection.PickObject(ObjectType.Element, "Sélectionnez un elément...")
         If eRef Is Nothing Then Return Result.Cancelled
-        Dim e As FamilyInstance = Doc.GetElement(eRef.ElementId)
+        Dim e As FamilyInstance = TryCast(Doc.GetElement(eRef.ElementId), FamilyInstance)
+        If e Is Nothing Then Return Result.Failed
         ' BasisY of the instance transform is the direction of the drawn rays; BasisZ at 39 is
         ' the axis they turn about.
         Dim DirectionRayon As XYZ = e.GetTransform.BasisY
-        ' Assumes a point-based instance; TryCast gives Nothing for a line-based location.
+        ' Only a point-based instance has a LocationPoint; a line-based one is refused.
+        If Not TypeOf e.Location Is LocationPoint Then Return Result.Failed
         Dim origin As XYZ = TryCast(e.Location, LocationPoint).Point
 
         Using T As New Transaction(Doc, "TestTransformRotation")
@@ -75,7 +77,8 @@ Public Class CmdTransformElement
         Dim doc As Document = uidoc.Document
         Dim refObj0 As Reference = uidoc.Selection.PickObject(ObjectType.Element, "Sélectionnez un Element...")
         If refObj0 Is Nothing Then Return Result.Cancelled
-        Dim fi As FamilyInstance = doc.GetElement(refObj0.ElementId)
+        Dim fi As FamilyInstance = TryCast(doc.GetElement(refObj0.ElementId), FamilyInstance)
+        If fi Is Nothing Then Return Result.Failed
 
         Using tx As New Transaction(doc, "Transform Element")
             Try
