@@ -19,9 +19,9 @@ Public Class CmdTransformXYZ
         Dim refObj0 As Reference = uidoc.Selection.PickObject(ObjectType.Element, "Sélectionnez un Element...")
         If refObj0 Is Nothing Then Return Result.Cancelled
         Dim Elem As Autodesk.Revit.DB.Element = doc.GetElement(refObj0.ElementId)
-        ' The pick must be a FamilyInstance; DirectCast throws here, before the Try, for
-        ' anything else.
-        Dim fi As FamilyInstance = DirectCast(Elem, FamilyInstance)
+        ' The pick must be a FamilyInstance; TryCast gives Nothing for anything else.
+        Dim fi As FamilyInstance = TryCast(Elem, FamilyInstance)
+        If fi Is Nothing Then Return Result.Failed
 
 
         Using tx As New Transaction(doc, "Transform Element")
@@ -54,8 +54,8 @@ Public Class CmdTransformXYZ
                 Dim newLocation As XYZ = transfoMove.Multiply(transfoRot).OfPoint(pt)
 
                 ' MoveElement reads its XYZ as a displacement, so the element moves by
-                ' newLocation from its current position.
-                ElementTransformUtils.MoveElement(doc, Elem.Id, newLocation)
+                ' the difference between newLocation and its current position.
+                ElementTransformUtils.MoveElement(doc, Elem.Id, newLocation.Subtract(pt))
 
                 tx.Commit()
             Catch ex As Exception
