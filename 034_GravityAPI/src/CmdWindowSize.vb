@@ -17,7 +17,11 @@ Public Class CmdWindowSize
     Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
 
         ' TryCast yields Nothing if the main window handle's root visual is not a WPF Window.
-        Dim mainWindow = TryCast(HwndSource.FromHwnd(commandData.Application.MainWindowHandle).RootVisual, Window)
+        Dim mainWindow = TryCast(HwndSource.FromHwnd(commandData.Application.MainWindowHandle)?.RootVisual, Window)
+        If mainWindow Is Nothing Then
+            message = "The main window is not a WPF window."
+            Return Result.Failed
+        End If
 
         ' WPF sizes are device-independent units (1/96 inch), so this equals 1920×1080 physical
         ' pixels only at 100% display scaling.
