@@ -50,12 +50,12 @@ Public Class CmdXyzAndTransform
         Dim gravity As XYZ = XYZ.Zero
         Dim vx As XYZ = XYZ.BasisX
         Dim vy As XYZ = XYZ.BasisY
-        Dim T1 As Transform = Transform.CreateRotationAtPoint(vx, 90, gravity)
+        Dim T1 As Transform = Transform.CreateRotationAtPoint(vx, Math.PI / 2, gravity)
         Dim S1 As XYZ = T1.OfPoint(r)
         Dim T2 As Transform = Transform.CreateTranslation(vx)
         Dim S2 As XYZ = T2.OfPoint(r)
         Dim T3 As Transform = Transform.CreateReflection(Plane.CreateByNormalAndOrigin(vx, vy))
-        Dim S3 As XYZ = T1.OfPoint(r)
+        Dim S3 As XYZ = T3.OfPoint(r)
         Dim det As Double = T2.Determinant
         ' The inverse is taken only for a non-degenerate transform. A pure translation has
         ' determinant 1.
