@@ -141,7 +141,7 @@ Friend Class CmdListFamily
             TaskDialog.Show("Warning", "The selected family has no FamilyType parameter defined.")
             Return
         End If
-        If familyTypeParameterValues Is Nothing Then
+        If familyTypeParameterValues Is Nothing OrElse familyTypeParameterValues.Count = 0 Then
             TaskDialog.Show("Error", "A FamilyType parameter does not have any applicable values!?")
             Return
         End If
@@ -484,7 +484,7 @@ Public Class CmdConnectTo
             End If
 
             'si The 2 elements are same
-            If pickRef.Equals(pickRef1) Then
+            If pickRef.ElementId.Equals(pickRef1.ElementId) Then
                 Autodesk.Revit.UI.TaskDialog.Show("Gravity", "Les 2 éléments sont les mêmes" + vbCrLf + "Choisissez 2 éléments différents !.")
                 Return Result.Cancelled
             End If
