@@ -12,7 +12,7 @@ Public Class MyPointConverter
     Dim ed As ValueEditor = TryCast(parameter, ValueEditor)
 
     If TypeOf value Is Point AndAlso targetType Is GetType(String) Then
-      value.ToString()
+      Return value.ToString()
     End If
 
     Return [Infragistics].CoreUtilities.ConvertDataValue(value, targetType, ed.FormatProvider, ed.Format)
