@@ -118,7 +118,8 @@ Public Class CsChangeDim
 
             'Vérifie si le diamétre dans la famille est différent que celui dans la table des dimensions...
             Dim FcDim As String = GetFirstDiameterFamily(Element)
-            Dim DtDim As String = GetFirstDiameterDataTable()
+            Diamétre = GetDoubleParameterByName(Doc, Element, FcDim)
+            Dim DtDim As String = If(Me.m_DataTableDim Is Nothing, String.Empty, GetFirstDiameterDataTable())
 
             'Changer la dimension dans la table si le diamétre principale ne correspond pas...
             If (FcDim = "d" And DtDim = "d1") Then
@@ -129,7 +130,7 @@ Public Class CsChangeDim
                 For Each Column As DataColumn In Me.m_DataTableDim.Columns
                     For i As Integer = 2 To 5
                         Dim DimColumnName As String = "d" & (i - 1).ToString()
-                        If (Me.m_DataTableDim.Columns.Contains(DimColumnName)) Then
+                        If (Me.m_DataTableDim.Columns.Contains("d" & i.ToString()) AndAlso Not Me.m_DataTableDim.Columns.Contains(DimColumnName)) Then
                             Me.m_DataTableDim.Columns("d" & i.ToString()).ColumnName = DimColumnName
                         End If
                     Next
