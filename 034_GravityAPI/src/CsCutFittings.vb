@@ -373,12 +373,14 @@ Public Class CsCutFittings
             ' The fitting with the smaller maximum is cut to its full maximum first. The rest
             ' goes to the other fitting, capped at its maximum. With the figures above and
             ' NewValue = 110: K = 30, NewK1 = 15, restK = 15, NewK2 = 15.
+            m_NewK1 = 0
+            m_NewK2 = 0
             If m_K1_max <= m_K2_max Then
                 If m_K1_max <= K Then
                     m_NewK1 = m_K1_max
                     restK = K - m_K1_max
-                    ' restK is 0 when K equals the smaller maximum exactly, and NewK2 is then
-                    ' left unassigned.
+                    ' restK is 0 when K equals the smaller maximum exactly, and NewK2 then
+                    ' stays at 0.
                     If restK > 0 Then
                         ' Below MinInterAxis the cap applies, and the two cuts add up to less
                         ' than K.
