@@ -635,10 +635,9 @@ Public Class CsDuctRollingsCreator
         CsConvertUnitUtils.ConvertValueFromInternalUnits(LengthTo, UnitDisplayType.Millimeters)
         Dim p4 As XYZ = m_p00 + LengthTo * v0.Normalize()
         CsGeometrieUtils.PointToString(p4, UnitDisplayType.Millimeters)
-        Dim d0 As Double = p00.DistanceTo(m_Picked_1)
-        ' The straight distance from p00 to the pick is laid along the axis, so a pick off the
-        ' axis moves. With p00 at the origin and v0 along X, a pick at (3,4,0) gives (5,0,0),
-        ' not (3,0,0).
+        Dim d0 As Double = (m_Picked_1 - p00).DotProduct(v0.Normalize())
+        ' The pick is projected onto the axis. With p00 at the origin and v0 along X, a pick at
+        ' (3,4,0) gives (3,0,0).
         m_PickedPoint_1 = p00 + d0 * v0.Normalize()
         CsGeometrieUtils.PointToString(m_PickedPoint_1, UnitDisplayType.Millimeters)
         ' True when the foot p4 does not lie ahead of the picked point along v0. Duct From is
@@ -747,11 +746,11 @@ Public Class CsDuctRollingsCreator
 
         ' Le mieux dans ce cas ou on peut avoir plusieurs possibilitées que le progrès effectue cette tache
 
-        DistanceFromDuctFromToToStartPoint = Me.p00.DistanceTo(m_Picked_1)
+        DistanceFromDuctFromToToStartPoint = (m_Picked_1 - Me.p00).DotProduct(Me.v0.Normalize)
         m_PickedPoint_1 = Me.p00 + DistanceFromDuctFromToToStartPoint * Me.v0.Normalize
         CsGeometrieUtils.PointToString(m_PickedPoint_1, UnitDisplayType.Millimeters)
 
-        DistanceFromDuctFromToToEndPoint = Me.p10.DistanceTo(m_Picked_2)
+        DistanceFromDuctFromToToEndPoint = (m_Picked_2 - Me.p10).DotProduct(Me.v1.Normalize)
         m_PickedPoint_2 = Me.p10 + DistanceFromDuctFromToToEndPoint * Me.v1.Normalize
         CsGeometrieUtils.PointToString(m_PickedPoint_2, UnitDisplayType.Millimeters)
 
@@ -773,10 +772,10 @@ Public Class CsDuctRollingsCreator
         ' Niveau de Ductau
         m_IsSameLevel = m_LevelDuctFrom.Id.IntegerValue.Equals(m_LevelDuctTo.Id.IntegerValue)
 
-        ' For the Offset element type m_IsSameDiameter is not recomputed and stays False on a
-        ' fresh instance. If the MustControl_SameDiameter flag is set, a diameter line is then
-        ' added to the message.
-        If m_TypeRollingElement = CsRollingEnumerators.RollingTypeElement.RollingTypeElement_TangentOrTangentLine Then
+        ' m_IsSameDiameter is recomputed for both the TangentOrTangentLine and Offset element
+        ' types. If the MustControl_SameDiameter flag is set and the diameters differ, a
+        ' diameter line is added to the message.
+        If m_TypeRollingElement = CsRollingEnumerators.RollingTypeElement.RollingTypeElement_TangentOrTangentLine OrElse m_TypeRollingElement = CsRollingEnumerators.RollingTypeElement.RollingTypeElement_Offset Then
 
 
             '' Les deux tuyaux sont de même diamétre 
