@@ -313,8 +313,8 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
     End Sub
 
     ''' <summary>
-    ''' Diameter goes to the stored clamps and also to clamps found on the duct. The second pass
-    ''' skips read-only parameters.
+    ''' Diameter goes to the stored clamps and also to clamps found on the duct. Both passes skip
+    ''' read-only parameters.
     ''' </summary>
     Private Sub UpdateDuctDiameter(eDuct As Duct)
         Try
@@ -324,7 +324,7 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
                         If Not littypenew = ElementId.InvalidElementId Then
                             Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
                             ' The diameter is set in internal units, as the duct reports it.
-                            If Not FInst.LookupParameter("d") Is Nothing Then FInst.LookupParameter("d").Set(eDuct.Diameter)
+                            If Not FInst Is Nothing AndAlso Not FInst.LookupParameter("d") Is Nothing AndAlso Not FInst.LookupParameter("d").IsReadOnly Then FInst.LookupParameter("d").Set(eDuct.Diameter)
                         End If
                     Next
                 End If
@@ -381,9 +381,10 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
                 For Each littypenew As ElementId In ClampIds
                     If Not littypenew = ElementId.InvalidElementId Then
                         Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
+                        If FInst Is Nothing Then Continue For
                         For Each par As Autodesk.Revit.DB.Parameter In FInst.Parameters
                             If par.Definition.Name = "Type System Dependency" Then
-                                par.Set(eDuct.MEPSystem.LookupParameter("Type").AsValueString)
+                                If eDuct.MEPSystem IsNot Nothing Then par.Set(eDuct.MEPSystem.LookupParameter("Type").AsValueString)
                                 Exit For
                             End If
                         Next
@@ -517,6 +518,7 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
     Private Sub AddedDuct(eDuct As Duct)
         Try
             If Not (m_DuctSchema Is Nothing) Then
+                m_DuctEntity = eDuct.GetEntity(m_DuctSchema)
                 If Not (m_DuctEntity.Schema Is Nothing) Then
 
                     'On créé pas le modulingId tout de Suite Il faut attendre la validation dans le fabricationPart
