@@ -191,7 +191,7 @@ Public Class CsFittingInFittingUtils
                 Dim eType As ElementType = TryCast(Doc.GetElement(Element.GetTypeId), ElementType)
                 Dim indexUnion As Integer = -1
                 If LocationToPoint.Point.IsAlmostEqualTo(Con.Origin, 0.01) Then
-                    indexUnion = GetParameterInteger(Element, eType, "XC_UNION", ExistParameter)
+                    ExistParameter = False : indexUnion = GetParameterInteger(Element, eType, "XC_UNION", ExistParameter)
                     If ExistParameter = True Then
                         Result = indexUnion
                     End If
