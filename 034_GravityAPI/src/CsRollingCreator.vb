@@ -78,6 +78,7 @@ Public Class CsRollingCreator
 
         m_PipeFrom = PipeFrom
         m_PipeTo = PipeTo
+        m_TypeRolling = TypeRolling
 
         m_DiameterFrom = m_PipeFrom.Parameter(_BipDiameter).AsDouble
         m_DiameterTo = m_PipeTo.Parameter(_BipDiameter).AsDouble
@@ -382,13 +383,13 @@ Public Class CsRollingCreator
             m_IsSameDiameter = CsGeometrieUtils.IsEqual(m_DiameterTo, m_DiameterFrom)
         End If
 
-        ' This is preset to True so the offset check in ConditionForContinue passes.
-        ' CalculeRolling then stores the real value.
-        m_IsOffset = True
+        ' This is preset from the colinear test so the offset check in ConditionForContinue is
+        ' meaningful. CalculeRolling then stores the real value.
+        m_IsOffset = Not m_IsColinear
 
         m_AsConditionForContinue = ConditionForContinue()
 
-        ' CalculeRolling returns True even after catching an exception. In that case the exception
+        ' CalculeRolling returns False after catching an exception. In that case the exception
         ' text is left in m_Message.
         If m_AsConditionForContinue Then m_AsConditionForContinue = CalculeRolling(v, v0, v1)
         If m_AsConditionForContinue Then CalculeRemainingPipe(v1, v, m_p0, m_p1)
@@ -415,8 +416,8 @@ Public Class CsRollingCreator
 
         End If
 
-        ' This runs whatever the earlier checks decided, so its message replaces any earlier one.
-        If m_LengthOfSpace >= m_DistanceAlong Then
+        ' This runs only when the earlier checks passed, so it keeps any earlier message.
+        If m_AsConditionForContinue AndAlso m_LengthOfSpace >= m_DistanceAlong Then
             m_Message = "Pas assez d'espace pour dégauchir : Longueur entre les extrémités des 2 tuyaux !..."
             m_AsConditionForContinue = False
         End If
@@ -475,6 +476,7 @@ Public Class CsRollingCreator
         Catch ex As Exception
 
             m_Message = ex.Message
+            Return False
         End Try
 
         Return True
@@ -579,9 +581,8 @@ Public Class CsRollingCreator
     End Function
 
     Private Function RotatePoint(Axis As XYZ, PointOfRotation As XYZ, LengthTo As Double, RotationAngle As Double) As XYZ
-        ' The point before rotation is always offset along the global X axis from the pivot,
-        ' whatever the pipe direction.
-        Dim p As XYZ = PointOfRotation + LengthTo * XYZ.BasisX
+        ' The point before rotation is offset along the From pipe direction from the pivot.
+        Dim p As XYZ = PointOfRotation + LengthTo * (m_p01 - m_p00).Normalize
 
         ' Créer une transformation de rotation autour de l'axe avec un angle en radians
         Dim rotation As Transform = Transform.CreateRotationAtPoint(Axis, RotationAngle, PointOfRotation)
