@@ -208,7 +208,7 @@ Public Class CmdExploreCurrentDocument : Implements IExternalCommand : Implement
             If Not (Directory.Exists(FolderDocument)) Then FolderDocument = ExternalAppPath
 
             Try
-                System.Diagnostics.Process.Start("explorer.exe", FolderDocument)
+                System.Diagnostics.Process.Start("explorer.exe", """" & FolderDocument & """")
             Catch ex As Exception
                 Return Result.Failed
             End Try
