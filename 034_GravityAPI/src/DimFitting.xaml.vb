@@ -352,8 +352,8 @@ Public Class DimFitting
         ' Walks backwards so rows removed by Delete do not shift the indices still to visit.
         For i = DataTableDim.Rows.Count - 1 To 0 Step -1
             Dim dr As DataRow = DataTableDim.Rows(i)
+            colDbNullCounter = 0
             For colIndex As Integer = 0 To DataTableDim.Columns.Count - 1
-                colDbNullCounter = 0
                 If dr.IsNull(colIndex) Then
                     colDbNullCounter += 1
                 End If
