@@ -16,6 +16,7 @@ Public Class DummyCommand : Implements IExternalCommand, IExternalCommandAvailab
     ''' The command is offered only when the active graphical view is a sheet.
     ''' </summary>
     Public Function IsCommandAvailable(applicationData As UIApplication, selectedCategories As CategorySet) As Boolean Implements IExternalCommandAvailability.IsCommandAvailable
+        If applicationData.ActiveUIDocument Is Nothing Then Return False
         Dim CurView = TryCast(applicationData.ActiveUIDocument.ActiveGraphicalView, ViewSheet)
         Return CurView IsNot Nothing
 
