@@ -57,7 +57,6 @@ Public Class FamilyDragAndDropWPF
 
         Me.DataFamilies = New ObservableCollection(Of ExternalFamilieItem)
         Me.DataCategorie = New ObservableCollection(Of CategorieItem)
-        AddHandler DataCategorie.CollectionChanged, AddressOf Me.Categorie_CollectionChanged
         Me.ObjBuiltInCategoryUtils = New BuiltInCategoryUtils
         ' The toggle buttons bind by position, from DataBuiltInCategory[0] to [8], so this
         ' collection's order and count must match them.
@@ -71,6 +70,7 @@ Public Class FamilyDragAndDropWPF
         ObjXmlDatasCategorie = New LoadXmlDatasCategorie(String.Empty)
         XmlCategoriesCollection = ObjXmlDatasCategorie.XmlCategoriesCollection
         DataCategorie = ObjXmlDatasCategorie.LoadDatas
+        AddHandler DataCategorie.CollectionChanged, AddressOf Me.Categorie_CollectionChanged
 
     End Sub
 
@@ -157,13 +157,13 @@ Public Class FamilyDragAndDropWPF
             Case TypeListExplorer.Categories
                 ObjOut = Me.ListCategories.SelectedItem
                 If Not ObjOut Is Nothing Then
-                    Me.CtrlListFamilies.IncludeSubFolder = CType(ObjOut, CategorieItem).IncludeSubFolder
+                    Me.IncludeSubFolder = CType(ObjOut, CategorieItem).IncludeSubFolder
                     Me.PathFamilies = CType(ObjOut, CategorieItem).RootFolder
                 End If
             Case TypeListExplorer.Folder
                 ObjOut = Me.CbPathFamilies.SelectedItem
                 If Not CbPathFamilies.SelectedItem Is Nothing Then
-                    Me.CtrlListFamilies.IncludeSubFolder = False
+                    Me.IncludeSubFolder = False
                     Me.PathFamilies = ObjOut.ToString
                 End If
         End Select
@@ -237,9 +237,9 @@ Public Class FamilyDragAndDropWPF
     Private Function PredicatFilter(ByVal iData As SymbolFamilieItem, ByVal SearchArgs As SearchEventArgs) As Boolean
         For Each Txt As String In SearchArgs.Sections
             Dim ObjOut As Object = GetPropertyValue(iData, Txt)
-            ' Only the property value is lowered. The search text is trimmed but keeps its case,
-            ' and String.Contains compares case-sensitively.
-            If Not ObjOut Is Nothing AndAlso ObjOut.ToString().ToLower().Contains(Me.SearchText.Trim) Then
+            ' The property value and the trimmed search text are both lowered, since
+            ' String.Contains compares case-sensitively.
+            If Not ObjOut Is Nothing AndAlso ObjOut.ToString().ToLower().Contains(Me.SearchText.Trim.ToLower()) Then
                 Return True
             End If
         Next
@@ -301,8 +301,8 @@ Public Class FamilyDragAndDropWPF
                 If String.IsNullOrEmpty(Me.SearchText) Then
                     ret = True
                 Else
-                    ' FamilyName is lowered, and the search text is only trimmed.
-                    ret = iSymbol.FamilyName.ToLower().Contains(Me.SearchText.Trim)
+                    ' FamilyName is lowered, and the search text is trimmed and lowered.
+                    ret = iSymbol.FamilyName.ToLower().Contains(Me.SearchText.Trim.ToLower())
                 End If
             End If
         End If
@@ -860,6 +860,7 @@ Public Class FamilyDragAndDropWPF
             ReturnImage = New BitmapImage(New Uri("pack://application:,,,/Gravity.WPF.Shared;component/Images/NotPreviewImage_32x32.png")).ToBitmapImage
         Else
             ReturnImage = iImage.ToBitmapImage
+            iImage.Dispose()
         End If
 
         Return ReturnImage
@@ -991,8 +992,8 @@ Public Class FamilyDragAndDropWPF
             Case Me.TypeList = TypeListExplorer.Folder And CtrlName = "CbPathFamilies"
                 ObjOut = CType(sender, System.Windows.Controls.ComboBox).SelectedItem
                 If ObjOut IsNot Nothing Then
+                    Me.IncludeSubFolder = False
                     Me.PathFamilies = ObjOut.ToString
-                    Me.CtrlListFamilies.IncludeSubFolder = False
                 End If
             Case Me.TypeList = TypeListExplorer.Categories And CtrlName = "ListCategories"
                 ObjOut = CType(sender, ListBox).SelectedItem
@@ -1107,7 +1108,7 @@ Public Class FamilyDragAndDropWPF
 
     Private Sub MoveDown_Click(sender As Object, e As RoutedEventArgs)
         Dim i As Integer = ListCategories.SelectedIndex
-        If i < ListCategories.Items.Count - 1 Then
+        If i >= 0 AndAlso i < ListCategories.Items.Count - 1 Then
             Dim newplaceindex As Integer = i + 1
             ' Moving the neighbour below up by one is the same swap as moving the selection down.
             ' With [A,B,C] and A selected, Move(1,0) gives [B,A,C].
@@ -1130,7 +1131,7 @@ Public Class FamilyDragAndDropWPF
         Dim CboCategories As System.Windows.Controls.ComboBox = DirectCast(sender, System.Windows.Controls.ComboBox)
 
         ' Combo changes are ignored until Window_Loaded has finished.
-        If IsInitialised Then
+        If IsInitialised AndAlso CboCategories.SelectedValue IsNot Nothing Then
             With Me.ObjXmlDatasCategorie
                 ' For example, the list "Plomberie" reads "Plomberie.xml" under XmlPathFile. If
                 ' that file is missing, the current list stays.
@@ -1139,6 +1140,7 @@ Public Class FamilyDragAndDropWPF
 
                 If File.Exists(.XmlFullFileName) Then
                     DataCategorie = .LoadDatas
+                    AddHandler DataCategorie.CollectionChanged, AddressOf Me.Categorie_CollectionChanged
 
                     If Me.ListCategories.HasItems Then
 
@@ -1243,7 +1245,9 @@ Public Class FamilyDragAndDropWPF
                         .IncludeSubFolder = Dlg._Vm.IncludeSubFolder
                         .ImageName = Dlg._Vm.ImageName
                         ' Bitmap.FromFile throws if the image is not in LocationImagesCategorie.
-                        .Image = System.Drawing.Bitmap.FromFile(Path.Combine(Me.LocationImagesCategorie, .ImageName)).ToBitmapImage
+                        Using ImgFile As System.Drawing.Image = System.Drawing.Bitmap.FromFile(Path.Combine(Me.LocationImagesCategorie, .ImageName))
+                            .Image = ImgFile.ToBitmapImage
+                        End Using
                     End With
                     Me.CollectionChanged = Dlg._Vm.DataChanged
                     Me.PathsChanged = Dlg._Vm.PathsChanged
@@ -1319,10 +1323,10 @@ Public Class FamilyDragAndDropWPF
             Case "CtxDeleteListCategorie"
                 If Me.ObjXmlDatasCategorie.DelXmlCategorieFile(CurCat) Then
                     'Update the combo
-                    Me.CbCategories.SelectedIndex = 0
-                    ' The combo was moved to the first list before this removal. Through
-                    ' LstCategories_SelectionChanged, that loads the first list.
                     Me.XmlCategoriesCollection.Remove(CurCat)
+                    ' The combo is moved to the first list after this removal. Through
+                    ' LstCategories_SelectionChanged, that loads the first list.
+                    Me.CbCategories.SelectedIndex = 0
                 End If
 
             Case "CtxOpenFolderCategorie"
