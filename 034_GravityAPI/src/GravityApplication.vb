@@ -336,6 +336,7 @@ Public Class GravityApplication
             RemoveHandler UicApp.ControlledApplication.DocumentOpened, New EventHandler(Of Autodesk.Revit.DB.Events.DocumentOpenedEventArgs)(AddressOf CtrlApp_DocumentOpened)
             RemoveHandler UicApp.ControlledApplication.DocumentCreated, New EventHandler(Of Autodesk.Revit.DB.Events.DocumentCreatedEventArgs)(AddressOf CtrlApp_DocumentCreated)
             RemoveHandler m_SelectionChangedWatcher.SelectionChanged, AddressOf OnSelectionChanged
+            RemoveHandler UicApp.ViewActivated, New System.EventHandler(Of Autodesk.Revit.UI.Events.ViewActivatedEventArgs)(AddressOf OnViewActivated)
             RemoveHandler UicApp.Idling, AddressOf IdlingHandler
             RemoveHandler UicApp.DialogBoxShowing, AddressOf AppDialogShowing
         End If
@@ -503,7 +504,7 @@ Public Class GravityApplication
             Dim filter_duct = New ElementClassFilter(GetType(Autodesk.Revit.DB.Mechanical.Duct))
 
             UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM)))
-            UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.CURVE_ELEM_LENGTH)))
+            UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.ELEM_FAMILY_AND_TYPE_PARAM)))
             UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.CURVE_ELEM_LENGTH)))
             UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_ADJUSTMENTS_FROM_SPOOLS)))
             UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_START_OFFSET_PARAM)))
@@ -511,6 +512,16 @@ Public Class GravityApplication
             UpdaterRegistry.AddTrigger(m_DuctUpdater.GetUpdaterId(), filter_duct, Element.GetChangeTypeElementDeletion())
 
         Catch ex As Exception
+            ' Undo partial setup so a later call starts from a clean state.
+            RemoveHandler m_CtrlApp.DocumentChanged, New EventHandler(Of Autodesk.Revit.DB.Events.DocumentChangedEventArgs)(AddressOf CtrlApp_DocumentChanged)
+            RemoveHandler m_CtrlApp.DocumentCreated, New EventHandler(Of Autodesk.Revit.DB.Events.DocumentCreatedEventArgs)(AddressOf CtrlApp_DocumentCreated)
+            RemoveHandler m_CtrlApp.DocumentOpened, New EventHandler(Of Autodesk.Revit.DB.Events.DocumentOpenedEventArgs)(AddressOf CtrlApp_DocumentOpened)
+            RemoveHandler m_UicApp.ViewActivated, New System.EventHandler(Of Autodesk.Revit.UI.Events.ViewActivatedEventArgs)(AddressOf OnViewActivated)
+            If m_SelectionChangedWatcher IsNot Nothing Then RemoveHandler m_SelectionChangedWatcher.SelectionChanged, AddressOf OnSelectionChanged
+            RemoveHandler m_UicApp.Idling, AddressOf IdlingHandler
+            If m_ClampUpdater IsNot Nothing AndAlso UpdaterRegistry.IsUpdaterRegistered(m_ClampUpdater.GetUpdaterId()) Then UpdaterRegistry.UnregisterUpdater(m_ClampUpdater.GetUpdaterId())
+            If m_PipeUpdater IsNot Nothing AndAlso UpdaterRegistry.IsUpdaterRegistered(m_PipeUpdater.GetUpdaterId()) Then UpdaterRegistry.UnregisterUpdater(m_PipeUpdater.GetUpdaterId())
+            If m_DuctUpdater IsNot Nothing AndAlso UpdaterRegistry.IsUpdaterRegistered(m_DuctUpdater.GetUpdaterId()) Then UpdaterRegistry.UnregisterUpdater(m_DuctUpdater.GetUpdaterId())
             InitAppErrorMsg(ex)
             Return Result.Failed
         End Try
@@ -753,12 +764,12 @@ Public Class GravityApplication
                     If mep IsNot Nothing Then
                         Dim MEPFit As Autodesk.Revit.DB.Mechanical.MechanicalFitting
 
-                        ' Every MechanicalFitting is passed on as DirectionChange, whatever
-                        ' its own PartType. Other MEP models, or none, leave Undefined.
+                        ' A MechanicalFitting passes on its own PartType. Other MEP models,
+                        ' or none, leave Undefined.
                         If TypeOf mep Is Autodesk.Revit.DB.Mechanical.MechanicalFitting Then
                             MEPFit = CType(mep, Autodesk.Revit.DB.Mechanical.MechanicalFitting)
                             Dim PartType As PartType = MEPFit.PartType
-                            Typefiting = CInt(PartType.DirectionChange)
+                            Typefiting = PartType
                         End If
                     End If
 
@@ -766,9 +777,9 @@ Public Class GravityApplication
                     m_DockPage_Properties.SetListDiameters()
                     m_DockPage_Properties.SetListUnions(ElementParam.AsUnionsMayBe, ElementParam.UnionsMayBe, Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.NA)
 
-                    Dim lc As ConnectorManager = ListFis(0).MEPModel.ConnectorManager
+                    Dim lc As ConnectorManager = If(mep IsNot Nothing, mep.ConnectorManager, Nothing)
 
-                    Dim x = Common.CsConnectorUtils.GetFisConnectors(ListFis(0))
+                    Dim x = If(mep IsNot Nothing, Common.CsConnectorUtils.GetFisConnectors(ListFis(0)), Nothing)
 
                     m_DockPage_Properties.SetEnabled(m_DockPage_Properties.ElementSelected)
                     m_DockPage_Properties.EnabledEvents = True
