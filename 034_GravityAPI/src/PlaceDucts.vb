@@ -16,20 +16,19 @@ Public Class PlaceDucts
 
 
     ''' <summary>
-    ''' Chooses how picks work in this view. 3D views and floor plans pick a whole element,
-    ''' while elevations and sections pick a point on an element. Other views return None and
-    ''' leave the message as passed in.
+    ''' Chooses how picks work in this view. 3D views, floor plans and ceiling plans pick a whole
+    ''' element, while elevations and sections pick a point on an element. Other views return None
+    ''' and leave the message as passed in.
     ''' </summary>
     Public Shared Function GetViewType(ByVal view As Autodesk.Revit.DB.View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
         Dim retType As ObjectType = ObjectType.Nothing
         Select Case view.ViewType
-            Case ViewType.ThreeD, ViewType.FloorPlan
+            Case ViewType.ThreeD, ViewType.FloorPlan, ViewType.CeilingPlan
                 retType = ObjectType.Element
                 PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Gaine ou Element sanitaire) en cliquant près d'un connecteur..."
             Case ViewType.Elevation, ViewType.Section
                 retType = ObjectType.PointOnElement
                 PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Gaine ou Element sanitaire) un point près d'un connecteur..."
-            Case ViewType.CeilingPlan
         End Select
         Return retType
     End Function
@@ -188,7 +187,7 @@ Public Class PlaceDucts
                                 LvlId = CsLevelUtility.GetLevelId(TargetFis)
 
 
-                                If Not Ct1.Shape = ConnectorProfileType.Round Then
+                                If Not Ct2.Shape = ConnectorProfileType.Round Then
                                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                                     Result = Result.Cancelled
                                     Return Result
@@ -398,6 +397,10 @@ Public Class CmdPlaceUnionDuct
         End Try
 
         MyDuct = TryCast(Document.GetElement(refcurve.ElementId), Mechanical.Duct)
+        If MyDuct Is Nothing Then
+            message = "L'élément sélectionné n'est pas une gaine !."
+            Return Result.Failed
+        End If
 
         Dim ductCurve As Curve = TryCast(MyDuct.Location, LocationCurve).Curve
 
@@ -450,11 +453,18 @@ Public Class CmdPlaceUnionDuct
 
                 'get nominal diameter and apply same value to new duct, to avoid discrepency
 
+                If MyDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM) IsNot Nothing Then
                 DuctCreated.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).SetValueString(
                     MyDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).AsValueString)
 
                 DuctCreated2.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).SetValueString(
                     MyDuct.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM).AsValueString)
+                Else
+                    For Each bip As BuiltInParameter In {BuiltInParameter.RBS_CURVE_WIDTH_PARAM, BuiltInParameter.RBS_CURVE_HEIGHT_PARAM}
+                        DuctCreated.Parameter(bip).Set(MyDuct.Parameter(bip).AsDouble)
+                        DuctCreated2.Parameter(bip).Set(MyDuct.Parameter(bip).AsDouble)
+                    Next
+                End If
 
 
                 Dim conn1 As Connector = Nothing
