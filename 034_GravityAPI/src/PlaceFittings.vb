@@ -60,21 +60,20 @@ End Class
 
 Public Class PlaceFittings
     ''' <summary>
-    ''' Chooses the pick mode and prompt for the active view. Plans and 3D views pick an element,
-    ''' while elevations and sections pick a point on the element. Any other view type, ceiling
-    ''' plans included, returns ObjectType.Nothing and leaves the prompt as passed in.
+    ''' Chooses the pick mode and prompt for the active view. Plans, ceiling plans included, and 3D
+    ''' views pick an element, while elevations and sections pick a point on the element. Any other
+    ''' view type returns ObjectType.Nothing and leaves the prompt as passed in.
     ''' </summary>
     Public Shared Function GetViewType(ByVal view As Autodesk.Revit.DB.View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
         Dim Ot As Autodesk.Revit.UI.Selection.ObjectType = ObjectType.Nothing
         Select Case view.ViewType
             'Cas par élément
-            Case Autodesk.Revit.DB.ViewType.FloorPlan, Autodesk.Revit.DB.ViewType.ThreeD
+            Case Autodesk.Revit.DB.ViewType.FloorPlan, Autodesk.Revit.DB.ViewType.CeilingPlan, Autodesk.Revit.DB.ViewType.ThreeD
                 Ot = Autodesk.Revit.UI.Selection.ObjectType.Element
                 PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur..."
             Case Autodesk.Revit.DB.ViewType.Elevation, Autodesk.Revit.DB.ViewType.Section
                 Ot = Autodesk.Revit.UI.Selection.ObjectType.PointOnElement
                 PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
-            Case Autodesk.Revit.DB.ViewType.CeilingPlan
         End Select
 
         Return Ot
@@ -210,7 +209,7 @@ Public Class PlaceFittings
 
                             levelId = Common.CsLevelUtility.GetLevelId(TargetFamilyInstance)
 
-                            If SourceConnector.Shape <> ConnectorProfileType.Round Then
+                            If TargetConnector.Shape <> ConnectorProfileType.Round Then
                                 TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                                 Return Autodesk.Revit.UI.Result.Cancelled
                             End If
