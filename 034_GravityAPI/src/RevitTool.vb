@@ -98,7 +98,9 @@ Public Class RevitTool
     ''' </summary>
     Shared Function isChange(ByVal fi As FamilyInstance) As Boolean
         Dim result As Boolean = True
-        Dim normal As XYZ = GetFittingSolid(fi).FaceNormal
+        Dim fittingFace As PlanarFace = GetFittingSolid(fi)
+        If fittingFace Is Nothing Then Return result
+        Dim normal As XYZ = fittingFace.FaceNormal
         If normal.AngleTo(New XYZ(0, 0, 1)) < 0.001 OrElse normal.AngleTo(New XYZ(0, 0, -1)) < 0.001 Then
             result = False
         End If
@@ -164,12 +166,14 @@ Public Class RevitTool
         ' Obtient la face ayant la même surface que la face de connexion
         VolumeMailles = largeur * hauteur
         Dim BigestPlanarFace As PlanarFace = Nothing
+        If fittingSolid Is Nothing Then Return Nothing
         For Each face As Face In fittingSolid.Faces
             If Math.Abs(face.Area - VolumeMailles) < 0.001 Then
                 BigestPlanarFace = TryCast(face, PlanarFace)
                 Exit For
             End If
         Next
+        If BigestPlanarFace Is Nothing Then Return Nothing
 
         ' Obtient une face perpendiculaire à la face de connexion
 
