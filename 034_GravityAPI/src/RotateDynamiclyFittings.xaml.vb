@@ -80,7 +80,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property Canceled As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(Canceled_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Canceled"))
         End Set
         Get
             Return DirectCast(Me.GetValue(Canceled_Property), Boolean)
@@ -90,7 +90,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ImageSource As String
         Set(ByVal value As String)
             Me.SetValue(ImageSource_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ImageSource"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ImageSource_Property), String)
@@ -100,7 +100,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property DirAssembly As String
         Set(ByVal value As String)
             Me.SetValue(DirAssembly_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("DirAssembly"))
         End Set
         Get
             Return DirectCast(Me.GetValue(DirAssembly_Property), String)
@@ -110,7 +110,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property AngleValue As Double
         Set(ByVal value As Double)
             Me.SetValue(AngleValue_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("AngleValue"))
         End Set
         Get
             Return DirectCast(Me.GetValue(AngleValue_Property), Double)
@@ -120,7 +120,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property HoldAngleValue As Double
         Set(ByVal value As Double)
             Me.SetValue(HoldAngleValue_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("HoldAngleValue"))
         End Set
         Get
             Return DirectCast(Me.GetValue(HoldAngleValue_Property), Double)
@@ -130,7 +130,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property AbsoluAngle As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(AbsoluAngle_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("AbsoluAngle"))
         End Set
         Get
             Return DirectCast(Me.GetValue(AbsoluAngle_Property), Boolean)
@@ -140,7 +140,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property IsConnected As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(IsConnected_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsConnected"))
         End Set
         Get
             Return DirectCast(Me.GetValue(IsConnected_Property), Boolean)
@@ -150,7 +150,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ElementInSelection As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(ElementInSelection_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ElementInSelection"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ElementInSelection_Property), Boolean)
@@ -160,7 +160,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property OnlyRelatifAngle As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(OnlyRelatifAngle_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("OnlyRelatifAngle"))
         End Set
         Get
             Return DirectCast(Me.GetValue(OnlyRelatifAngle_Property), Boolean)
@@ -170,7 +170,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property IsPlumbingFixtures As Boolean
         Set(ByVal value As Boolean)
             Me.SetValue(IsPlumbingFixtures_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsPlumbingFixtures"))
         End Set
         Get
             Return DirectCast(Me.GetValue(IsPlumbingFixtures_Property), Boolean)
@@ -180,7 +180,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ValueContraint As ValueConstraint
         Set(ByVal value As ValueConstraint)
             Me.SetValue(ValueContraint_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ValueContraint"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ValueContraint_Property), ValueConstraint)
@@ -190,7 +190,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ElementCount As Integer
         Set(ByVal value As Integer)
             Me.SetValue(ElementCount_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ElementCount"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ElementCount_Property), Integer)
@@ -201,7 +201,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ElementsIds As List(Of entities.ElementId)
         Set(ByVal value As List(Of entities.ElementId))
             Me.SetValue(ElementsIds_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ElementsIds"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ElementsIds_Property), List(Of entities.ElementId))
@@ -211,7 +211,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ConnectorRot As entities.Connector
         Set(ByVal value As entities.Connector)
             Me.SetValue(ConnectorRot_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ConnectorRot"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ConnectorRot_Property), entities.Connector)
@@ -221,7 +221,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ConnectorRef As entities.Connector
         Set(ByVal value As entities.Connector)
             Me.SetValue(ConnectorRef_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ConnectorRef"))
         End Set
         Get
             Return DirectCast(Me.GetValue(ConnectorRef_Property), entities.Connector)
@@ -231,7 +231,7 @@ Partial Public Class RotateDynamiclyFittings
     Public Overloads Property ButtonPickVisibility As Visibility
         Set(ByVal value As Visibility)
             Me.SetValue(ButtonPickVisibility_Property, value)
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(Me.Name))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ButtonPickVisibility"))
         End Set
         Get
             Return DirectCast(GetValue(ButtonPickVisibility_Property), Visibility)
