@@ -93,7 +93,7 @@ Partial Public Module RotateFittingRequestHandler
             ' The reference connector's BasisZ replaces the axis direction only when both boxes
             ' are ticked. An unticked or indeterminate (Nothing) box keeps the rotation
             ' connector's own BasisZ.
-            If RotateCkCon AndAlso ReferCkCon Then
+            If RotateCkCon AndAlso ReferCkCon AndAlso ReferCon IsNot Nothing Then
                 VecAtRef = ReferCon.CoordinateSystem.BasisZ
                 If Not (xyzTarget.IsAlmostEqualTo(VecAtRef)) Then
                     xyzTarget = VecAtRef
@@ -106,17 +106,19 @@ Partial Public Module RotateFittingRequestHandler
                 Select Case RdfDlg.AbsoluAngle
                     Case True
                         degree = (RdfDlg.AngleValue).ToRadian
-                        VecAtRot = RotateCon.CoordinateSystem.BasisY
-                        VecAtRotZ = ReferCon.CoordinateSystem.BasisY
-                        degree = VecAtRot.AngleTo(VecAtRotZ)
-                        ' AngleTo alone is unsigned. AdjustAngle signs it about the negated
-                        ' reference BasisZ, so the current angle can be compared with the target.
-                        ' ReferCon must be set in this mode because it is read without a check.
-                        degreeRot = CsGeometrieUtils.AdjustAngle(degree, VecAtRot, VecAtRotZ, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
-                        ' The absolute target becomes a relative rotation. For example, a target
-                        ' of 90° with a measured 30° rotates by 60°, and a measured 90° gives 0,
-                        ' so nothing moves.
-                        degree = (RdfDlg.AngleValue - degreeRot).ToRadian
+                        ' Without ReferCon, the value is applied as a relative angle.
+                        If ReferCon IsNot Nothing Then
+                            VecAtRot = RotateCon.CoordinateSystem.BasisY
+                            VecAtRotZ = ReferCon.CoordinateSystem.BasisY
+                            degree = VecAtRot.AngleTo(VecAtRotZ)
+                            ' AngleTo alone is unsigned. AdjustAngle signs it about the negated
+                            ' reference BasisZ, so the current angle can be compared with the target.
+                            degreeRot = CsGeometrieUtils.AdjustAngle(degree, VecAtRot, VecAtRotZ, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
+                            ' The absolute target becomes a relative rotation. For example, a target
+                            ' of 90° with a measured 30° rotates by 60°, and a measured 90° gives 0,
+                            ' so nothing moves.
+                            degree = (RdfDlg.AngleValue - degreeRot).ToRadian
+                        End If
                     Case Else
                         Select Case RdfDlg.OnlyRelatifAngle
                             Case True
