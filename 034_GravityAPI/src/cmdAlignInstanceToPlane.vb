@@ -61,8 +61,10 @@ Public Class CmdAlignInstanceToPlane
                 PointP = CoordWnd.Point_3
 
             Case System.Windows.Forms.DialogResult.Cancel
+                CoordWnd.Dispose()
                 Return Result.Cancelled
         End Select
+        CoordWnd.Dispose()
         CoordWnd = Nothing
 
         Dim myPlane As Plane = Plane.CreateByThreePoints(PointM, PointN, PointP)
