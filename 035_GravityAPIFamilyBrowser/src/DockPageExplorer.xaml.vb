@@ -512,7 +512,7 @@ Partial Public Class DockPageExplorer
     End Function
 
     Public Overloads Sub Dispose() Implements IDisposable.Dispose
-        Me.Dispose()
+        GC.SuppressFinalize(Me)
     End Sub
 
     Public Sub SetupDockablePane(data As DockablePaneProviderData) Implements IDockablePaneProvider.SetupDockablePane
