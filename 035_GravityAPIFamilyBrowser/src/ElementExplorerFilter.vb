@@ -153,11 +153,12 @@ Public Class ElementExplorerFilter
     For Each ApiStr As String In ApiTypeFilter
       Dim pMod As Parameter = et.LookupParameter("Api_Type")
       If pMod IsNot Nothing Then
-        Return (pMod.AsString = ApiStr)
+        If pMod.AsString = ApiStr Then Return True
       Else
         For Each p As Parameter In Pset
           If p.Definition.Name = "ApiType" Then
-            Return (p.AsValueString = ApiStr)
+            If p.AsValueString = ApiStr Then Return True
+            Exit For
           End If
         Next
       End If
