@@ -76,7 +76,7 @@ Public Class ExternalEvent_Explorer
 
       Case RequestId_Explorer.SetHistory
         ' Execute Place and set the ElementIdHistoy
-        SetHistoryId(uiapp, ElementId.InvalidElementId)
+        SetHistoryId(uiapp, New ElementId(DockPageExplorer.ElementIdSelected))
 
 
       Case RequestId_Explorer.GetHistory
@@ -111,7 +111,7 @@ Public Class ExternalEvent_Explorer
       If ElementId <> -1 Then
         Dim ElementIDSymbol As New ElementId(ElementId)
         ' DirectCast throws when the id belongs to an element that is not a FamilySymbol; the
-        ' Catch below ends the call without a message.
+        ' Catch below ends the call and shows the error message.
         Dim Fis = DirectCast(doc.GetElement(ElementIDSymbol), FamilySymbol)
         If Not Fis Is Nothing Then
           ' The placement is only queued and starts after this handler returns, so the history
@@ -123,6 +123,7 @@ Public Class ExternalEvent_Explorer
       End If
 
     Catch ex As Exception
+      Autodesk.Revit.UI.TaskDialog.Show("Placer un type", ex.Message)
     Finally
       DockPageExplorer.WakeUp()
     End Try
@@ -155,6 +156,7 @@ Public Class ExternalEvent_Explorer
 
             If Not FamilyDoc Is Nothing AndAlso FamilyDoc.IsFamilyDocument Then
               PathFamilyToOpen = FamilyDoc.PathName
+              FamilyDoc.Close(False)
               ' PathName is empty when the family document was never saved to disk, so the
               ' family base folders are searched by family name instead.
               If PathFamilyToOpen = String.Empty Then
@@ -202,6 +204,7 @@ Public Class ExternalEvent_Explorer
       End If
 
     Catch ex As Exception
+      Autodesk.Revit.UI.TaskDialog.Show("Edit une Famille", ex.Message)
     Finally
       DockPageExplorer.WakeUp()
     End Try
@@ -209,18 +212,18 @@ Public Class ExternalEvent_Explorer
 
   ''' <summary>
   ''' Searches every subfolder of the family base path for files matching FamilyName and returns
-  ''' the folder of the first hit, or an empty string when nothing matches. GetFiles throws when
-  ''' the base path does not exist, and EditFamily's Catch absorbs it.
+  ''' the file path of the first hit, or an empty string when nothing matches. GetFiles throws when
+  ''' the base path does not exist, and EditFamily's Catch reports it.
   ''' </summary>
   Private Function FindPathFamilyName(doc As Document, FamilyName As String) As String
     Dim folder As String = String.Empty
 
     ' Récupérer tous les fichiers correspondant au nom de famille
-    Dim familyFiles As String() = System.IO.Directory.GetFiles(Gravity.WIN.Common.FilesFolders.FileFolderAppUtils.GetFamilyBasePath(doc.Application.VersionNumber, True), FamilyName, System.IO.SearchOption.AllDirectories)
+    Dim familyFiles As String() = System.IO.Directory.GetFiles(Gravity.WIN.Common.FilesFolders.FileFolderAppUtils.GetFamilyBasePath(doc.Application.VersionNumber, True), FamilyName & ".rfa", System.IO.SearchOption.AllDirectories)
 
-    ' Récupérer le dossier contenant le fichier RFA
+    ' Récupérer le fichier RFA
     If familyFiles.Length > 0 Then
-      folder = System.IO.Path.GetDirectoryName(familyFiles(0))
+      folder = familyFiles(0)
     End If
 
     Return folder
