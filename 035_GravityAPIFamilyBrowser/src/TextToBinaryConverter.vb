@@ -13,8 +13,19 @@ Public Class TextToBinaryConverter
                  targetType As Type,
                  parameter As Object,
                  culture As CultureInfo) As Object Implements IValueConverter.Convert
-        ' The text's UTF-8 bytes are decoded as the image file itself.
-        Dim bytearray As Byte() = Encoding.UTF8.GetBytes(value.ToString())
+        If value Is Nothing Then
+            Return Nothing
+        End If
+
+        ' Stored binary data is decoded as the image file itself; text is decoded from its UTF-8 bytes.
+        Dim bytearray As Byte()
+        If TypeOf value Is Binary Then
+            bytearray = DirectCast(value, Binary).ToArray()
+        ElseIf TypeOf value Is Byte() Then
+            bytearray = DirectCast(value, Byte())
+        Else
+            bytearray = Encoding.UTF8.GetBytes(value.ToString())
+        End If
         ' For an empty string, Encoding.UTF8.GetBytes() returns an empty array, and not null
         If bytearray.Length = 0 Then
             Return Nothing
@@ -56,7 +67,7 @@ Public Class TextToBinaryConverter
         stream.Position = 0
 
         Dim array As Byte() = New Byte(CInt(stream.Length) - 1) {}
-        Using br As New BinaryReader(stream)
+        Using br As New BinaryReader(stream, Encoding.UTF8, True)
             br.Read(array, 0, CInt(stream.Length))
         End Using
 
