@@ -108,6 +108,7 @@ Namespace Converters
                 Dim _value As Bitmap = value
                 Dim _ms As New MemoryStream
                 _value.Save(_ms, System.Drawing.Imaging.ImageFormat.Png)
+                _ms.Position = 0
                 Dim _bmpimg As New BitmapImage
                 _bmpimg.BeginInit()
                 ' The stream stays open because, without OnLoad caching, the BitmapImage may keep
