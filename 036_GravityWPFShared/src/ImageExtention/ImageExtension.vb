@@ -31,6 +31,7 @@ Public Module ImageExtension
             enc.Save(outStream)
             _bitmap = New Bitmap(outStream)
             ToBitmap = New Bitmap(_bitmap)
+            _bitmap.Dispose()
         End Using
 
     End Function
@@ -58,13 +59,13 @@ Public Module ImageExtension
             New Single(4) {0, 0, 0, 1, 0},
             New Single(4) {0, 0, 0, 0, 1}})
 
-        ' Drawing goes onto a copy, so Source keeps its colors.
-        Dim bmp As Bitmap = New Bitmap(Source)
+        ' Drawing goes onto a new bitmap, so Source keeps its colors.
+        Dim bmp As Bitmap = New Bitmap(Source.Width, Source.Height)
         Dim ia As System.Drawing.Imaging.ImageAttributes = New System.Drawing.Imaging.ImageAttributes()
         ia.SetColorMatrix(mat)
 
         Using gr = Graphics.FromImage(bmp)
-            gr.DrawImage(bmp, New System.Drawing.Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height,
+            gr.DrawImage(Source, New System.Drawing.Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height,
                          GraphicsUnit.Pixel, ia)
         End Using
 
@@ -132,6 +133,7 @@ Public Module ImageExtension
             Return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(ImgHandle, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions())
         Finally
             DeleteObject(ImgHandle)
+            _sourceImage.Dispose()
         End Try
     End Function
 
@@ -147,10 +149,22 @@ Public Module ImageExtension
         ' Format32bppPArgb, so the source must be 32 bpp premultiplied.
         Dim Stride As Integer = Width * ((sBitmapSource.Format.BitsPerPixel + 7) \ 8)
 
-        ' The Bitmap uses this unmanaged block directly, so the block must outlive the Bitmap.
+        ' The pixels are copied out of this unmanaged block into the returned Bitmap, so the block
+        ' is freed before returning.
         Dim PtrBmp As IntPtr = Marshal.AllocHGlobal(Height * Stride)
-        sBitmapSource.CopyPixels(New Int32Rect(0, 0, Width, Height), PtrBmp, Height * Stride, Stride)
-        Return New Bitmap(Width, Height, Stride, System.Drawing.Imaging.PixelFormat.Format32bppPArgb, PtrBmp)
+        Try
+            sBitmapSource.CopyPixels(New Int32Rect(0, 0, Width, Height), PtrBmp, Height * Stride, Stride)
+            Using _tmp As New Bitmap(Width, Height, Stride, System.Drawing.Imaging.PixelFormat.Format32bppPArgb, PtrBmp)
+                Dim _copy As New Bitmap(Width, Height, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
+                Using gr = Graphics.FromImage(_copy)
+                    gr.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
+                    gr.DrawImage(_tmp, 0, 0, Width, Height)
+                End Using
+                Return _copy
+            End Using
+        Finally
+            Marshal.FreeHGlobal(PtrBmp)
+        End Try
     End Function
 
     ''' <summary>
