@@ -235,6 +235,8 @@ Public Class CFFamilyParameter
             Chp_TableDim_Value.Text = Lbx_TableDim.Text
             ' The formula is the table name wrapped in double quotes, so the table A gives "A".
             Chp_TableDim_Formula.Text = ControlChars.Quote + Lbx_TableDim.Text + ControlChars.Quote
+            m_TableDim_Value = Chp_TableDim_Value.Text
+            m_TableDim_Expression = Chp_TableDim_Formula.Text
         End If
 
     End Sub
