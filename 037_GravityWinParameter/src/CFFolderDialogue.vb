@@ -120,17 +120,19 @@ Public Class CFFolderDialogue
     End Function
     Private Sub BtnFindParameters_Click(sender As System.Object, e As System.EventArgs) Handles BtnFindParameters.Click
         Dim RootFolder As System.Environment.SpecialFolder = Environment.SpecialFolder.MyDocuments
-        ' On cancel the field becomes empty while the text box keeps its text. GetValues re-reads
+        ' On cancel the field and the text box keep their values. GetValues re-reads
         ' the text box, so the text box is what gets saved.
-        m_PathParametersFiles = GetFolder(RootFolder, "Paramètres")
-        If m_PathParametersFiles <> String.Empty Then
+        Dim Folder As String = GetFolder(RootFolder, "Paramètres")
+        If Folder <> String.Empty Then
+            m_PathParametersFiles = Folder
             ChpParametersFolder.Text = m_PathParametersFiles
         End If
     End Sub
     Private Sub BtnFamilles_Click(sender As System.Object, e As System.EventArgs) Handles BtnFamilles.Click
         Dim RootFolder As System.Environment.SpecialFolder = Environment.SpecialFolder.MyDocuments
-        m_PathFamiliesFiles = GetFolder(RootFolder, "Familles")
-        If m_PathFamiliesFiles <> String.Empty Then
+        Dim Folder As String = GetFolder(RootFolder, "Familles")
+        If Folder <> String.Empty Then
+            m_PathFamiliesFiles = Folder
             ChpFamillesFolder.Text = m_PathFamiliesFiles
         End If
     End Sub
