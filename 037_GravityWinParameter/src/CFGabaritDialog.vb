@@ -60,6 +60,7 @@ Public Class CFGabaritDialog
 
     Private Sub BtnOk_Click(sender As Object, e As EventArgs) Handles BtnOk.Click
 
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
 
     End Sub
