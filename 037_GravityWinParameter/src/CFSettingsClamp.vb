@@ -69,7 +69,9 @@ Public Class CFSettingsClamp
         End If
 
         ' Written after the index so a stored name absent from the list is still shown.
-        CbDefaultFamilyName.Text = Me.m_DefaultFamilyName
+        If Me.m_DefaultFamilyName <> String.Empty Then
+            CbDefaultFamilyName.Text = Me.m_DefaultFamilyName
+        End If
 
         ' An Integer equals Nothing when it is 0, so id 0 shows as <Null>.
         If Me.m_DefaultFamilyId = Nothing Then
