@@ -301,7 +301,7 @@ Public Class CsDataClampsUtils
     ''' empty GUID just means the clamp has no data yet.
     ''' </summary>
     Private Function DatasAviable() As ClampDataStatus
-        DatasAviable = ClampDataStatus.None
+        DatasAviable = ClampDataStatus.NotData
 
         If Me.m_SchemaExist Then
             m_Entity = Me.m_Clamp.GetEntity(Me.m_ClampSchema)
