@@ -113,7 +113,8 @@ Public Class CsSchemaUtils
                 Catch ex As Exception
                     ' Reached when the start or the commit throws. Messages appear only when
                     ' ShowMessages is set.
-                    Transact.RollBack()
+                    If Transact.GetStatus() = TransactionStatus.Started Then Transact.RollBack()
+                    If Transact.GetStatus() <> TransactionStatus.Committed Then CountDelete = 0
                     If ShowMessages Then
                         TaskDialog.Show("Erreur EraseHoldSchemaAndAllEntities", ex.Message)
                     End If
