@@ -64,7 +64,7 @@ Public Class SchemaV1Updater
         If m_ExistPipeSchemaV1 Then
             Dim collector = New FilteredElementCollector(doc)
             m_Pipes = collector.OfClass(GetType(Pipe)).ToElements()
-            m_Ducts = collector.OfClass(GetType(Duct)).ToElements()
+            m_Ducts = New FilteredElementCollector(doc).OfClass(GetType(Duct)).ToElements()
         End If
     End Sub
 
@@ -219,7 +219,7 @@ Public Class SchemaV1Updater
     ''' NbError is not reset, so errors passed in by the caller are added to this run's errors and
     ''' also turn the result False. Every clamp is written inside one transaction. If an exception
     ''' escapes the loop, the transaction is disposed without Commit and Revit rolls back all
-    ''' clamps, with no error reported.
+    ''' clamps, and one error is added to NbError.
     ''' </summary>
     Public Function UpdateClamps(ByRef NbError As Integer) As Boolean
 
@@ -281,7 +281,9 @@ Public Class SchemaV1Updater
                         Next
                         Trans.Commit()
                     Catch ex As Autodesk.Revit.Exceptions.ArgumentNullException
+                        NbError += 1
                     Catch ex As Exception
+                        NbError += 1
                     End Try
                 End Using
             End Using
@@ -366,7 +368,9 @@ Public Class SchemaV1Updater
                         Next
                         Trans.Commit()
                     Catch ex As Autodesk.Revit.Exceptions.ArgumentNullException
+                        NbError += 1
                     Catch ex As Exception
+                        NbError += 1
                     End Try
                 End Using
             End Using
