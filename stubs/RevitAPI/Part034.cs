@@ -379,7 +379,7 @@ namespace Autodesk.Revit.DB.Plumbing
         public static Pipe Create(Document document, ElementId pipeTypeId, ElementId levelId, Connector startConnector, XYZ endPoint) =>
             Place(document, new Pipe(), pipeTypeId, levelId, startConnector.Origin, endPoint, startConnector, null);
 
-        /// <summary>Adds the curve with an end connector at each end (radius from the given connector), joined to the given connectors.</summary>
+        /// <summary>Adds the curve with an end connector at each end (radius from the given connector; a duct takes its type's shape), joined to the given connectors.</summary>
         internal static T Place<T>(Document document, T curve, ElementId typeId, ElementId levelId, XYZ p0, XYZ p1, Connector c0, Connector c1) where T : MEPCurve
         {
             curve.TypeId = typeId;
@@ -389,10 +389,17 @@ namespace Autodesk.Revit.DB.Plumbing
             document.AddElement(curve);
             var dir = (p1 - p0).Normalize();
             var radius = (c0 ?? c1)?.Radius ?? 0;
+            // A duct of a rectangular or oval type is sized by width and height, not by a diameter.
+            var shape = (document.GetElement(typeId) as Mechanical.DuctType)?.Shape ?? ConnectorProfileType.Round;
             if (curve is Pipe) curve.AddParameter(new Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM, radius * 2));
+            else if (shape != ConnectorProfileType.Round)
+            {
+                curve.AddParameter(new Parameter(BuiltInParameter.RBS_CURVE_WIDTH_PARAM, (c0 ?? c1)?.Width ?? 0));
+                curve.AddParameter(new Parameter(BuiltInParameter.RBS_CURVE_HEIGHT_PARAM, (c0 ?? c1)?.Height ?? 0));
+            }
             else curve.AddParameter(new Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, radius * 2));
-            var e0 = curve.ConnectorManager.Add(new Connector(curve, p0, -dir) { Radius = radius });
-            var e1 = curve.ConnectorManager.Add(new Connector(curve, p1, dir) { Radius = radius });
+            var e0 = curve.ConnectorManager.Add(new Connector(curve, p0, -dir) { Radius = radius, Shape = shape });
+            var e1 = curve.ConnectorManager.Add(new Connector(curve, p1, dir) { Radius = radius, Shape = shape });
             c0?.ConnectTo(e0);
             c1?.ConnectTo(e1);
             return curve;
