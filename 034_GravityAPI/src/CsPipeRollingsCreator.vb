@@ -484,8 +484,8 @@ Public Class CsPipeRollingsCreator
     ''' <summary>
     ''' Projects the far end p11 of PipeTo onto the line of PipeFrom and compares the result with
     ''' the picked point laid along v0. Worked example: p00 = (0,0,0), v0 = (10,0,0), p11 = (4,3,0).
-    ''' That gives cos 0.8, length 4 and oint (4,0,0). A pick at (6,1,0) lies 6.08 from p00, so
-    ''' m_PickedPoint_1 = (6.08,0,0). oint - m_PickedPoint_1 then points against v0, and the method
+    ''' That gives cos 0.8, length 4 and oint (4,0,0). A pick at (6,1,0) is projected onto the axis,
+    ''' so m_PickedPoint_1 = (6,0,0). oint - m_PickedPoint_1 then points against v0, and the method
     ''' returns True. Picked_1 must be set before CalculeGeometric runs.
     ''' </summary>
     Private Function InversePipeDirection() As Boolean
@@ -500,10 +500,8 @@ Public Class CsPipeRollingsCreator
         Dim oint As XYZ = p00 + length * v0.Normalize
         Dim coi As String = CsGeometrieUtils.PointToString(oint, UnitDisplayType.Mm)
 
-        Dim distance1 As Double = p00.DistanceTo(m_Picked_1)
+        Dim distance1 As Double = (m_Picked_1 - p00).DotProduct(v0.Normalize)
 
-        ' Only the distance from p00 is kept, so a pick behind p00 still lands ahead of it along
-        ' v0.
         m_PickedPoint_1 = p00 + distance1 * v0.Normalize
         Dim ctoi As String = CsGeometrieUtils.PointToString(m_PickedPoint_1, UnitDisplayType.Mm)
 
@@ -578,13 +576,12 @@ Public Class CsPipeRollingsCreator
                 m_v = m_p2 - m_p0
         End Select
 
-        Dim distance1 As Double = p00.DistanceTo(m_Picked_1)
+        Dim distance1 As Double = (m_Picked_1 - p00).DotProduct(v0.Normalize)
         m_PickedPoint_1 = p00 + distance1 * v0.Normalize
         Dim c2 As String = CsGeometrieUtils.PointToString(m_PickedPoint_1, UnitDisplayType.Mm)
 
-        Dim distance2 As Double = p10.DistanceTo(m_Picked_2)
-        ' Picked_2 must be set first. It is laid along v1 from p10 by distance only, like
-        ' Picked_1.
+        Dim distance2 As Double = (m_Picked_2 - p10).DotProduct(v1.Normalize)
+        ' Picked_2 must be set first. It is projected onto the axis of PipeTo, like Picked_1.
         m_PickedPoint_2 = p10 + distance2 * v1.Normalize
         Dim c3 As String = CsGeometrieUtils.PointToString(m_PickedPoint_2, UnitDisplayType.Mm)
 
