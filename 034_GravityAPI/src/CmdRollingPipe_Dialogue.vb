@@ -333,7 +333,7 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
 
                     CsConnectorUtils.Connect(ConRo0.Origin, pipe1, fis)
 
-                    Dim mvtv1 = New XYZ(.q1.X, .q1.Y, .q1.Z - Elt_2.ProjectElevation)
+                    Dim mvtv1 = New XYZ(.q1.X, .q1.Y, .q1.Z - Elt_1.ProjectElevation)
 
                     Dim fis1 As FamilyInstance = doc.Create.NewFamilyInstance(mvtv1, ty, Elt_1, StructuralType.NonStructural)
                     doc.Regenerate()
