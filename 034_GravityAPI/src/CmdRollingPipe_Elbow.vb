@@ -212,6 +212,10 @@ Public Class CmdRollingPipe_Elbow
 
                 'ON VA CREER UN COUDE AUQUEL ON VA LUI DONNER UN ANGLE 45°, sans dimension
                 'Dans un premier temps
+                If Not FirstElbow.IsActive Then
+                    FirstElbow.Activate()
+                    doc.Regenerate()
+                End If
                 Dim FirstPipeFitting As FamilyInstance = doc.Create.NewFamilyInstance(XYZ.Zero, FirstElbow, PipeLevel, StructuralType.NonStructural)
 
                 Dim CoordinateLocation_1 As String = TryCast(FirstPipeFitting.Location, LocationPoint).Point.XyzToString()
