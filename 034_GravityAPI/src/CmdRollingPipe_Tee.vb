@@ -240,6 +240,10 @@ Public Class CmdRollingPipe_Tee
 				'1 : te et coude ou 2 coudes
 
 				Dim f = RollingCreator
+				If Not TeeSymbol.IsActive Then
+					TeeSymbol.Activate()
+					adoc.Regenerate()
+				End If
 				' The tee is placed at the origin and regenerated first because GetStartAngle
 				' reads its Angle parameter before the geometry is calculated.
 				Dim fi As FamilyInstance = adoc.Create.NewFamilyInstance(XYZ.Zero, TeeSymbol, Level_From, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
@@ -323,6 +327,10 @@ Public Class CmdRollingPipe_Tee
 
 				Dim pt4 As XYZ = New XYZ(f.q1.X, f.q1.Y, f.q1.Z - Level_From.ProjectElevation)
 
+				If Not ElbowSymbol.IsActive Then
+					ElbowSymbol.Activate()
+					adoc.Regenerate()
+				End If
 				Dim elbow2 As FamilyInstance = adoc.Create.NewFamilyInstance(pt4, ElbowSymbol, Level_From, Autodesk.Revit.DB.Structure.StructuralType.NonStructural)
 				adoc.Regenerate()
 
