@@ -183,6 +183,10 @@ Public Class CmdRollingDuct_Elbow
 
         With RollingCreator
           'Placer le coude_1 à la situation de départ
+          If Not ElbowType.IsActive Then
+            ElbowType.Activate()
+            doc.Regenerate()
+          End If
           Dim NewElbow As FamilyInstance = doc.Create.NewFamilyInstance(XYZ.Zero, ElbowType, DuctLevel1, StructuralType.NonStructural)
           Dim ptc0 As String = XyzToString(TryCast(NewElbow.Location, LocationPoint).Point, UnitDisplayType.mm)
           doc.Regenerate()
