@@ -276,6 +276,10 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
 
                 With RollingCreator
 
+                    If Not ty.IsActive Then
+                        ty.Activate()
+                        doc.Regenerate()
+                    End If
                     ' The elbow is created first at the origin on the first pipe's level so
                     ' its "Angle" parameter can be read. Regenerate makes its location and
                     ' parameters current before the rolling calculation uses it.
