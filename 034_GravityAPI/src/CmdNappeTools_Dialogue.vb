@@ -377,6 +377,10 @@ Public Class CmdNappeTools_Dialogue
                 ' --------------------------------------------------------------------------------------------
                 With pipeRolling
                     ' Place a family instance at tranformed origin
+                    If Not te_NewFamilySymbol.IsActive Then
+                        te_NewFamilySymbol.Activate()
+                        doc.Regenerate()
+                    End If
                     fis = doc.Create _
                              .NewFamilyInstance(XYZ.Zero, _
                                                 te_NewFamilySymbol, _
@@ -507,6 +511,10 @@ Public Class CmdNappeTools_Dialogue
                 With pipeRolling
                     ' Place a family instance at tranformed origin
                     Dim q1 As XYZ = New XYZ(.q1.X, .q1.Y, .q1.Z - level_1.ProjectElevation)
+                    If Not coude_NewFamilySymbol.IsActive Then
+                        coude_NewFamilySymbol.Activate()
+                        doc.Regenerate()
+                    End If
                     fis_coude = doc.Create _
                                    .NewFamilyInstance(q1, _
                                                       coude_NewFamilySymbol, _
