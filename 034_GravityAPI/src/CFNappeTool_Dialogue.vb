@@ -96,7 +96,7 @@ Public Class CFNappeTool_Dialogue
     ''' </summary>
     Private Sub Cb_ListElbows_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Cb_ListElbows.SelectionChanged
 
-        If Not m_FormLoaded Then Return
+        If Not m_FormLoaded OrElse Cb_ListElbows.SelectedItem Is Nothing Then Return
 
         Dim ListItem As PipeElbowItem = Cb_ListElbows.SelectedItem.DataValue
 
