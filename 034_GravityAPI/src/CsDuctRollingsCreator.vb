@@ -784,8 +784,8 @@ Public Class CsDuctRollingsCreator
 
         End If
 
-        ' Pas d'informations sur la decalation
-        m_IsOffset = True
+        ' Ducts on one line have no offset.
+        m_IsOffset = Not m_IsColinear
 
 
         ' le continu condition
@@ -964,9 +964,7 @@ Public Class CsDuctRollingsCreator
         If CBool(m_MustControl And CsRollingEnumerators.MustControl.MustControl_Perpendicular) AndAlso (Not m_IsPerpendicular) Then
             m_Message += vbCrLf & "Tuyaux perpendiculaires !..."
         End If
-        ' CalculeGeometric sets m_IsOffset to True just before calling this, so this check
-        ' never adds a line from there. Only the vector overload of CalculeRolling recomputes
-        ' the flag, and that runs later.
+        ' From CalculeGeometric, m_IsOffset is False only for ducts on one line.
         If CBool(m_MustControl And CsRollingEnumerators.MustControl.MustControl_Offset) AndAlso (Not m_IsOffset) Then
             m_Message += vbCrLf & "Tuyaux décalés !..."
         End If
