@@ -140,15 +140,17 @@ Public Class CmdAlignPipeToFitting
             Return Result.Cancelled
         End Try
 
-        TypeId = ePipe.MEPSystem.GetTypeId
-        Sysid = ePipe.MEPSystem.Id
+        If ePipe.MEPSystem IsNot Nothing Then
+            TypeId = ePipe.MEPSystem.GetTypeId
+            Sysid = ePipe.MEPSystem.Id
 
-        Dim pipeSystemName As String = ePipe.MEPSystem.Name
+            Dim pipeSystemName As String = ePipe.MEPSystem.Name
 
 
-        SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
-        SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+            SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
+            SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
+            lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+        End If
 
         If (instance IsNot Nothing) Then
             ' The fitting and the pipe must be different elements, or the pipe would be moved

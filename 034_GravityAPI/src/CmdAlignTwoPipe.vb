@@ -92,12 +92,14 @@ Public Class CmdAlignTwoPipe
             Return Result.Cancelled
         End Try
 
-        TypeId = ePipe.MEPSystem.GetTypeId
-        Sysid = ePipe.MEPSystem.Id
-        pipeSystemName = ePipe.MEPSystem.Name
-        SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
-        SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-        lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+        If ePipe.MEPSystem IsNot Nothing Then
+            TypeId = ePipe.MEPSystem.GetTypeId
+            Sysid = ePipe.MEPSystem.Id
+            pipeSystemName = ePipe.MEPSystem.Name
+            SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
+            SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
+            lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+        End If
 
         Try
             rPipemep1 = uidoc.Selection.PickObject(ObjectType.Element, New PipeSelectionFilter(), My.Resources.Cls_SelectSecondPipe)
