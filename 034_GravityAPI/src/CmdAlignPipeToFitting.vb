@@ -299,8 +299,8 @@ Public Class CmdAlignPipeToFitting
     Private Shared Function GetReference(doc As Document, Con As Connector) As Reference
         Dim tr As Transform = Con.CoordinateSystem
         Dim p As XYZ = Con.Origin
-        Dim q As XYZ = tr.OfPoint(Con.Origin + tr.BasisZ)
-        Dim v As XYZ = tr.OfPoint(Con.Origin + tr.BasisX)
+        Dim q As XYZ = Con.Origin + tr.BasisZ
+        Dim v As XYZ = tr.BasisX
         Try
             Return doc.Create.NewReferencePlane(p, q, v, doc.ActiveView).GetReference()
 
