@@ -69,7 +69,12 @@ Public Class CmdAlignTwoPipeFitting
                 Dim pointString As String = CsGeometrieUtils.PointToString(P1, unitDisplay)
 
                 element1 = doc.GetElement(ref1.ElementId)
-                fiFirst = element1
+                fiFirst = TryCast(element1, FamilyInstance)
+                If (fiFirst Is Nothing) Then
+                    Message = "Le premier élément doit être un raccord !."
+                    TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
+                    Return Result.Failed
+                End If
 
                 Dim mepModel As MEPModel = fiFirst.MEPModel
 
