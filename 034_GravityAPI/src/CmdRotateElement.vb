@@ -44,7 +44,12 @@ Public Class CmdRotateElement
 
         ' The picked element is rotated about its own placement when it is a family instance, and
         ' about its bounding-box centre otherwise.
-        Dim selRef As Reference = uidoc.Selection.PickObject(ObjectType.Element, "Sélectionnez un élément...")
+        Dim selRef As Reference = Nothing
+        Try
+            selRef = uidoc.Selection.PickObject(ObjectType.Element, "Sélectionnez un élément...")
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
+            selRef = Nothing
+        End Try
         If selRef IsNot Nothing Then
             Dim element As Element = doc.GetElement(selRef.ElementId)
             Dim oFamInst As FamilyInstance = Nothing

@@ -19,7 +19,12 @@ Public Class CmdTransformInstance
         Dim rvtApp As Autodesk.Revit.ApplicationServices.Application = app.Application
         Dim doc As Document = uidoc.Document
         ' Only elements that pass FittingSelectionFilter can be picked.
-        Dim refObj0 As Reference = uidoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Dim refObj0 As Reference = Nothing
+        Try
+            refObj0 = uidoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
+            refObj0 = Nothing
+        End Try
         If refObj0 Is Nothing Then Return Result.Cancelled
         Dim fi As FamilyInstance = doc.GetElement(refObj0.ElementId)
 

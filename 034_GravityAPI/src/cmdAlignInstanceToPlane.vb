@@ -34,7 +34,11 @@ Public Class CmdAlignInstanceToPlane
 
         Dim iRef As Reference = Nothing
         ' Sélectionner le fitting
-        iRef = uiDoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Try
+            iRef = uiDoc.Selection.PickObject(ObjectType.Element, New FittingSelectionFilter, "Sélectionnez un Raccord de canalisation...")
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
+            iRef = Nothing
+        End Try
         If iRef Is Nothing Then Return Result.Cancelled
 
         Dim familyInst As FamilyInstance = Document.GetElement(iRef.ElementId)
