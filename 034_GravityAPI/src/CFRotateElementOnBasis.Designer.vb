@@ -208,7 +208,7 @@ Partial Class CFRotateElementOnBasis
         'ChpAngleBasisZ
         '
         Me.ChpAngleBasisZ.Location = New System.Drawing.Point(231, 62)
-        Me.ChpAngleBasisZ.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisZ.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisZ.MaxValue = CType(360.0R, Object)
         Me.ChpAngleBasisZ.MinValue = CType(-360.0R, Object)
         Me.ChpAngleBasisZ.Name = "ChpAngleBasisZ"
@@ -231,7 +231,7 @@ Partial Class CFRotateElementOnBasis
         'ChpAngleBasisY
         '
         Me.ChpAngleBasisY.Location = New System.Drawing.Point(231, 35)
-        Me.ChpAngleBasisY.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisY.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisY.MaxValue = CType(360.0R, Object)
         Me.ChpAngleBasisY.MinValue = CType(-360.0R, Object)
         Me.ChpAngleBasisY.Name = "ChpAngleBasisY"
@@ -254,7 +254,7 @@ Partial Class CFRotateElementOnBasis
         'ChpAngleBasisX
         '
         Me.ChpAngleBasisX.Location = New System.Drawing.Point(231, 8)
-        Me.ChpAngleBasisX.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisX.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisX.MaxValue = CType(360.0R, Object)
         Me.ChpAngleBasisX.MinValue = CType(-360.0R, Object)
         Me.ChpAngleBasisX.Name = "ChpAngleBasisX"
