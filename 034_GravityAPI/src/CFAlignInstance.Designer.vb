@@ -110,7 +110,7 @@ Partial Class CFAlignInstance
         'ChpAngleBasisZ
         '
         Me.ChpAngleBasisZ.Location = New System.Drawing.Point(291, 65)
-        Me.ChpAngleBasisZ.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisZ.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisZ.MaxValue = 360.0R
         Me.ChpAngleBasisZ.MinValue = -360.0R
         Me.ChpAngleBasisZ.Name = "ChpAngleBasisZ"
@@ -146,7 +146,7 @@ Partial Class CFAlignInstance
         'ChpAngleBasisY
         '
         Me.ChpAngleBasisY.Location = New System.Drawing.Point(291, 38)
-        Me.ChpAngleBasisY.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisY.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisY.MaxValue = 360.0R
         Me.ChpAngleBasisY.MinValue = -360.0R
         Me.ChpAngleBasisY.Name = "ChpAngleBasisY"
@@ -182,7 +182,7 @@ Partial Class CFAlignInstance
         'ChpAngleBasisX
         '
         Me.ChpAngleBasisX.Location = New System.Drawing.Point(291, 11)
-        Me.ChpAngleBasisX.MaskInput = "{double:4.2}"
+        Me.ChpAngleBasisX.MaskInput = "{double:-4.2}"
         Me.ChpAngleBasisX.MaxValue = 360.0R
         Me.ChpAngleBasisX.MinValue = -360.0R
         Me.ChpAngleBasisX.Name = "ChpAngleBasisX"
