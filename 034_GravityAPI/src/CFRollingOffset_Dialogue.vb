@@ -260,21 +260,21 @@ Public Class CFRollingOffset_Dialogue
 #Region " Private "
 
     ''' <summary>
-    ''' Values live under HKEY_LOCAL_MACHINE, in the key named by AddinVersion and the section
+    ''' Values live under HKEY_CURRENT_USER, in the key named by AddinVersion and the section
     ''' ROLLINGOFFSET. The defaults are 0 (Rb_Standard), 2 (the 45° item) and 45°. The value name
     ''' "m_CheckedIndexAngle" has to stay as it is, or stored choices are no longer read back.
     ''' </summary>
     Private Sub GetRegValues()
         ' obtenir les valeurs de la base de registre
-        m_CheckedIndex = CsRegistre.GetRegDword(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "CheckedIndex", 0, False)
-        m_CheckedIndexAngle = CsRegistre.GetRegDword(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "m_CheckedIndexAngle", 2, False)
-        m_AngleElbow = CsRegistre.GetRegDouble(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "AngleElbow", 45, False)
+        m_CheckedIndex = CsRegistre.GetRegDword(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "CheckedIndex", 0, False)
+        m_CheckedIndexAngle = CsRegistre.GetRegDword(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "m_CheckedIndexAngle", 2, False)
+        m_AngleElbow = CsRegistre.GetRegDouble(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "AngleElbow", 45, False)
     End Sub
 
     Private Sub SetRegValues()
-        CsRegistre.SetRegDword(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "CheckedIndex", m_CheckedIndex, False)
-        CsRegistre.SetRegDword(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "m_CheckedIndexAngle", m_CheckedIndexAngle, False)
-        CsRegistre.SetRegDouble(RegRootKey.HKEY_LOCAL_MACHINE, Me.AddinVersion, "ROLLINGOFFSET", "AngleElbow", Me.m_AngleElbow, False)
+        CsRegistre.SetRegDword(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "CheckedIndex", m_CheckedIndex, False)
+        CsRegistre.SetRegDword(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "m_CheckedIndexAngle", m_CheckedIndexAngle, False)
+        CsRegistre.SetRegDouble(RegRootKey.HKEY_CURRENT_USER, Me.AddinVersion, "ROLLINGOFFSET", "AngleElbow", Me.m_AngleElbow, False)
 
     End Sub
 
