@@ -81,10 +81,10 @@ Imports Gravity.API.Common
                 refPlane.Name = bName
                 _Tr.Commit()
             Catch ex As Exception
-                ' A creation or naming failure undoes the whole plane; the command still returns
-                ' Succeeded afterwards.
+                ' A creation or naming failure undoes the whole plane and the command fails.
                 _Tr.RollBack()
                 TaskDialog.Show(My.Resources.Resources.Com_MsgErrorTitle, ex.Message)
+                Return Result.Failed
             End Try
         End Using
 
