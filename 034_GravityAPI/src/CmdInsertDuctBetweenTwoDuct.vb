@@ -114,10 +114,11 @@ Public Class CmdInsertDuctBetweenTwoDuct
             Dim t As New Transaction(CommandData.Application.ActiveUIDocument.Document, "Place une Gaine")
             If Duct Is Nothing Then
                 Duct = PickDuct(Uidoc)
+                If Duct Is Nothing Then Return Result.Cancelled
                 Dim PipeSystemType = (New FilteredElementCollector(Doc).OfClass(GetType(PipingSystemType))).OfType(Of PipingSystemType).FirstOrDefault(Function(st As PipingSystemType) st.SystemClassification = MEPSystemClassification.SupplyHydronic)
             End If
 
-            ' Without a reference duct nothing is created and the command still returns Succeeded.
+            ' Without a reference duct the command has already returned Cancelled.
             If Duct IsNot Nothing Then
                 t.Start("Insère une Gaine")
                 Try
@@ -174,7 +175,7 @@ Public Class CmdInsertDuctBetweenTwoDuct
 
 
     ''' <summary>
-    ''' Returns Nothing on cancel or on any error, since the Catch swallows everything.
+    ''' Returns Nothing on cancel; other errors propagate to the caller.
     ''' </summary>
     Private Function PickDuct(uidoc As UIDocument) As Duct
         Dim doc As Document = uidoc.Document
@@ -196,7 +197,7 @@ Public Class CmdInsertDuctBetweenTwoDuct
                 End Select
 
             End If
-        Catch ex As Exception
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
 
         End Try
         Return duct

@@ -122,13 +122,14 @@ Public Class CmdInsertPipe
             ' type and level.
             If (CurrentPipe Is Nothing) Then
                 CurrentPipe = PickPipe(uidoc)
+                If CurrentPipe Is Nothing Then Return Autodesk.Revit.UI.Result.Cancelled
                 Dim SystemTypes As IEnumerable(Of Autodesk.Revit.DB.Plumbing.PipingSystemType) =
                     New FilteredElementCollector(doc).OfClass(GetType(Autodesk.Revit.DB.Plumbing.PipingSystemType)).OfType(Of Autodesk.Revit.DB.Plumbing.PipingSystemType)()
 
                 SystemTypes.FirstOrDefault(Function(st) st.SystemClassification = MEPSystemClassification.DomesticHotWater)
             End If
 
-            ' If no pipe is obtained, nothing is created, yet the command still reports Succeeded.
+            ' Without a reference pipe the command has already returned Cancelled.
             If CurrentPipe IsNot Nothing Then
                 Trans.Start("Insère un Tuyau")
                 Try
@@ -185,7 +186,7 @@ Public Class CmdInsertPipe
         Try
 
 
-            ' A cancelled pick or any error is swallowed, so the caller gets Nothing.
+            ' A cancelled pick gives the caller Nothing; other errors propagate to it.
             Dim selectedRef As Reference = uidoc.Selection.PickObject(ObjectType.Element, New PipeSelectionFilter(), "Sélectionnez un Tuyau...")
             If selectedRef IsNot Nothing Then
                 Dim globalPoint As XYZ = selectedRef.GlobalPoint
@@ -212,7 +213,7 @@ Public Class CmdInsertPipe
                 End Select
             End If
 
-        Catch ex As Exception
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
         End Try
 
         Return Tuyau
