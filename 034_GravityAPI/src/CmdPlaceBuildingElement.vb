@@ -138,8 +138,10 @@ Class CmdPlaceBuildingElement
                 ' The type is resolved from the dialog's unique id. If no element matches,
                 ' FamSym is Nothing and placement is skipped.
                 FamSym = uidoc.Document.GetElement(FamSymbForm.UniqueId)
+                .Dispose()
 
             Else
+                .Dispose()
                 Return Autodesk.Revit.UI.Result.Cancelled
             End If
 

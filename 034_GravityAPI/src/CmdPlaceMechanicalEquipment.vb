@@ -137,8 +137,10 @@ Class CmdPlaceMechanicalEquipment
                 ' The chosen type is found by its unique id. If the id matches no element,
                 ' FamSym is Nothing and no placement prompt appears.
                 FamSym = uidoc.Document.GetElement(FamSymbForm.UniqueId)
+                .Dispose()
 
             Else
+                .Dispose()
                 Return Autodesk.Revit.UI.Result.Cancelled
             End If
 

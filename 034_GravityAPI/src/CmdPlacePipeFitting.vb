@@ -92,7 +92,9 @@ Friend Class CmdPlacePipeFitting : Implements IExternalCommand, IExternalCommand
                 ' If the UniqueId no longer resolves, nothing is placed and the result is
                 ' still Succeeded.
                 FamilySymbolToPlace = uidoc.Document.GetElement(m_ListFamilySymbol.UniqueId)
+                .Dispose()
             Else
+                .Dispose()
                 Return Autodesk.Revit.UI.Result.Cancelled
             End If
         End With

@@ -143,8 +143,10 @@ Class CmdPlacePlumbingFixture
                 ' The chosen type is looked up by its unique id string. If no element matches,
                 ' FamSym is Nothing and placement is skipped.
                 FamSym = uidoc.Document.GetElement(FamSymbForm.UniqueId)
+                .Dispose()
 
             Else
+                .Dispose()
                 Return Autodesk.Revit.UI.Result.Cancelled
             End If
 
