@@ -111,13 +111,12 @@ Public Class CmdConnectorFitting : Implements IExternalCommand : Implements IExt
     Private Function GetViewType(ByVal currentView As View, ByRef PickObjectMessage As String) As ObjectType
         Dim selectionType As ObjectType = ObjectType.[Nothing]
         Select Case currentView.ViewType
-            Case ViewType.FloorPlan, ViewType.ThreeD
+            Case ViewType.FloorPlan, ViewType.CeilingPlan, ViewType.ThreeD
                 selectionType = ObjectType.Element
                 PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur..."
             Case ViewType.Elevation, ViewType.Section
                 selectionType = ObjectType.PointOnElement
                 PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
-            Case ViewType.CeilingPlan
         End Select
 
         GetViewType = selectionType

@@ -38,9 +38,9 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
         Dim Reference As Reference
         Dim PickObjectMessage As String = String.Empty
         Dim activeView As View = uidoc.ActiveView
-        ' The pick mode follows the view type. Plan and 3D views pick the whole element, while
-        ' elevations and sections pick a point on its face. Any other view type, ceiling plans
-        ' included, leaves ObjectType.Nothing and an empty prompt.
+        ' The pick mode follows the view type. Plan and 3D views, ceiling plans included, pick the
+        ' whole element, while elevations and sections pick a point on its face. Any other view
+        ' type leaves ObjectType.Nothing and an empty prompt.
         Dim pickType As ObjectType = GetViewType(activeView, PickObjectMessage)
 
         Try
@@ -157,13 +157,12 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     Private Function GetViewType(ByVal currentView As View, ByRef PickObjectMessage As String) As ObjectType
         Dim selectionType As ObjectType = ObjectType.[Nothing]
         Select Case currentView.ViewType
-            Case ViewType.FloorPlan, ViewType.ThreeD
+            Case ViewType.FloorPlan, ViewType.CeilingPlan, ViewType.ThreeD
                 selectionType = ObjectType.Element
                 PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur..."
             Case ViewType.Elevation, ViewType.Section
                 selectionType = ObjectType.PointOnElement
                 PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
-            Case ViewType.CeilingPlan
         End Select
 
         GetViewType = selectionType

@@ -169,16 +169,13 @@ Public Class CmdPlaceXYZ_Fis
 	Private Function GetViewType(ByVal view As View, ByRef PickObjectMessage As String) As Autodesk.Revit.UI.Selection.ObjectType
 		Dim objectType As ObjectType = ObjectType.Nothing
 		Select Case view.ViewType
-			Case ViewType.FloorPlan, ViewType.ThreeD
+			Case ViewType.FloorPlan, ViewType.CeilingPlan, ViewType.ThreeD
 				objectType = ObjectType.Element
 				PickObjectMessage = "Sélectionnez l'élément cible (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur..."
 			Case ViewType.Elevation, ViewType.Section
 				objectType = ObjectType.PointOnElement
 				PickObjectMessage = "Sélectionnez sur l'élément cible (Raccord, Tuyau ou Element sanitaire) un point près d'un connecteur..."
-			' Ceiling plans and unlisted view types return ObjectType.Nothing and keep the caller's
-			' message.
-			Case ViewType.CeilingPlan
-				Exit Select
+			' Unlisted view types return ObjectType.Nothing and keep the caller's message.
 		End Select
 		Return objectType
 	End Function
