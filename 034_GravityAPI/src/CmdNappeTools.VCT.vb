@@ -553,7 +553,7 @@ Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
         ' Obtenir l'objet niveau de l'élément:
         Dim level As Level = TryCast(eElement.Document.GetElement(idNiveau), Level)
 
-        Dim Elevation1 As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(level.Elevation, UnitDisplayType.ToMm)
+        Dim Elevation1 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(level.Elevation, UnitDisplayType.ToMm)
 
         ' Afficher le nom du niveau et l'élévation:
         Dim msg As String = "L'élément est basé sur un niveau."
