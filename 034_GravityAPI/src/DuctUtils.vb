@@ -154,7 +154,7 @@ Public Class DuctUtils
 
     Private Shared Function IsPerpend(v As XYZ, w As XYZ) As Boolean
         Dim l_v As Double = v.GetLength()
-        Dim l_w As Double = v.GetLength()
+        Dim l_w As Double = w.GetLength()
         Dim dot As Double = Math.Abs(v.DotProduct(w))
         ' True when both lengths exceed _eps and |v·w| is below it. The dot product is not
         ' normalised, so longer vectors need a tighter angle; (2,0,0) with (0,3,0) gives dot
