@@ -482,6 +482,9 @@ Public Class CFImportParameter
       m_AddinVersion, "AUTOPARAMETER", "IncludeSubFolders", _
       IncludeSubFolders, False)
 
+      CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, _
+      m_AddinVersion, "AUTOPARAMETER", "FilterFiles", m_FilterFiles, False)
+
       ' The user file path is saved only while the "- Autre -" profile is selected.
       If m_IsOtherProfilName Then
         CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, _
@@ -873,8 +876,7 @@ Public Class CFImportParameter
           If IncludeSubFolders Then
             ' As with GetFiles in general, a three-letter extension in the pattern also matches
             ' longer extensions that begin with it.
-            m_FamiliesFilesInfo = DirFamiliesFiles.GetFiles(m_FilterFiles, _
-            SearchOption.AllDirectories)
+            m_FamiliesFilesInfo = GetFilesSkipDenied(DirFamiliesFiles, m_FilterFiles).ToArray()
           Else
             m_FamiliesFilesInfo = DirFamiliesFiles.GetFiles(m_FilterFiles, _
             SearchOption.TopDirectoryOnly)
@@ -892,6 +894,21 @@ Public Class CFImportParameter
     Return FamiliesFilesCount
   End Function
 
+
+  ''' <summary>
+  ''' GetFiles with AllDirectories, skipping any folder the user may not read.
+  ''' </summary>
+  Private Function GetFilesSkipDenied(ByVal Folder As DirectoryInfo, ByVal Pattern As String) As List(Of FileInfo)
+    Dim Result As New List(Of FileInfo)
+    Try
+      Result.AddRange(Folder.GetFiles(Pattern, SearchOption.TopDirectoryOnly))
+      For Each SubFolder As DirectoryInfo In Folder.GetDirectories()
+        Result.AddRange(GetFilesSkipDenied(SubFolder, Pattern))
+      Next
+    Catch Exc As UnauthorizedAccessException
+    End Try
+    Return Result
+  End Function
 
   Private Function ListSharedGroup() As List(Of String)
     Dim ListGroup As New List(Of String)
