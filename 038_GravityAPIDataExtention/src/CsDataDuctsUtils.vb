@@ -293,12 +293,12 @@ Public Class CsDataDuctsUtils
 
 #Region "Methods"
     ''' <summary>
-    ''' Also sets m_Entity, which the read and write methods use afterwards. None is returned as
-    ''' well when there is no schema or no duct, so None alone does not prove stored data.
+    ''' Also sets m_Entity, which the read and write methods use afterwards. NotData is returned
+    ''' when there is no schema or no duct.
     ''' </summary>
     Private Function DatasAviable() As DuctDataStatus
         ' Ici on verifie si les informations sur l'entiet va etre lu ou écrite.
-        Dim result As DuctDataStatus = DuctDataStatus.None
+        Dim result As DuctDataStatus = DuctDataStatus.NotData
 
         If m_SchemaExist AndAlso m_Duct IsNot Nothing Then
 

@@ -284,12 +284,11 @@ Public Class CsDataPipesUtils
 
     ''' <summary>
     ''' Checks the stored entity for the pipe and returns the status. It also sets m_Entity and, on
-    ''' failure, the error code and message. None is returned both when a matching entity is found
-    ''' and when the schema is missing or no pipe is set, so None alone does not prove that data was
-    ''' read.
+    ''' failure, the error code and message. None is returned only when a matching entity is found;
+    ''' NotData when the schema is missing or no pipe is set.
     ''' </summary>
     Private Function DatasAviable() As PipeDataStatus
-        Dim status As PipeDataStatus = PipeDataStatus.None
+        Dim status As PipeDataStatus = PipeDataStatus.NotData
 
         If Me.m_SchemaExist = True AndAlso Me.m_Pipe IsNot Nothing Then
             Me.m_Entity = Me.m_Pipe.GetEntity(Me.m_PipeSchema)
