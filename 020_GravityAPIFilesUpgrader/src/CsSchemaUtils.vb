@@ -121,7 +121,8 @@ Public Class CsSchemaUtils
           End If
         Catch ex As Exception
           ' This is reached when Start, Commit or the message after the commit throws.
-          tx.RollBack()
+          If tx.GetStatus() = TransactionStatus.Started Then tx.RollBack()
+          If tx.GetStatus() <> TransactionStatus.Committed Then ii = 0
           If ShowMessages Then TaskDialog.Show("Erreur EraseHoldSchemaAndAllEntities", ex.Message)
         End Try
       End Using
