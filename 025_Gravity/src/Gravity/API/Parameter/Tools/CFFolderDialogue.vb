@@ -213,11 +213,12 @@ Public Class CFFolderDialogue
 
         Dim RootFolder As Environment.SpecialFolder = Environment.SpecialFolder.MyDocuments
 
-        ' The field is set to an empty string when the browser is cancelled, while the box keeps
-        ' its text. GetValues later recopies the box, so the box wins.
-        Me.m_PathParametersFiles = Me.GetFolder(RootFolder, "Paramètres")
+        ' When the browser is cancelled, the field and the box keep their values. GetValues later
+        ' recopies the box, so the box wins.
+        Dim Folder As String = Me.GetFolder(RootFolder, "Paramètres")
 
-        If Not String.IsNullOrEmpty(Me.m_PathParametersFiles) Then
+        If Not String.IsNullOrEmpty(Folder) Then
+            Me.m_PathParametersFiles = Folder
             Me.ChpParametersFolder.Text = Me.m_PathParametersFiles
         End If
 
@@ -227,9 +228,10 @@ Public Class CFFolderDialogue
 
         Dim RootFolder As Environment.SpecialFolder = Environment.SpecialFolder.MyDocuments
 
-        Me.m_PathFamiliesFiles = Me.GetFolder(RootFolder, "Familles")
+        Dim Folder As String = Me.GetFolder(RootFolder, "Familles")
 
-        If Not String.IsNullOrEmpty(Me.m_PathFamiliesFiles) Then
+        If Not String.IsNullOrEmpty(Folder) Then
+            Me.m_PathFamiliesFiles = Folder
             Me.ChpFamillesFolder.Text = Me.m_PathFamiliesFiles
         End If
     End Sub
