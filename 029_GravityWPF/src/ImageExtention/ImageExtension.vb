@@ -22,8 +22,9 @@ Friend Module ImageExtension
             encoder.Frames.Add(BitmapFrame.Create(Source))
             encoder.Save(bmpstream)
 
-            Dim result As New System.Drawing.Bitmap(bmpstream)
-            Return New System.Drawing.Bitmap(result)
+            Using result As New System.Drawing.Bitmap(bmpstream)
+                Return New System.Drawing.Bitmap(result)
+            End Using
 
         End Using
 
@@ -71,6 +72,7 @@ Friend Module ImageExtension
         End If
 
         sImage.Save(ms, ImageFormat.Png)
+        ms.Position = 0
         ' The stream is left open because, without CacheOption.OnLoad, the image may read from it
         ' after EndInit.
         sBitmapImage.BeginInit()
@@ -110,15 +112,15 @@ Friend Module ImageExtension
                 }
                 )
 
-        Dim Result = New Bitmap(Source)
+        Dim Result = New Bitmap(Source.Width, Source.Height)
         Using attributes = New ImageAttributes()
 
         attributes.SetColorMatrix(gm)
 
         Using g = Graphics.FromImage(Result)
 
-            ' The copy is drawn onto itself through the matrix, so Source is left unchanged.
-            g.DrawImage(Result,
+            ' Source is drawn onto a new bitmap through the matrix, so Source is left unchanged.
+            g.DrawImage(Source,
                         New Rectangle(0, 0,
                                       Result.Width,
                                       Result.Height),
