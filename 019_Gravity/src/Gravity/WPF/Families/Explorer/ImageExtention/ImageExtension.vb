@@ -22,10 +22,11 @@ Module ImageExtension
             Dim enc As BmpBitmapEncoder = New BmpBitmapEncoder
             enc.Frames.Add(BitmapFrame.Create(Source))
             enc.Save(outStream)
-            Dim bitmap As Bitmap = New Bitmap(outStream)
-            ' A Bitmap read from a stream needs that stream to stay open, so a second Bitmap copy
-            ' is returned before the Using block disposes it.
-            Return New Bitmap(bitmap)
+            Using bitmap As Bitmap = New Bitmap(outStream)
+                ' A Bitmap read from a stream needs that stream to stay open, so a second Bitmap copy
+                ' is returned before the Using block disposes it.
+                Return New Bitmap(bitmap)
+            End Using
         End Using
     End Function
 
