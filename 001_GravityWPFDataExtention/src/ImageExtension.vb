@@ -118,7 +118,7 @@ Module ImageExtension
         Using g As Graphics = Graphics.FromImage(vSource)
             g.CompositingMode = CompositingMode.SourceCopy
 
-            g.DrawImage(vSource, New Rectangle(0, 0, vSource.Width, vSource.Height),
+            g.DrawImage(Source, New Rectangle(0, 0, vSource.Width, vSource.Height),
             0, 0, vSource.Width, vSource.Height, GraphicsUnit.Pixel, att)
 
         End Using
