@@ -129,7 +129,7 @@ Module ImageExtension
 
         Using G As Graphics = Graphics.FromImage(Bitmap)
             G.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
-            G.DrawImage(Bitmap,
+            G.DrawImage(Source,
                         New Rectangle(0, 0, Bitmap.Width, Bitmap.Height),
                         0, 0, Bitmap.Width, Bitmap.Height,
                         GraphicsUnit.Pixel, Attributes)
