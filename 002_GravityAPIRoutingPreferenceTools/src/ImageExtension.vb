@@ -47,7 +47,7 @@ Module ImageExtension
         New [Single]() {0, 0, 0, 1, 0},
         New [Single]() {0, 0, 0, 0, 1}}
 
-        ' Works on a copy, so Source is unchanged; the copy is drawn onto itself through the
+        ' Works on a copy, so Source is unchanged; Source is drawn onto the copy through the
         ' matrix.
         Dim bmp As New Bitmap(Source)
         Using attributes As New ImageAttributes()
@@ -55,7 +55,7 @@ Module ImageExtension
 
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
-                g.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attributes)
+                g.DrawImage(Source, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attributes)
             End Using
         End Using
 
