@@ -62,7 +62,7 @@ Module ImageExtension
         Using g = System.Drawing.Graphics.FromImage(rgbImage)
             g.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy
             g.DrawImage(
-                rgbImage,
+                Source,
                 New System.Drawing.Rectangle(0, 0, rgbImage.Width, rgbImage.Height),
                 0,
                 0,
