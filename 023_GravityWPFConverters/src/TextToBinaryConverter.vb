@@ -6,8 +6,8 @@ Imports System.Windows.Data
 Imports System.Windows.Media.Imaging
 
 ''' <summary>
-''' Reads the bound text's UTF-8 bytes as encoded picture data, and turns an image back into the
-''' bytes of its source stream.
+''' Reads bound bytes, or the bound text's UTF-8 bytes, as encoded picture data, and turns an image
+''' back into the bytes of its source stream.
 ''' </summary>
 Public Class TextToBinaryConverter
     Implements IValueConverter
@@ -15,7 +15,7 @@ Public Class TextToBinaryConverter
 
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
 
-        Dim Data As Byte() = Encoding.UTF8.GetBytes(If(value, String.Empty).ToString())
+        Dim Data As Byte() = If(TryCast(value, Byte()), Encoding.UTF8.GetBytes(If(value, String.Empty).ToString()))
 
         ' Empty text gives no bytes, so no image is built and the binding gets Nothing.
         If Data.Length = 0 Then
