@@ -97,17 +97,29 @@ Public Class RollingAndNappeTests
         s.AssertJoined()
     End Sub
 
-    ''' <summary>The second pipe above the first, or beside it (+Y), where the tee's frame takes a half turn.</summary>
+    ''' <summary>Puts the pipe on a new level at the elevation; the pipe stays where it is.</summary>
+    Friend Shared Sub PutOnLevel(s As RevitScene, p As Pipe, elevation As Double)
+        Dim level As Level = s.Doc.AddElement(New Level With {.Name = "Niveau " & elevation, .Elevation = elevation})
+        p.LevelId = level.Id
+        p.ReferenceLevel = level
+    End Sub
+
+    ''' <summary>
+    ''' The second pipe above the first (on the first pipe's level, or drawn on the level above),
+    ''' or beside it (+Y), where the tee's frame takes a half turn.
+    ''' </summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub NappeTakesTheFirstPipeToTheSecondWhereItCrosses(beside As Boolean)
+    <InlineData(False, False)>
+    <InlineData(False, True)>
+    <InlineData(True, False)>
+    Public Sub NappeTakesTheFirstPipeToTheSecondWhereItCrosses(beside As Boolean, upperLevel As Boolean)
         Dim s As New RevitScene()
         AddNappeFittings(s)
         Dim side = If(beside, XYZ.BasisY, XYZ.BasisZ)
         Dim run = If(beside, XYZ.BasisZ, XYZ.BasisY)
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
         Dim b = s.AddPipe(New XYZ(5, 0, 0) + 2 * side + run, New XYZ(5, 0, 0) + 2 * side + 6 * run)
+        If upperLevel Then PutOnLevel(s, b, 2)
         s.Pick(a, New XYZ(2, 0, 0))
         s.Pick(b, New XYZ(5, 0, 0) + 2 * side + 3 * run)
 

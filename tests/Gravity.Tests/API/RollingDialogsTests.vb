@@ -85,17 +85,22 @@ Public Class RollingDialogsTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub RollingOffsetDialogueCentresTheRollingBetweenTheFarEndsOfThePipes()
+    ''' <summary>The second pipe beside the first, or above it on the level above, where the rolling rises.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub RollingOffsetDialogueCentresTheRollingBetweenTheFarEndsOfThePipes(upward As Boolean)
         Dim s As New RevitScene()
         s.Doc.Application.VersionNumber = "T" & Guid.NewGuid().ToString("N")
         Dim d As Double = Math.Sqrt(0.5)
+        Dim side = If(upward, XYZ.BasisZ, XYZ.BasisY)
         RollingAndNappeTests.AddFittingType(s, "Coude", RoutingPreferenceRuleGroupType.Elbows, Math.PI / 4,
                                             New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0.2 * d, 0.2 * d, 0), New XYZ(d, d, 0))
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(5, 0, 0))
-        Dim b = s.AddPipe(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+        Dim b = s.AddPipe(New XYZ(8, 0, 0) + 3 * side, New XYZ(15, 0, 0) + 3 * side)
+        If upward Then RollingAndNappeTests.PutOnLevel(s, b, 3)
         s.Pick(a, New XYZ(4, 0, 0))
-        s.Pick(b, New XYZ(9, 3, 0))
+        s.Pick(b, New XYZ(9, 0, 0) + 3 * side)
         ' The installed add-in's machine key, where the dialogue keeps its options.
         Registry.LocalMachine.CreateSubKey(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber).Close()
         Try
@@ -108,28 +113,32 @@ Public Class RollingDialogsTests
         Finally
             Registry.LocalMachine.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber, False)
         End Try
-        ' From (0,0,0) to (15,3,0), 3 ft across: the 45° run (3 ft along) is centred, 6 ft from each far end.
+        ' From (0,0,0) to 15 ft along and 3 ft across: the 45° run (3 ft along) is centred, 6 ft from each far end.
         Dim elbows = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
         Assert.Equal(2, elbows.Count)
         Assert.True(CType(elbows(0).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(6, 0, 0)))
-        Assert.True(CType(elbows(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(9, 3, 0)))
+        Assert.True(CType(elbows(1).Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(9, 0, 0) + 3 * side))
         Assert.True(CType(a.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(5.8, 0, 0)))
-        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(9.2, 3, 0)))
+        Assert.True(CType(b.Location, LocationCurve).Curve.GetEndPoint(1).IsAlmostEqualTo(New XYZ(9.2, 0, 0) + 3 * side))
         Dim middle = CType(s.Doc.Elements.OfType(Of Pipe)().Single(Function(p) p.Id <> a.Id AndAlso p.Id <> b.Id).Location, LocationCurve).Curve
-        Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(6 + 0.2 * d, 0.2 * d, 0)))
-        Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(9 - 0.2 * d, 3 - 0.2 * d, 0)))
+        Assert.True(middle.GetEndPoint(0).IsAlmostEqualTo(New XYZ(6 + 0.2 * d, 0, 0) + 0.2 * d * side))
+        Assert.True(middle.GetEndPoint(1).IsAlmostEqualTo(New XYZ(9 - 0.2 * d, 0, 0) + (3 - 0.2 * d) * side))
         RevitScene.AssertFreeEndAt(a, XYZ.Zero)
-        RevitScene.AssertFreeEndAt(b, New XYZ(15, 3, 0))
+        RevitScene.AssertFreeEndAt(b, New XYZ(15, 0, 0) + 3 * side)
         s.AssertJoined()
     End Sub
 
-    <Fact>
-    Public Sub NappeDialogueTakesTheFirstPipeUpToTheSecondWithTheElbowChosen()
+    ''' <summary>The second pipe on the first pipe's level, or drawn on the level above.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub NappeDialogueTakesTheFirstPipeUpToTheSecondWithTheElbowChosen(upperLevel As Boolean)
         Dim s As New RevitScene()
         s.Doc.Application.VersionNumber = "T" & Guid.NewGuid().ToString("N")
         RollingAndNappeTests.AddNappeFittings(s)
         Dim a = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
         Dim b = s.AddPipe(New XYZ(5, 1, 2), New XYZ(5, 6, 2))
+        If upperLevel Then RollingAndNappeTests.PutOnLevel(s, b, 2)
         s.Pick(a, New XYZ(2, 0, 0))
         s.Pick(b, New XYZ(5, 3, 2))
         Try
