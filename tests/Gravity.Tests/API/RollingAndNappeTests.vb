@@ -166,25 +166,31 @@ Public Class RollingAndNappeTests
     ''' CmdRollingDuct_Elbow asks its angle through a WPF window, which Mono can't load; this drives its
     ''' duct creator as the command does after the window, with what the command hands it.
     ''' </summary>
+    ''' <summary>Round ducts of 0.5 ft in one system, each from p0 to p1 of a pair of points, as the duct command picks them.</summary>
+    Private Shared Function AddDucts(s As RevitScene, ParamArray ends As XYZ()) As List(Of Duct)
+        Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
+        Dim system As MEPSystem = s.Doc.AddElement(New MEPSystem With {.Name = "Soufflage 1"})
+        Dim ducts As New List(Of Duct)
+        For i As Integer = 0 To ends.Length - 1 Step 2
+            Dim p0 = ends(i), p1 = ends(i + 1)
+            Dim du As Duct = s.Doc.AddElement(New Duct With {
+                .Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .TypeId = dt.Id, .LevelId = s.Level.Id,
+                .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
+            du.MEPSystem = system
+            du.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, 0.5))
+            du.ConnectorManager.Add(New Connector(du, p0, (p0 - p1).Normalize()))
+            du.ConnectorManager.Add(New Connector(du, p1, (p1 - p0).Normalize()))
+            ducts.Add(du)
+        Next
+        Return ducts
+    End Function
+
     <Fact>
     Public Sub DuctRollingComputesTheTwoElbowPointsTheDuctCommandPlaces()
         Dim s As New RevitScene()
-        Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
-        Dim system As MEPSystem = s.Doc.AddElement(New MEPSystem With {.Name = "Soufflage 1"})
-        Dim addDuct = Function(p0 As XYZ, p1 As XYZ) As Duct
-                          Dim du As Duct = s.Doc.AddElement(New Duct With {
-                              .Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .TypeId = dt.Id, .LevelId = s.Level.Id,
-                              .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
-                          du.MEPSystem = system
-                          du.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, 0.5))
-                          du.ConnectorManager.Add(New Connector(du, p0, (p0 - p1).Normalize()))
-                          du.ConnectorManager.Add(New Connector(du, p1, (p1 - p0).Normalize()))
-                          Return du
-                      End Function
-        Dim a = addDuct(XYZ.Zero, New XYZ(5, 0, 0))
-        Dim b = addDuct(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+        Dim ducts = AddDucts(s, XYZ.Zero, New XYZ(5, 0, 0), New XYZ(8, 3, 0), New XYZ(15, 3, 0))
 
-        Dim creator As New CsDuctRollingsCreator(a, b, CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
+        Dim creator As New CsDuctRollingsCreator(ducts(0), ducts(1), CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
             .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 3, 0), .MustControl = CsRollingEnumerators.MustControl.Yes}
         creator.CalculeGeometric()
         Assert.True(creator.AsConditionForContinue, creator.Message)
@@ -194,6 +200,19 @@ Public Class RollingAndNappeTests
         Assert.True(creator.q0.IsAlmostEqualTo(New XYZ(5, 0, 0)))
         Assert.True(creator.q1.IsAlmostEqualTo(New XYZ(8, 3, 0)))
         Assert.Equal(45, creator.Angle_2, 6)
+    End Sub
+
+    ''' <summary>Two ducts on one line leave nothing to offset: the command is told why, before any elbow is placed.</summary>
+    <Fact>
+    Public Sub DuctRollingRefusesTwoDuctsOnOneLine()
+        Dim s As New RevitScene()
+        Dim ducts = AddDucts(s, XYZ.Zero, New XYZ(5, 0, 0), New XYZ(8, 0, 0), New XYZ(15, 0, 0))
+
+        Dim creator As New CsDuctRollingsCreator(ducts(0), ducts(1), CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
+            .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 0, 0), .MustControl = CsRollingEnumerators.MustControl.Yes}
+        creator.CalculeGeometric()
+        Assert.False(creator.AsConditionForContinue)
+        Assert.Contains("Tuyaux décalés", creator.Message)
     End Sub
 
 End Class
