@@ -162,11 +162,7 @@ Public Class RollingAndNappeTests
         s.AssertJoined()
     End Sub
 
-    ''' <summary>
-    ''' CmdRollingDuct_Elbow asks its angle through a WPF window, which Mono can't load; this drives its
-    ''' duct creator as the command does after the window, with what the command hands it.
-    ''' </summary>
-    ''' <summary>Round ducts of 0.5 ft in one system, each from p0 to p1 of a pair of points, as the duct command picks them.</summary>
+    ''' <summary>Round ducts of 0.5 ft in one system, one from each pair of points given.</summary>
     Private Shared Function AddDucts(s As RevitScene, ParamArray ends As XYZ()) As List(Of Duct)
         Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
         Dim system As MEPSystem = s.Doc.AddElement(New MEPSystem With {.Name = "Soufflage 1"})
@@ -185,6 +181,10 @@ Public Class RollingAndNappeTests
         Return ducts
     End Function
 
+    ''' <summary>
+    ''' CmdRollingDuct_Elbow asks its angle through a WPF window, which Mono can't load; this drives its
+    ''' duct creator as the command does after the window, with what the command hands it.
+    ''' </summary>
     <Fact>
     Public Sub DuctRollingComputesTheTwoElbowPointsTheDuctCommandPlaces()
         Dim s As New RevitScene()
