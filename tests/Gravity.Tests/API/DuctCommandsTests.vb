@@ -10,7 +10,7 @@ Imports Gravity.API
 Public Class DuctCommandsTests
 
     ''' <summary>A round duct from p0 to p1 (feet), an end connector at each end.</summary>
-    Private Shared Function AddDuct(s As RevitScene, p0 As XYZ, p1 As XYZ) As Duct
+    Friend Shared Function AddDuct(s As RevitScene, p0 As XYZ, p1 As XYZ) As Duct
         Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
         Dim d As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .TypeId = dt.Id,
                                                        .LevelId = s.Level.Id, .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
