@@ -57,6 +57,25 @@ Public Class RollingDialogsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RotateElementDialogueOpensWithEveryStoredAxisChecked()
+        Dim version = "T" & Guid.NewGuid().ToString("N")
+        ' Last time the user turned about X and Y.
+        CsRegistre.SetRegBool(RegRootKey.HKEY_CURRENT_USER, version, "ROTATE_ELEMENT", "Check_BasisX", True)
+        CsRegistre.SetRegBool(RegRootKey.HKEY_CURRENT_USER, version, "ROTATE_ELEMENT", "Check_BasisY", True)
+        Try
+            Using dlg As New CFRotateElementOnBasis(version)
+                dlg.Show()
+                Application.DoEvents()
+                Assert.True(Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dlg, "CkBasisX").Checked)
+                Assert.True(Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dlg, "CkBasisY").Checked)
+                Assert.False(Find(Of Infragistics.Win.UltraWinEditors.UltraCheckEditor)(dlg, "CkBasisZ").Checked)
+            End Using
+        Finally
+            Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & version, False)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' CFSettings as CmdSettings shows it. CmdSettings itself can't be compiled by Mono: it sets
     ''' GravityApplication.ShowPreviewImage, and GravityApplication holds WPF-typed fields.
