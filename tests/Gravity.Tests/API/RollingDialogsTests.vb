@@ -120,8 +120,6 @@ Public Class RollingDialogsTests
         If upward Then RollingAndNappeTests.PutOnLevel(s, b, 3)
         s.Pick(a, New XYZ(4, 0, 0))
         s.Pick(b, New XYZ(9, 0, 0) + 3 * side)
-        ' The installed add-in's machine key, where the dialogue keeps its options.
-        Registry.LocalMachine.CreateSubKey(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber).Close()
         Try
             ' The user keeps the elbow and 45° and chooses the rolling centred between the pipes' far ends.
             Assert.Equal(Result.Succeeded, RunAnswering(Of CFRollingOffset_Dialogue)(s, New CmdRollingPipe_Dialogue(),
@@ -130,7 +128,7 @@ Public Class RollingDialogsTests
                     DirectCast(dlg.AcceptButton, IButtonControl).PerformClick()
                 End Sub))
         Finally
-            Registry.LocalMachine.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber, False)
+            Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & s.Doc.Application.VersionNumber, False)
         End Try
         ' From (0,0,0) to 15 ft along and 3 ft across: the 45° run (3 ft along) is centred, 6 ft from each far end.
         Dim elbows = s.Doc.Elements.OfType(Of FamilyInstance)().ToList()
