@@ -31,11 +31,11 @@ Public Class UnionCommandTests
         Assert.True(RevitScene.Ends(left)(0).AllRefs.Cast(Of Connector).Any(Function(c) c.Owner.Id <> pipe.Id))
     End Sub
 
-    ''' <summary>A fitting at x of a new type with the Api_Type and UnionsMayBe given; returns its X1_TypeUnion.</summary>
-    Private Shared Function AddUnionFitting(s As RevitScene, x As Double, apiType As String, unionsMayBe As Integer, typeUnion As Integer) As Autodesk.Revit.DB.Parameter
+    ''' <summary>A fitting at x of a new type with the Api_Type and UnionsMayBe (none when Nothing) given; returns its X1_TypeUnion.</summary>
+    Private Shared Function AddUnionFitting(s As RevitScene, x As Double, apiType As String, unionsMayBe As Integer?, typeUnion As Integer) As Autodesk.Revit.DB.Parameter
         Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = apiType})
         symbol.AddParameter(New Autodesk.Revit.DB.Parameter("Api_Type", apiType))
-        symbol.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", unionsMayBe))
+        If unionsMayBe.HasValue Then symbol.AddParameter(New Autodesk.Revit.DB.Parameter("UnionsMayBe", unionsMayBe.Value))
         Dim fitting = s.AddFitting(New XYZ(x, 0, 0), New XYZ(x, 0, 0), XYZ.BasisX)
         fitting.Symbol = symbol : fitting.TypeId = symbol.Id
         Return fitting.AddParameter(New Autodesk.Revit.DB.Parameter("X1_TypeUnion", typeUnion))
@@ -78,6 +78,7 @@ Public Class UnionCommandTests
         Dim s As New RevitScene()
         Dim pehd = AddUnionFitting(s, 0, "GBT_PEHD_Coude90", 5, 3)
         Dim steel = AddUnionFitting(s, 5, "GBT_ACIER_Coude", 5, 3)
+        Dim noUnionsMayBe = AddUnionFitting(s, 10, "GBT_PEHD_Coude45", Nothing, 3)
         ' Rows Soudure | Bride: a click on Bride deselects the Windows Forms row Soudure, then selects Bride; OK on a later tick.
         Dim clickBride = Sub(form As CFDlgChangeUnion)
                              Dim rows = DirectCast(form.Controls.Find("ListView", True).Single(), System.Windows.Forms.ListView).Items
@@ -86,6 +87,27 @@ Public Class UnionCommandTests
         Assert.Equal(Result.Succeeded, RunChangeTypeUnion(s, clickBride, AddressOf PressOk))
         Assert.Equal(CInt(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Bride), pehd.AsInteger())
         Assert.Equal(3, steel.AsInteger())
+        ' A PEHD fitting that lacks UnionsMayBe is left alone, also after one that has it.
+        Assert.Equal(3, noUnionsMayBe.AsInteger())
+    End Sub
+
+    <Fact>
+    Public Sub ChangeTypeUnionKeepsTheUnionOfAJointJoinedToAnotherFitting()
+        Dim s As New RevitScene()
+        Dim joint = AddUnionFitting(s, 0, "GBT_PEHD_TE", 4, 3)
+        Dim pehd = s.Doc.Elements.OfType(Of FamilyInstance)().Single()
+        pehd.AddParameter(New Autodesk.Revit.DB.Parameter("X1_UnionWith", 0))
+        Dim other = s.AddFitting(XYZ.Zero, XYZ.Zero, -XYZ.BasisX)
+        RevitScene.Ends(pehd)(0).ConnectTo(RevitScene.Ends(other)(0))
+        ' Two parts nested at the joint: the union (XC_UNION 1), then one without XC_UNION.
+        For Each xcUnion In {1, -1}
+            Dim partType = s.Doc.AddElement(New FamilySymbol With {.Name = "part"})
+            If xcUnion > 0 Then partType.AddParameter(New Autodesk.Revit.DB.Parameter("XC_UNION", xcUnion))
+            pehd.SubComponentIds.Add(s.Doc.AddElement(New FamilyInstance With {.TypeId = partType.Id, .Location = New LocationPoint With {.Point = XYZ.Zero}}).Id)
+        Next
+        ' Joint 1 is joined to another fitting, so the Bride answered is not written there.
+        Assert.Equal(Result.Succeeded, RunChangeTypeUnion(s, AddressOf PressOk))
+        Assert.Equal(3, joint.AsInteger())
     End Sub
 
 End Class
