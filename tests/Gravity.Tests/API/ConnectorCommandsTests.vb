@@ -2,7 +2,7 @@ Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.UI
 Imports Gravity.API
 
-''' <summary>CmdConnectTo and CmdDisConnectTo (buttons BtnConnectTo / BtnDisConnectTo).</summary>
+''' <summary>CmdConnectTo and CmdDisConnectTo (buttons BtnConnectTo / BtnDisConnectTo), and CmdGetAngleConnectors.</summary>
 Public Class ConnectorCommandsTests
 
     <Fact>
@@ -33,6 +33,18 @@ Public Class ConnectorCommandsTests
         Assert.False(RevitScene.Ends(pipe)(1).IsConnected)
         ' No pick left: Esc.
         Assert.Equal(Result.Cancelled, s.Run(New CmdConnectTo()))
+    End Sub
+
+    <Fact>
+    Public Sub ReportsTheAngleBetweenTheTwoConnectorsDirections()
+        Dim s As New RevitScene()
+        s.Doc.ActiveView = s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim elbow = s.AddFitting(New XYZ(5.2, 0, 0), New XYZ(5, 0, 0), -XYZ.BasisX, New XYZ(5.2, 0.2, 0), XYZ.BasisY)
+        s.Pick(elbow, New XYZ(5.05, 0, 0))
+        s.Pick(elbow, New XYZ(5.2, 0.15, 0))
+        Dim message As String = String.Empty
+        Assert.Equal(Result.Succeeded, New CmdGetAngleConnectors().Execute(s.Data, message, New ElementSet()))
+        Assert.StartsWith("l'angle en degrée est de : 90°", message)
     End Sub
 
 End Class

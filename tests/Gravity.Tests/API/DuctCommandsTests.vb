@@ -41,6 +41,20 @@ Public Class DuctCommandsTests
     End Sub
 
     <Fact>
+    Public Sub ExtendsTheDuctStartEndAndKeepsItsDirection()
+        Dim s As New RevitScene()
+        Dim duct = AddDuct(s, New XYZ(0, 4, 0), XYZ.Zero)
+        Dim fit = s.AddFitting(New XYZ(0, 6.2, 0), New XYZ(0, 6, 0), -XYZ.BasisY)
+        s.Pick(duct, New XYZ(0, 3.5, 0))
+        s.Pick(fit, New XYZ(0, 6.05, 0))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdExtendDuctToFitting()))
+        Assert.True(Axis(duct).GetEndPoint(0).IsAlmostEqualTo(New XYZ(0, 6, 0)))
+        Assert.True(Axis(duct).GetEndPoint(1).IsAlmostEqualTo(XYZ.Zero))
+        Assert.True(RevitScene.Ends(fit)(0).IsConnectedTo(RevitScene.Ends(duct)(0)))
+    End Sub
+
+    <Fact>
     Public Sub InsertsADuctOfThePickedTypeBetweenTwoFittings()
         Dim s As New RevitScene()
         Dim model = AddDuct(s, New XYZ(0, 5, 0), New XYZ(2, 5, 0))

@@ -27,6 +27,36 @@ Public Class ExtendAndInsertCommandsTests
     End Sub
 
     <Fact>
+    Public Sub ExtendsThePipeStartEndAndKeepsItsDirection()
+        Dim s As New RevitScene()
+        ' Drawn towards its fixed end: the end near the fitting is the curve's start.
+        Dim pipe = s.AddPipe(New XYZ(4, 0, 0), XYZ.Zero)
+        Dim tee = s.AddFitting(New XYZ(5.2, 0, 0), New XYZ(5, 0, 0), -XYZ.BasisX)
+        s.Pick(pipe, New XYZ(3.5, 0, 0))
+        s.Pick(tee, New XYZ(5.05, 0, 0))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdExtendPipeToFitting()))
+
+        Dim axis = CType(pipe.Location, LocationCurve).Curve
+        Assert.True(axis.GetEndPoint(0).IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        s.AssertJoined()
+        RevitScene.AssertFreeEndAt(pipe, XYZ.Zero)
+    End Sub
+
+    <Fact>
+    Public Sub ExtendsAPipeThatBelongsToNoSystem()
+        Dim s As New RevitScene()
+        Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(4, 0, 0))
+        pipe.MEPSystem = Nothing
+        Dim tee = s.AddFitting(New XYZ(5.2, 0, 0), New XYZ(5, 0, 0), -XYZ.BasisX)
+        s.Pick(pipe, New XYZ(3.5, 0, 0))
+        s.Pick(tee, New XYZ(5.05, 0, 0))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdExtendPipeToFitting()))
+        Assert.True(RevitScene.Ends(tee)(0).IsConnected)
+    End Sub
+
+    <Fact>
     Public Sub RefusesAFittingOffThePipeAxis()
         Dim s As New RevitScene()
         Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(4, 0, 0))
