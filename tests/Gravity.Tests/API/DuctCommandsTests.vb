@@ -5,20 +5,27 @@ Imports Gravity.API
 
 ''' <summary>
 ''' The duct side of extend/insert: CmdExtendDuctToFitting (BtnExtendDuctToFitting), CmdInsertDuct
-''' (BtnInsertDuct, between two fittings) and CmdInsertDuctBetweenTwoDuct (BtnInsertTwoDuct).
+''' (BtnInsertDuct, between two fittings) and CmdInsertDuctBetweenTwoDuct (BtnInsertTwoDuct);
+''' CmdPlaceUnionDuct (PlaceDucts.vb) splits a duct around a union.
 ''' </summary>
 Public Class DuctCommandsTests
 
-    ''' <summary>A round duct from p0 to p1 (feet), an end connector at each end.</summary>
-    Friend Shared Function AddDuct(s As RevitScene, p0 As XYZ, p1 As XYZ) As Duct
-        Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = "Rond"})
+    ''' <summary>A round duct from p0 to p1 (feet), an end connector at each end; rectangular (0.8 x 0.4 ft) when asked.</summary>
+    Friend Shared Function AddDuct(s As RevitScene, p0 As XYZ, p1 As XYZ, Optional rectangular As Boolean = False) As Duct
+        Dim shape = If(rectangular, ConnectorProfileType.Rectangular, ConnectorProfileType.Round)
+        Dim dt As DuctType = s.Doc.AddElement(New DuctType With {.Name = If(rectangular, "Rectangulaire", "Rond"), .Shape = shape})
         Dim d As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .TypeId = dt.Id,
-                                                       .LevelId = s.Level.Id, .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
+                                                       .LevelId = s.Level.Id, .ReferenceLevel = s.Level, .Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
         d.MEPSystem = s.Doc.AddElement(New MEPSystem With {.Name = "Soufflage 1"})
-        d.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, 0.5))
+        If rectangular Then
+            d.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_WIDTH_PARAM, 0.8))
+            d.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_HEIGHT_PARAM, 0.4))
+        Else
+            d.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM, 0.5))
+        End If
         Dim dir As XYZ = (p1 - p0).Normalize()
-        d.ConnectorManager.Add(New Connector(d, p0, dir.Negate()) With {.Radius = 0.25})
-        d.ConnectorManager.Add(New Connector(d, p1, dir) With {.Radius = 0.25})
+        d.ConnectorManager.Add(New Connector(d, p0, dir.Negate()) With {.Radius = 0.25, .Shape = shape})
+        d.ConnectorManager.Add(New Connector(d, p1, dir) With {.Radius = 0.25, .Shape = shape})
         Return d
     End Function
 
@@ -88,6 +95,20 @@ Public Class DuctCommandsTests
         Assert.Equal(s.Level.Id, inserted.LevelId)
         Assert.True(Axis(inserted).GetEndPoint(0).IsAlmostEqualTo(New XYZ(3, 0, 0)))
         Assert.True(Axis(inserted).GetEndPoint(1).IsAlmostEqualTo(New XYZ(5, 0, 0)))
+    End Sub
+
+    <Fact>
+    Public Sub UnionDuctSplitsARectangularDuctAndKeepsItsWidthAndHeight()
+        Dim s As New RevitScene()
+        Dim duct = AddDuct(s, New XYZ(2, 0, 0), New XYZ(8, 0, 0), rectangular:=True)
+        s.Pick(duct, New XYZ(5, 0, 0))
+
+        Assert.Equal(Result.Succeeded, s.Run(New CmdPlaceUnionDuct()))
+        Assert.Null(s.Doc.GetElement(duct.Id))
+        Dim halves = s.Doc.Elements.OfType(Of Duct)().ToList()
+        Assert.Equal(2, halves.Count)
+        Assert.All(halves, Sub(h) Assert.Equal(0.8, h.get_Parameter(BuiltInParameter.RBS_CURVE_WIDTH_PARAM).AsDouble(), 6))
+        Assert.All(halves, Sub(h) Assert.Equal(0.4, h.get_Parameter(BuiltInParameter.RBS_CURVE_HEIGHT_PARAM).AsDouble(), 6))
     End Sub
 
 End Class
