@@ -37,4 +37,14 @@ Public Class PlaceFittingCommandsTests
         Assert.False(RevitScene.Ends(source)(0).IsConnected)
     End Sub
 
+    <Fact>
+    Public Sub RefusesATargetConnectorThatIsNotRound()
+        Dim source As FamilyInstance = Nothing, target As FamilyInstance = Nothing
+        Dim s = Scene(source, target)
+        RevitScene.Ends(target)(0).Shape = ConnectorProfileType.Rectangular
+        Assert.Equal(Result.Cancelled, s.Run(New CmdPlaceFittingAndConnect()))
+        Assert.True(CType(source.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(10.2, 3, 0)))
+        Assert.False(RevitScene.Ends(source)(0).IsConnected)
+    End Sub
+
 End Class
