@@ -6,7 +6,8 @@ Imports Gravity.API.DataExtention
 Imports Gravity.API.ModularSupportSystem
 
 ''' <summary>
-''' CmdGetInfosConnector (BtnGetInfosConnector) shows points in feet; CmdInsertPipe (BtnInsertPipe)
+''' CmdGetInfosConnector (BtnGetInfosConnector) shows points in feet; CmdPlaceNewXYZ_OnConnector puts
+''' an XYZ marker on the picked connector; CmdInsertPipe (BtnInsertPipe)
 ''' takes the type of the pipe on the chosen connector; CmdReplaceClampToFace
 ''' (BtnCmdReplaceClampToFace) keeps the clamp's minimum length to its face.
 ''' </summary>
@@ -34,6 +35,20 @@ Public Class NearConnectorAndUnitsTests
         Dim shown = Dialogs(Sub() Assert.Equal(Result.Succeeded, s.Run(New CmdGetInfosConnector())))
         Assert.Contains("Pick Point : (5, 2, 3)", shown)
         Assert.Contains("Connecteur Point : (6, 2, 3)", shown)
+    End Sub
+
+    <Fact>
+    Public Sub NewXYZOnConnectorPlacesTheMarkerOnThePickedPipesLevelAtItsNearEnd()
+        Dim s As New RevitScene()
+        s.Doc.ActiveView = s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim cat = Category.GetCategory(s.Doc, BuiltInCategory.OST_PipeFitting)
+        s.Doc.AddElement(New FamilySymbol With {.Category = cat, .Name = "XYZ", .Family = s.Doc.AddElement(New Family With {.Name = "XYZ SCU"})})
+        Dim pipe = s.AddPipe(New XYZ(1, 2, 3), New XYZ(6, 2, 3))
+        s.Pick(pipe, New XYZ(5, 2, 3))
+        Assert.Equal(Result.Succeeded, s.Run(New CmdPlaceNewXYZ_OnConnector()))
+        Dim marker = s.Doc.Elements.OfType(Of FamilyInstance)().Single()
+        Assert.Equal(s.Level.Id, marker.LevelId)
+        Assert.True(CType(marker.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(6, 2, 3)))
     End Sub
 
     <Fact>
