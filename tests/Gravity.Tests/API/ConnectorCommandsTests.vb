@@ -47,4 +47,14 @@ Public Class ConnectorCommandsTests
         Assert.StartsWith("l'angle en degrée est de : 90°", message)
     End Sub
 
+    <Fact>
+    Public Sub ThePipePickedTwiceIsNotJoinedToItself()
+        Dim s As New RevitScene()
+        Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(5, 0, 0))
+        s.Pick(pipe, New XYZ(0.1, 0, 0))
+        s.Pick(pipe, New XYZ(4.9, 0, 0))
+        Assert.Equal(Result.Cancelled, s.Run(New CmdConnectTo()))
+        Assert.All(RevitScene.Ends(pipe), Sub(c) Assert.False(c.IsConnected))
+    End Sub
+
 End Class
