@@ -92,4 +92,56 @@ Public Class UpdaterTests
         Assert.True(duct.GetEntity(ductSchema).Get(Of XYZ)("StartPoint", UnitTypeId.Centimeters).IsAlmostEqualTo(New XYZ(0, 2, 0)))
     End Sub
 
+    ''' <summary>A duct from (0,0,0) to (10,0,0), on no system.</summary>
+    Private Shared Function AddDuct(s As RevitScene) As Duct
+        Dim duct As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .LevelId = s.Level.Id,
+                                                          .Location = New LocationCurve With {.Curve = Line.CreateBound(XYZ.Zero, New XYZ(10, 0, 0))}})
+        duct.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        Return duct
+    End Function
+
+    ''' <summary>The duct's stored data: the ends and length it has, and the clamps it holds.</summary>
+    Private Shared Sub StoreDuct(duct As Duct, ParamArray clampIds As ElementId())
+        Dim ent As New Entity(SchemaOf(Gravity.API.DataExtention.SchemaType.Duct))
+        ent.Set(Of Double)("Length", 304.8, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("StartPoint", XYZ.Zero, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("EndPoint", New XYZ(10, 0, 0), UnitTypeId.Centimeters)
+        ent.Set(Of IList(Of ElementId))("ClampIds", clampIds.ToList())
+        duct.SetEntity(ent)
+    End Sub
+
+    <Fact>
+    Public Sub AResizedDuctOnNoSystemSizesItsClampsPastOneSinceDeleted()
+        Dim s As New RevitScene()
+        s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim duct = AddDuct(s)
+        Dim clamp = AddClamp(s, New XYZ(3, 0, 0), duct, 3.0)
+        ' The clamp follows the duct's system type, and the duct is on no system.
+        clamp.AddParameter(New Autodesk.Revit.DB.Parameter("Type System Dependency", "Soufflage"))
+        StoreDuct(duct, New ElementId(999999L), clamp.Id)
+        duct.Diameter = 0.5
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Modified.Add(duct.Id)
+        data.Trigger(duct.Id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_CURVE_DIAMETER_PARAM)))
+        Call New CsDuctUpdater(App).Execute(data)
+
+        Assert.Equal(0.5, clamp.LookupParameter("d").AsDouble(), 9)
+    End Sub
+
+    <Fact>
+    Public Sub ACopiedDuctDropsTheDataItCopied()
+        Dim s As New RevitScene()
+        Dim original = AddDuct(s)
+        Dim clamp = AddClamp(s, New XYZ(3, 0, 0), original, 3.0)
+        Dim copy = AddDuct(s)
+        StoreDuct(copy, clamp.Id)
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Added.Add(copy.Id)
+        Call New CsDuctUpdater(App).Execute(data)
+
+        Assert.False(copy.GetEntity(SchemaOf(Gravity.API.DataExtention.SchemaType.Duct)).IsValid())
+    End Sub
+
 End Class
