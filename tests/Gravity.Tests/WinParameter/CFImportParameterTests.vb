@@ -22,7 +22,8 @@ Namespace WinParameter
 
         ''' <summary>
         ''' The dialog reads the profiles file and the shared parameter file of the folder kept in
-        ''' the registry, selects the last profile, counts the families; OK keeps the choice.
+        ''' the registry, selects the last profile, counts the families; OK keeps the choice and the
+        ''' file filter the user typed.
         ''' </summary>
         <Fact>
         Public Sub ProfileAndFoldersKeptInTheRegistry()
@@ -43,6 +44,7 @@ Namespace WinParameter
                     Assert.Equal(1, Dialog.FamiliesFilesCount)
                     Assert.Equal({"Communs", "Cotes"}, Dialog.ListGroup.Where(Function(g, i) i Mod 3 = 2))
 
+                    Dialog.Controls.Find("ChpFilterFiles", True)(0).Text = "Bride*.rfa"
                     Dialog.AcceptButton.PerformClick()
 
                     Assert.Equal(DialogResult.OK, Dialog.DialogResult)
@@ -52,6 +54,7 @@ Namespace WinParameter
                 Assert.Equal("Family Parameter Gaz.txt", CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "FamilyFileName", ""))
                 Assert.Equal("Gaz", CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "LastProfilParameter", ""))
                 Assert.Equal(Families, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FAMILIES", "GravityFamilyBasePath", ""))
+                Assert.Equal("Bride*.rfa", CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "AUTOPARAMETER", "FilterFiles", ""))
             Finally
                 Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\SELRILIN\GRAVITY\" & Version, False)
             End Try
