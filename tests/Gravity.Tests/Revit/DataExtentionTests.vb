@@ -56,6 +56,19 @@ Public Class DataExtentionTests
         Assert.Equal(10.0 / 30.48, e.Get(Of Double)("Length"), 9)
     End Sub
 
+    ''' <summary>With its schema not registered in the session, a clamp or a pipe reads as holding no data, and no error.</summary>
+    <Fact>
+    Public Sub DataOfAnUnregisteredSchemaReadsAsNoDataWithoutError()
+        Dim doc As New Document()
+        Dim unregistered = Guid.NewGuid().ToString()
+        Dim clamp As New CsDataClampsUtils(doc, "2024", "2.0", unregistered, doc.AddElement(New FamilyInstance()))
+        Assert.False(clamp.GetDatasExtention())
+        Assert.False(clamp.AsError)
+        Dim pipe As New CsDataPipesUtils(doc, "2024", "2.0", unregistered, NewPipe(doc, XYZ.Zero, New XYZ(10, 0, 0)))
+        Assert.False(pipe.GetDatasExtention())
+        Assert.False(pipe.AsError)
+    End Sub
+
     <Fact>
     Public Sub V1PipeDataMovesToTheV2SchemaWithoutInvalidClampIds()
         Dim doc As New Document()
