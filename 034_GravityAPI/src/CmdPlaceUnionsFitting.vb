@@ -125,7 +125,9 @@ Public Class CmdPlaceUnionsFitting
                 Dim TransformOrientationWay As Transform = Transform.Identity
                 ' The X axis follows the pipe from its start toward the picked point.
                 Dim vectorX As XYZ = (pipeLocationMedianPoint - pipeParentStart).Normalize()
-                Dim vectorY As XYZ = vectorX.CrossProduct(vectorX.CrossProduct(If(vectorX.CrossProduct(XYZ.BasisZ).IsZeroLength(), XYZ.BasisY, XYZ.BasisZ))).Normalize().Negate()
+                ' Up, or Y on a vertical pipe, projected square to the pipe.
+                Dim refAxis As XYZ = If(vectorX.CrossProduct(XYZ.BasisZ).IsZeroLength(), XYZ.BasisY, XYZ.BasisZ)
+                Dim vectorY As XYZ = vectorX.CrossProduct(vectorX.CrossProduct(refAxis)).Normalize().Negate()
                 Dim vectorZ As XYZ = vectorY.CrossProduct(vectorX)
                 TransformOrientationWay.BasisX = vectorX
                 TransformOrientationWay.BasisY = vectorZ
