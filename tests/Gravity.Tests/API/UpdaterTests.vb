@@ -72,16 +72,9 @@ Public Class UpdaterTests
         s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
         Dim ductSchema = SchemaOf(Gravity.API.DataExtention.SchemaType.Duct)
         ' The duct was stored from (0,0,0) to (10,0,0) and has been moved 2 ft along Y.
-        Dim duct As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .LevelId = s.Level.Id,
-                                                          .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, 2, 0), New XYZ(10, 2, 0))}})
-        duct.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        Dim duct = AddDuct(s, 2)
         Dim clamp = AddClamp(s, New XYZ(3, 0, 0), duct, 3.0)
-        Dim ent As New Entity(ductSchema)
-        ent.Set(Of Double)("Length", 304.8, UnitTypeId.Centimeters)
-        ent.Set(Of XYZ)("StartPoint", XYZ.Zero, UnitTypeId.Centimeters)
-        ent.Set(Of XYZ)("EndPoint", New XYZ(10, 0, 0), UnitTypeId.Centimeters)
-        ent.Set(Of IList(Of ElementId))("ClampIds", New List(Of ElementId) From {clamp.Id})
-        duct.SetEntity(ent)
+        StoreDuct(duct, clamp.Id)
 
         Dim data As New UpdaterData(s.Doc)
         data.Modified.Add(duct.Id)
@@ -92,15 +85,15 @@ Public Class UpdaterTests
         Assert.True(duct.GetEntity(ductSchema).Get(Of XYZ)("StartPoint", UnitTypeId.Centimeters).IsAlmostEqualTo(New XYZ(0, 2, 0)))
     End Sub
 
-    ''' <summary>A duct from (0,0,0) to (10,0,0), on no system.</summary>
-    Private Shared Function AddDuct(s As RevitScene) As Duct
+    ''' <summary>A duct from (0,y,0) to (10,y,0), on no system.</summary>
+    Private Shared Function AddDuct(s As RevitScene, Optional y As Double = 0) As Duct
         Dim duct As Duct = s.Doc.AddElement(New Duct With {.Category = Category.GetCategory(s.Doc, BuiltInCategory.OST_DuctCurves), .LevelId = s.Level.Id,
-                                                          .Location = New LocationCurve With {.Curve = Line.CreateBound(XYZ.Zero, New XYZ(10, 0, 0))}})
+                                                          .Location = New LocationCurve With {.Curve = Line.CreateBound(New XYZ(0, y, 0), New XYZ(10, y, 0))}})
         duct.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
         Return duct
     End Function
 
-    ''' <summary>The duct's stored data: the ends and length it has, and the clamps it holds.</summary>
+    ''' <summary>The duct's stored data: ends (0,0,0) and (10,0,0), its length, and the clamps it holds.</summary>
     Private Shared Sub StoreDuct(duct As Duct, ParamArray clampIds As ElementId())
         Dim ent As New Entity(SchemaOf(Gravity.API.DataExtention.SchemaType.Duct))
         ent.Set(Of Double)("Length", 304.8, UnitTypeId.Centimeters)
