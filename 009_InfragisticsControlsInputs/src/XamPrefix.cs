@@ -129,23 +129,20 @@ XamInputGroupItem.SetInnerProperty<XamPrefix>((XamPrefix)(object)d, e.NewValue, 
         /// </summary>
         internal override void OnImplementation_PropertyChanged(string propertyName)
         {
-            bool flag = string.IsNullOrEmpty(propertyName);
-            if (flag)
+            if (string.IsNullOrEmpty(propertyName))
             {
                 this.SetCurrentValue(XamPrefix.IsDisabledProperty, this.Implementation.IsDisabled);
                 this.SetCurrentValue(XamPrefix.IsHoverProperty, this.Implementation.IsHover);
             }
             else
             {
-                bool flag2 = propertyName == "IsDisabled";
-                if (flag2)
+                if (propertyName == "IsDisabled")
                 {
                     this.SetCurrentValue(XamPrefix.IsDisabledProperty, this.Implementation.IsDisabled);
                 }
                 else
                 {
-                    bool flag3 = propertyName == "IsHover";
-                    if (flag3)
+                    if (propertyName == "IsHover")
                     {
                     this.SetCurrentValue(XamPrefix.IsHoverProperty, this.Implementation.IsHover);
                 }
@@ -154,8 +151,7 @@ XamInputGroupItem.SetInnerProperty<XamPrefix>((XamPrefix)(object)d, e.NewValue, 
             // The base handles its own properties first. PropertyChanged is then raised here only
             // for the two names this class owns.
             base.OnImplementation_PropertyChanged(propertyName);
-            bool flag4 = propertyName == "IsDisabled" || propertyName == "IsHover";
-            if (flag4)
+            if (propertyName == "IsDisabled" || propertyName == "IsHover")
             {
                 this.OnPropertyChanged(propertyName);
             }

@@ -48,8 +48,7 @@ namespace Infragistics.Controls.Inputs
             _implementation = impl;
             this._implementation.ExternalObject = this;
             INotifyPropertyChanged implementation_INotifyPropertyChanged = this._implementation;
-            bool flag = implementation_INotifyPropertyChanged != null;
-            if (flag)
+            if (implementation_INotifyPropertyChanged != null)
             {
                 implementation_INotifyPropertyChanged.PropertyChanged += new PropertyChangedEventHandler(this.OnImplementation_PropertyChangedImpl);
             }
@@ -321,8 +320,7 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
         /// </summary>
         private void OnImplementation_PropertyChangedImpl(object sender, PropertyChangedEventArgs e)
         {
-            bool flag = this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet;
-            if (!flag)
+            if (!(this._innerPropertyBeingSet != null && e.PropertyName == this._innerPropertyBeingSet))
             {
                 this.OnImplementation_PropertyChanged(e.PropertyName);
             }
@@ -335,8 +333,7 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
         /// </summary>
         internal virtual void OnImplementation_PropertyChanged(string propertyName)
         {
-            bool flag = string.IsNullOrEmpty(propertyName);
-            if (flag)
+            if (string.IsNullOrEmpty(propertyName))
             {
                 this.SetValue(XamRipple.ActualHoverColorPropertyKey, this.Implementation.ActualHoverColor);
                 this.SetValue(XamRipple.ActualRippleColorPropertyKey, this.Implementation.ActualRippleColor);
@@ -350,64 +347,55 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
             }
             else
             {
-                bool flag2 = propertyName == "ActualHoverColor";
-                if (flag2)
+                if (propertyName == "ActualHoverColor")
                 {
                     this.SetValue(XamRipple.ActualHoverColorPropertyKey, this.Implementation.ActualHoverColor);
                 }
                 else
                 {
-                    bool flag3 = propertyName == "ActualRippleColor";
-                    if (flag3)
+                    if (propertyName == "ActualRippleColor")
                     {
                         this.SetValue(XamRipple.ActualRippleColorPropertyKey, this.Implementation.ActualRippleColor);
                     }
                     else
                     {
-                        bool flag4 = propertyName == "EventSource";
-                        if (flag4)
+                        if (propertyName == "EventSource")
                         {
                             this.SetCurrentValue(XamRipple.EventSourceProperty, this.Implementation.EventSource);
                         }
                         else
                         {
-                            bool flag5 = propertyName == "HoverColor";
-                            if (flag5)
+                            if (propertyName == "HoverColor")
                             {
                                 this.SetCurrentValue(XamRipple.HoverColorProperty, this.Implementation.HoverColor);
                             }
                             else
                             {
-                                bool flag6 = propertyName == "IsCentered";
-                                if (flag6)
+                                if (propertyName == "IsCentered")
                                 {
                                     this.SetCurrentValue(XamRipple.IsCenteredProperty, this.Implementation.IsCentered);
                                 }
                                 else
                                 {
-                                    bool flag7 = propertyName == "IsDisabled";
-                                    if (flag7)
+                                    if (propertyName == "IsDisabled")
                                     {
                                         this.SetCurrentValue(XamRipple.IsDisabledProperty, this.Implementation.IsDisabled);
                                     }
                                     else
                                     {
-                                        bool flag8 = propertyName == "IsHoverEnabled";
-                                        if (flag8)
+                                        if (propertyName == "IsHoverEnabled")
                                         {
                                             this.SetCurrentValue(XamRipple.IsHoverEnabledProperty, this.Implementation.IsHoverEnabled);
                                         }
                                         else
                                         {
-                                            bool flag9 = propertyName == "RippleColor";
-                                            if (flag9)
+                                            if (propertyName == "RippleColor")
                                             {
                                                 this.SetCurrentValue(XamRipple.RippleColorProperty, this.Implementation.RippleColor);
                                             }
                                             else
                                             {
-                                                bool flag10 = propertyName == "RippleDuration";
-                                                if (flag10)
+                                                if (propertyName == "RippleDuration")
                                                 {
                                                     this.SetCurrentValue(XamRipple.RippleDurationProperty, this.Implementation.RippleDuration);
                                                 }
@@ -423,15 +411,13 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
             // PropertyChanged is re-raised with an empty name for a full refresh, meaning all
             // properties. It is raised for a specific name only if that name is one of the nine
             // mirrored here. Unknown names raise nothing.
-            bool flag11 = string.IsNullOrEmpty(propertyName);
-            if (flag11)
+            if (string.IsNullOrEmpty(propertyName))
             {
                 this.OnPropertyChanged("");
             }
             else
             {
-                bool flag12 = propertyName == "ActualHoverColor" || propertyName == "ActualRippleColor" || propertyName == "EventSource" || propertyName == "HoverColor" || propertyName == "IsCentered" || propertyName == "IsDisabled" || propertyName == "IsHoverEnabled" || propertyName == "RippleColor" || propertyName == "RippleDuration";
-                if (flag12)
+                if (propertyName == "ActualHoverColor" || propertyName == "ActualRippleColor" || propertyName == "EventSource" || propertyName == "HoverColor" || propertyName == "IsCentered" || propertyName == "IsDisabled" || propertyName == "IsHoverEnabled" || propertyName == "RippleColor" || propertyName == "RippleDuration")
                 {
                     this.OnPropertyChanged(propertyName);
                 }
@@ -469,8 +455,7 @@ XamRipple.SetInnerProperty<XamRipple>((XamRipple)(object)d, e.NewValue, delegate
         protected virtual void OnPropertyChanged(string propertyName)
         {
             PropertyChangedEventHandler value_propertyChanged = this._propertyChanged;
-            bool flag = value_propertyChanged != null;
-            if (flag)
+            if (value_propertyChanged != null)
             {
                 value_propertyChanged(this, new PropertyChangedEventArgs(propertyName));
             }

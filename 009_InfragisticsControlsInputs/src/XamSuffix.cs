@@ -127,23 +127,20 @@ XamInputGroupItem.SetInnerProperty<XamSuffix>((XamSuffix)(object)d, e.NewValue, 
         /// </summary>
         internal override void OnImplementation_PropertyChanged(string propertyName)
         {
-            bool flag = string.IsNullOrEmpty(propertyName);
-            if (flag)
+            if (string.IsNullOrEmpty(propertyName))
             {
                 this.SetCurrentValue(XamSuffix.IsDisabledProperty, this.Implementation.IsDisabled);
                 this.SetCurrentValue(XamSuffix.IsHoverProperty, this.Implementation.IsHover);
             }
             else
             {
-                bool flag2 = propertyName == "IsDisabled";
-                if (flag2)
+                if (propertyName == "IsDisabled")
                 {
                     this.SetCurrentValue(XamSuffix.IsDisabledProperty, this.Implementation.IsDisabled);
                 }
                 else
                 {
-                    bool flag3 = propertyName == "IsHover";
-                    if (flag3)
+                    if (propertyName == "IsHover")
                     {
                     this.SetCurrentValue(XamSuffix.IsHoverProperty, this.Implementation.IsHover);
                 }
@@ -152,8 +149,7 @@ XamInputGroupItem.SetInnerProperty<XamSuffix>((XamSuffix)(object)d, e.NewValue, 
             // The base handles its own names first. PropertyChanged is then raised only for
             // IsDisabled and IsHover.
             base.OnImplementation_PropertyChanged(propertyName);
-            bool flag4 = propertyName == "IsDisabled" || propertyName == "IsHover";
-            if (flag4)
+            if (propertyName == "IsDisabled" || propertyName == "IsHover")
             {
                 this.OnPropertyChanged(propertyName);
             }
