@@ -193,57 +193,55 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (this._nativeButton == null)
                 return;
-            // Defaults before the density switch. num1 to num4 are icon sizes, num5 to num8 are
-            // Fab sizes, num9 and num10 are the normal minimum width and height, and thickness1 to
-            // thickness3 are the icon, Fab and normal paddings. Densities not matched by the
-            // switch keep these values.
-            var num1 = this.GetRemSize(2.25);
-            var num2 = this.GetRemSize(2.25);
-            var num3 = this.GetRemSize(2.25);
-            var num4 = this.GetRemSize(2.25);
-            var num5 = this.GetRemSize(3.5);
-            var num6 = this.GetRemSize(3.5);
-            var num7 = this.GetRemSize(3.5);
-            var num8 = this.GetRemSize(3.5);
-            var num9 = this.GetRemSize(5.5);
-            var num10 = this.GetRemSize(2.25);
-            Thickness thickness1 = this.Thickness(0.0);
-            Thickness thickness2 = this.Thickness(this.GetRemSize(0.9375));
-            Thickness thickness3 = this.Thickness(this.GetRemSize(1.0), this.GetRemSize(0.5625), this.GetRemSize(1.0), this.GetRemSize(0.5625));
+            // Defaults before the density switch for the icon, Fab and normal sizes and paddings.
+            // Densities not matched by the switch keep these values.
+            var SMALLICON_MINWIDTH = this.GetRemSize(2.25);
+            var SMALLICON_HEIGHT = this.GetRemSize(2.25);
+            var SMALLICON_MINHEIGHT = this.GetRemSize(2.25);
+            var SMALLICON_WIDTH = this.GetRemSize(2.25);
+            var SMALLFAB_MINWIDTH = this.GetRemSize(3.5);
+            var SMALLFAB_MINHEIGHT = this.GetRemSize(3.5);
+            var SMALLFAB_HEIGHT = this.GetRemSize(3.5);
+            var SMALLFAB_WIDTH = this.GetRemSize(3.5);
+            var SMALLRECT_MINWIDTH = this.GetRemSize(5.5);
+            var SMALLRECT_MINHEIGHT = this.GetRemSize(2.25);
+            Thickness ZEROSPACE = this.Thickness(0.0);
+            Thickness SATURNFAB_PADDING = this.Thickness(this.GetRemSize(0.9375));
+            Thickness SMALLRECT_PADDING = this.Thickness(this.GetRemSize(1.0), this.GetRemSize(0.5625), this.GetRemSize(1.0), this.GetRemSize(0.5625));
             switch (this.Model.ActualDensity)
             {
                 case ControlDisplayDensity.Comfortable:
-                    thickness3 = this.Thickness(this.GetRemSize(0.75), this.GetRemSize(0.375), this.GetRemSize(0.75), this.GetRemSize(0.375));
-                    num10 = this.GetRemSize(1.875);
-                    num5 = this.GetRemSize(3.0);
-                    num6 = this.GetRemSize(3.0);
-                    num7 = this.GetRemSize(3.0);
-                    num8 = this.GetRemSize(3.0);
-                    thickness2 = this.Thickness(this.GetRemSize(0.6875));
+                    SMALLRECT_PADDING = this.Thickness(this.GetRemSize(0.75), this.GetRemSize(0.375), this.GetRemSize(0.75), this.GetRemSize(0.375));
+                    SMALLRECT_MINHEIGHT = this.GetRemSize(1.875);
+                    SMALLFAB_MINWIDTH = this.GetRemSize(3.0);
+                    SMALLFAB_MINHEIGHT = this.GetRemSize(3.0);
+                    SMALLFAB_HEIGHT = this.GetRemSize(3.0);
+                    SMALLFAB_WIDTH = this.GetRemSize(3.0);
+                    SATURNFAB_PADDING = this.Thickness(this.GetRemSize(0.6875));
                     break;
                 case ControlDisplayDensity.Cosy:
-                    thickness3 = this.Thickness(this.GetRemSize(1.0), this.GetRemSize(0.1875), this.GetRemSize(1.0), this.GetRemSize(0.1875));
-                    num10 = this.GetRemSize(1.5);
-                    num6 = this.GetRemSize(2.5);
-                    num5 = this.GetRemSize(2.5);
-                    num8 = this.GetRemSize(2.5);
-                    num7 = this.GetRemSize(2.5);
-                    thickness2 = this.Thickness(this.GetRemSize(0.4375));
+                    SMALLRECT_PADDING = this.Thickness(this.GetRemSize(1.0), this.GetRemSize(0.1875), this.GetRemSize(1.0), this.GetRemSize(0.1875));
+                    SMALLRECT_MINHEIGHT = this.GetRemSize(1.5);
+                    SMALLFAB_MINHEIGHT = this.GetRemSize(2.5);
+                    SMALLFAB_MINWIDTH = this.GetRemSize(2.5);
+                    SMALLFAB_WIDTH = this.GetRemSize(2.5);
+                    SMALLFAB_HEIGHT = this.GetRemSize(2.5);
+                    SATURNFAB_PADDING = this.Thickness(this.GetRemSize(0.4375));
                     break;
                 // Compact is the only density that also shrinks the icon size, from 2.25 rem to 1
                 // rem.
                 case ControlDisplayDensity.Compact:
-                    thickness3 = this.Thickness(this.GetRemSize(0.5), this.GetRemSize(0.09375), this.GetRemSize(0.5), this.GetRemSize(0.09375));
-                    num10 = this.GetRemSize(0.5);
-                    num6 = this.GetRemSize(1.5);
-                    num5 = this.GetRemSize(1.5);
-                    num8 = this.GetRemSize(1.5);
-                    num7 = this.GetRemSize(1.5);
-                    thickness2 = this.Thickness(this.GetRemSize(0.21875));
-                    num3 = this.GetRemSize(1.0);
-                    num1 = this.GetRemSize(1.0);
-                    num4 = this.GetRemSize(1.0);
-                    num2 = this.GetRemSize(1.0);
+                    SMALLRECT_PADDING = this.Thickness(this.GetRemSize(0.5), this.GetRemSize(0.09375), this.GetRemSize(0.5), this.GetRemSize(0.09375));
+                    SMALLRECT_MINHEIGHT = this.GetRemSize(0.5);
+                    SMALLFAB_MINHEIGHT = this.GetRemSize(1.5);
+                    SMALLFAB_MINWIDTH = this.GetRemSize(1.5);
+                    SMALLFAB_WIDTH = this.GetRemSize(1.5);
+                    SMALLFAB_HEIGHT = this.GetRemSize(1.5);
+                    SATURNFAB_PADDING = this.Thickness(this.GetRemSize(0.21875));
+                    SMALLICON_MINHEIGHT = this.GetRemSize(1.0);
+                    SMALLICON_MINWIDTH = this.GetRemSize(1.0);
+                    SMALLICON_WIDTH = this.GetRemSize(1.0);
+                    SMALLICON_HEIGHT = this.GetRemSize(1.0);
                     break;
             }
 
@@ -251,34 +249,34 @@ namespace Infragistics.Controls.Inputs.Implementation
             // sides left as NaN fall back to the density value.
             if ((!double.IsNaN(this.Model.ContentPaddingLeft)) || (!double.IsNaN(this.Model.ContentPaddingTop)) || ((!double.IsNaN(this.Model.ContentPaddingRight)) || (!double.IsNaN(this.Model.ContentPaddingBottom))))
             {
-                thickness3 = new Thickness(double.IsNaN(this.Model.ContentPaddingLeft) ? thickness3.Left : this.Model.ContentPaddingLeft, double.IsNaN(this.Model.ContentPaddingTop) ? thickness3.Top : this.Model.ContentPaddingTop, double.IsNaN(this.Model.ContentPaddingRight) ? thickness3.Right : this.Model.ContentPaddingRight, double.IsNaN(this.Model.ContentPaddingBottom) ? thickness3.Bottom : this.Model.ContentPaddingBottom);
+                SMALLRECT_PADDING = new Thickness(double.IsNaN(this.Model.ContentPaddingLeft) ? SMALLRECT_PADDING.Left : this.Model.ContentPaddingLeft, double.IsNaN(this.Model.ContentPaddingTop) ? SMALLRECT_PADDING.Top : this.Model.ContentPaddingTop, double.IsNaN(this.Model.ContentPaddingRight) ? SMALLRECT_PADDING.Right : this.Model.ContentPaddingRight, double.IsNaN(this.Model.ContentPaddingBottom) ? SMALLRECT_PADDING.Bottom : this.Model.ContentPaddingBottom);
             }
             if (this.Model.DisplayType == ButtonDisplayStyle.Icon)
             {
-                this._nativeButton.MinHeight = num3;
-                this._nativeButton.MinWidth = num1;
-                this._actualNativeButton.Padding = thickness1;
-                this._nativeButton.Width = num4;
-                this._nativeButton.Height = num2;
+                this._nativeButton.MinHeight = SMALLICON_MINHEIGHT;
+                this._nativeButton.MinWidth = SMALLICON_MINWIDTH;
+                this._actualNativeButton.Padding = ZEROSPACE;
+                this._nativeButton.Width = SMALLICON_WIDTH;
+                this._nativeButton.Height = SMALLICON_HEIGHT;
                 this._nativeButton.HorizontalAlignment = HorizontalAlignment.Center;
                 this._nativeButton.VerticalAlignment = VerticalAlignment.Center;
             }
             else if (this.Model.DisplayType == ButtonDisplayStyle.Fab)
             {
-                this._nativeButton.MinHeight = num6;
-                this._nativeButton.MinWidth = num5;
-                this._actualNativeButton.Padding = thickness2;
-                this._nativeButton.Width = num8;
-                this._nativeButton.Height = num7;
+                this._nativeButton.MinHeight = SMALLFAB_MINHEIGHT;
+                this._nativeButton.MinWidth = SMALLFAB_MINWIDTH;
+                this._actualNativeButton.Padding = SATURNFAB_PADDING;
+                this._nativeButton.Width = SMALLFAB_WIDTH;
+                this._nativeButton.Height = SMALLFAB_HEIGHT;
                 this._nativeButton.HorizontalAlignment = HorizontalAlignment.Center;
                 this._nativeButton.VerticalAlignment = VerticalAlignment.Center;
                 this._nativeButton.Clip = null;
             }
             else
             {
-                this._nativeButton.MinWidth = num9;
-                this._nativeButton.MinHeight = num10;
-                this._actualNativeButton.Padding = thickness3;
+                this._nativeButton.MinWidth = SMALLRECT_MINWIDTH;
+                this._nativeButton.MinHeight = SMALLRECT_MINHEIGHT;
+                this._actualNativeButton.Padding = SMALLRECT_PADDING;
                 this._nativeButton.HorizontalAlignment = HorizontalAlignment.Stretch;
                 this._nativeButton.VerticalAlignment = VerticalAlignment.Stretch;
                 this._nativeButton.Clip = null;
