@@ -701,12 +701,12 @@ Partial Public Class MainWindow
     ''' <param name="e">      Routed event information. </param>
     Private Sub BtnFindPathFamilies_Click(sender As Object, e As RoutedEventArgs)
 
-        Dim Valid As Boolean
+        Dim Canceled As Boolean
         Try
             Dim DefaultPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
-            Dim FolderPath As String = FilesFolders.FileFolderWinUtils.FindPath(Valid, "Recherche un dossier", DefaultPath)
+            Dim FolderPath As String = FilesFolders.FileFolderWinUtils.FindPath(Canceled, "Recherche un dossier", DefaultPath)
 
-            If FolderPath <> String.Empty And Not Valid Then
+            If FolderPath <> String.Empty And Not Canceled Then
                 InsertPath(FolderPath)
 
                 Application.Current.DoEvents()
