@@ -617,12 +617,12 @@ Public Class CFUpgrader
     Private Function GetFolder(RootFolder As System.Environment.SpecialFolder, FolderFind As String, SelectedPath As String) As String
         Dim selectedFolder As String = String.Empty
         Dim InitialFolder As String = System.Environment.GetFolderPath(RootFolder)
-        Dim NoFolderCreate As Boolean
+        Dim Canceled As Boolean
 
-        Dim ReturnedFolder As String = FindPath(NoFolderCreate, "Recherche le dossier des " & FolderFind, InitialFolder)
-        ' FindPath reports through NoFolderCreate whether a folder was chosen. When it is True, an
+        Dim ReturnedFolder As String = FindPath(Canceled, "Recherche le dossier des " & FolderFind, InitialFolder)
+        ' FindPath reports through Canceled whether a folder was chosen. When it is True, an
         ' empty string is returned.
-        If NoFolderCreate = False Then
+        If Canceled = False Then
             selectedFolder = ReturnedFolder
         End If
         Return selectedFolder
