@@ -390,9 +390,7 @@ Public Class CFUpgrader
     End Sub
 
     Private Function ExistMruValue(ByVal MruList As Dictionary(Of Integer, String), ByVal Value As String) As Boolean
-        Dim MruValue As Boolean = MruList.ContainsValue(Value)
-
-        Return MruValue
+        Return MruList.ContainsValue(Value)
     End Function
 #End Region
 
