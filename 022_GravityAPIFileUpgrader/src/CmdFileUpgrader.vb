@@ -19,7 +19,7 @@ Public Class CmdFileUpgrader
         Dim uiDoc As UIDocument = uiApp.ActiveUIDocument
         Dim app As Autodesk.Revit.ApplicationServices.Application = uiApp.Application
         Dim addinVersion As String = GravityApplication.AddinVersion
-        Dim bTchek As Boolean
+        Dim bOpenFile As Boolean
         Dim sNameFile As String = String.Empty
 
         ' The add-in's document-opened handling is detached while the dialog runs, so files opened
@@ -32,7 +32,7 @@ Public Class CmdFileUpgrader
             controler.ShowDialog(New WindowHandle(handle))
             ' Retry is the dialog's signal that the user asked to open an upgraded file.
             If (controler.DialogResult = DialogResult.Retry) Then
-                bTchek = True
+                bOpenFile = True
                 sNameFile = controler.OpenFileName
             End If
             End Using
@@ -49,7 +49,7 @@ Public Class CmdFileUpgrader
         End Try
 
         ' Ouverture du fichier 
-        If (bTchek) And (sNameFile <> String.Empty) Then
+        If (bOpenFile) And (sNameFile <> String.Empty) Then
             Dim sTitleError As String = "Une erreur c'est produite lors de l'ouverture d'un fichier !."
             Try
                 uiApp.OpenAndActivateDocument(sNameFile)
