@@ -41,7 +41,7 @@ Public Class UpgradeService
         ' The target folder must exist before the log file is created inside it.
         If Not Directory.Exists(Vm.FolderCible) Then Directory.CreateDirectory(Vm.FolderCible)
         Vm.UpdateProgressBar(0)
-        Vm.SetElements(0)
+        Vm.SetElements(System.Windows.Visibility.Visible)
 
         With Vm.WndFilesUpgrader.CtrlProgressBar
             .Minimum = 0
