@@ -279,11 +279,11 @@ Public Class UpgradeService
 
         CsSchemaUtils.ListSchemaRgy()
 
-        Dim ListErasedSchema As Integer = 0
+        Dim ErasedSchema As Integer = 0
         If Not Doc.IsReadOnly And Not Doc.IsWorkshared Then
-            ListErasedSchema = ListErasedSchema + CsSchemaUtils.EraseHoldSchemaAndAllEntities(Doc, False)
+            ErasedSchema = ErasedSchema + CsSchemaUtils.EraseHoldSchemaAndAllEntities(Doc, False)
         End If
-        Return ListErasedSchema
+        Return ErasedSchema
 
     End Function
 
