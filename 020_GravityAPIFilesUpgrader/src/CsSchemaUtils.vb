@@ -88,7 +88,7 @@ Public Class CsSchemaUtils
   Public Shared Function EraseHoldSchemaAndAllEntities(Doc As Document, Optional ShowMessages As Boolean = False) As Integer
 
     ' Proto Test pour effacer les Old Schemas
-    Dim ii As Integer
+    Dim CountDelete As Integer
     Dim SchemaList = ListSchemaObsolete()
 
     If SchemaList.Count > 0 Then
@@ -97,7 +97,7 @@ Public Class CsSchemaUtils
           tx.Start()
 
           ' An error while erasing stops the loop but is swallowed, so the transaction still
-          ' commits. Schemas erased before the failure stay erased, and ii counts only those.
+          ' commits. Schemas erased before the failure stay erased, and CountDelete counts only those.
           Try
             For Each Item In SchemaList
               ' Get the schema guid 
@@ -106,15 +106,15 @@ Public Class CsSchemaUtils
               'erase the olde And it's data
               Doc.EraseSchemaAndAllEntities(Schema.Lookup(oldGuid))
 
-              ii += 1
+              CountDelete += 1
             Next
           Catch exc As Autodesk.Revit.Exceptions.InternalException
           Catch ex As Exception
           End Try
           tx.Commit()
           If ShowMessages Then
-            If ii > 0 Then
-              TaskDialog.Show("Informations", $"{ii} schéma(s) et tout leurs stockages ont été supprimés.")
+            If CountDelete > 0 Then
+              TaskDialog.Show("Informations", $"{CountDelete} schéma(s) et tout leurs stockages ont été supprimés.")
             Else
               TaskDialog.Show("Informations", "Aucun schéma n'a été supprimé.")
             End If
@@ -122,12 +122,12 @@ Public Class CsSchemaUtils
         Catch ex As Exception
           ' This is reached when Start, Commit or the message after the commit throws.
           If tx.GetStatus() = TransactionStatus.Started Then tx.RollBack()
-          If tx.GetStatus() <> TransactionStatus.Committed Then ii = 0
+          If tx.GetStatus() <> TransactionStatus.Committed Then CountDelete = 0
           If ShowMessages Then TaskDialog.Show("Erreur EraseHoldSchemaAndAllEntities", ex.Message)
         End Try
       End Using
     End If
-    Return ii
+    Return CountDelete
 
   End Function
 
