@@ -38,10 +38,10 @@ Public Class CsSchemaUtils
   Public Shared Function ListSchemaRgyData() As ObservableCollection(Of DataSchemaItem)
 
     Dim SchemaList As New ObservableCollection(Of DataSchemaItem)
-    Dim ListEnTite = ListSchemaRgy()
-    If ListEnTite.Count = 0 Then Return SchemaList
+    Dim ListSchema = ListSchemaRgy()
+    If ListSchema.Count = 0 Then Return SchemaList
 
-    For Each Item In ListEnTite
+    For Each Item In ListSchema
       ' Option Compare Text makes these Case matches ignore case, so the upper-case GUID still
       ' matches the lower-case text that Guid.ToString returns.
       Select Case Item.GUID.ToString
@@ -63,10 +63,10 @@ Public Class CsSchemaUtils
   Public Shared Function ListSchemaObsolete() As ObservableCollection(Of DataSchemaItem)
 
     Dim SchemaList As New ObservableCollection(Of DataSchemaItem)
-    Dim ListEnTite = ListSchemaRgy()
-    If ListEnTite.Count = 0 Then Return SchemaList
+    Dim ListSchema = ListSchemaRgy()
+    If ListSchema.Count = 0 Then Return SchemaList
 
-    For Each Item In ListEnTite
+    For Each Item In ListSchema
       Select Case Item.GUID.ToString
         Case = "11a76d72-4ddd-4919-9684-981cd172a10e"
 
