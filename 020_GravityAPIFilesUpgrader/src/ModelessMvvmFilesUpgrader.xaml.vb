@@ -198,7 +198,7 @@ Public Class ModelessMvvmFilesUpgrader
                 handled = True
         End Select
 
-        Return CType(0, IntPtr)
+        Return IntPtr.Zero
     End Function
 
     Private Shared Sub WmGetMinMaxInfo(ByVal hwnd As IntPtr, ByVal lParam As IntPtr)
