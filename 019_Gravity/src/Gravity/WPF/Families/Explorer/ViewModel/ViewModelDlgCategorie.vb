@@ -273,16 +273,16 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
             End Set
         End Property
 
-        Private m_LocationImagesCategoriesCategorie As String
+        Private m_LocationImagesCategorie As String
         ''' <summary>
         ''' Raises no change notification, so bindings do not see later updates.
         ''' </summary>
         Public Property LocationImagesCategorie() As String
             Get
-                Return m_LocationImagesCategoriesCategorie
+                Return m_LocationImagesCategorie
             End Get
             Set(ByVal value As String)
-                m_LocationImagesCategoriesCategorie = value
+                m_LocationImagesCategorie = value
             End Set
         End Property
 
