@@ -198,7 +198,7 @@ Public Class ViewModelListCategorie
 
   End Function
 
-  Private Sub ViewModelDlgCategorie_PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Handles MyBase.PropertyChanged
+  Private Sub ViewModelListCategorie_PropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Handles MyBase.PropertyChanged
     ' Notifications raised during construction are ignored. Error and ErrorCount updates come from
     ' validation, so they do not count as data changes.
     If Me.IsInitialized Then
