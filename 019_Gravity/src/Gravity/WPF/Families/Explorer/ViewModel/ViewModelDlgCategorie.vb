@@ -327,7 +327,7 @@ Namespace Gravity.WPF.Families.Explorer.ViewModel
             End Get
         End Property
 
-        Public Function CanApply(z As Object) As Boolean
+        Public Function CanApply(Parameter As Object) As Boolean
             ' OK stays disabled while any validation error is counted.
             Return (Me.ErrorCount = 0)
         End Function

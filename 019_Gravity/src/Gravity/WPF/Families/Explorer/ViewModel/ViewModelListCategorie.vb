@@ -172,7 +172,7 @@ Public Class ViewModelListCategorie
     End Get
   End Property
 
-  Public Function CanApply(ByVal z As Object) As Boolean
+  Public Function CanApply(ByVal Parameter As Object) As Boolean
     ' OK stays disabled while any validation error is reported.
     Return Me.ErrorCount = 0
   End Function
