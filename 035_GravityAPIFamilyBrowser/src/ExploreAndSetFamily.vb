@@ -409,16 +409,16 @@ Public Class ExploreAndSetFamily
 
 
         'Exclusion
-        Dim param As BuiltInCategory = DockPage_Explorer.FilterBuiltInCategory
+        Dim FilterCategory As BuiltInCategory = DockPage_Explorer.FilterBuiltInCategory
 
         'Puis on boucle
-        For Each eIds As ElementId In Ids
+        For Each eId As ElementId In Ids
 
             ' Ids equal to -1 (InvalidElementId) are skipped, as are ids no longer in the
             ' document. Rows follow the order of Ids.
-            If eIds.Value <> -1 Then
+            If eId.Value <> -1 Then
 
-                Dim sElement = doc.GetElement(eIds)
+                Dim sElement = doc.GetElement(eId)
 
                 'interresse uniquement Family ou FamilySymbole
                 Dim eFamily = TryCast(sElement, Family)
@@ -433,15 +433,15 @@ Public Class ExploreAndSetFamily
                     ' families out before FamilyCategory is read.
                     If doc.IsFamilyDocument Then
 
-                        Dim bic = eFamily.FamilyCategory
-                        If bic IsNot Nothing Then
+                        Dim FamCategory = eFamily.FamilyCategory
+                        If FamCategory IsNot Nothing Then
                             ' -1 means no category filter; otherwise only families whose
                             ' category id equals the filter are added.
-                            If CLng(param) = -1 Then
+                            If CLng(FilterCategory) = -1 Then
                                 'Si aucune Filtre On retourne toutes les familles du documents
                                 AddToData(DockPage_Explorer.CollectionDataFamily, eFamily)
 
-                            ElseIf CInt(param) = bic.Id.Value Then
+                            ElseIf CInt(FilterCategory) = FamCategory.Id.Value Then
 
                                 AddToData(DockPage_Explorer.CollectionDataFamily, eFamily)
 
@@ -451,13 +451,13 @@ Public Class ExploreAndSetFamily
                     Else
                         'Filter le shared  System.ArgumentException: L'élément paramètre de famille n'est pas ou n'est plus présent dans le document.
                         If Not FamilyIsShared(eFamily) Then
-                            Dim bic = eFamily.FamilyCategory
-                            If bic IsNot Nothing Then
-                                If CLng(param) = -1 Then
+                            Dim FamCategory = eFamily.FamilyCategory
+                            If FamCategory IsNot Nothing Then
+                                If CLng(FilterCategory) = -1 Then
                                     'Si aucune Filtre On retourne toutes les familles du documents
                                     AddToData(DockPage_Explorer.CollectionDataFamily, eFamily)
 
-                                ElseIf CInt(param) = bic.Id.Value Then
+                                ElseIf CInt(FilterCategory) = FamCategory.Id.Value Then
 
                                     AddToData(DockPage_Explorer.CollectionDataFamily, eFamily)
 
