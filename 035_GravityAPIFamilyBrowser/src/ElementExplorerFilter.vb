@@ -176,7 +176,7 @@ Public Class ElementExplorerFilter
   ''' <remarks></remarks>
   Private Shared Function GetFisBuiltInParameters(Fs As FamilySymbol, Bip As BuiltInParameter) As String
     ' Returns an empty string when the type or the parameter is missing.
-    Dim tr As String = String.Empty
+    Dim StrValue As String = String.Empty
 
     If Not Fs Is Nothing Then
 
@@ -184,10 +184,10 @@ Public Class ElementExplorerFilter
 
       If pMod IsNot Nothing Then
         Dim FmModROrIs As String = pMod.AsValueString()
-        tr = pMod.AsString()
+        StrValue = pMod.AsString()
       End If
     End If
-    Return tr
+    Return StrValue
   End Function
 
 #End Region
