@@ -518,7 +518,7 @@ Partial Public Class DockPageExplorer
     Public Sub SetupDockablePane(data As DockablePaneProviderData) Implements IDockablePaneProvider.SetupDockablePane
         ' Revit calls this when the pane is registered. The pane is first docked on the right,
         ' and later positions are left to Revit.
-        data.FrameworkElement = DirectCast(Me, FrameworkElement)
+        data.FrameworkElement = Me
         data.InitialState = New DockablePaneState()
         data.InitialState.DockPosition = DockPosition.Right
     End Sub
