@@ -166,15 +166,15 @@ Public Class CmdLoadCustomList
     End Function
 
     Public Shared Function GetExplorerDefaultDatasPath(Optional ByVal UserDatas As Boolean = False) As String
-        Dim ListImportTPath As String = String.Empty
+        Dim DatasPath As String = String.Empty
         If UserDatas Then
             ' With UserDatas set, uses the per-user path; otherwise uses the common path. Both
             ' get the suffix Datas\ExternalExplorer.
-            ListImportTPath = Path.Combine(FileFolderAppUtils.GetApplicationDataPath, "Datas\ExternalExplorer")
+            DatasPath = Path.Combine(FileFolderAppUtils.GetApplicationDataPath, "Datas\ExternalExplorer")
         Else
-            ListImportTPath = Path.Combine(FileFolderAppUtils.GetCommonApplicationDataPath, "Datas\ExternalExplorer")
+            DatasPath = Path.Combine(FileFolderAppUtils.GetCommonApplicationDataPath, "Datas\ExternalExplorer")
         End If
-        Return ListImportTPath
+        Return DatasPath
     End Function
 
     Private Function ExistXmlDatas(ByVal DataPath As String) As Boolean
