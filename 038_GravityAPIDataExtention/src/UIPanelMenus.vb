@@ -61,9 +61,9 @@ Public Class UIPanelMenus
 
         '------------------------------------------------------------------------------
         'Création Button SetExtensibleData
-        Dim button1Data = New PushButtonData("BtnSetDataExtention", "SetExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdSetExtensibleData")
+        Dim setDataButtonData = New PushButtonData("BtnSetDataExtention", "SetExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdSetExtensibleData")
 
-        Dim btnSetExtensibleData = grpDataExtension.AddPushButton(button1Data)
+        Dim btnSetExtensibleData = grpDataExtension.AddPushButton(setDataButtonData)
         btnSetExtensibleData.LargeImage = My.Resources.WriteDataExtention.ToBitmapImage()
         btnSetExtensibleData.ToolTip = "Set Data Extention To Clamp..."
         btnSetExtensibleData.Enabled = True
@@ -73,9 +73,9 @@ Public Class UIPanelMenus
 
         '--------------------------------------------------------------------------------
         'Création Button RetrieveExtensibleData
-        Dim button2Data = New PushButtonData("BtnRetrieveDataExtention", "RetrieveExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdRetrieveExtensibleData")
+        Dim retrieveDataButtonData = New PushButtonData("BtnRetrieveDataExtention", "RetrieveExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdRetrieveExtensibleData")
 
-        Dim btnRetrieveExtensibleData = grpDataExtension.AddPushButton(button2Data)
+        Dim btnRetrieveExtensibleData = grpDataExtension.AddPushButton(retrieveDataButtonData)
         btnRetrieveExtensibleData.LargeImage = My.Resources.RetrieveDataExtention.ToBitmapImage()
         btnRetrieveExtensibleData.ToolTip = "Retrieve Data Extention To Clamp..."
         btnRetrieveExtensibleData.Enabled = True
@@ -109,9 +109,9 @@ Public Class UIPanelMenus
 
         '--------------------------------------------------------------------------------
         'Création Button RetrieveElementsWithStorage
-        Dim buttonV3Data = New PushButtonData("BtnElementsWithStorage", "ElementsWithStorage", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdElementsWithStorage")
+        Dim elementsWithStorageButtonData = New PushButtonData("BtnElementsWithStorage", "ElementsWithStorage", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdElementsWithStorage")
 
-        Dim btnElementsWithStorage = grpDataExtension.AddPushButton(buttonV3Data)
+        Dim btnElementsWithStorage = grpDataExtension.AddPushButton(elementsWithStorageButtonData)
         btnElementsWithStorage.LargeImage = My.Resources.DataExtention.ToBitmapImage()
         btnElementsWithStorage.ToolTip = "Retrieve Elements with Storage..."
         btnElementsWithStorage.Enabled = True
@@ -125,11 +125,11 @@ Public Class UIPanelMenus
     Private Shared Sub AddPulldownButtonStandard(Panel As RibbonPanel)
         '--------------------------------------------------------------------------------
         'Création Button SetExtensibleData
-        Dim button1Data = New PushButtonData("BtnSetDataExtention", "SetExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdSetExtensibleData")
+        Dim setDataButtonData = New PushButtonData("BtnSetDataExtention", "SetExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdSetExtensibleData")
 
         ' DirectCast throws InvalidCastException if AddItem returns another item type, where
         ' TryCast would give Nothing.
-        Dim btnSetExtensibleData = DirectCast(Panel.AddItem(button1Data), PushButton)
+        Dim btnSetExtensibleData = DirectCast(Panel.AddItem(setDataButtonData), PushButton)
         btnSetExtensibleData.LargeImage = My.Resources.WriteDataExtention.ToBitmapImage()
         btnSetExtensibleData.ToolTip = "Set Data Extention To Clamp..."
         btnSetExtensibleData.Enabled = True
@@ -137,9 +137,9 @@ Public Class UIPanelMenus
 
         '--------------------------------------------------------------------------------
         'Création Button RetrieveExtensibleData
-        Dim button2Data = New PushButtonData("BtnRetrieveDataExtention", "RetrieveExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdRetrieveExtensibleData")
+        Dim retrieveDataButtonData = New PushButtonData("BtnRetrieveDataExtention", "RetrieveExtensibleData" + vbCrLf + "to Clamp", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdRetrieveExtensibleData")
 
-        Dim btnRetrieveExtensibleData = DirectCast(Panel.AddItem(button2Data), PushButton)
+        Dim btnRetrieveExtensibleData = DirectCast(Panel.AddItem(retrieveDataButtonData), PushButton)
         btnRetrieveExtensibleData.LargeImage = My.Resources.RetrieveDataExtention.ToBitmapImage()
         btnRetrieveExtensibleData.ToolTip = "Retrieve Data Extention To Clamp..."
         btnRetrieveExtensibleData.Enabled = True
@@ -167,9 +167,9 @@ Public Class UIPanelMenus
 
         '--------------------------------------------------------------------------------
         'Création Button RetrieveElementsWithStorage
-        Dim buttonV3Data = New PushButtonData("BtnElementsWithStorage", "ElementsWithStorage", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdElementsWithStorage")
+        Dim elementsWithStorageButtonData = New PushButtonData("BtnElementsWithStorage", "ElementsWithStorage", [Assembly].GetExecutingAssembly().Location, m_AssemblyName + ".CmdElementsWithStorage")
 
-        Dim btnElementsWithStorage = DirectCast(Panel.AddItem(buttonV3Data), PushButton)
+        Dim btnElementsWithStorage = DirectCast(Panel.AddItem(elementsWithStorageButtonData), PushButton)
         btnElementsWithStorage.LargeImage = My.Resources.DataExtention.ToBitmapImage()
         btnElementsWithStorage.ToolTip = "Retrieve Elements with Storage..."
         btnElementsWithStorage.Enabled = True
