@@ -175,9 +175,9 @@ Namespace ViewModels
                     AddHandler Me.SousCategories.Last.UpdateNeeded, AddressOf SousCategorie_UpdateNeeded
 
                 Case ActionToTake.DeleteItem
-                    ' If sender is not a SousCategorie, fy is Nothing and Remove removes nothing.
-                    Dim fy As SousCategorie = TryCast(sender, SousCategorie)
-                    Me.SousCategories.Remove(fy)
+                    ' If sender is not a SousCategorie, DeletedItem is Nothing and Remove removes nothing.
+                    Dim DeletedItem As SousCategorie = TryCast(sender, SousCategorie)
+                    Me.SousCategories.Remove(DeletedItem)
 
             End Select
             RaiseEvent DataChanged(sender, e)

@@ -177,8 +177,8 @@ Namespace ViewModels
                 Case ActionToTake.DeleteItem
                     ' A sender that is not a Categorie gives Nothing, and the Remove then finds
                     ' nothing.
-                    Dim fy As Categorie = TryCast(sender, Categorie)
-                    Me.Categories.Remove(fy)
+                    Dim DeletedItem As Categorie = TryCast(sender, Categorie)
+                    Me.Categories.Remove(DeletedItem)
 
             End Select
         End Sub
