@@ -108,9 +108,7 @@ Public Class BooleanToVisibilityConverter
         Dim value = CType(values, Boolean)
         ' False gives Hidden, not Collapsed, so the element keeps its layout space. Nothing
         ' converts to False.
-        Dim result = IIf(value, Visibility.Visible, Visibility.Hidden)
-
-        Return result
+        Return IIf(value, Visibility.Visible, Visibility.Hidden)
     End Function
 
     Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
