@@ -79,9 +79,9 @@ Imports Gravity.API.Common
         Dim Duc As Duct
         Dim systemTypeId As ElementId
         Dim systemId As ElementId
-        Dim UseSys1 As String
-        Dim UseSys As String
-        Dim namedSystemetyp As ElementId
+        Dim SystemName As String
+        Dim SystemTypeName As String
+        Dim NamedSystemId As ElementId
         Dim Conn As Connector = Nothing
         Dim eFamilyInstance As FamilyInstance = Nothing
 
@@ -118,10 +118,10 @@ Imports Gravity.API.Common
             systemTypeId = Duc.MEPSystem.GetTypeId()
             systemId = Duc.MEPSystem.Id
 
-            UseSys1 = DuctUtils.GetSystemDuct(uiDoc, systemId)
-            UseSys = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
+            SystemName = DuctUtils.GetSystemDuct(uiDoc, systemId)
+            SystemTypeName = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
 
-            namedSystemetyp = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+            NamedSystemId = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
         End If
 
         Try
