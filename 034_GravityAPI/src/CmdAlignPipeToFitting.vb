@@ -53,12 +53,12 @@ Public Class CmdAlignPipeToFitting
         Dim rPipemep As Reference
         Dim oTuyauDirectionMEP As XYZ
         Dim ePipe As Plumbing.Pipe
-        Dim SystemIds As String
+        Dim SystemName As String
         Dim Sysid As ElementId
         Dim TypeId As ElementId
 
         Dim Namesystem As String
-        Dim lNameSystem As ElementId
+        Dim NamedSystemId As ElementId
 
         Dim SelNearConnector As New SelectNearConnector(uidoc)
         Dim coordinates As String = String.Empty
@@ -147,9 +147,9 @@ Public Class CmdAlignPipeToFitting
             Dim pipeSystemName As String = ePipe.MEPSystem.Name
 
 
-            SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
-            SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-            lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+            SystemName = PipeUtils.GetSystemPipe(uidoc, Sysid)
+            SystemName = PipeUtils.GetSystemPipe(uidoc, TypeId)
+            NamedSystemId = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
         End If
 
         If (instance IsNot Nothing) Then

@@ -50,8 +50,8 @@ Public Class CmdAlignTwoPipe
         Dim TypeId As ElementId
         Dim Sysid As ElementId
         Dim pipeSystemName As String
-        Dim SystemIds As String
-        Dim lNameSystem As ElementId
+        Dim SystemName As String
+        Dim NamedSystemId As ElementId
         Dim coordinates As String = String.Empty
 
         Const step2 As Integer = 0
@@ -96,9 +96,9 @@ Public Class CmdAlignTwoPipe
             TypeId = ePipe.MEPSystem.GetTypeId
             Sysid = ePipe.MEPSystem.Id
             pipeSystemName = ePipe.MEPSystem.Name
-            SystemIds = PipeUtils.GetSystemPipe(uidoc, Sysid)
-            SystemIds = PipeUtils.GetSystemPipe(uidoc, TypeId)
-            lNameSystem = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
+            SystemName = PipeUtils.GetSystemPipe(uidoc, Sysid)
+            SystemName = PipeUtils.GetSystemPipe(uidoc, TypeId)
+            NamedSystemId = PipeUtils.GetNamedSystemPipe(uidoc, pipeSystemName)
         End If
 
         Try
