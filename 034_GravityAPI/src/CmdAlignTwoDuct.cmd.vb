@@ -32,10 +32,10 @@ Imports Gravity.API.Common
         Dim doc As Document = uiDoc.Document
         Dim Handle As IntPtr = uiApp.MainWindowHandle
 
-        Dim Duc1 As Element
-        Dim Duc As Duct
-        Dim Duc2 As Element
-        Dim Duc3 As Duct
+        Dim FirstElement As Element
+        Dim FirstDuct As Duct
+        Dim SecondElement As Element
+        Dim SecondDuct As Duct
         Dim systemTypeId As ElementId
         Dim systemId As ElementId
 
@@ -53,11 +53,11 @@ Imports Gravity.API.Common
 
             If Not GetDuctRef Is Nothing Then
 
-                Dim pointType = GetDuctRef.GlobalPoint
-                Dim DuctPoint As String = UnitsExtensionMethods.PointToString(pointType, UnitDisplayType.Millimeters)
-                Duc1 = doc.GetElement(GetDuctRef.ElementId)
-                If Duc1.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
-                    Duc = DirectCast(Duc1, Duct)
+                Dim PickedPoint = GetDuctRef.GlobalPoint
+                Dim DuctPoint As String = UnitsExtensionMethods.PointToString(PickedPoint, UnitDisplayType.Millimeters)
+                FirstElement = doc.GetElement(GetDuctRef.ElementId)
+                If FirstElement.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
+                    FirstDuct = DirectCast(FirstElement, Duct)
                 Else
                     Return Result.Cancelled
                 End If
@@ -70,14 +70,14 @@ Imports Gravity.API.Common
             Return Result.Cancelled
         End Try
 
-        If Duc.MEPSystem IsNot Nothing Then
-            systemTypeId = Duc.MEPSystem.GetTypeId()
-            systemId = Duc.MEPSystem.Id
+        If FirstDuct.MEPSystem IsNot Nothing Then
+            systemTypeId = FirstDuct.MEPSystem.GetTypeId()
+            systemId = FirstDuct.MEPSystem.Id
 
             SystemName = DuctUtils.GetSystemDuct(uiDoc, systemId)
             SystemTypeName = DuctUtils.GetSystemDuct(uiDoc, systemTypeId)
 
-            NamedSystemId = DuctUtils.GetNamedSystemDuct(uiDoc, Duc.MEPSystem.Name)
+            NamedSystemId = DuctUtils.GetNamedSystemDuct(uiDoc, FirstDuct.MEPSystem.Name)
         End If
 
         Try
@@ -87,14 +87,14 @@ Imports Gravity.API.Common
 
             If Not GetDuctRef2 Is Nothing Then
 
-                Dim pointType = GetDuctRef2.GlobalPoint
-                Dim DuctPoint As String = UnitsExtensionMethods.PointToString(pointType, UnitDisplayType.Millimeters)
-                Duc2 = doc.GetElement(GetDuctRef2.ElementId)
-                If Duc2.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
-                    Duc3 = DirectCast(Duc2, Duct)
+                Dim PickedPoint = GetDuctRef2.GlobalPoint
+                Dim DuctPoint As String = UnitsExtensionMethods.PointToString(PickedPoint, UnitDisplayType.Millimeters)
+                SecondElement = doc.GetElement(GetDuctRef2.ElementId)
+                If SecondElement.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
+                    SecondDuct = DirectCast(SecondElement, Duct)
                     ' Picking the same duct twice returns Failed with a message, which Revit shows
                     ' to the user, instead of a silent cancel.
-                    If Not Duc.Id.Value = Duc3.Id.Value Then
+                    If Not FirstDuct.Id.Value = SecondDuct.Id.Value Then
 
                     Else
                         Dim nMSG As String = "Alignement de 2 gaines, la première parallèle au la seconde..." & vbCrLf & My.Resources.Cls_FirstAndSecondDuctMustSame
@@ -112,34 +112,34 @@ Imports Gravity.API.Common
             Return Result.Cancelled
         End Try
 
-        Dim Ductlvl1 As Level = DirectCast(doc.GetElement(DuctUtils.GetDuctLevelId(Duc)), Level)
-        Dim Ductlvl2 As Level = DirectCast(doc.GetElement(DuctUtils.GetDuctLevelId(Duc3)), Level)
+        Dim Ductlvl1 As Level = DirectCast(doc.GetElement(DuctUtils.GetDuctLevelId(FirstDuct)), Level)
+        Dim Ductlvl2 As Level = DirectCast(doc.GetElement(DuctUtils.GetDuctLevelId(SecondDuct)), Level)
         Dim nDuctlvl1 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Ductlvl1.Elevation, UnitDisplayType.Meters)
         Dim nDuctlvl2 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Ductlvl2.Elevation, UnitDisplayType.Meters)
-        Dim lvl1 As Double = Duc.LevelOffset
-        Dim lvl2 As Double = Duc3.LevelOffset
-        Dim slvl1 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Duc.LevelOffset, UnitDisplayType.Meters)
-        Dim slvl2 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(Duc3.LevelOffset, UnitDisplayType.Meters)
+        Dim lvl1 As Double = FirstDuct.LevelOffset
+        Dim lvl2 As Double = SecondDuct.LevelOffset
+        Dim slvl1 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(FirstDuct.LevelOffset, UnitDisplayType.Meters)
+        Dim slvl2 As Double = CsConvertUnitUtils.ConvertValueFromInternalUnits(SecondDuct.LevelOffset, UnitDisplayType.Meters)
 
-        Dim nrefLVL1 As Level = Duc.ReferenceLevel
-        Dim nrefLVL2 As Level = Duc3.ReferenceLevel
+        Dim nrefLVL1 As Level = FirstDuct.ReferenceLevel
+        Dim nrefLVL2 As Level = SecondDuct.ReferenceLevel
 
         ' The move below only makes the centerlines coincide when the ducts are parallel, so other
         ' pairs are rejected before any change.
-        If Not DuctUtils.DuctIsParallel(Duc, Duc3, False) Then
+        If Not DuctUtils.DuctIsParallel(FirstDuct, SecondDuct, False) Then
             Dim taskD As New TaskDialog(My.Resources.Cls_AlignTwoDuct) With {.MainIcon = TaskDialogIcon.TaskDialogIconWarning, .MainInstruction = My.Resources.Cls_TwoDuctNotParallels}
             taskD.Show()
             Return Result.Cancelled
         Else
             Dim view As View = doc.ActiveView
 
-            Dim Curve1 As Line = DuctUtils.GetDuctCenterline(Duc)
+            Dim Curve1 As Line = DuctUtils.GetDuctCenterline(FirstDuct)
 
             If Curve1 Is Nothing Then
                 Return Result.Cancelled
             End If
 
-            Dim Curve2 As Line = DuctUtils.GetDuctCenterline(Duc3)
+            Dim Curve2 As Line = DuctUtils.GetDuctCenterline(SecondDuct)
 
             If Curve2 Is Nothing Then
                 Return Result.Cancelled
@@ -167,7 +167,7 @@ Imports Gravity.API.Common
                         TrN.Start(My.Resources.Cls_Trans_CmdAlignTwoDuct_Title)
 
                         ' Only the second duct moves, and the first one stays put as the anchor.
-                        ElementTransformUtils.MoveElement(doc, Duc3.Id, translation)
+                        ElementTransformUtils.MoveElement(doc, SecondDuct.Id, translation)
 
                         If view.ViewType <> ViewType.ThreeD Then
 
