@@ -75,7 +75,7 @@ Imports Gravity.API.Common
         Dim doc As Document = uiDoc.Document
         Dim Handle As IntPtr = uiApp.MainWindowHandle
 
-        Dim Duc1 As Element
+        Dim DuctElement As Element
         Dim Duc As Duct
         Dim systemTypeId As ElementId
         Dim systemId As ElementId
@@ -96,13 +96,13 @@ Imports Gravity.API.Common
 
             If Not GetDuctRef Is Nothing Then
 
-                Dim pointType = GetDuctRef.GlobalPoint
-                Dim DuctPoint As String = CsGeometrieUtils.PointToString(pointType, UnitDisplayType.Millimeters)
-                Duc1 = doc.GetElement(GetDuctRef.ElementId)
+                Dim PickedPoint = GetDuctRef.GlobalPoint
+                Dim DuctPoint As String = CsGeometrieUtils.PointToString(PickedPoint, UnitDisplayType.Millimeters)
+                DuctElement = doc.GetElement(GetDuctRef.ElementId)
                 ' The pick is re-checked by category so the cast to Duct below cannot fail on
                 ' another element type.
-                If Duc1.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
-                    Duc = DirectCast(Duc1, Duct)
+                If DuctElement.Category.Id.Value = BuiltInCategory.OST_DuctCurves Then
+                    Duc = DirectCast(DuctElement, Duct)
                 Else
                     Return Result.Cancelled
                 End If
