@@ -67,8 +67,8 @@ Public Class CmdAlignDuctToFitting
             Dim r = revitDoc.Selection.PickObject(ObjectType.Element, New Common.DuctSelectionFilter(), My.Resources.Cls_SelectTheDuct)
             If Not r Is Nothing Then
 
-                Dim PtP8 As XYZ = r.GlobalPoint
-                Dim Pt8 As String = Common.CsGeometrieUtils.PointToString(PtP8, Common.UnitDisplayType.Default)
+                Dim PickedPoint As XYZ = r.GlobalPoint
+                Dim PickedPointText As String = Common.CsGeometrieUtils.PointToString(PickedPoint, Common.UnitDisplayType.Default)
 
                 '----- Test sur l'element selectionné --> gaine ---- 
                 ' renvoi si l'element selectionné n'est pas une gaine
@@ -151,11 +151,11 @@ Public Class CmdAlignDuctToFitting
 
             ' Notez que le résultat est inversé, car le sens cliqué du conduit est différent dle sens de visé du connecteur du raccord
 
-            Dim dxyzduct As XYZ = projection.XYZPoint
+            Dim projectedPoint As XYZ = projection.XYZPoint
             ' With the axis through (0,0,0) along X and the duct origin at (3,2,0), the
             ' projection is (3,0,0) and the move is (0,-2,0). Only the offset across the axis
             ' is removed; the position along the axis is kept.
-            Dim moveVector As XYZ = (ductLine.Origin - dxyzduct).Negate
+            Dim moveVector As XYZ = (ductLine.Origin - projectedPoint).Negate
 
             ' Perform the move and draw an alignment in the active view.
 
