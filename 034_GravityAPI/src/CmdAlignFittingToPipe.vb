@@ -33,7 +33,7 @@ Public Class CmdAlignFittingToPipe
         Dim Fit As FamilyInstance = Nothing
         Dim Conn As Connector = Nothing
         Dim smSelCon As New SelectNearConnector(uiDoc)
-        Dim BoolDim As Boolean
+        Dim IsParallelToConn As Boolean
         'Variables pour la gestion de changement de systeme
         Dim InitPipeTypeId As ElementId
         Dim InitSystemId As ElementId
@@ -99,8 +99,8 @@ Public Class CmdAlignFittingToPipe
             Return Result.Cancelled
         End If
         'Must be parallel
-        BoolDim = PipeIsParallelToFitting(Pipe, Conn)
-        If Not BoolDim Then
+        IsParallelToConn = PipeIsParallelToFitting(Pipe, Conn)
+        If Not IsParallelToConn Then
             message = My.Resources.Cls_ElementMustPerpendicular
             TaskDialog.Show(My.Resources.Com_MsgErrorTitle, message)
             Return Result.Cancelled
@@ -113,18 +113,18 @@ Public Class CmdAlignFittingToPipe
             Return Result.Cancelled
         End If
         'Create the line of direction of the selected connector of the fitting
-        Dim PipDirectionLine As Line = Line.CreateBound(Conn.Origin, Conn.Origin + Conn.CoordinateSystem.BasisZ)
-        If PipDirectionLine Is Nothing Then
+        Dim ConnAxis As Line = Line.CreateBound(Conn.Origin, Conn.Origin + Conn.CoordinateSystem.BasisZ)
+        If ConnAxis Is Nothing Then
             Return Result.Cancelled
         End If
-        Dim PipDirectionBounded As Curve = PipDirectionLine.Clone
+        Dim ConnAxisUnbound As Curve = ConnAxis.Clone
         'Need unbounded line to make the projection
-        PipDirectionBounded.MakeUnbound()
+        ConnAxisUnbound.MakeUnbound()
         ' The pipe origin is projected onto the connector axis. Moving by (pipe origin - foot
         ' point) puts that axis through the pipe origin, and because the two are parallel, onto
         ' the centerline. Connector at (0,0,0) facing X, pipe origin (5,2,1): foot (5,0,0), move
         ' (0,2,1).
-        Dim PipeIntersectionResult As IntersectionResult = PipDirectionBounded.Project(PipeLineCenter.Origin)
+        Dim PipeIntersectionResult As IntersectionResult = ConnAxisUnbound.Project(PipeLineCenter.Origin)
         If Not PipeIntersectionResult Is Nothing Then
             'determine the Basepoint
             BasePoint = PipeIntersectionResult.XYZPoint
