@@ -142,8 +142,8 @@ Public Class CmdAlignTwoPipe
 
         bottomOffset2 = CsConvertUnitUtils.ConvertValueFromInternalUnits(ePipe1.LevelOffset, UnitDisplayType.FromProject)
 
-        Dim level11 As Level = ePipe.ReferenceLevel
-        Dim level22 As Level = ePipe1.ReferenceLevel
+        Dim referenceLevel1 As Level = ePipe.ReferenceLevel
+        Dim referenceLevel2 As Level = ePipe1.ReferenceLevel
 
         'Si les deux tuyaux ne sont pas paralleles on arrête
         If Not PipeUtils.PipeIsParallel(ePipe, ePipe1, False) Then
@@ -176,9 +176,9 @@ Public Class CmdAlignTwoPipe
 
         ' The second pipe's line is unbounded so that the first pipe's origin projects onto
         ' its infinite axis, not onto the nearest end of the pipe.
-        Dim intersectResult1 = oTuyauLocation1.Clone()
-        intersectResult1.MakeUnbound()
-        Dim intersectResult = intersectResult1.Project(oTuyauLocation.Origin)
+        Dim SecondPipeAxis = oTuyauLocation1.Clone()
+        SecondPipeAxis.MakeUnbound()
+        Dim intersectResult = SecondPipeAxis.Project(oTuyauLocation.Origin)
 
         ' If there is no projection, the command returns Succeeded and nothing is moved.
         If intersectResult Is Nothing Then
