@@ -157,30 +157,30 @@ Public Class CmdAlignInstances
         Dim theAlignAndMove As Boolean = False
         Dim theConnect As Boolean = False
 
-        Dim wpfform = New CFAlignInstance(Application.VersionNumber)
+        Dim alignForm = New CFAlignInstance(Application.VersionNumber)
 
         ' Owned by Revit's main window, so the dialog stays modal over Revit.
-        wpfform.ShowDialog(New Gravity.WIN.Common.WindowHandle(handle))
+        alignForm.ShowDialog(New Gravity.WIN.Common.WindowHandle(handle))
 
-        Select Case wpfform.DialogResult
+        Select Case alignForm.DialogResult
 
             Case System.Windows.Forms.DialogResult.OK
 
-                theAngle_BasisX = wpfform.Angle_BasisX
-                theAngle_BasisY = wpfform.Angle_BasisY
-                theAngle_BasisZ = wpfform.Angle_BasisZ
+                theAngle_BasisX = alignForm.Angle_BasisX
+                theAngle_BasisY = alignForm.Angle_BasisY
+                theAngle_BasisZ = alignForm.Angle_BasisZ
 
-                theCheck_BasisX = wpfform.Check_BasisX
-                theCheck_BasisY = wpfform.Check_BasisY
-                theCheck_BasisZ = wpfform.Check_BasisZ
-                theAlignAndMove = wpfform.AlignAndMove
-                theConnect = wpfform.Connect
+                theCheck_BasisX = alignForm.Check_BasisX
+                theCheck_BasisY = alignForm.Check_BasisY
+                theCheck_BasisZ = alignForm.Check_BasisZ
+                theAlignAndMove = alignForm.AlignAndMove
+                theConnect = alignForm.Connect
 
             Case System.Windows.Forms.DialogResult.Cancel
                 Return Autodesk.Revit.UI.Result.Cancelled
 
         End Select
-        wpfform = Nothing
+        alignForm = Nothing
 
         Using transaction As New Transaction(Document, "Aligne Instance")
             Try
@@ -239,8 +239,8 @@ Public Class CmdAlignInstances
                     Dim ptTarget As XYZ = ConnL2.Origin
                     ' A translation, not a position. For example, origin (1,0,0) and connector
                     ' (3,1,0) give a move of (2,1,0) in internal units.
-                    Dim ptTransform As XYZ = (ptTarget - ptOrigin)
-                    ElementTransformUtils.MoveElement(Document, el1.Id, ptTransform)
+                    Dim moveVector As XYZ = (ptTarget - ptOrigin)
+                    ElementTransformUtils.MoveElement(Document, el1.Id, moveVector)
                     If theConnect Then
                         ' Picks the connector of the moved instance whose axis is parallel to the
                         ' pipe direction. If several match, the last one wins.
