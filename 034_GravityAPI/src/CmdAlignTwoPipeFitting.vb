@@ -53,8 +53,8 @@ Public Class CmdAlignTwoPipeFitting
         Dim element2 As Element
         Dim fiFirst As FamilyInstance = Nothing
         Dim fiSecond As FamilyInstance = Nothing
-        Dim fitting1 As Connector = Nothing
-        Dim fitting2 As Connector = Nothing
+        Dim connector1 As Connector = Nothing
+        Dim connector2 As Connector = Nothing
         Dim fisLevelFirstId As ElementId = Nothing
         Dim fisLevelSecondId As ElementId = Nothing
         Dim unitDisplay As UnitDisplayType = UnitDisplayType.Meter
@@ -86,9 +86,9 @@ Public Class CmdAlignTwoPipeFitting
 
                 ' The connector nearest the click point is used, so the user chooses a connector
                 ' by where they click.
-                fitting1 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(fiFirst), P1)
+                connector1 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(fiFirst), P1)
 
-                If (fitting1 Is Nothing) Then
+                If (connector1 Is Nothing) Then
                     Message = "Cet élément ne contient pas de connecteur !."
                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                     Return Result.Failed
@@ -98,7 +98,7 @@ Public Class CmdAlignTwoPipeFitting
 
                 ' Only round connectors are allowed because the alignment compares and sets
                 ' diameters through the connector radius.
-                If (fitting1.Shape <> ConnectorProfileType.Round) Then
+                If (connector1.Shape <> ConnectorProfileType.Round) Then
                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                     Return Result.Failed
                 End If
@@ -132,24 +132,24 @@ Public Class CmdAlignTwoPipeFitting
                         Return Result.Failed
                     End If
 
-                    fitting2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(fiSecond), P2)
+                    connector2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(fiSecond), P2)
 
-                    If (fitting2 Is Nothing) Then
+                    If (connector2 Is Nothing) Then
                         Message = "Cet élément ne contient pas de connecteur !."
                         TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                         Return Result.Failed
                     End If
 
-                    Dim mepModelFirst As MEPModel = fiSecond.MEPModel
+                    Dim mepModelSecond As MEPModel = fiSecond.MEPModel
                     Dim currentPartType2 As PartType
 
-                    If (TypeOf mepModelFirst Is MechanicalFitting) Then
-                        currentPartType2 = CType(mepModelFirst, MechanicalFitting).PartType
+                    If (TypeOf mepModelSecond Is MechanicalFitting) Then
+                        currentPartType2 = CType(mepModelSecond, MechanicalFitting).PartType
                     End If
 
                     fisLevelSecondId = CsLevelUtility.GetLevelId(fiSecond)
 
-                    If (fitting2.Shape <> ConnectorProfileType.Round) Then
+                    If (connector2.Shape <> ConnectorProfileType.Round) Then
                         TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                         Return Result.Failed
                     End If
@@ -157,7 +157,7 @@ Public Class CmdAlignTwoPipeFitting
                 ElseIf element2.Category.Id.Value = BuiltInCategory.OST_PipeCurves Then
                     Dim fisPipeSecond As Pipe
                     fisPipeSecond = element2
-                    fitting2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetPipeConnectors(fisPipeSecond), P2)
+                    connector2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetPipeConnectors(fisPipeSecond), P2)
                     fisLevelSecondId = fisPipeSecond.LevelId
 
                     ' A pipe with no LevelId (-1) uses its start level parameter instead.
@@ -177,10 +177,10 @@ Public Class CmdAlignTwoPipeFitting
         ' Le niveau des 2 raccords doit être le même
 
         Dim dOffset As Double = 0.0
-        dOffset = fitting1.Origin.DistanceTo(fitting2.Origin)
+        dOffset = connector1.Origin.DistanceTo(connector2.Origin)
 
         ' Start the transaction
-        If (fitting1 IsNot Nothing) Then
+        If (connector1 IsNot Nothing) Then
             Using tx As New Transaction(doc)
 
                 Try
@@ -191,9 +191,9 @@ Public Class CmdAlignTwoPipeFitting
                     fiFirst.Parameter(BuiltInParameter.INSTANCE_REFERENCE_LEVEL_PARAM).Set(fisLevelSecondId)
 
                     ' Rotation du connecteur en face du deuxième connecteur
-                    Dim origin As XYZ = fitting1.Origin
-                    Dim z1 As XYZ = fitting1.CoordinateSystem.BasisZ
-                    Dim z2 As XYZ = fitting2.CoordinateSystem.BasisZ
+                    Dim origin As XYZ = connector1.Origin
+                    Dim z1 As XYZ = connector1.CoordinateSystem.BasisZ
+                    Dim z2 As XYZ = connector2.CoordinateSystem.BasisZ
                     ' When z1 and z2 are parallel this cross product is zero and gives no usable
                     ' axis, so the parallel branch below replaces it.
                     Dim axis As XYZ = z1.CrossProduct(z2).Normalize()
@@ -219,7 +219,7 @@ Public Class CmdAlignTwoPipeFitting
 
                     If (IsParallel = True) Then
                         ' BasisX lies perpendicular to z1, so a half turn about it reverses z1.
-                        axisRotated = fitting1.CoordinateSystem.BasisX
+                        axisRotated = connector1.CoordinateSystem.BasisX
 
                         ' An angle of about 180° means the connectors already face each other, so
                         ' no rotation is done.
@@ -239,13 +239,13 @@ Public Class CmdAlignTwoPipeFitting
                         ElementTransformUtils.RotateElement(doc, element1.Id, rotationAxis, finalAngle)
                     End If
 
-                    If (fitting1.Radius <> fitting2.Radius) Then
+                    If (connector1.Radius <> connector2.Radius) Then
                         ' Any failure while resizing is shown and the command goes on, so the
                         ' rotation and move still happen.
                         Try
-                            fitting1.GetMEPConnectorInfo()
+                            connector1.GetMEPConnectorInfo()
 
-                            Dim dimension1 As Autodesk.Revit.DB.Parameter = CsConnectorUtils.GetAssociatedParameter(doc, fiFirst, fitting1)
+                            Dim dimension1 As Autodesk.Revit.DB.Parameter = CsConnectorUtils.GetAssociatedParameter(doc, fiFirst, connector1)
                             Dim name As String = dimension1.Definition.Name
                             Dim dDiameter1 As Double = dimension1.AsDouble.FeetToMilimeter
 
@@ -260,7 +260,7 @@ Public Class CmdAlignTwoPipeFitting
                             Else
                                 ' The parameter takes a diameter in internal units (feet), so a
                                 ' radius of 0.1 ft is set as 0.2.
-                                dimension1.Set(fitting2.Radius * 2)
+                                dimension1.Set(connector2.Radius * 2)
                             End If
 
                         Catch ex As Exceptions.ArgumentOutOfRangeException
@@ -276,11 +276,11 @@ Public Class CmdAlignTwoPipeFitting
                     ' rotation and resizing first.
                     doc.Regenerate()
 
-                    Dim offsetVector As XYZ = fitting2.Origin.Add(z2.Multiply(dOffset)).Subtract(fitting1.Origin)
+                    Dim offsetVector As XYZ = connector2.Origin.Add(z2.Multiply(dOffset)).Subtract(connector1.Origin)
                     ElementTransformUtils.MoveElement(doc, element1.Id, offsetVector)
 
                     ' Création de la gaine entre les deux connecteurs
-                    InsertPipe(app, fitting1, fitting2, fisLevelSecondId, fiFirst)
+                    InsertPipe(app, connector1, connector2, fisLevelSecondId, fiFirst)
 
                     tx.Commit()
                     Return Result.Succeeded
@@ -319,9 +319,9 @@ Public Class CmdAlignTwoPipeFitting
 
         ' A pipe is drawn only when both radii match after resizing. Otherwise a warning is shown
         ' and Nothing is returned.
-        Dim ans As Boolean = CsGeometrieUtils.IsEqual(Con1.Radius, Con2.Radius)
+        Dim sameRadius As Boolean = CsGeometrieUtils.IsEqual(Con1.Radius, Con2.Radius)
 
-        If (ans = True) Then
+        If (sameRadius = True) Then
 
             Dim sps As New CsSelectionPipeUtils(uidoc, "Piquez un endroit sur une gaine, ou press ESC pour sélectionner la gaine dans une liste...")
             Dim pipe1 As Pipe = sps.SelectPipe()
@@ -336,10 +336,10 @@ Public Class CmdAlignTwoPipeFitting
             End If
 
         Else
-            Dim MsgBoxResult As String
-            MsgBoxResult = My.Resources.Cls_TaskDialog_ConnectionSameDiameter_Content
+            Dim warningContent As String
+            warningContent = My.Resources.Cls_TaskDialog_ConnectionSameDiameter_Content
             Dim DigWarning As New TaskDialog(My.Resources.Cls_TaskDialog_PlaceAPipe_Title)
-            DigWarning.MainContent = MsgBoxResult
+            DigWarning.MainContent = warningContent
             DigWarning.MainIcon = TaskDialogIcon.TaskDialogIconWarning
             DigWarning.Show()
         End If
