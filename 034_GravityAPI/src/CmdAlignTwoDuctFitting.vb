@@ -39,7 +39,7 @@ Public Class CmdAlignTwoDuctFitting
         Dim FirstLevelId As ElementId = Nothing
         Dim SecondLevelId As ElementId = Nothing
         Dim LineAx As Line
-        Dim Diameter As Double
+        Dim ConnectorDistance As Double
 
         Try
             ' The clicked point (GlobalPoint) is kept so the connector nearest to the click can be
@@ -145,16 +145,16 @@ Public Class CmdAlignTwoDuctFitting
 
         ' This is the distance between the two connector origins, measured before any rotation or
         ' move.
-        Diameter = ConFirst.Origin.DistanceTo(ConSecond.Origin)
+        ConnectorDistance = ConFirst.Origin.DistanceTo(ConSecond.Origin)
         If Not ConFirst Is Nothing Then
             Using T As New Transaction(doc)
                 Try
                     Dim TrName = My.Resources.Cls_Trans_CmdAlignTwoPipeFitting_Title
                     T.Start(TrName)
 
-                    Dim FirstB As Autodesk.Revit.DB.Parameter = FirstFitting.get_Parameter(BuiltInParameter.FAMILY_LEVEL_PARAM)
+                    Dim FirstLevelParam As Autodesk.Revit.DB.Parameter = FirstFitting.get_Parameter(BuiltInParameter.FAMILY_LEVEL_PARAM)
                     ' The first fitting takes the second element's level before it is moved.
-                    FirstB.Set(SecondLevelId)
+                    FirstLevelParam.Set(SecondLevelId)
 
                     Dim XOrig As XYZ = ConFirst.Origin
                     Dim DirX As XYZ = ConFirst.CoordinateSystem.BasisZ
@@ -164,21 +164,21 @@ Public Class CmdAlignTwoDuctFitting
                     Dim XNormal As XYZ = DirX.CrossProduct(DirY).Normalize
                     ' Rounding keeps the dot product inside [-1, 1], so Acos cannot return NaN on
                     ' a value like 1.0000000002.
-                    Dim Pcy As Double = Math.Acos(Math.Round(DirX.DotProduct(DirY), 8))
-                    Dim CtAngleDegrees As Double = CsConvertUnitUtils.ConvertRadianToDegrees(Pcy)
-                    Dim NSelAx As XYZ = XNormal
+                    Dim AngleBetween As Double = Math.Acos(Math.Round(DirX.DotProduct(DirY), 8))
+                    Dim CtAngleDegrees As Double = CsConvertUnitUtils.ConvertRadianToDegrees(AngleBetween)
+                    Dim RotationAxis As XYZ = XNormal
 
-                    Dim RotIsCorrect As Boolean = True
+                    Dim RotationNeeded As Boolean = True
                     ' Turning by (angle - 180°) makes the two connector directions opposite, so
                     ' they face each other. At 90° apart, delta is -90°; already opposite gives 0.
-                    Dim delta As Double = Pcy - CsConvertUnitUtils.ConvertDegreeToRadian(180)
+                    Dim delta As Double = AngleBetween - CsConvertUnitUtils.ConvertDegreeToRadian(180)
                     ' Parallel directions have no usable cross product, so the connector's BasisX
                     ' is used as the axis, since it is perpendicular to BasisZ.
                     If CsGeometrieUtils.IsParallel(DirX, DirY) Then
-                        NSelAx = ConFirst.CoordinateSystem.BasisX
+                        RotationAxis = ConFirst.CoordinateSystem.BasisX
                         ' Already facing each other: no rotation.
                         If CsGeometrieUtils.IsZero(delta, 0.001) Then
-                            RotIsCorrect = False
+                            RotationNeeded = False
                         Else
                             ' Same direction gives -π, the same half turn as π.
                             If delta = -Math.PI Then
@@ -187,8 +187,8 @@ Public Class CmdAlignTwoDuctFitting
                         End If
                     End If
 
-                    If RotIsCorrect Then
-                        LineAx = Autodesk.Revit.DB.Line.CreateBound(XOrig, XOrig + NSelAx)
+                    If RotationNeeded Then
+                        LineAx = Autodesk.Revit.DB.Line.CreateBound(XOrig, XOrig + RotationAxis)
                         ElementTransformUtils.RotateElement(doc, FirstElt.Id, LineAx, delta)
                     End If
 
@@ -226,12 +226,12 @@ Public Class CmdAlignTwoDuctFitting
                     doc.Regenerate()
 
                     ' The move carries the first connector onto the second connector's axis,
-                    ' Diameter in front of it, so the two face each other and InsertDuct can join
-                    ' them. For example, first at (0,0,0), second at (3,0,0) facing +Y, Diameter 3:
+                    ' ConnectorDistance in front of it, so the two face each other and InsertDuct can join
+                    ' them. For example, first at (0,0,0), second at (3,0,0) facing +Y, ConnectorDistance 3:
                     ' the move is (3,3,0).
-                    Dim NewPt As XYZ = ConFirst.Origin - DirY * Diameter
-                    Dim NPt As XYZ = ConSecond.Origin - NewPt
-                    ElementTransformUtils.MoveElement(doc, FirstElt.Id, NPt)
+                    Dim NewPt As XYZ = ConFirst.Origin - DirY * ConnectorDistance
+                    Dim MoveVector As XYZ = ConSecond.Origin - NewPt
+                    ElementTransformUtils.MoveElement(doc, FirstElt.Id, MoveVector)
 
                     ' The duct is placed inside the same transaction, so an exception here also
                     ' rolls back the rotation and move.
