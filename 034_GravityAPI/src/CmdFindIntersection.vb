@@ -19,13 +19,13 @@ Public Class CmdFindIntersection
 		Dim app As Application = uiApp.Application
 		Dim doc As Document = uidoc.Document
 		Dim selObject As Reference
-		Dim f1 As Element
+		Dim pickedElement As Element
 
 
 		' Pressing Esc here raises OperationCanceledException, which is not caught, so the command
 		' ends without the count dialog.
 		selObject = uidoc.Selection.PickObject(ObjectType.Element, "Sélectionner l'élément dont l'intersection avec toutes les instances de la famille sera vérifiée")
-		f1 = doc.GetElement(selObject)
+		pickedElement = doc.GetElement(selObject)
 
 		'Get 3dView
 		Dim view3d As View3D = CsViewUtils.GetFirstView3D(doc)
@@ -36,33 +36,33 @@ Public Class CmdFindIntersection
 			.IncludeNonVisibleObjects = True,
 			.View = view3d
 		}
-		Dim geomElem As GeometryElement = f1.get_Geometry(opt)
-		Dim soptCle As Solid = Nothing
+		Dim geomElem As GeometryElement = pickedElement.get_Geometry(opt)
+		Dim pickedSolid As Solid = Nothing
 		' Only the first Solid is used; geometry nested inside a GeometryInstance is looked at
 		' when the object itself is not a Solid.
 		For Each geomObj As GeometryObject In geomElem
-			soptCle = TryCast(geomObj, Solid)
-			If soptCle Is Nothing AndAlso TypeOf geomObj Is GeometryInstance Then
+			pickedSolid = TryCast(geomObj, Solid)
+			If pickedSolid Is Nothing AndAlso TypeOf geomObj Is GeometryInstance Then
 				For Each instObj As GeometryObject In DirectCast(geomObj, GeometryInstance).GetInstanceGeometry()
-					soptCle = TryCast(instObj, Solid)
-					If Not soptCle Is Nothing Then Exit For
+					pickedSolid = TryCast(instObj, Solid)
+					If Not pickedSolid Is Nothing Then Exit For
 				Next
 			End If
-			If Not soptCle Is Nothing Then Exit For
+			If Not pickedSolid Is Nothing Then Exit For
 		Next
 
 		Dim collector As New FilteredElementCollector(doc)
 		collector.OfClass(GetType(FamilyInstance))
 		' If the picked element is itself a family instance, it intersects its own solid and may
 		' be included in the count.
-		collector.WherePasses(New ElementIntersectsSolidFilter(soptCle))
+		collector.WherePasses(New ElementIntersectsSolidFilter(pickedSolid))
 
-		Dim msgDlg As String = collector.Count.ToString & " les instances de la famille se croisent avec l'élément sélectionné (" & f1.Category.Name & " id:" & f1.Id.ToString & ")"
+		Dim msgDlg As String = collector.Count.ToString & " les instances de la famille se croisent avec l'élément sélectionné (" & pickedElement.Category.Name & " id:" & pickedElement.Id.ToString & ")"
 		Call TaskDialog.Show("Revit", msgDlg)
 
 
-		If TypeOf f1 Is Pipe Then
-			Dim el As Element = TryCast(f1, Pipe)
+		If TypeOf pickedElement Is Pipe Then
+			Dim el As Element = TryCast(pickedElement, Pipe)
 			Dim clbcurve As Curve = el.GetCurve()
 			Dim boundLine As Curve = Line.CreateBound(clbcurve.GetEndPoint(0), clbcurve.GetEndPoint(1))
 			Dim vStart As XYZ = clbcurve.GetEndPoint(0)
@@ -93,9 +93,9 @@ Public Class CmdFindIntersection
 		For Each rwc As ReferenceWithContext In references
 			' The comparison is strict, so a hit exactly at the far end of the pipe is not kept.
 			If rwc.Proximity < proximity Then
-				Dim f1 As Element = doc.GetElement(rwc.GetReference)
-				If TypeOf f1 Is FamilyInstance Then
-					Dim sId As ElementId = f1.Id
+				Dim hitElement As Element = doc.GetElement(rwc.GetReference)
+				If TypeOf hitElement Is FamilyInstance Then
+					Dim sId As ElementId = hitElement.Id
 				End If
 			End If
 		Next
