@@ -54,12 +54,12 @@ Imports Gravity.API.Common
                 ' 1. Récupérer le paramètre d'élévation
                 Dim para1 As Autodesk.Revit.DB.Parameter = elem.Parameter(CType(-1001358, BuiltInParameter))
                 ' 2. Récupérer sa valeur (en unités internes - feet)
-                Dim w1 As Double = para1.AsDouble()
+                Dim elevationOffset As Double = para1.AsDouble()
                 ' 3. Récupérer l'ID du niveau auquel l'élément est associé
                 Dim levelId As ElementId = elem.Parameter(CType(-1001351, BuiltInParameter)).AsElementId()
                 Dim level As Level = CType(cDoc.GetElement(levelId), Level)
                 ' 4. Calculer l'élévation réelle de l'élément
-                Dim realElevation As Double = w1 + level.Elevation
+                Dim realElevation As Double = elevationOffset + level.Elevation
                 ' X and Y are kept from the location point. Example: offset 3.0 ft on a level at
                 ' 10.0 ft gives Z = 13.0 ft.
                 Dim NewXyzPoint As New XYZ(ptXyz.X, ptXyz.Y, realElevation)
