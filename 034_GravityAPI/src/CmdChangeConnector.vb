@@ -79,8 +79,8 @@ Public Class CmdChangeConnector
 
         With CurrentWin
             .IsDialog = True
-            Dim vbDo = .ShowDialog()
-            If vbDo = True Then
+            Dim accepted = .ShowDialog()
+            If accepted = True Then
                 ' The new diameter is taken only when the picked side is free. A connected
                 ' side is refused, so no attached pipe is left mismatched.
                 Dim IsConnected As Boolean = CsConnectorUtils.IsConnectedToPipe(eConnector)
