@@ -173,10 +173,10 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     ''' Builds "X&lt;index&gt;_&lt;name&gt;". Index 2 with "max" looks up "X2_max".
     ''' </summary>
     Private Function GetXParameter(ByVal e As Element, ByVal IndexBranch As Integer, ByVal ParameterName As String) As Autodesk.Revit.DB.Parameter
-        Dim PSELEMENET As ParameterSet = e.Parameters
+        Dim ElementParams As ParameterSet = e.Parameters
         Dim XParamName As String = "X" & IndexBranch.ToString() & "_" & ParameterName
 
-        GetXParameter = Parameter.Tools.ParameterUtils.FindParaByName(PSELEMENET, XParamName)
+        GetXParameter = Parameter.Tools.ParameterUtils.FindParaByName(ElementParams, XParamName)
 
     End Function
 
@@ -185,10 +185,10 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     ''' </summary>
     Private Function GetKParameter(ByVal e As Element, ByVal IndexBranch As Integer, ByVal ParameterName As String) As Autodesk.Revit.DB.Parameter
 
-        Dim PSELEMENET As ParameterSet = e.Parameters
+        Dim ElementParams As ParameterSet = e.Parameters
         Dim KParamName As String = "K" & IndexBranch.ToString() & "_" & ParameterName
 
-        GetKParameter = Parameter.Tools.ParameterUtils.FindParaByName(PSELEMENET, KParamName)
+        GetKParameter = Parameter.Tools.ParameterUtils.FindParaByName(ElementParams, KParamName)
 
     End Function
 
@@ -197,9 +197,9 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     ''' </summary>
     Private Function GetKValue(ByVal e As Element, ByVal IndexBranch As Integer, ByVal ParameterName As String) As Double
         Dim Val_K As Double = 0
-        Dim PSELEMENET As ParameterSet = e.Parameters
+        Dim ElementParams As ParameterSet = e.Parameters
         Dim KParamName As String = "K" & IndexBranch.ToString() & "_" & ParameterName
-        Dim Para_K As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(PSELEMENET, KParamName)
+        Dim Para_K As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(ElementParams, KParamName)
 
         If Not IsNothing(Para_K) Then
             Val_K = Para_K.AsDouble()
@@ -214,9 +214,9 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     ''' </summary>
     Private Function GetXCValue(ByVal e As Element, ByVal IndexBranch As Integer) As Double
         Dim Val_XC As Double = 0
-        Dim PSELEMENET As ParameterSet = e.Parameters
-        Dim KParamName As String = "XC" & IndexBranch.ToString()
-        Dim Para_C As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(PSELEMENET, KParamName)
+        Dim ElementParams As ParameterSet = e.Parameters
+        Dim XCParamName As String = "XC" & IndexBranch.ToString()
+        Dim Para_C As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(ElementParams, XCParamName)
 
         If Not IsNothing(Para_C) Then
             Val_XC = Para_C.AsDouble()
@@ -230,9 +230,9 @@ Public Class CmdGetInfosFittingBranch : Implements IExternalCommand : Implements
     ''' </summary>
     Private Function GetXKValue(ByVal e As Element, ByVal IndexBranch As Integer) As Double
         Dim Val_XK As Double = 0
-        Dim PSELEMENET As ParameterSet = e.Parameters
-        Dim KParamName As String = "XK" & IndexBranch.ToString()
-        Dim Para_XK As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(PSELEMENET, KParamName)
+        Dim ElementParams As ParameterSet = e.Parameters
+        Dim XKParamName As String = "XK" & IndexBranch.ToString()
+        Dim Para_XK As Autodesk.Revit.DB.Parameter = Parameter.Tools.ParameterUtils.FindParaByName(ElementParams, XKParamName)
 
 
         If Not IsNothing(Para_XK) Then
