@@ -515,13 +515,13 @@ Public Class CmdTestView
             End If
             dialog.Show()
 
-            Dim flag1 As Boolean = False
-            Dim flag2 As Boolean = False
+            Dim View3DFound As Boolean = False
+            Dim CreateView3D As Boolean = False
 
             If (CsViewUtils.View3DNoTemplateExist(doc)) Then
                 dialog.Title = "Testez une vue 3D qui n'est pas un modèle de vue existe"
                 dialog.MainInstruction = "Une vue 3D existe dans ce document !."
-                flag1 = True
+                View3DFound = True
                 dialog.Show()
             Else
                 dialog.Title = "Testez une vue 3D qui n'est pas un modèle de vue existe"
@@ -533,18 +533,18 @@ Public Class CmdTestView
 
             ' The Yes/No dialog appears only when no 3D view without a template was found.
             ' Answering Yes leads to creation.
-            If flag1 = False Then
+            If View3DFound = False Then
                 Dim TestCreate As TaskDialogResult = dialog.Show()
-                If TestCreate = TaskDialogResult.Yes Then flag2 = True
+                If TestCreate = TaskDialogResult.Yes Then CreateView3D = True
             End If
 
-            If flag2 Then
+            If CreateView3D Then
                 Using tx As Transaction = New Transaction(doc, "Create 3dView")
                     tx.Start()
                     ' Uses the first 3D view family type. If there is none, First throws, and the
                     ' catch below returns Failed.
-                    Dim i_vft As ElementId = CsViewUtils.FindViewTypes(doc, ViewType.ThreeD).First.Id
-                    Dim view As View3D = View3D.CreateIsometric(doc, i_vft)
+                    Dim viewFamilyTypeId As ElementId = CsViewUtils.FindViewTypes(doc, ViewType.ThreeD).First.Id
+                    Dim view As View3D = View3D.CreateIsometric(doc, viewFamilyTypeId)
                     tx.Commit()
                 End Using
 
