@@ -313,11 +313,11 @@ Public Class CFListFamilySymbolFilter
 
         ' Cancel the Grid's normal Error message dialog so that we can use our own dialog
         If e.ErrorType = Infragistics.Win.UltraWinGrid.ErrorType.Data Then
-            ex = CType(e.DataErrorInfo.Exception, Exception)
+            ex = e.DataErrorInfo.Exception
 
-            cell = CType(e.DataErrorInfo.Cell, Infragistics.Win.UltraWinGrid.UltraGridCell)
+            cell = e.DataErrorInfo.Cell
 
-            row = CType(e.DataErrorInfo.Row, Infragistics.Win.UltraWinGrid.UltraGridRow)
+            row = e.DataErrorInfo.Row
 
             System.Console.Write("DataError: Source of the error is ")
 
