@@ -97,8 +97,7 @@ Imports Gravity.API.Common
                     If Not FirstDuct.Id.Value = SecondDuct.Id.Value Then
 
                     Else
-                        Dim nMSG As String = "Alignement de 2 gaines, la première parallèle au la seconde..." & vbCrLf & My.Resources.Cls_FirstAndSecondDuctMustSame
-                        message = nMSG
+                        message = "Alignement de 2 gaines, la première parallèle au la seconde..." & vbCrLf & My.Resources.Cls_FirstAndSecondDuctMustSame
                         Return Result.Failed
                     End If
                 Else
