@@ -38,19 +38,19 @@ Namespace Gravity.WPF
   ''' </summary>
   Public Shared Function GetAngleR(ByVal pos As Point, ByVal radius As Double) As Double
     Dim center As New Point(radius, radius)
-    Dim num1 As Double = center.X - pos.X
-    Dim num2 As Double = center.Y - pos.Y
-    Dim num3 As Double = Math.Sqrt((num1 * num1) + (num2 * num2))
-    Dim num4 As Double = Math.Acos((center.Y - pos.Y) / num3)
+    Dim deltaX As Double = center.X - pos.X
+    Dim deltaY As Double = center.Y - pos.Y
+    Dim distance As Double = Math.Sqrt((deltaX * deltaX) + (deltaY * deltaY))
+    Dim angle As Double = Math.Acos((center.Y - pos.Y) / distance)
 
     If pos.X < radius Then
-      num4 = (2 * Math.PI) - num4
+      angle = (2 * Math.PI) - angle
     End If
-    num4 = RoundAngle(num4)
-    If Double.IsNaN(num4) Then
+    angle = RoundAngle(angle)
+    If Double.IsNaN(angle) Then
       Return 0
     End If
-    Return num4
+    Return angle
   End Function
 
   Public Shared Function RoundAngle(ByVal Value As Double) As Double
