@@ -57,7 +57,7 @@ Namespace Gravity.WPF
     Value *= (180 / Math.PI)
     ' Snaps to a multiple of 5 degrees, with halves rounded away from zero. For example, 37.5
     ' becomes 40 and 32 becomes 30.
-    Value = (Math.Round((CDbl(Value / 5)), MidpointRounding.AwayFromZero) * 5)
+    Value = (Math.Round((Value / 5), MidpointRounding.AwayFromZero) * 5)
     Return (Value / (180 / Math.PI))
   End Function
 End Class
