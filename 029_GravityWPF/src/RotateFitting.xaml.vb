@@ -104,7 +104,7 @@ Partial Public Class RotateFitting
       Return DirectCast(GetValue(AngleValue_Property), Double)
     End Get
     Set(ByVal value As Double)
-      SetValue(AngleValue_Property, CDbl(value))
+      SetValue(AngleValue_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("AngleValue"))
     End Set
   End Property
@@ -114,7 +114,7 @@ Partial Public Class RotateFitting
       Return DirectCast(GetValue(RelativeAngle_Property), Boolean)
     End Get
     Set(ByVal value As Boolean)
-      SetValue(RelativeAngle_Property, CBool(value))
+      SetValue(RelativeAngle_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("RelativeAngle"))
     End Set
   End Property
@@ -127,7 +127,7 @@ Partial Public Class RotateFitting
       Return DirectCast(GetValue(IsConnected_Property), Boolean)
     End Get
     Set(ByVal value As Boolean)
-      SetValue(IsConnected_Property, CBool(value))
+      SetValue(IsConnected_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsConnected"))
     End Set
   End Property
@@ -137,7 +137,7 @@ Partial Public Class RotateFitting
       Return DirectCast(GetValue(IsPlumbingFixtures_Property), Boolean)
     End Get
     Set(ByVal value As Boolean)
-      SetValue(IsPlumbingFixtures_Property, CBool(value))
+      SetValue(IsPlumbingFixtures_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("IsPlumbingFixtures"))
     End Set
   End Property
@@ -161,7 +161,7 @@ Partial Public Class RotateFitting
       Return DirectCast(GetValue(ElementCount_Property), Integer)
     End Get
     Set(ByVal value As Integer)
-      SetValue(ElementCount_Property, CInt(value))
+      SetValue(ElementCount_Property, value)
       RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ElementCount"))
     End Set
   End Property
