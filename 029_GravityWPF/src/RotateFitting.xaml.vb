@@ -60,7 +60,7 @@ Partial Public Class RotateFitting
   Private Shared Sub OnValueChanged(ByVal source As DependencyObject, ByVal e As System.Windows.DependencyPropertyChangedEventArgs)
     Dim oldvalue As Object = e.OldValue
     ' Every property using this callback is registered on RotateFitting, so the cast holds.
-    Dim ConvertToSliderTypeA As RotateFitting = DirectCast(source, RotateFitting)
+    Dim rotateWindow As RotateFitting = DirectCast(source, RotateFitting)
 
     ' Only IsPlumbingFixtures has an effect here. It switches the checkbox tooltip between the
     ' plumbing-element wording and the connected-element wording. The other registered properties
@@ -73,9 +73,9 @@ Partial Public Class RotateFitting
       Case "IsPlumbingFixtures"
 
         If CBool(e.NewValue) Then
-          ConvertToSliderTypeA.CkTypeRotation.ToolTip = "Rotation d'un élément (Angle de rotation Relatif) ou (Angle de rotation Absolu)..."
+          rotateWindow.CkTypeRotation.ToolTip = "Rotation d'un élément (Angle de rotation Relatif) ou (Angle de rotation Absolu)..."
         Else
-          ConvertToSliderTypeA.CkTypeRotation.ToolTip = "Rotation par rapport un élément connecté (Angle de rotation Relatif) ou pas (Angle de rotation Absolu)..."
+          rotateWindow.CkTypeRotation.ToolTip = "Rotation par rapport un élément connecté (Angle de rotation Relatif) ou pas (Angle de rotation Absolu)..."
         End If
     End Select
   End Sub
