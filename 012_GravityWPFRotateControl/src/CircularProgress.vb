@@ -42,14 +42,14 @@ Public Class CircularProgress
             Dim width As Double = Math.Max(0, RenderSize.Width - StrokeThickness)
             Dim height As Double = Math.Max(0, RenderSize.Height - StrokeThickness)
             ' Sin is subtracted because screen Y grows downward.
-            Dim startPoint As New Point((CDbl(RenderSize.Width) / 2) + (width / 2) * Math.Cos((startAngle * Math.PI) / 180), (CDbl(RenderSize.Height) / 2) - (height / 2) * Math.Sin((startAngle * Math.PI) / 180))
-            Dim stopPoint As New Point((CDbl(RenderSize.Width) / 2) + (width / 2) * Math.Cos((stopAngle * Math.PI) / 180), (CDbl(RenderSize.Height) / 2) - (height / 2) * Math.Sin((stopAngle * Math.PI) / 180))
+            Dim startPoint As New Point((RenderSize.Width / 2) + (width / 2) * Math.Cos((startAngle * Math.PI) / 180), (RenderSize.Height / 2) - (height / 2) * Math.Sin((startAngle * Math.PI) / 180))
+            Dim stopPoint As New Point((RenderSize.Width / 2) + (width / 2) * Math.Cos((stopAngle * Math.PI) / 180), (RenderSize.Height / 2) - (height / 2) * Math.Sin((stopAngle * Math.PI) / 180))
 
             Dim geometry As New StreamGeometry()
             Using context As StreamGeometryContext = geometry.Open()
                 ' The figure is filled and closed, so after the line to the centre it returns to
                 ' the start and forms the wedge. At Value 0 the arc has zero length.
-                context.BeginFigure(New Point((CDbl(RenderSize.Width) / 2) + (width / 2) * Math.Cos((startAngle * Math.PI) / 180), (CDbl(RenderSize.Height) / 2) - (height / 2) * Math.Sin((startAngle * Math.PI) / 180)), True, True)
+                context.BeginFigure(New Point((RenderSize.Width / 2) + (width / 2) * Math.Cos((startAngle * Math.PI) / 180), (RenderSize.Height / 2) - (height / 2) * Math.Sin((startAngle * Math.PI) / 180)), True, True)
 
                 ' startAngle - stopAngle equals Value. Sweeps over 180 need the large-arc flag or
                 ' WPF picks the short way round.
