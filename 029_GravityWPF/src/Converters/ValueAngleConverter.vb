@@ -13,10 +13,10 @@ Public Class ValueAngleConverter
     Public Function Convert(values As Object(), targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IMultiValueConverter.Convert
 
         Dim CurrentPosition = CDbl(values(0))
-        Dim Value1 = CDbl(values(1))
-        Dim Value2 = CDbl(values(2))
+        Dim minimum = CDbl(values(1))
+        Dim maximum = CDbl(values(2))
 
-        Return MyHelper.GetAngle(CurrentPosition, Value2, Value1)
+        Return MyHelper.GetAngle(CurrentPosition, maximum, minimum)
 
     End Function
 
