@@ -159,13 +159,13 @@ Friend Module ImageExtension
             ' Each 4-byte group is treated as one pixel. Index 2 gets weight 0.2126, index 1 gets
             ' 0.7152 and index 0 gets 0.0722, which is Rec. 709 luma when index 2 holds red, as in
             ' Bgra32.
-            Dim r = RawImage(Index + 0)
+            Dim b = RawImage(Index + 0)
             Dim g = RawImage(Index + 1)
-            Dim b = RawImage(Index + 2)
+            Dim r = RawImage(Index + 2)
 
             ' Calculate luma of sample -- values from YUV,
             ' not sure about gamma, but it works for me.
-            Dim l As Byte = 0.2126 * b + 0.7152 * g + 0.0722 * r
+            Dim l As Byte = 0.2126 * r + 0.7152 * g + 0.0722 * b
 
             ' The weights sum to 1, so l stays within 0..255. The Double is rounded, not
             ' truncated, when it is stored in a Byte.
