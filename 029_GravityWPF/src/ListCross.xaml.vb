@@ -39,12 +39,12 @@ Public Class ListCross
 
         ' Ajoutez une initialisation quelconque après l'appel InitializeComponent().
         CrossCollection = New ObservableCollection(Of CrossItem)
-        Dim ta As ObservableCollection(Of CrossItem) = CrossCollection
+        Dim crosses As ObservableCollection(Of CrossItem) = CrossCollection
         ' The first image comes from a compiled resource through the ToBitmapImage extension. The
         ' other two load from relative image URIs.
-        ta.Add(New CrossItem() With {.Image = Global.Gravity.WPF.Resources.Resources.Smile.ToBitmapImage(), .FamilyName = "Cross 1", .Name = "Standard", .Description = "Té 88,5°"})
-        ta.Add(New CrossItem() With {.Image = New BitmapImage(New Uri("/Images/Cross PE-HD.png", UriKind.Relative)), .FamilyName = "Cross 2", .Name = "Standard", .Description = "Embranchement 45°"})
-        ta.Add(New CrossItem() With {.Image = New BitmapImage(New Uri("/Images/Cross 310.871.png", UriKind.Relative)), .FamilyName = "Cross 3", .Name = "Standard", .Description = "Té Standard"})
+        crosses.Add(New CrossItem() With {.Image = Global.Gravity.WPF.Resources.Resources.Smile.ToBitmapImage(), .FamilyName = "Cross 1", .Name = "Standard", .Description = "Té 88,5°"})
+        crosses.Add(New CrossItem() With {.Image = New BitmapImage(New Uri("/Images/Cross PE-HD.png", UriKind.Relative)), .FamilyName = "Cross 2", .Name = "Standard", .Description = "Embranchement 45°"})
+        crosses.Add(New CrossItem() With {.Image = New BitmapImage(New Uri("/Images/Cross 310.871.png", UriKind.Relative)), .FamilyName = "Cross 3", .Name = "Standard", .Description = "Té Standard"})
 
         ' This is set after the collection is filled, so the first binding pass already sees all
         ' three entries.
