@@ -796,10 +796,10 @@ Partial Public Class MainWindow
                         Me.Status = Res.Resources.FtpDwn_Status_Msg_DownloadFinish & vbCrLf & _
                                     Res.Resources.FtpDwn_Msg_CloseWindowForInstall
 
-                        Dim Process1 As New Process()
+                        Dim setupProcess As New Process()
                         Dim startInfo As New ProcessStartInfo(m_TempPath + m_FileDownload)
-                        Process1.StartInfo = startInfo
-                        Process1.Start()
+                        setupProcess.StartInfo = startInfo
+                        setupProcess.Start()
 
                         Me.Close()
 
@@ -939,10 +939,10 @@ Partial Public Class MainWindow
                 Status = Res.Resources.FtpDwn_Status_Msg_DownloadFinish & vbCrLf & Res.Resources.FtpDwn_Msg_CloseWindowForInstall
                 Await Task.Delay(2000)
 
-                Dim Process1 As New Process()
+                Dim setupProcess As New Process()
                 Dim startInfo As New ProcessStartInfo(m_TempPath + m_FileDownload)
-                Process1.StartInfo = startInfo
-                Process1.Start()
+                setupProcess.StartInfo = startInfo
+                setupProcess.Start()
 
                 Me.Close()
 
