@@ -975,11 +975,11 @@ Partial Public Class MainWindow
         ' First : check if Revit is open
         ' Contrôle si Revit est toujours en cours
         If lResult = FtpClientResult.Success And m_DatasLoaded = False Then
-            Dim myProcess As Process() = Process.GetProcesses()
+            Dim runningProcesses As Process() = Process.GetProcesses()
 
-            For Each myProcess1 As Process In myProcess
-                If myProcess1.ProcessName.Equals("Revit", StringComparison.CurrentCultureIgnoreCase) Then
-                    Dim v As String = myProcess1.MainModule.FileVersionInfo.FileMajorPart.ToString
+            For Each runningProcess As Process In runningProcesses
+                If runningProcess.ProcessName.Equals("Revit", StringComparison.CurrentCultureIgnoreCase) Then
+                    Dim v As String = runningProcess.MainModule.FileVersionInfo.FileMajorPart.ToString
                     If v = m_AddinVersion.Substring(2) Then
                         MessageBox.Show(Res.Resources.FtpDwn_Msg_Revit_Txt + " " + m_AddinVersion + " " + Res.Resources.FtpDwn_Msg_RevitInUse_Txt + " " + vbCrLf + Res.Resources.FtpDwn_Msg_RevitInUse_Txt1, _
                                                 Res.Resources.FtpDwn_Msg_RevitInUse_Caption, _
