@@ -625,11 +625,11 @@ Partial Public Class MainWindow
             Case Is < 1024
                 Montant = Math.Round(CDbl(Bytes), Decimals) & " octets"
             Case Is < 1048576
-                Montant = String.Format("{0:0.00}", CDbl(Bytes / 1024)) & " Ko"
+                Montant = String.Format("{0:0.00}", Bytes / 1024) & " Ko"
             Case Is < 1073741824
-                Montant = String.Format("{0:0.00}", CDbl(Bytes / 1048576)) & " Mo"
+                Montant = String.Format("{0:0.00}", Bytes / 1048576) & " Mo"
             Case Is < 1099511627776
-                Montant = String.Format("{0:0.00}", CDbl(Bytes / 1073741824)) & " Go"
+                Montant = String.Format("{0:0.00}", Bytes / 1073741824) & " Go"
             Case Else
                 Montant = "Inconnu"
         End Select
