@@ -668,12 +668,12 @@ Partial Public Class MainWindow
     ''' <remarks></remarks>
     Private Sub DeleteTemp()
         If Directory.Exists(m_TempPath) Then
-            Dim sA() As String = Directory.GetFiles(m_TempPath)
+            Dim tempFiles() As String = Directory.GetFiles(m_TempPath)
 
-            If sA.Length > 0 Then
+            If tempFiles.Length > 0 Then
 
                 Status = Res.Resources.FtpDwn_Status_Msg_DelTempFile
-                For Each lFile As String In sA
+                For Each lFile As String In tempFiles
                     Try
                         File.Delete(lFile)
                     Catch ex As Exception
