@@ -189,9 +189,9 @@ Partial Public Class MainWindow
             Me.Status = Res.Resources.FtpDwn_Status_Msg_Ident & m_Ident & vbCrLf & Res.Resources.FtpDwn_Status_Msg_ClickFind
         End If
 
-        Dim lstrue = CsRegistreAppInstalled.GetProgramInstalled("Autodesk Revit 2025", False)
-        Dim lstfalse = CsRegistreAppInstalled.GetProgramInstalled("Gravity 2025", False)
-        If lstrue.Count > 0 Then
+        Dim lstRevit2025 = CsRegistreAppInstalled.GetProgramInstalled("Autodesk Revit 2025", False)
+        Dim lstGravity2025 = CsRegistreAppInstalled.GetProgramInstalled("Gravity 2025", False)
+        If lstRevit2025.Count > 0 Then
             BtnDownload20XX.Visibility = Windows.Visibility.Visible
         Else
             BtnDownload20XX.Visibility = Windows.Visibility.Collapsed
