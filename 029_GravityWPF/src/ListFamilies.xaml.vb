@@ -164,13 +164,13 @@ Namespace Gravity.WPF
             'Test des dossiers :
             Dim filteredList As New List(Of String)
 
-            For Each xdirList In sDirList
+            For Each dirPath In sDirList
                 ' A folder that does not exist is reported and skipped instead of stopping the
                 ' search.
-                If Not Directory.Exists(xdirList) Then
-                    ShowMessageError("Le dossier " & xdirList & " n'existe pas !." & vbCrLf & vbCrLf & "Il ne sera pas pris en compte.", ErreurDossier)
+                If Not Directory.Exists(dirPath) Then
+                    ShowMessageError("Le dossier " & dirPath & " n'existe pas !." & vbCrLf & vbCrLf & "Il ne sera pas pris en compte.", ErreurDossier)
                 Else
-                    filteredList.Add(xdirList)
+                    filteredList.Add(dirPath)
                 End If
             Next
 
@@ -178,7 +178,7 @@ Namespace Gravity.WPF
 
             ' The files of each folder are sorted together across all patterns, while the folders
             ' keep their input order.
-            Return sDirList.SelectMany(Function(folder) SearchPatter.SelectMany(Function(pattern) Directory.GetFiles(folder, pattern, OptionSearch)).OrderBy(Function(xDir) xDir)).ToList
+            Return sDirList.SelectMany(Function(folder) SearchPatter.SelectMany(Function(pattern) Directory.GetFiles(folder, pattern, OptionSearch)).OrderBy(Function(filePath) filePath)).ToList
 
         End Function
 
