@@ -185,9 +185,7 @@ Namespace Gravity.WPF
         Private Function LoadImage(ByVal filename As String) As BitmapImage
 
             ' The name is resolved against the application's pack resources, not the file system.
-            Dim odata = New BitmapImage(New Uri("pack://application:,,,/" & filename))
-
-            Return odata
+            Return New BitmapImage(New Uri("pack://application:,,,/" & filename))
 
         End Function
 
