@@ -358,10 +358,10 @@ Public Class ListFamiliesValidity
             Exit Sub
         End If
         ' The file is opened only if it still exists at the moment of the double-click.
-        Dim Sbj As String = Path.Combine(RowSelected.Path, RowSelected.FileName)
+        Dim fullPath As String = Path.Combine(RowSelected.Path, RowSelected.FileName)
 
-        If File.Exists(Sbj) Then
-            RaiseEvent OpenFile(Sbj)
+        If File.Exists(fullPath) Then
+            RaiseEvent OpenFile(fullPath)
         End If
     End Sub
 
