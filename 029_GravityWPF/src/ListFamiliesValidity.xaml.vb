@@ -226,7 +226,7 @@ Public Class ListFamiliesValidity
         ' Directories keep their given order. Within each one, files from all patterns are sorted
         ' by full path. Missing directories were reported and dropped above.
         Return sDirList.SelectMany(
-            Function(ByVal dir As String) SearchPatter.SelectMany(Function(ByVal filter As String) IO.Directory.GetFiles(dir, filter, OptionSearch)).OrderBy(Function(ByVal xDir As String) xDir)).ToList
+            Function(ByVal dir As String) SearchPatter.SelectMany(Function(ByVal filter As String) IO.Directory.GetFiles(dir, filter, OptionSearch)).OrderBy(Function(ByVal filePath As String) filePath)).ToList
     End Function
     Private Function LoadImage(filename As String) As BitmapImage
         ' Returns ImageSource.
@@ -235,12 +235,12 @@ Public Class ListFamiliesValidity
     Private Sub UpdateExplorerDatas(ListFiles As List(Of String))
         Dim sDir() As String
         Dim rFilter() As String
-        Dim NbContacts As Integer
+        Dim NbFiles As Integer
 
         If ListFiles.Count > 0 Then
             sDir = ListFiles.ToArray
             rFilter = {"*.rfa"}
-            NbContacts = DirSearch(sDir, rFilter, SearchOption.TopDirectoryOnly).Count
+            NbFiles = DirSearch(sDir, rFilter, SearchOption.TopDirectoryOnly).Count
         End If
     End Sub
 
