@@ -376,7 +376,7 @@ Public Class CsUpdateHttpClient
         Dim RemoteFileName As String = Path.Combine(m_FtpPath, m_XmlFileVersion) ' Nom du fichier sur le serveur
 
         ' Path.Combine joins with a backslash on Windows, but FTP paths need forward slashes.
-        Dim RemoteFileName2 = RemoteFileName.Replace("\", "/")
+        Dim RemoteFtpFileName = RemoteFileName.Replace("\", "/")
 
         Using ftp As New AsyncFtpClient(m_FtpHost, m_FtpUser, m_FtpPassword)
 
@@ -384,15 +384,15 @@ Public Class CsUpdateHttpClient
 
                 Await ftp.Connect()
 
-                If (Await ftp.FileExists(RemoteFileName2)) Then
+                If (Await ftp.FileExists(RemoteFtpFileName)) Then
 
-                    Await ftp.DownloadFile(XmlFile, RemoteFileName2)
+                    Await ftp.DownloadFile(XmlFile, RemoteFtpFileName)
 
                 Else
 
                     ' Raised so the caller treats a missing remote file like any other
                     ' download failure.
-                    Throw New FileNotFoundException($"Le fichier {RemoteFileName2} n'existe pas sur le serveur FTP.")
+                    Throw New FileNotFoundException($"Le fichier {RemoteFtpFileName} n'existe pas sur le serveur FTP.")
 
 
                 End If
