@@ -470,11 +470,11 @@ Public Class ViewModel
         Dim datapath = FileFolderAppUtils.GetCommonApplicationDataPath(AddinVersion)
         ' Read from the routing preference folder, so switching LocalPath moves this file along
         ' with it.
-        Dim FilePaths = CombinePath(XmlRoutingPreferenceFilePath, XmlAdditionalFamilyPathsFileName)
-        If Not File.Exists(FilePaths) Then Exit Sub
+        Dim XmlFilePath = CombinePath(XmlRoutingPreferenceFilePath, XmlAdditionalFamilyPathsFileName)
+        If Not File.Exists(XmlFilePath) Then Exit Sub
 
         Try
-            reader = New IO.StreamReader(FilePaths)
+            reader = New IO.StreamReader(XmlFilePath)
         Catch ex As Exception
 
         End Try
