@@ -564,8 +564,8 @@ Public Class ViewModel
             ' Any exception from the dialog or the save is shown to the user, which leaves
             ' DataChanged and Status as they were.
             Try
-                Dim drep = ApplyValuesMessage()
-                If drep Then
+                Dim confirmed = ApplyValuesMessage()
+                If confirmed Then
 
                     ' DataChanged is cleared only on a successful save. On failure Status is reset
                     ' to "...".
@@ -607,8 +607,8 @@ Public Class ViewModel
             Try
                 ' Close saves without the confirmation Apply asks for. It closes the window only
                 ' when SaveToRegistre succeeds.
-                Dim resu = ApplyService.SaveToRegistre(Me)
-                If Not resu Then
+                Dim saved = ApplyService.SaveToRegistre(Me)
+                If Not saved Then
                     Forms.MessageBox.Show("Les préférences n'ont pas été sauvegardées.", "Sauvegarde les Préférences", Forms.MessageBoxButtons.OK, Forms.MessageBoxIcon.Error)
                     Exit Sub
                 End If
