@@ -746,7 +746,7 @@ Public Class MainWindow
                     If (item.StartsWith("\\")) Then
                         Icon = IconExtractor.ExtractFolderIconFromUNC(item, True)
                     Else
-                        Icon = System.Drawing.Icon.ExtractAssociatedIcon(CType(oFileInfo.FullName, String))
+                        Icon = System.Drawing.Icon.ExtractAssociatedIcon(oFileInfo.FullName)
                     End If
                 Catch ex As ArgumentException
                 Catch ex As System.Exception
@@ -920,7 +920,7 @@ Public Class MainWindow
                 delItemList.Add(DirectCast(itm, LwViewData))
             Next
             For ctr As Integer = 0 To delItemList.Count - 1
-                ItemsFilter.Remove(DirectCast(delItemList(ctr), LwViewData))
+                ItemsFilter.Remove(delItemList(ctr))
             Next
         End If
 
