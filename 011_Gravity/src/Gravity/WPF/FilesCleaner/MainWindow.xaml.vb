@@ -572,16 +572,16 @@ Public Class MainWindow
         ofd.ForceFileSystem = False
         ofd.InputPath = ActualFolderPath
         'Affichage du dialogue (OwnerDialog=null: no owner parent windows)
-        Dim bCancel As Boolean = ofd.ShowDialog(Nothing, False)
+        Dim bConfirmed As Boolean = ofd.ShowDialog(Nothing, False)
         ' The result fields are read only when ShowDialog returns True; otherwise the desktop path
         ' set above is returned.
-        If bCancel Then
+        If bConfirmed Then
             RésultatName = ofd.ResultName
             ActualFolderPath = ofd.ResultPath
         End If
         ' Canceled is the inverse of the dialog result, so callers test it rather than the
         ' returned path.
-        Canceled = Not bCancel
+        Canceled = Not bConfirmed
         ofd = Nothing
 
         Return ActualFolderPath
