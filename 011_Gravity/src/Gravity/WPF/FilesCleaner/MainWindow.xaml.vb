@@ -1047,8 +1047,8 @@ Public Class MainWindow
     Private Sub BtnChangeImage_Click(sender As Object, e As RoutedEventArgs) Handles BtnChangeImage.Click
 
         Dim OriginalImage As New BitmapImage(New Uri("/Images/FilterClear.png", UriKind.Relative))
-        Dim I = Gravity.WPF.FilesCleaner.Resources.Resources.AddFilter
-        GrayImage.Source = I.ToGrayedImage.ToImageSource
+        Dim AddFilterImage = Gravity.WPF.FilesCleaner.Resources.Resources.AddFilter
+        GrayImage.Source = AddFilterImage.ToGrayedImage.ToImageSource
 
     End Sub
 
