@@ -94,11 +94,11 @@ Public Class DatasTools
                 ShowMessageError("Ne trouve pas le Fichier : " & XmlFullFileName, "Erreur  Datas")
             End If
 
-            Dim StrFilterItem1 = {"dwg 16x16.bmp", "acad.err", "plot.log", _
+            Dim StrFilterAutocad = {"dwg 16x16.bmp", "acad.err", "plot.log", _
                                   "*.dwl", "*.dwl2", "*.ac$", "*.sv$", "*.tmp", "*.bak"}
-            Dim StrFilterItem2 = {"*.rfa", "*.00*.rvt", "*.00*.rfa", "*.00*.rte"}
-            ItemsCollect.Add(New FilterItem("Autocad", StrFilterItem1, {}))
-            ItemsCollect.Add(New FilterItem("Revit", StrFilterItem2, {}))
+            Dim StrFilterRevit = {"*.rfa", "*.00*.rvt", "*.00*.rfa", "*.00*.rte"}
+            ItemsCollect.Add(New FilterItem("Autocad", StrFilterAutocad, {}))
+            ItemsCollect.Add(New FilterItem("Revit", StrFilterRevit, {}))
         End If
 
         Return ItemsCollect
