@@ -50,7 +50,7 @@ Public Class DatasTools
         Dim strExcludeFile As String
 
         Dim ItemsCollect As ObservableCollection(Of FilterItem) = New ObservableCollection(Of FilterItem)
-        Dim d As Integer = 0
+        Dim NodeCount As Integer = 0
         If File.Exists(XmlFullFileName) Then
             Dim Doc As System.Xml.Linq.XDocument = System.Xml.Linq.XDocument.Load(XmlFullFileName)
             Dim XElem As XElement = Nothing
@@ -87,7 +87,7 @@ Public Class DatasTools
                     Next
                 End If
                 ItemsCollect.Add(New FilterItem(attrName, FilterContent, ExcludeFileContent))
-                d += 1
+                NodeCount += 1
             Next
         Else
             If Not DesignTime Then
