@@ -25,10 +25,9 @@ Public Class DatasTools
     Public Shared Function GetDefaultXmlFullFileName(Optional ByVal XmlFileName As String = "DataFilter.xml") As String
         ' With the default name, this gives the common application data folder followed by
         ' SELRILIN\FILECLEANER\Datas\DataFilter.xml.
-        Dim DefaultPath = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), _
+        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), _
                                      DatasTools.DATAPATH, _
                                      XmlFileName)
-        Return DefaultPath
     End Function
 
     ''' <summary>
