@@ -516,10 +516,10 @@ Public Class ListExplorerPaths
             StartPath = DirectCast(PathsListBox.SelectedItem, PathItem).FamilyFullPath
         End If
 
-        Dim Succes As Boolean = False
-        Dim xResult As String = DatasTools.FindPath(Succes, StartPath)
+        Dim Canceled As Boolean = False
+        Dim xResult As String = DatasTools.FindPath(Canceled, StartPath)
 
-        If Succes = False AndAlso xPath IsNot Nothing Then
+        If Canceled = False AndAlso xPath IsNot Nothing Then
             If Not CType(_CollectionView.CurrentItem, PathItem).FamilyFullPath = xResult Then
                 _ItemChanged = True
                 _CollectionChangedStatus = ObservedRaisonStatus.OnItemModified
@@ -573,9 +573,9 @@ Public Class ListExplorerPaths
                 ' the check on xPath covers this cast.
                 StartPath = DirectCast(PathsListBox.SelectedItem, PathItem).FamilyFullPath
             End If
-            Dim Succes As Boolean = False
-            Dim xResult As String = DatasTools.FindPath(Succes, StartPath)
-            If Succes = False Then
+            Dim Canceled As Boolean = False
+            Dim xResult As String = DatasTools.FindPath(Canceled, StartPath)
+            If Canceled = False Then
                 ' The new entry takes the current Filter as its Id, so it stays visible while the
                 ' Id filter is active.
                 AddNewPath(Filter, xResult)
