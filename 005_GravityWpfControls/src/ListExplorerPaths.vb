@@ -229,7 +229,7 @@ Public Class ListExplorerPaths
 #Region "Dependencies properties"
     Public Property TreeNodePath As String
         Get
-            Return CType(GetValue(TreeNodePathProperty), Object).ToString()
+            Return GetValue(TreeNodePathProperty).ToString()
         End Get
         Set(ByVal value As String)
             SetValue(TreeNodePathProperty, value)
@@ -239,7 +239,7 @@ Public Class ListExplorerPaths
 
     Public Property Filter As String
         Get
-            Return CType(GetValue(FilterProperty), Object).ToString()
+            Return GetValue(FilterProperty).ToString()
         End Get
         Set(ByVal value As String)
             ' As with every dependency property, a binding writes the value without calling this
