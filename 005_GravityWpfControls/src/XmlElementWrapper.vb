@@ -65,16 +65,16 @@ Public Class XmlElementWrapper
 
     End Function
 
-    Public Sub UpdateNodeFamilyPath(ByRef sPath As XmlElement, ByVal FamilyFullPath As String)
+    Public Sub UpdateNodeFamilyPath(ByRef NodeFamilyPath As XmlElement, ByVal FamilyFullPath As String)
 
         Dim Items As List(Of String) = DatasTools.GetPartsElements(FamilyFullPath)
 
         ' The children are addressed by position, so they must be in the order base, version,
         ' folder, full path.
-        sPath.ChildNodes(0).InnerText = Items(0)
-        sPath.ChildNodes(1).InnerText = Items(1)
-        sPath.ChildNodes(2).InnerText = Items(2)
-        sPath.ChildNodes(3).InnerText = FamilyFullPath
+        NodeFamilyPath.ChildNodes(0).InnerText = Items(0)
+        NodeFamilyPath.ChildNodes(1).InnerText = Items(1)
+        NodeFamilyPath.ChildNodes(2).InnerText = Items(2)
+        NodeFamilyPath.ChildNodes(3).InnerText = FamilyFullPath
 
     End Sub
 
