@@ -174,7 +174,7 @@ Partial Public Class CircularAngleSlider
     ''' Each wheel event moves exactly 5 degrees, whatever the size of Delta.
     ''' </summary>
     Private Sub Slider_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Input.MouseWheelEventArgs)
-        Dim mouseEvents As MouseWheelEventArgs = CType(e, MouseWheelEventArgs)
+        Dim mouseEvents As MouseWheelEventArgs = e
         Dim i As Double = CircularSlider.Value
         If mouseEvents.Delta > 0 Then
             i += 5
