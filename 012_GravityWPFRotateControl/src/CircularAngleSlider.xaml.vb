@@ -175,22 +175,22 @@ Partial Public Class CircularAngleSlider
     ''' </summary>
     Private Sub Slider_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Input.MouseWheelEventArgs)
         Dim mouseEvents As MouseWheelEventArgs = e
-        Dim i As Double = CircularSlider.Value
+        Dim angle As Double = CircularSlider.Value
         If mouseEvents.Delta > 0 Then
-            i += 5
+            angle += 5
 
         Else
-            i -= 5
+            angle -= 5
         End If
         ' Wrap rules: 360 + 5 gives 365 and becomes 0, and 0 - 5 becomes 355. Exactly 360 is kept.
         ' A value off the 5 grid such as 2 - 5 = -3 also lands on 355.
-        If i > 360 Then
-            i = 0
+        If angle > 360 Then
+            angle = 0
         End If
-        If i < 0 Then
-            i = 355
+        If angle < 0 Then
+            angle = 355
         End If
-        CircularSlider.Value = i
+        CircularSlider.Value = angle
     End Sub
 
 
