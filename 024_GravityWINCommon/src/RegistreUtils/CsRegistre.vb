@@ -753,10 +753,10 @@ Public Class CsRegistre
                     oRegKey = Registry.LocalMachine.OpenSubKey(sFullKeyName, False)
             End Select
             If (Not oRegKey Is Nothing) Then
-                Dim VariableLUArray As String() = oRegKey.GetValueNames
-                If (VariableLUArray.Length > 0) Then
-                    For j As Integer = 0 To VariableLUArray.Length - 1
-                        RetArray.Add(GetRegSZ(RootKey, sAddinVersion, sKeyName, VariableLUArray(j), "", False))
+                Dim ValueNames As String() = oRegKey.GetValueNames
+                If (ValueNames.Length > 0) Then
+                    For j As Integer = 0 To ValueNames.Length - 1
+                        RetArray.Add(GetRegSZ(RootKey, sAddinVersion, sKeyName, ValueNames(j), "", False))
                     Next
                 End If
                 Return RetArray
@@ -777,8 +777,8 @@ Public Class CsRegistre
         ' ignored and reported as success.
         If sValue.Trim = "" Then Return True
         Dim oRegKey As RegistryKey = Nothing
-        Dim VariableArray() As String
-        Dim VariableArray1 As New ArrayList
+        Dim ValueNames() As String
+        Dim RecentValues As New ArrayList
         Dim sFullKeyName As String = RegKeyCombine(GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, sAddinVersion), sKeyName)
         ' MaxRecent below 1 is raised to 1, so the newest entry is always kept.
         If MaxRecent < 1 Then MaxRecent = 1
@@ -786,22 +786,22 @@ Public Class CsRegistre
             oRegKey = Registry.CurrentUser.OpenSubKey(sFullKeyName, True)
             If (oRegKey Is Nothing) Then oRegKey = Registry.CurrentUser.CreateSubKey(sFullKeyName)
             If (Not oRegKey Is Nothing) Then
-                VariableArray = oRegKey.GetValueNames
-                If (VariableArray.Length > 0) Then
-                    For j As Integer = 0 To VariableArray.Length - 1
-                        VariableArray1.Add(GetRegSZ(RegRootKey.HKEY_CURRENT_USER, sAddinVersion, sKeyName, VariableArray(j), "", False))
+                ValueNames = oRegKey.GetValueNames
+                If (ValueNames.Length > 0) Then
+                    For j As Integer = 0 To ValueNames.Length - 1
+                        RecentValues.Add(GetRegSZ(RegRootKey.HKEY_CURRENT_USER, sAddinVersion, sKeyName, ValueNames(j), "", False))
                     Next
                     ' Contains uses String.Equals, which is ordinal and case-sensitive whatever
                     ' Option Compare Text says, so "C:\A" and "c:\a" are kept as two entries. A
                     ' value already in the list leaves the key untouched and is not moved to the
                     ' front.
-                    If Not VariableArray1.Contains(sValue) Then
+                    If Not RecentValues.Contains(sValue) Then
                         ' The list is rebuilt with the new value first, followed by the existing
                         ' values in GetValueNames order.
-                        VariableArray1.Clear()
-                        VariableArray1.Add(sValue)
-                        For j As Integer = 0 To VariableArray.Length - 1
-                            VariableArray1.Add(GetRegSZ(RegRootKey.HKEY_CURRENT_USER, sAddinVersion, sKeyName, VariableArray(j), "", False))
+                        RecentValues.Clear()
+                        RecentValues.Add(sValue)
+                        For j As Integer = 0 To ValueNames.Length - 1
+                            RecentValues.Add(GetRegSZ(RegRootKey.HKEY_CURRENT_USER, sAddinVersion, sKeyName, ValueNames(j), "", False))
                         Next
                         ' Every value of the key is deleted before renumbering, so names other
                         ' than RecentN do not survive. The delete goes through its own handle, and
@@ -810,13 +810,13 @@ Public Class CsRegistre
                         ' Only the first MaxRecent entries are written. Example, with names
                         ' enumerated as Recent0, Recent1: Recent0="a", Recent1="b", MaxRecent 2,
                         ' adding "c" gives Recent0="c", Recent1="a", and "b" is dropped.
-                        If VariableArray1.Count >= MaxRecent Then
+                        If RecentValues.Count >= MaxRecent Then
                             For j As Integer = 0 To MaxRecent - 1
-                                oRegKey.SetValue("Recent" & j.ToString, VariableArray1(j))
+                                oRegKey.SetValue("Recent" & j.ToString, RecentValues(j))
                             Next
                         Else
-                            For j As Integer = 0 To VariableArray1.Count - 1
-                                oRegKey.SetValue("Recent" & j.ToString, VariableArray1(j))
+                            For j As Integer = 0 To RecentValues.Count - 1
+                                oRegKey.SetValue("Recent" & j.ToString, RecentValues(j))
                             Next
                         End If
                     End If
@@ -916,13 +916,13 @@ Public Class CsRegistre
                     oRegKey = Registry.LocalMachine.OpenSubKey(sFullKeyName, True)
             End Select
             If (Not oRegKey Is Nothing) Then
-                Dim VariableLUArray As String() = oRegKey.GetValueNames
-                Dim stri As String
-                If (VariableLUArray.Length > 0) Then
+                Dim ValueNames As String() = oRegKey.GetValueNames
+                Dim ValueName As String
+                If (ValueNames.Length > 0) Then
                     ' Removes every value and keeps the key and its subkeys. Returns False when
                     ' the key is missing.
-                    For Each stri In VariableLUArray
-                        oRegKey.DeleteValue(stri)
+                    For Each ValueName In ValueNames
+                        oRegKey.DeleteValue(ValueName)
                     Next
                 End If
                 Return True
@@ -948,10 +948,10 @@ Public Class CsRegistre
             End Select
             ' A missing key or a failure gives an empty list.
             If (Not oRegKey Is Nothing) Then
-                Dim VariableLUArray As String() = oRegKey.GetValueNames
-                If (VariableLUArray.Length > 0) Then
-                    For j As Integer = 0 To VariableLUArray.Length - 1
-                        ResultList.Add(VariableLUArray(j))
+                Dim ValueNames As String() = oRegKey.GetValueNames
+                If (ValueNames.Length > 0) Then
+                    For j As Integer = 0 To ValueNames.Length - 1
+                        ResultList.Add(ValueNames(j))
                     Next
                 End If
             End If
@@ -1005,8 +1005,8 @@ Public Class CsRegistre
             ' Counts values only, not subkeys. A missing key or an error gives 0, the same result
             ' as an empty key.
             If (Not oRegKey Is Nothing) Then
-                Dim VariableLUArray As String() = oRegKey.GetValueNames
-                Return VariableLUArray.Length
+                Dim ValueNames As String() = oRegKey.GetValueNames
+                Return ValueNames.Length
             End If
         Catch ex As Exception
             m_LastError = ex
