@@ -906,7 +906,6 @@ Public Class CsRegistre
 
     Public Shared Function DeleteRegValues(ByVal RootKey As RegRootKey, ByVal sAddinVersion As String, ByVal sKeyName As String) As Boolean
         Dim oRegKey As RegistryKey = Nothing
-        Dim VariableLUArray1 As New ArrayList
         Dim sFullKeyName As String = RegKeyCombine(GetRegAppRacine(RootKey, sAddinVersion), sKeyName)
         Try
             Select Case RootKey
@@ -994,7 +993,6 @@ Public Class CsRegistre
 
     Public Shared Function CountRegValues(ByVal RootKey As RegRootKey, ByVal sAddinVersion As String, ByVal sKeyName As String) As Integer
         Dim oRegKey As RegistryKey = Nothing
-        Dim VariableLUArray1 As New ArrayList
         Try
             Select Case RootKey
                 Case RegRootKey.HKEY_CURRENT_USER
