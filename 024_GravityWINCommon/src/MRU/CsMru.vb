@@ -21,15 +21,15 @@ Public Class CsMruFileFolder
         ' Tries the ProgramData folder, then the UNC share, then falls back to MyDocuments, which
         ' is returned without any check. Directory.Exists is also False for a folder that cannot
         ' be reached or accessed, so that case falls through as well.
-        Dim DirToCheck1 As String = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\Images Categorie"
-        If Not Directory.Exists(DirToCheck1) Then
-            DirToCheck1 = "\\NAS-SELRILIN.example\Data\Selrilin\Revit Gravity\Revit Gravity\Common Datas\FamiliesExplorer\Images Categorie"
-            If Not Directory.Exists(DirToCheck1) Then
-                DirToCheck1 = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Dim DirToCheck As String = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\Images Categorie"
+        If Not Directory.Exists(DirToCheck) Then
+            DirToCheck = "\\NAS-SELRILIN.example\Data\Selrilin\Revit Gravity\Revit Gravity\Common Datas\FamiliesExplorer\Images Categorie"
+            If Not Directory.Exists(DirToCheck) Then
+                DirToCheck = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             End If
         End If
 
-        Return DirToCheck1
+        Return DirToCheck
     End Function
     ''' <summary>
     '''chemins des fichiers MruFiles
@@ -39,15 +39,15 @@ Public Class CsMruFileFolder
     Public Shared Function GetPathMru() As String
         ' Same three-step fallback, here for the MRU folder. CsMruXmlListPath uses this method
         ' to locate its file.
-        Dim DirToCheck1 As String = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\MRU"
-        If Not Directory.Exists(DirToCheck1) Then
-            DirToCheck1 = "\\NAS-SELRILIN.example\Data\Selrilin\Revit Gravity\Revit Gravity\Common Datas\FamiliesExplorer\MRU"
-            If Not Directory.Exists(DirToCheck1) Then
-                DirToCheck1 = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
+        Dim DirToCheck As String = "C:\ProgramData\Gravity\Common Datas\FamiliesExplorer\MRU"
+        If Not Directory.Exists(DirToCheck) Then
+            DirToCheck = "\\NAS-SELRILIN.example\Data\Selrilin\Revit Gravity\Revit Gravity\Common Datas\FamiliesExplorer\MRU"
+            If Not Directory.Exists(DirToCheck) Then
+                DirToCheck = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
             End If
         End If
 
-        Return DirToCheck1
+        Return DirToCheck
 
     End Function
     ''' <summary>
