@@ -339,15 +339,15 @@ Namespace FilesFolders
 
 				' Only subfolders of Path are scanned. Files directly in Path are not part of the
 				' result.
-				Dim ArrayList1 As ArrayList = FileFolderWinUtils.GetFolders(Path, True)
+				Dim Folders As ArrayList = FileFolderWinUtils.GetFolders(Path, True)
 
 				Dim arrRootFiles() As String
 				Dim iStart As Integer
 
-				For i As Integer = 0 To ArrayList1.Count - 1
+				For i As Integer = 0 To Folders.Count - 1
 
 					Try
-						arrRootFiles = IO.Directory.GetFiles(ArrayList1(i), searchPattern)
+						arrRootFiles = IO.Directory.GetFiles(Folders(i), searchPattern)
 					Catch exFolder As Exception
 						Continue For
 					End Try
