@@ -146,8 +146,8 @@ Namespace FilesFolders
             ' The resolver is cleared so external entities are not fetched. Malformed XML throws
             ' from Load and is not caught here.
             Try
-                Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("FamilyPath")
-                For Each xNode In xMC
+                Dim PathElements = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("FamilyPath")
+                For Each xNode In PathElements
                     Try
                         ' An element without the attribute makes Value fail on Nothing; it is
                         ' swallowed and the element skipped.
@@ -182,8 +182,8 @@ Namespace FilesFolders
             End Try
 
             Try
-                Dim xMC = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("AdditionalGravityPaths")
-                For Each xNode In xMC
+                Dim PathElements = XDocument.Load(New XmlTextReader(xReader) With {.XmlResolver = Nothing}).Root.Elements("AdditionalGravityPaths")
+                For Each xNode In PathElements
                     Try
                         Dim strKey As String = xNode.Attribute(XName.Get("Paths")).Value
                         AllPaths.Add(strKey)
