@@ -41,13 +41,13 @@ Public Class CsNetworkInterfaceUtils
 
         Using searcher As New ManagementObjectSearcher("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
         Using results As ManagementObjectCollection = searcher.Get()
-        For Each logicalDisk As ManagementObject In results
+        For Each networkAdapter As ManagementObject In results
             Try
             ' IPAddress is Nothing for adapters without addresses. The match is exact, so the
             ' address text must equal the WMI form.
-            Dim IpAddresstest As String() = DirectCast(logicalDisk("IPAddress"), String())
-            If IpAddresstest IsNot Nothing AndAlso IpAddresstest.Contains(ipAddress) Then
-                Dim description As String = logicalDisk("Description").ToString()
+            Dim IpAddresses As String() = DirectCast(networkAdapter("IPAddress"), String())
+            If IpAddresses IsNot Nothing AndAlso IpAddresses.Contains(ipAddress) Then
+                Dim description As String = networkAdapter("Description").ToString()
                 ' Keywords are tested in this order against the local adapter's description, and
                 ' the first match wins.
                 If description.Contains("Printer") Then
@@ -63,7 +63,7 @@ Public Class CsNetworkInterfaceUtils
                 End If
             End If
             Finally
-                logicalDisk.Dispose()
+                networkAdapter.Dispose()
             End Try
         Next
         End Using
