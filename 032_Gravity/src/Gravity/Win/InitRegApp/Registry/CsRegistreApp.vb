@@ -24,15 +24,11 @@ Namespace Gravity.Win.InitRegApp.Registry
         ''' <returns>Boolean</returns>
         ''' <remarks></remarks>
         Public Shared Function ExistRegUserApplication(ByVal AddinVersion As String) As Boolean
-            Dim bReturn As Boolean
-
             Dim strKeyRacinePath As String = RegistreUtils.CsRegistre.GetRegAppRacine(RegRootKey.CurrentUser, AddinVersion)
 
             ' Only the root key is checked, so its APPLICATION subkey and values may still be
             ' missing.
-            bReturn = RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath)
-
-            Return bReturn
+            Return RegistreUtils.CsRegistre.ExistFullKey(RegRootKey.CurrentUser, strKeyRacinePath)
 
         End Function
 
