@@ -126,9 +126,9 @@ Public Class IconExtractor
         ' 0UI is SHGFI_LARGEICON and 1UI is SHGFI_SMALLICON. Because the large flag is zero,
         ' OR-ing it leaves the flags unchanged.
         If largeIcon Then
-            flags = flags Or 0UI
+            flags = flags Or SHGFI_LARGEICON
         Else
-            flags = flags Or 1UI
+            flags = flags Or SHGFI_SMALLICON
         End If
 
         ' The return value is ignored. Failure shows up as hIcon staying IntPtr.Zero in the zeroed
