@@ -161,9 +161,9 @@ Public Class CsMruRegList
            And Me.m_MruListName <> String.Empty Then
             ' The existence test uses the full path joined with a separator (the version root has
             ' none at its end), while the value calls take the version and the relative key separately.
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
 
             ' Any exception is swallowed, so a registry failure returns the same result as an
             ' empty list.
@@ -200,15 +200,15 @@ Public Class CsMruRegList
 
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKeyName As String = CsRegistre.RegKeyCombine(Me.m_RegSestion, MruKeyName, Me.m_MruListName)
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKeyName)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKeyName)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
                     bResult = True
                 Else
-                    bResult = CsRegistre.CreateKey(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sOriginDatesDatum, FileFolderWinUtils.RemoveStartDirSep(sKeyName))
+                    bResult = CsRegistre.CreateKey(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKeyRacine, FileFolderWinUtils.RemoveStartDirSep(sKeyName))
                 End If
                 If bResult Then
                     With MruList
@@ -246,9 +246,9 @@ Public Class CsMruRegList
         Me.m_MruListName = MruListName
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
             Dim bresult As Boolean
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -280,9 +280,9 @@ Public Class CsMruRegList
         ' because the result is never assigned in those paths.
         If Me.m_RegSestion <> String.Empty _
    And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -648,9 +648,9 @@ Public Class MruList
 
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -681,15 +681,15 @@ Public Class MruList
 
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKeyName As String = CsRegistre.RegKeyCombine(Me.m_RegSestion, MruKeyName, Me.m_MruListName)
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKeyName)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKeyName)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
                     bResult = True
                 Else
-                    bResult = CsRegistre.CreateKey(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sOriginDatesDatum, FileFolderWinUtils.RemoveStartDirSep(sKeyName))
+                    bResult = CsRegistre.CreateKey(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKeyRacine, FileFolderWinUtils.RemoveStartDirSep(sKeyName))
                 End If
                 If bResult Then
                     With MruList
@@ -718,9 +718,9 @@ Public Class MruList
         Me.m_MruListName = MruListName
         If Me.m_RegSestion <> String.Empty _
            And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
             Dim bresult As Boolean
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
@@ -749,9 +749,9 @@ Public Class MruList
     Public Function CountMruList() As Integer
         If Me.m_RegSestion <> String.Empty _
    And Me.m_MruListName <> String.Empty Then
-            Dim sOriginDatesDatum As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
+            Dim sKeyRacine As String = CsRegistre.GetRegAppRacine(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion)
             Dim sKey As String = Me.m_RegSestion & MruKeyName & Me.m_MruListName
-            Dim sFullKey As String = CsRegistre.RegKeyCombine(sOriginDatesDatum, sKey)
+            Dim sFullKey As String = CsRegistre.RegKeyCombine(sKeyRacine, sKey)
 
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
