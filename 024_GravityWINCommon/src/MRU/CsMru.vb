@@ -170,14 +170,14 @@ Public Class CsMruRegList
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
                     ' List of values in this key.
-                    Dim valuesList As List(Of String)
-                    valuesList = CsRegistre.GetValueNames(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey)
+                    Dim valueNames As List(Of String)
+                    valueNames = CsRegistre.GetValueNames(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey)
 
                     ' Add each value.
-                    For i As Integer = 0 To valuesList.Count - 1
+                    For i As Integer = 0 To valueNames.Count - 1
                         ' Keys are positions 0 to n-1 in the order GetValueNames returns them, not
                         ' registry value names; each value is the text stored under that name.
-                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valuesList.Item(i)))
+                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valueNames.Item(i)))
                     Next i
 
                 End If
@@ -655,12 +655,12 @@ Public Class MruList
             Try
                 If CsRegistre.ExistFullKey(RegRootKey.HKEY_CURRENT_USER, sFullKey) Then
                     ' List of values in this key.
-                    Dim valuesList As List(Of String)
-                    valuesList = CsRegistre.GetValueNames(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey)
+                    Dim valueNames As List(Of String)
+                    valueNames = CsRegistre.GetValueNames(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey)
 
                     ' Add each value.
-                    For i As Integer = 0 To valuesList.Count - 1
-                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valuesList.Item(i)))
+                    For i As Integer = 0 To valueNames.Count - 1
+                        oResult.Add(i, CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, Me.m_AddinVersion, sKey, valueNames.Item(i)))
                     Next i
 
                 End If
