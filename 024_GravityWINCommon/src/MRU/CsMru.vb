@@ -213,7 +213,6 @@ Public Class CsMruRegList
                 If bResult Then
                     With MruList
 
-                        Dim keyCollection As Dictionary(Of Integer, String).KeyCollection = MruList.Keys
                         ' Each entry becomes a string value named by its integer key; for example,
                         ' key 2 writes the value named "2". Values already in the key whose names
                         ' are not in MruList stay in place, so writing a shorter list leaves the
@@ -694,7 +693,6 @@ Public Class MruList
                 If bResult Then
                     With MruList
 
-                        Dim keyCollection As Dictionary(Of Integer, String).KeyCollection = MruList.Keys
                         For Each oKeyValue As KeyValuePair(Of Integer, String) In MruList
                             Dim sItemValueName As String = oKeyValue.Key.ToString
                             Dim sItemValueValue As String = oKeyValue.Value
