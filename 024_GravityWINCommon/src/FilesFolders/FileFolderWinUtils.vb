@@ -787,7 +787,6 @@ Namespace FilesFolders
 			' On cancel the input path is returned unchanged, and Canceled tells the caller which
 			' case occurred.
 			If Result = True Then
-				Dim pickedFolderName As String = PathPicker.ResultName
 				RetVal = PathPicker.ResultPath
 			End If
 			Canceled = Not Result
