@@ -368,7 +368,7 @@ Namespace Gravity.API.ModularSupportSystem
         Private Function ShowErrorDialog_0(title As String, message As String, ByRef td As TaskDialog) As TaskDialogResult
             Dim iTask As TaskDialog = td
             iTask.Id = "{696dfbf4-8d29-4457-a98b-444c6df850a0}"
-            iTask.MainIcon = DirectCast(TaskDialogIcon.TaskDialogIconError, Autodesk.Revit.UI.TaskDialogIcon)
+            iTask.MainIcon = TaskDialogIcon.TaskDialogIconError
             iTask.TitleAutoPrefix = False
             iTask.AllowCancellation = False
             iTask.MainInstruction = title
@@ -391,7 +391,7 @@ Namespace Gravity.API.ModularSupportSystem
         Private Function ShowErrorDialog_1(title As String, message As String, ByRef td As TaskDialog) As TaskDialogResult
             Dim iTask As TaskDialog = td
             iTask.Id = "{696dfbf4-8d29-4457-a98b-444c6df850a0}"
-            iTask.MainIcon = DirectCast(TaskDialogIcon.TaskDialogIconWarning, Autodesk.Revit.UI.TaskDialogIcon)
+            iTask.MainIcon = TaskDialogIcon.TaskDialogIconWarning
             iTask.TitleAutoPrefix = False
             iTask.AllowCancellation = False
             iTask.MainInstruction = title
