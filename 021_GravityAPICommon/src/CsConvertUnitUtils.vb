@@ -86,7 +86,7 @@ Public Class CsConvertUnitUtils
 
     Public Shared Function ConvertXYZToCentimeters(ByVal Value As XYZ) As XYZ
 
-        Dim XYZPoint As XYZ = CType(Value, XYZ)
+        Dim XYZPoint As XYZ = Value
 
         Return New XYZ(UnitUtils.ConvertFromInternalUnits(XYZPoint.X, UnitTypeId.Centimeters), UnitUtils.ConvertFromInternalUnits(XYZPoint.Y, UnitTypeId.Centimeters), UnitUtils.ConvertFromInternalUnits(XYZPoint.Z, UnitTypeId.Centimeters))
 
