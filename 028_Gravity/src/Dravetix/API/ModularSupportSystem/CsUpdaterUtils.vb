@@ -86,9 +86,9 @@ Public Class CsUpdaterUtils
             Dim geomObj As GeometryObject = geomObjIter.Current()
             If (TypeOf geomObj Is GeometryInstance) Then
                 For Each symObj As GeometryObject In (CType(geomObj, GeometryInstance)).GetSymbolGeometry()
-                    Dim geomObj2 As Solid = TryCast(symObj, Solid)
-                    If geomObj2 Is Nothing Then Continue For
-                    For Each face As Face In geomObj2.Faces
+                    Dim symSolid As Solid = TryCast(symObj, Solid)
+                    If symSolid Is Nothing Then Continue For
+                    For Each face As Face In symSolid.Faces
                         Dim generatingElementIds As ICollection(Of ElementId) = eElement.GetGeneratingElementIds(face)
                         ' the floor agains itself adds its ID, too. 
                         generatingElementIds.Remove(eElement.Id)
