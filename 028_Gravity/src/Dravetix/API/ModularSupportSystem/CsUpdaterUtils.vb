@@ -151,22 +151,22 @@ Public Class CsUpdaterUtils
 
                     If WinceilFace IsNot Nothing Then
                         'CalculDist
-                        Dim ptDirection = TryCast(eClamp.Location, LocationPoint).Point
+                        Dim clampPoint = TryCast(eClamp.Location, LocationPoint).Point
                         Dim SPpoint As XYZ = Nothing
-                        Dim intResult = WinceilFace.Project(ptDirection)
+                        Dim intResult = WinceilFace.Project(clampPoint)
                         ' Face.Project gives Nothing when the projection falls outside the face
                         ' boundary. The unbounded surface is projected instead.
                         If intResult IsNot Nothing Then
                             SPpoint = intResult.XYZPoint
                             Dim strAdd As String = SPpoint.PointToString(UnitDisplayType.Milimeter)
-                            TempDistWinCeil = ptDirection.DistanceTo(SPpoint)
+                            TempDistWinCeil = clampPoint.DistanceTo(SPpoint)
                         Else
                             Try
                                 Dim Uv As New UV(0, 0)
                                 Dim dist As Double
                                 ' If this throws InvalidOperationException, SPpoint stays Nothing
                                 ' and the distance stays 0.
-                                WinceilFace.GetSurface.Project(ptDirection, Uv, dist)
+                                WinceilFace.GetSurface.Project(clampPoint, Uv, dist)
                                 SPpoint = WinceilFace.Evaluate(Uv)
                                 TempDistWinCeil = dist
                             Catch ex As Autodesk.Revit.Exceptions.InvalidOperationException
@@ -177,7 +177,7 @@ Public Class CsUpdaterUtils
                         ' previous ones remain and feed the fallback distance below.
                         If SPpoint IsNot Nothing Then
                             .PositionOfFace = SPpoint
-                            .PositionOfElement = ptDirection
+                            .PositionOfElement = clampPoint
                         End If
                     End If
                 Else
