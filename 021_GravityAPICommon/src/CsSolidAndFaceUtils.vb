@@ -268,16 +268,16 @@ Public Class CsSolidAndFaceUtils
         Dim valueFace As ReferenceWithContext = Nothing
         Dim valueSelfClampId As ElementId
 
-        Dim windowTransform As Transform = Clamp.GetTransform()
+        Dim clampTransform As Transform = Clamp.GetTransform()
         ' The ray starts at the clamp origin and points along the clamp's negative local Z axis,
         ' which is the direction the fixture faces.
-        Dim clampDirection As XYZ = windowTransform.BasisZ.Normalize().Negate()
+        Dim clampDirection As XYZ = clampTransform.BasisZ.Normalize().Negate()
         valueSelfClampId = Clamp.Id
 
-        Dim origin1 As XYZ = windowTransform.Origin
+        Dim clampOrigin As XYZ = clampTransform.Origin
         Dim elementCategoryFilter As ElementFilter = New ElementCategoryFilter(CType(-2001350, Autodesk.Revit.DB.BuiltInCategory))
 
-        Dim referenceIntersectorList = New ReferenceIntersector(elementCategoryFilter, FindReferenceTarget.Face, View3D1).Find(origin1, clampDirection).ToList()
+        Dim referenceIntersectorList = New ReferenceIntersector(elementCategoryFilter, FindReferenceTarget.Face, View3D1).Find(clampOrigin, clampDirection).ToList()
         Dim eElement As Element
         Dim sbdEmpty As Boolean
         Dim sbdReference As String
@@ -328,7 +328,7 @@ Public Class CsSolidAndFaceUtils
                          CType(-2000011, Autodesk.Revit.DB.BuiltInCategory)
                     }
             Dim elementUltimateParentMulticategoryFilter As ElementFilter = New ElementMulticategoryFilter(listCatIntersect)
-            valueFace = New ReferenceIntersector(elementUltimateParentMulticategoryFilter, FindReferenceTarget.Face, View3D1).FindNearest(origin1, clampDirection)
+            valueFace = New ReferenceIntersector(elementUltimateParentMulticategoryFilter, FindReferenceTarget.Face, View3D1).FindNearest(clampOrigin, clampDirection)
 
 
             If valueFace IsNot Nothing Then
