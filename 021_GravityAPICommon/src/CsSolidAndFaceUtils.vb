@@ -261,7 +261,7 @@ Public Class CsSolidAndFaceUtils
 
         ' First throws if the document has no non-template 3D view. Ray hits also depend on what
         ' that view shows.
-        Dim View3D1 As View3D = f3D.OfClass(GetType(View3D)).Cast(Of View3D)() _
+        Dim first3DView As View3D = f3D.OfClass(GetType(View3D)).Cast(Of View3D)() _
             .First(Function(v3) v3.IsTemplate = False)
 
         Dim valueFaceResult As Reference = Nothing
@@ -277,7 +277,7 @@ Public Class CsSolidAndFaceUtils
         Dim clampOrigin As XYZ = clampTransform.Origin
         Dim elementCategoryFilter As ElementFilter = New ElementCategoryFilter(CType(-2001350, Autodesk.Revit.DB.BuiltInCategory))
 
-        Dim referenceIntersectorList = New ReferenceIntersector(elementCategoryFilter, FindReferenceTarget.Face, View3D1).Find(clampOrigin, clampDirection).ToList()
+        Dim referenceIntersectorList = New ReferenceIntersector(elementCategoryFilter, FindReferenceTarget.Face, first3DView).Find(clampOrigin, clampDirection).ToList()
         Dim eElement As Element
         Dim sbdEmpty As Boolean
         Dim sbdReference As String
@@ -328,7 +328,7 @@ Public Class CsSolidAndFaceUtils
                          CType(-2000011, Autodesk.Revit.DB.BuiltInCategory)
                     }
             Dim elementUltimateParentMulticategoryFilter As ElementFilter = New ElementMulticategoryFilter(listCatIntersect)
-            valueFace = New ReferenceIntersector(elementUltimateParentMulticategoryFilter, FindReferenceTarget.Face, View3D1).FindNearest(clampOrigin, clampDirection)
+            valueFace = New ReferenceIntersector(elementUltimateParentMulticategoryFilter, FindReferenceTarget.Face, first3DView).FindNearest(clampOrigin, clampDirection)
 
 
             If valueFace IsNot Nothing Then
