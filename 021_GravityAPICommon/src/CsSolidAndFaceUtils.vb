@@ -351,13 +351,13 @@ Public Class CsSolidAndFaceUtils
     End Function
 
     Private Shared Function IsSelf(ByVal Clamp As FamilyInstance, ByVal rElement As Element) As Boolean
-        Dim echit As Boolean
+        Dim isSubComponent As Boolean
 
         ' This is true only for nested subcomponents. The clamp instance itself is not in this
         ' set.
-        echit = Clamp.GetSubComponentIds.Contains(rElement.Id)
+        isSubComponent = Clamp.GetSubComponentIds.Contains(rElement.Id)
 
-        Return echit
+        Return isSubComponent
     End Function
 
     Private Shared Sub GetSubAndSuperComponents(ByVal familyInstance As FamilyInstance)
@@ -403,10 +403,10 @@ Public Class CsSolidAndFaceUtils
     Private Shared Function GetTestFamilySymbol(ByVal D As Document) As FamilySymbol
 
         Dim FCol As New FilteredElementCollector(D)
-        Dim C1 As List(Of Element) = FCol.WherePasses(New ElementCategoryFilter(BuiltInCategory.OST_StructuralFraming)) _
+        Dim framingTypes As List(Of Element) = FCol.WherePasses(New ElementCategoryFilter(BuiltInCategory.OST_StructuralFraming)) _
                                   .WhereElementIsElementType().ToElements
 
-        Dim FSymbol As FamilySymbol = TryCast(C1.Where(Function(x) x.Name = "TestFamily").Select(Function(x) x).ElementAtOrDefault(0), FamilySymbol)
+        Dim FSymbol As FamilySymbol = TryCast(framingTypes.Where(Function(x) x.Name = "TestFamily").Select(Function(x) x).ElementAtOrDefault(0), FamilySymbol)
 
         If FSymbol.IsActive = False Then
             FSymbol.Activate() '(it's always better to activate the FamilySymbol before using it.)
