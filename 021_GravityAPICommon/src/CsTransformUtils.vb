@@ -17,13 +17,13 @@ Public Class CsTransformUtils
         ' Aligns X, then Y, then Z. Each pass rereads the instance transform, so later axes are
         ' measured after the earlier rotations. The returned transform is the one after the Z
         ' pass.
-        Dim Tn1 As Transform = Transform.Identity
+        Dim alignedTransform As Transform = Transform.Identity
         Dim xyzIdx As Integer = 0
         Do
-            Tn1 = SetTransform(Doc, Fis, xyzIdx, TransformTo)
+            alignedTransform = SetTransform(Doc, Fis, xyzIdx, TransformTo)
             xyzIdx += 1
         Loop Until xyzIdx > 2
-        Return Tn1
+        Return alignedTransform
     End Function
 
     ''' <summary>
@@ -36,14 +36,14 @@ Public Class CsTransformUtils
     ''' <param name="TransformTo"></param>
     ''' <returns></returns>
     Public Shared Function SetTransform(Doc As Document, Fis As FamilyInstance, xyzIdx As Integer, TransformTo As Transform) As Transform
-        Dim Tout As Transform = Fis.GetTransform()
-        Dim xyzAxeCrossProduct As XYZ = Tout.Basis(xyzIdx).CrossProduct(TransformTo.Basis(xyzIdx))
+        Dim currentTransform As Transform = Fis.GetTransform()
+        Dim xyzAxeCrossProduct As XYZ = currentTransform.Basis(xyzIdx).CrossProduct(TransformTo.Basis(xyzIdx))
         xyzAxeCrossProduct = xyzAxeCrossProduct.Normalize()
         'if both vectors are equal then cross product evaluates to approximately 0 length.
         'Therefore Acos(1)= 0
         'DotProduct result in 8 decimals
         'Rounding value to prevent different/invalid angle if camera vectors are in between 
-        Dim angl As Double = System.Math.Acos(System.Math.Round(Tout.Basis(xyzIdx).DotProduct(TransformTo.Basis(xyzIdx)) / (Tout.Basis(xyzIdx).GetLength() * TransformTo.Basis(xyzIdx).GetLength()), 8))
+        Dim angl As Double = System.Math.Acos(System.Math.Round(currentTransform.Basis(xyzIdx).DotProduct(TransformTo.Basis(xyzIdx)) / (currentTransform.Basis(xyzIdx).GetLength() * TransformTo.Basis(xyzIdx).GetLength()), 8))
         ' Already aligned, so the element is left untouched.
         If Not CsGeometrieUtils.IsZeroOrInfiniTy(angl) Then
             ' Parallel or opposite bases give a zero cross product. For opposite bases (angle pi)
@@ -51,10 +51,10 @@ Public Class CsTransformUtils
             ' aligned: its own X when aligning Y or Z, its own Z (across X) when aligning X.
             If xyzAxeCrossProduct.IsZeroLength() Then
                 If xyzIdx = 0 Then
-                    xyzAxeCrossProduct = Tout.BasisZ
+                    xyzAxeCrossProduct = currentTransform.BasisZ
 
                 Else
-                    xyzAxeCrossProduct = Tout.BasisX
+                    xyzAxeCrossProduct = currentTransform.BasisX
 
                 End If
             End If
