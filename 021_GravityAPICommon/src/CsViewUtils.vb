@@ -55,8 +55,8 @@ Public Class CsViewUtils
         Try
             ' This counts view templates too, so it can be True where View3DNoTemplateExist is
             ' False.
-            Dim Is3DView = (New FilteredElementCollector(doc).OfClass(GetType(View3D)).Cast(Of View3D)).FirstOrDefault
-            Return Is3DView IsNot Nothing
+            Dim first3DView = (New FilteredElementCollector(doc).OfClass(GetType(View3D)).Cast(Of View3D)).FirstOrDefault
+            Return first3DView IsNot Nothing
         Catch ex As Exception
         End Try
         Return False
