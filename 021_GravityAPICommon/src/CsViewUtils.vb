@@ -76,16 +76,16 @@ Public Class CsViewUtils
         ' First throws if the document has no 3D view family type. Creating the view changes the
         ' model, so the caller must hold an open transaction.
         Dim viewFamilyId As ElementId = FindViewTypes(doc, ViewType.ThreeD).First.Id
-        Dim view3 As View3D = View3D.CreateIsometric(doc, viewFamilyId)
+        Dim newView As View3D = View3D.CreateIsometric(doc, viewFamilyId)
         ' Revit rejects a name that another view already uses, so a second call on the same
         ' document fails here.
-        view3.Name = "Gravity 3dView"
+        newView.Name = "Gravity 3dView"
         ' Scale holds the denominator, so 50 means 1:50.
-        view3.Scale = 50
-        view3.Discipline = ViewDiscipline.Coordination
-        view3.DetailLevel = ViewDetailLevel.Fine
-        view3.DisplayStyle = DisplayStyle.ShadingWithEdges
-        Return view3
+        newView.Scale = 50
+        newView.Discipline = ViewDiscipline.Coordination
+        newView.DetailLevel = ViewDetailLevel.Fine
+        newView.DisplayStyle = DisplayStyle.ShadingWithEdges
+        Return newView
     End Function
     Public Shared Function FindViewTypes(doc As Document, viewType As ViewType) As IEnumerable(Of ViewFamilyType)
         ' False leaves the class filter uninverted, so only ViewFamilyType elements are kept. The
