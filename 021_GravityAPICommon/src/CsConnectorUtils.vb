@@ -196,10 +196,10 @@ Public Class CsConnectorUtils
                              Conn.ConnectorType = ConnectorType.Curve OrElse
                              Conn.ConnectorType = ConnectorType.Physical Then
                                 Dim DiametrePipeAttaché As Parameter
-                                Dim T As Pipe
+                                Dim attachedPipe As Pipe
                                 If TypeOf Conn.Owner Is Pipe Then
-                                    T = TryCast(Conn.Owner, Pipe)
-                                    DiametrePipeAttaché = T.Parameter(CsConnectorUtils.BipDiameter)
+                                    attachedPipe = TryCast(Conn.Owner, Pipe)
+                                    DiametrePipeAttaché = attachedPipe.Parameter(CsConnectorUtils.BipDiameter)
                                 Else
                                     fisConnectedToPipe = False
                                     ' Exit While only leaves the inner loop, but the flag is
@@ -236,10 +236,10 @@ Public Class CsConnectorUtils
                          Conn.ConnectorType = ConnectorType.Curve OrElse
                          Conn.ConnectorType = ConnectorType.Physical Then
                             Dim DiametrePipeAttaché As Parameter
-                            Dim T As Pipe
+                            Dim attachedPipe As Pipe
                             If TypeOf Conn.Owner Is Pipe Then
-                                T = TryCast(Conn.Owner, Pipe)
-                                DiametrePipeAttaché = T.Parameter(CsConnectorUtils.BipDiameter)
+                                attachedPipe = TryCast(Conn.Owner, Pipe)
+                                DiametrePipeAttaché = attachedPipe.Parameter(CsConnectorUtils.BipDiameter)
                                 fisConnectedToPipe = True
                             Else
                                 fisConnectedToPipe = False
@@ -280,10 +280,10 @@ Public Class CsConnectorUtils
                          Conn.ConnectorType = ConnectorType.Curve OrElse
                          Conn.ConnectorType = ConnectorType.Physical Then
                                 Dim DiametrePipeAttaché As Parameter
-                                Dim T As Duct
+                                Dim attachedDuct As Duct
                                 If TypeOf Conn.Owner Is Duct Then
-                                    T = TryCast(Conn.Owner, Duct)
-                                    DiametrePipeAttaché = T.Parameter(CType(-1114103, BuiltInParameter))
+                                    attachedDuct = TryCast(Conn.Owner, Duct)
+                                    DiametrePipeAttaché = attachedDuct.Parameter(CType(-1114103, BuiltInParameter))
                                 Else
                                     fisConnectedToPipe = False
                                     Exit While
@@ -317,10 +317,10 @@ Public Class CsConnectorUtils
                          Conn.ConnectorType = ConnectorType.Curve OrElse
                          Conn.ConnectorType = ConnectorType.Physical Then
                             Dim DiametrePipeAttaché As Parameter
-                            Dim T As Duct
+                            Dim attachedDuct As Duct
                             If TypeOf Conn.Owner Is Duct Then
-                                T = TryCast(Conn.Owner, Duct)
-                                DiametrePipeAttaché = T.Parameter(CType(-1114103, BuiltInParameter))
+                                attachedDuct = TryCast(Conn.Owner, Duct)
+                                DiametrePipeAttaché = attachedDuct.Parameter(CType(-1114103, BuiltInParameter))
                                 fisConnectedToPipe = True
                             Else
                                 fisConnectedToPipe = False
