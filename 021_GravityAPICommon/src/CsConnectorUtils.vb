@@ -1044,12 +1044,12 @@ Public Class CsConnectorUtils
                     taskDialogDéconnection.Show()
                 End If
             Else
-                Dim taskDialogConnection2 As New TaskDialog("Déconnecte 2 éléments")
+                Dim taskDialogAlreadyConnected As New TaskDialog("Déconnecte 2 éléments")
 
 
-                taskDialogConnection2.MainIcon = TaskDialogIcon.TaskDialogIconInformation
-                taskDialogConnection2.MainInstruction = "Les 2 éléments sont déjà connectés !."
-                taskDialogConnection2.Show()
+                taskDialogAlreadyConnected.MainIcon = TaskDialogIcon.TaskDialogIconInformation
+                taskDialogAlreadyConnected.MainInstruction = "Les 2 éléments sont déjà connectés !."
+                taskDialogAlreadyConnected.Show()
             End If
         Else
             '------------------------------------------------------------------
