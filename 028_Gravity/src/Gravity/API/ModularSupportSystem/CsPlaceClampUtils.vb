@@ -699,29 +699,29 @@ Public Class CsPlaceClampUtils
         Dim ClampBigOK As Boolean
 
         Dim ClampU As CsClampUtils = Nothing
-        Dim Message1 As String = String.Empty
-        Dim Message2 As String = String.Empty
-        Dim Message3 As String = String.Empty
+        Dim MainInstruction As String = String.Empty
+        Dim MainContent As String = String.Empty
+        Dim ExpandedContent As String = String.Empty
         Select Case SelectionType
             Case SelectedConduitType.Pipe
                 ClampU = ObjClamp
                 ' ClampSmallOK and ClampBigOK are True when no default clamp is found. Either one
                 ' makes the dialog below appear.
                 ClampSmallOK = ClampU.GetDefaultClamp Is Nothing
-                Message1 = "Place un collier sur une Canalisation"
-                Message2 = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
-                Message3 = "Ne trouve pas le collier par défaut pour les Canalisations !."
+                MainInstruction = "Place un collier sur une Canalisation"
+                MainContent = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
+                ExpandedContent = "Ne trouve pas le collier par défaut pour les Canalisations !."
             Case SelectedConduitType.Duct
                 ' Duct clamps are read from the Clamp_Ducts_For_Demo settings, not from ObjClamp.
                 ClampU = New CsClampUtils(doc, BuiltInSettings.Clamp_Ducts_For_Demo, False, False)
                 ClampBigOK = ClampU.GetDefaultClamp Is Nothing
-                Message1 = "Place un collier sur une gaine"
-                Message2 = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
-                Message3 = "Ne trouve pas le collier par défaut pour les Gaines !."
+                MainInstruction = "Place un collier sur une gaine"
+                MainContent = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
+                ExpandedContent = "Ne trouve pas le collier par défaut pour les Gaines !."
         End Select
         If ClampSmallOK Or ClampBigOK Then
             Dim MsgDialog As New TaskDialog("Placer un collier !.")
-            Dim DialogResult = MessageClampNoFound(MsgDialog, Message1, Message2, Message3)
+            Dim DialogResult = MessageClampNoFound(MsgDialog, MainInstruction, MainContent, ExpandedContent)
 
             Select Case DialogResult
                 ' For a pipe, the first link still cancels. For a duct, it falls back to the
