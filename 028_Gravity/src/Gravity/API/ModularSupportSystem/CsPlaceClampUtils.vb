@@ -695,8 +695,8 @@ Public Class CsPlaceClampUtils
         Return isSaved
     End Function
     Public Shared Function GetClampFamilySymbol(doc As Document, ObjClamp As CsClampUtils, PipeDiameterInmm As Double, SelectionType As SelectedConduitType) As FamilySymbol
-        Dim ClampSmallOK As Boolean
-        Dim ClampBigOK As Boolean
+        Dim PipeClampMissing As Boolean
+        Dim DuctClampMissing As Boolean
 
         Dim ClampU As CsClampUtils = Nothing
         Dim MainInstruction As String = String.Empty
@@ -705,21 +705,21 @@ Public Class CsPlaceClampUtils
         Select Case SelectionType
             Case SelectedConduitType.Pipe
                 ClampU = ObjClamp
-                ' ClampSmallOK and ClampBigOK are True when no default clamp is found. Either one
-                ' makes the dialog below appear.
-                ClampSmallOK = ClampU.GetDefaultClamp Is Nothing
+                ' PipeClampMissing and DuctClampMissing are True when no default clamp is found. Either
+                ' one makes the dialog below appear.
+                PipeClampMissing = ClampU.GetDefaultClamp Is Nothing
                 MainInstruction = "Place un collier sur une Canalisation"
                 MainContent = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
                 ExpandedContent = "Ne trouve pas le collier par défaut pour les Canalisations !."
             Case SelectedConduitType.Duct
                 ' Duct clamps are read from the Clamp_Ducts_For_Demo settings, not from ObjClamp.
                 ClampU = New CsClampUtils(doc, BuiltInSettings.Clamp_Ducts_For_Demo, False, False)
-                ClampBigOK = ClampU.GetDefaultClamp Is Nothing
+                DuctClampMissing = ClampU.GetDefaultClamp Is Nothing
                 MainInstruction = "Place un collier sur une gaine"
                 MainContent = "Vous pouvez Annuler la commande et définir les valeurs par défaut, ou continuer avec le collier par défaut"
                 ExpandedContent = "Ne trouve pas le collier par défaut pour les Gaines !."
         End Select
-        If ClampSmallOK Or ClampBigOK Then
+        If PipeClampMissing Or DuctClampMissing Then
             Dim MsgDialog As New TaskDialog("Placer un collier !.")
             Dim DialogResult = MessageClampNoFound(MsgDialog, MainInstruction, MainContent, ExpandedContent)
 
