@@ -1068,23 +1068,23 @@ Public Class CsPlaceClampUtils
     ''' <param name="Aboveline"></param>
     Public Shared Sub SetAngleClamp(doc As Document, eClamp As FamilyInstance, SelectedPipeOrDuct As CsSelectionPipeOrDuctUtils, Aboveline As Line)
         If Aboveline Is Nothing Then Exit Sub
-        Dim a1 As XYZ = Aboveline.Direction
-        Dim a1Str As String = UnitsExtensionMethods.XyzToString(a1, UnitDisplayType.Smb_mm)
+        Dim faceDirection As XYZ = Aboveline.Direction
+        Dim faceDirectionStr As String = UnitsExtensionMethods.XyzToString(faceDirection, UnitDisplayType.Smb_mm)
         ' This is the angle, in radians from 0 to π, between the clamp's negative Z axis and the
         ' direction toward the face.
-        Dim angle As Double = eClamp.GetTransform.BasisZ.Negate.AngleTo(a1) 'in radians
+        Dim angle As Double = eClamp.GetTransform.BasisZ.Negate.AngleTo(faceDirection) 'in radians
         Dim AngleInDegre As Double = CsConvertUnitUtils.ConvertRadianToDegrees(angle, 4)
 
         ' AdjustAngle gets the rotation axis BasisX and the current BasisZ, so the angle passed to
         ' RotateElement refers to that axis.
-        angle = CsGeometrieUtils.AdjustAngle(angle, eClamp.GetTransform.BasisX, a1, eClamp.GetTransform.BasisZ)
+        angle = CsGeometrieUtils.AdjustAngle(angle, eClamp.GetTransform.BasisX, faceDirection, eClamp.GetTransform.BasisZ)
 
         'Create a line on the rotation axis
         AngleInDegre = CsConvertUnitUtils.ConvertRadianToDegrees(angle, 4)
         ' The rotation axis passes through the pipe median point along the clamp's BasisX. Being
         ' one foot long, the line is never too short to create.
-        Dim axis1 As Line = Line.CreateBound(SelectedPipeOrDuct.MedianLinePoint, SelectedPipeOrDuct.MedianLinePoint + eClamp.GetTransform.BasisX)
-        ElementTransformUtils.RotateElement(doc, eClamp.Id, axis1, angle)
+        Dim rotationAxis As Line = Line.CreateBound(SelectedPipeOrDuct.MedianLinePoint, SelectedPipeOrDuct.MedianLinePoint + eClamp.GetTransform.BasisX)
+        ElementTransformUtils.RotateElement(doc, eClamp.Id, rotationAxis, angle)
 
         ' 3cm + Half Pipe Diameter
         Dim SeuilLongeurColier As Double = SelectedPipeOrDuct.DiameterInFeet / 2 + CsConvertUnitUtils.ConvertCmToFeet(3.0)
