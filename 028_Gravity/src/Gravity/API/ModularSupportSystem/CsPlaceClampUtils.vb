@@ -1130,12 +1130,12 @@ Public Class CsPlaceClampUtils
 
         Dim PtB As XYZ = boundLine.GetEndPoint(1)
         Dim direction As XYZ = (PtB - PtA).Normalize()
-        Dim refIntersector1 As ReferenceIntersector = New ReferenceIntersector(View3D)
-        refIntersector1.TargetType = FindReferenceTarget.Face
+        Dim refIntersector As ReferenceIntersector = New ReferenceIntersector(View3D)
+        refIntersector.TargetType = FindReferenceTarget.Face
         ' Find nearest intersection 
-        Dim LineAbove As IList(Of ReferenceWithContext) = refIntersector1.Find(PtA, direction)
+        Dim hits As IList(Of ReferenceWithContext) = refIntersector.Find(PtA, direction)
 
-        For Each refC As ReferenceWithContext In LineAbove
+        For Each refC As ReferenceWithContext In hits
             Dim foundRef As Reference = refC.GetReference()
             Dim obj As Element = doc.GetElement(foundRef)
             Dim LineIntersection = boundLine.Distance(foundRef.GlobalPoint)
