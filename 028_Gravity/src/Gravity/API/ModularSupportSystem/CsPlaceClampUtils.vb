@@ -560,12 +560,12 @@ Public Class CsPlaceClampUtils
 
 
         Dim myElements As New List(Of Element)
-        Dim class1 As New ElementClassFilter(GetType(ReferencePlane))
-        Dim class2 As New ElementClassFilter(GetType(View))
-        Dim ClassORFilter As New LogicalOrFilter(class1, class2)
-        Dim collector1 As New FilteredElementCollector(doc)
+        Dim refPlaneFilter As New ElementClassFilter(GetType(ReferencePlane))
+        Dim viewClassFilter As New ElementClassFilter(GetType(View))
+        Dim ClassORFilter As New LogicalOrFilter(refPlaneFilter, viewClassFilter)
+        Dim collector As New FilteredElementCollector(doc)
 
-        myElements.AddRange(collector1.WherePasses(ClassORFilter).ToElements())
+        myElements.AddRange(collector.WherePasses(ClassORFilter).ToElements())
 
         Dim vfilter = New ElementMulticlassFilter(New List(Of Type)() From {GetType(ViewPlan), GetType(ViewSection)})
         Dim coll = (New FilteredElementCollector(doc)).WherePasses(vfilter)
