@@ -970,14 +970,14 @@ Public Class CsPlaceClampUtils
     ''' <param name="ApiType"></param>
     ''' <returns></returns>
     Public Shared Function FindClampsOnPipe(ByVal doc As Document, ePipe As Pipe, ApiType As String) As IList(Of FamilyInstance)
-        Dim ClampsFilteredByCurve1 As FilteredElementCollector = _
+        Dim InstancesFilteredByCurve As FilteredElementCollector = _
            (New FilteredElementCollector(doc)).OfClass(GetType(FamilyInstance)).WherePasses(New ElementIntersectsElementFilter(ePipe))
 
         Dim FittingClampsFilteredByCurve As FilteredElementCollector = New FilteredElementCollector(doc).OfCategory(BuiltInCategory.OST_PipeAccessory).WherePasses(New ElementIntersectsElementFilter(ePipe))
 
 
         'Recupere les colliers Clamp for Pipes
-        Return (From fe In ClampsFilteredByCurve1 Where FilterExtentionMethod.IsClamp(fe, ApiType)).Cast(Of Autodesk.Revit.DB.FamilyInstance)().ToList
+        Return (From fe In InstancesFilteredByCurve Where FilterExtentionMethod.IsClamp(fe, ApiType)).Cast(Of Autodesk.Revit.DB.FamilyInstance)().ToList
     End Function
 
     ''' <summary>
