@@ -72,15 +72,15 @@ Public Class CmdFindClamps
         ' code.
         If mySelectPipe.IsCanceled Then Return Result.Cancelled
         '--- on sait maintenant que l'utilisateur a sélectionné un Tuyau...
-        Dim curve1 As Autodesk.Revit.DB.Curve = ePipe.GetCurve()
+        Dim pipeCurve As Autodesk.Revit.DB.Curve = ePipe.GetCurve()
 
-        Dim p1 As XYZ = curve1.GetEndPoint(0) ' This is the top point of Pipe
-        Dim p2 As XYZ = curve1.GetEndPoint(1)
+        Dim p1 As XYZ = pipeCurve.GetEndPoint(0) ' This is the top point of Pipe
+        Dim p2 As XYZ = pipeCurve.GetEndPoint(1)
 
         '---Midpoint Location !
-        Dim lp1 As LocationCurve = TryCast(ePipe.Location, LocationCurve)
+        Dim pipeLocation As LocationCurve = TryCast(ePipe.Location, LocationCurve)
         ' GetClampOnPipe casts its ray from this line's start point along its direction.
-        Dim Boundline As Line = TryCast(lp1.Curve, Line)
+        Dim Boundline As Line = TryCast(pipeLocation.Curve, Line)
 
 #End Region
 
@@ -243,16 +243,17 @@ Public Class CmdFindClamps
     ''' </summary>
     Private Function GetInfosClamps(ByVal doc As Document, ByVal AddinVersion As String, ByRef message As String, ByVal ePipe As Pipe, ByVal eClamp As FamilyInstance, ByRef StopInfos As Boolean) As Result
 
-        Dim curve1 As Autodesk.Revit.DB.Curve : curve1 = ePipe.GetCurve()
-        Dim p1 As XYZ : Dim p2 As XYZ : p1 = curve1.GetEndPoint(0) : p2 = curve1.GetEndPoint(1)
+        Dim pipeCurve As Autodesk.Revit.DB.Curve : pipeCurve = ePipe.GetCurve()
+        Dim p1 As XYZ : Dim p2 As XYZ : p1 = pipeCurve.GetEndPoint(0) : p2 = pipeCurve.GetEndPoint(1)
 
         '---Location
-        Dim lp1 As LocationPoint : Dim PInstance As XYZ : Dim TransformInst As Transform
+        Dim clampLocation As LocationPoint : Dim PInstance As XYZ : Dim TransformInst As Transform
 
-        ' The clamp must be point-based; a clamp with a curve location leaves lp1 as Nothing.
-        lp1 = TryCast(eClamp.Location, LocationPoint)
+        ' The clamp must be point-based; a clamp with a curve location leaves clampLocation as
+        ' Nothing.
+        clampLocation = TryCast(eClamp.Location, LocationPoint)
 
-        PInstance = lp1.Point() : Dim StrPointInst As String = PInstance.XyzToString(UnitDisplayType.Centimeter)
+        PInstance = clampLocation.Point() : Dim StrPointInst As String = PInstance.XyzToString(UnitDisplayType.Centimeter)
 
         TransformInst = eClamp.GetTransform()
 
@@ -308,15 +309,15 @@ Public Class CmdFindClamps
             ' transaction.
             .AppendLine("Diamètre : " & eClamp.LookupParameter("d").AsDouble.FeetToMilimeter(2).ToString & "mm")
             .AppendLine("AngleToPlane (doit être 0°): " & AngleToPlane.ToDegrees(8).ToString & "°")
-            .AppendLine("Distance depuis StartPoint : " & p1.DistanceTo(lp1.Point).FeetToCentimeter.ToString & "cm")
-            .AppendLine("PositionOfPipe : " & lp1.Point.XyzToString(UnitDisplayType.Centimeter) & "cm")
+            .AppendLine("Distance depuis StartPoint : " & p1.DistanceTo(clampLocation.Point).FeetToCentimeter.ToString & "cm")
+            .AppendLine("PositionOfPipe : " & clampLocation.Point.XyzToString(UnitDisplayType.Centimeter) & "cm")
             Dim UpdateDatas As Boolean = False
             ' Data is rewritten only when the verification box was ticked. The distance and
             ' position are replaced with the measured values, while StableRepresentation and
             ' PositionOfFace are kept.
             StopInfos = ShowInfosClamps(sBuilder, UpdateDatas) : If UpdateDatas Then
-                DataExtention.LenghtOfStartElement = p1.DistanceTo(lp1.Point)
-                DataExtention.PositionOfElement = lp1.Point
+                DataExtention.LenghtOfStartElement = p1.DistanceTo(clampLocation.Point)
+                DataExtention.PositionOfElement = clampLocation.Point
                 DataExtention.UpdateDatasExtention()
             End If
         End With
