@@ -180,7 +180,7 @@ Public Class CmdFindClamps
     ''' de-duplicated with InArray and sorted with CompareReferencesWithContext.
     ''' </summary>
     Private Function Conflicts(ByVal doc As Document, ByVal boundLine As Line, View3D As View3D) As List(Of ReferenceWithContext)
-        Dim R_p As List(Of ReferenceWithContext) = New List(Of ReferenceWithContext)
+        Dim hits As List(Of ReferenceWithContext) = New List(Of ReferenceWithContext)
         Dim p1 As XYZ = boundLine.GetEndPoint(0)
         Dim p2 As XYZ = boundLine.GetEndPoint(1)
         ' Unit vector from start to end. Distance to the bound line rejects hits that fall past
@@ -196,15 +196,15 @@ Public Class CmdFindClamps
             Dim name As String = doc.GetElement(r).Name
             '---Distance de la référence...
             If boundLine.Distance(r.GlobalPoint) < 0.000000001 Then
-                If (CsIntersectionUtils.InArray(R_p, rwc) = False) Then
-                    R_p.Add(rwc)
+                If (CsIntersectionUtils.InArray(hits, rwc) = False) Then
+                    hits.Add(rwc)
                 End If
             End If
 
         Next
 
-        R_p.Sort(New Comparison(Of ReferenceWithContext)(AddressOf CsIntersectionUtils.CompareReferencesWithContext))
-        Return R_p
+        hits.Sort(New Comparison(Of ReferenceWithContext)(AddressOf CsIntersectionUtils.CompareReferencesWithContext))
+        Return hits
     End Function
 
     ''' <summary>
@@ -213,7 +213,7 @@ Public Class CmdFindClamps
     ''' IsClamp.
     ''' </summary>
     Private Function GetClampOnPipe(ByVal doc As Document, ByVal boundLine As Line, ByVal ePipe As Pipe, View3D As View3D) As List(Of FamilyInstance)
-        Dim R_p As List(Of Element) = New List(Of Element)
+        Dim hits As List(Of Element) = New List(Of Element)
         Dim p1 As XYZ = boundLine.GetEndPoint(0)
         Dim p2 As XYZ = boundLine.GetEndPoint(1)
         Dim v As XYZ = (p2 - p1).Normalize
@@ -227,13 +227,13 @@ Public Class CmdFindClamps
             Dim LinkedElem As Element = doc.GetElement(r)
             If Not LinkedElem.Id = ePipe.Id Then
                 '---Distance de la référence...
-                If boundLine.Distance(r.GlobalPoint) < 0.000000001 AndAlso Not R_p.Any(Function(e As Element) e.Id = LinkedElem.Id) Then
-                    R_p.Add(LinkedElem)
+                If boundLine.Distance(r.GlobalPoint) < 0.000000001 AndAlso Not hits.Any(Function(e As Element) e.Id = LinkedElem.Id) Then
+                    hits.Add(LinkedElem)
                 End If
             End If
         Next
 
-        Return R_p.Where(Function(e As Element) IsClamp(e, "CLAMP")).Cast(Of FamilyInstance)().ToList()
+        Return hits.Where(Function(e As Element) IsClamp(e, "CLAMP")).Cast(Of FamilyInstance)().ToList()
     End Function
 
     ''' <summary>
