@@ -55,9 +55,9 @@ Namespace Gravity.API.ModularSupportSystem
 
         ' There is one settings object per support kind, and each is written back under the same
         ' BuiltInSettings key it was created with.
-        Dim bs As New SettingsClamps(Doc, BuiltInSettings.PipeSupports)
-        Dim ds As New SettingsClamps(Doc, BuiltInSettings.DuctSupports)
-        Dim ss As New SettingsClamps(Doc, BuiltInSettings.ConduitSupports)
+        Dim PipeSettings As New SettingsClamps(Doc, BuiltInSettings.PipeSupports)
+        Dim DuctSettings As New SettingsClamps(Doc, BuiltInSettings.DuctSupports)
+        Dim ConduitSettings As New SettingsClamps(Doc, BuiltInSettings.ConduitSupports)
 
 
         ' The item passed to SetSetting is Nothing. The default family and symbol therefore stay
@@ -67,23 +67,23 @@ Namespace Gravity.API.ModularSupportSystem
         Dim mfsitem0 As FamilySymbolItem = Nothing
         ' Only the AutoBigDiameter threshold differs per kind: 35 for pipes, 200 for ducts and 110
         ' for conduits.
-        SetSetting(bs, mfsitem0, 35)
-        bs.WritePropertiesToDictionary()
-        bs.WriteSettings(BuiltInSettings.PipeSupports)
+        SetSetting(PipeSettings, mfsitem0, 35)
+        PipeSettings.WritePropertiesToDictionary()
+        PipeSettings.WriteSettings(BuiltInSettings.PipeSupports)
 
         Dim DefaultsFamilyn2 As String = String.Empty
         Dim DefaultsFamilyl2 As String = String.Empty
         Dim mfsitem2 As FamilySymbolItem = Nothing
-        SetSetting(ds, mfsitem2, 200)
-        ds.WritePropertiesToDictionary()
-        ds.WriteSettings(BuiltInSettings.DuctSupports)
+        SetSetting(DuctSettings, mfsitem2, 200)
+        DuctSettings.WritePropertiesToDictionary()
+        DuctSettings.WriteSettings(BuiltInSettings.DuctSupports)
 
         Dim DefaultsFamilyn4 As String = String.Empty
         Dim DefaultsFamilyl4 As String = String.Empty
         Dim mfsitem4 As FamilySymbolItem = Nothing
-        SetSetting(ss, mfsitem4, 110)
-        ss.WritePropertiesToDictionary()
-        ss.WriteSettings(BuiltInSettings.ConduitSupports)
+        SetSetting(ConduitSettings, mfsitem4, 110)
+        ConduitSettings.WritePropertiesToDictionary()
+        ConduitSettings.WriteSettings(BuiltInSettings.ConduitSupports)
 
         Return Result.Succeeded
 
