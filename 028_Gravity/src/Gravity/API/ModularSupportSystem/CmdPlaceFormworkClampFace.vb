@@ -159,12 +159,12 @@ Namespace Gravity.API.ModularSupportSystem
                 If (L Is Nothing) Then
                     Dim myDialog As TaskDialog = New TaskDialog("Place des colliers de dalle") ' Set Title.
                     Const msgError As String = "Impossible de placer un collier à ce point !."
-                    Dim result2 = ShowErrorDialog("Place des colliers de dalle", msgError, myDialog)
-                    If (result2 = Autodesk.Revit.UI.TaskDialogResult.CommandLink1) Then
+                    Dim answer = ShowErrorDialog("Place des colliers de dalle", msgError, myDialog)
+                    If (answer = Autodesk.Revit.UI.TaskDialogResult.CommandLink1) Then
                         ' j is not incremented, so if the first pick is rejected, the next pick
                         ' still behaves as a first pick.
                         Continue While
-                    ElseIf (result2 = Autodesk.Revit.UI.TaskDialogResult.CommandLink2) Then
+                    ElseIf (answer = Autodesk.Revit.UI.TaskDialogResult.CommandLink2) Then
                         Cancel = True
                         Return Autodesk.Revit.UI.Result.Cancelled
                     End If
@@ -176,10 +176,10 @@ Namespace Gravity.API.ModularSupportSystem
                 If (L.Length.FeetToCentimeter() > MaxProximity) Then
                     Dim myDialog As TaskDialog = New TaskDialog("Place des colliers de dalle") ' Set Title.
                     Dim msgError As String = $"Hauteur trop grande {L.Length.FeetToCentimeter(2)}cm !."
-                    Dim result2 = ShowMaxProxyDialog("Place des colliers de dalle", msgError, myDialog)
-                    If (result2 = Autodesk.Revit.UI.TaskDialogResult.CommandLink1) Then
+                    Dim answer = ShowMaxProxyDialog("Place des colliers de dalle", msgError, myDialog)
+                    If (answer = Autodesk.Revit.UI.TaskDialogResult.CommandLink1) Then
                         Continue While
-                    ElseIf (result2 = Autodesk.Revit.UI.TaskDialogResult.CommandLink2) Then
+                    ElseIf (answer = Autodesk.Revit.UI.TaskDialogResult.CommandLink2) Then
                         Cancel = True
                         Return Autodesk.Revit.UI.Result.Cancelled
                     End If
