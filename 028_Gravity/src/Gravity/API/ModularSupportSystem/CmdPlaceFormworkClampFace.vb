@@ -221,10 +221,10 @@ Namespace Gravity.API.ModularSupportSystem
                     If (SelectedPipeOrDuct.PipeElement IsNot Nothing OrElse SelectedPipeOrDuct.DuctElement IsNot Nothing) Then
                         ' Anchor data is written only when the pick resolved to a pipe or duct
                         ' element. The list holds the element id of the anchor face.
-                        Dim l1 As List(Of ElementId) = New List(Of ElementId) From {
+                        Dim DependencyIds As List(Of ElementId) = New List(Of ElementId) From {
                         iRef.ElementId
                     }
-                        dxs.SetDataExtention(RefFace, clampInstance, PointRef, l1, DataExternal)
+                        dxs.SetDataExtention(RefFace, clampInstance, PointRef, DependencyIds, DataExternal)
                         If (dxs.WriteDatasSuccess = False) Then
                             t.RollBack()
                             Return Autodesk.Revit.UI.Result.Failed
