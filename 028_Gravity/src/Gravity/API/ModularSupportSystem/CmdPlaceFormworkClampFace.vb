@@ -151,8 +151,8 @@ Namespace Gravity.API.ModularSupportSystem
                 If (dxs.GetDataExtention(DataExternal) = False) Then
                     Return Autodesk.Revit.UI.Result.Failed
                 End If
-                Dim FamilyVector As XYZ = SelectedPipeOrDuct.MedianLinePoint
-                Dim sFamilyVector As String = UnitsExtensionMethods.XyzToString(FamilyVector, UnitDisplayType.Metric)
+                Dim FamilyPoint As XYZ = SelectedPipeOrDuct.MedianLinePoint
+                Dim sFamilyPoint As String = UnitsExtensionMethods.XyzToString(FamilyPoint, UnitDisplayType.Metric)
 
                 Dim L As Line = Me.CalculateLinePlanarFace(SelectedPipeOrDuct, iFace, iRef, DataExternal)
 
@@ -193,14 +193,14 @@ Namespace Gravity.API.ModularSupportSystem
                     ' The symbol has to be active before NewFamilyInstance can place it, and
                     ' activation must happen inside the open transaction.
                     ClampSymbol.Activate()
-                    Dim clampInstance As FamilyInstance = doc.Create.NewFamilyInstance(FamilyVector, ClampSymbol, SelectedPipeOrDuct.LevelPipe, StructuralType.NonStructural)
+                    Dim clampInstance As FamilyInstance = doc.Create.NewFamilyInstance(FamilyPoint, ClampSymbol, SelectedPipeOrDuct.LevelPipe, StructuralType.NonStructural)
                     Dim clampPointLocation As LocationPoint = TryCast(clampInstance.Location, LocationPoint)
-                    sFamilyVector = UnitsExtensionMethods.XyzToString(clampPointLocation.Point, UnitDisplayType.Metric)
+                    sFamilyPoint = UnitsExtensionMethods.XyzToString(clampPointLocation.Point, UnitDisplayType.Metric)
                     ' Regeneration is manual, so the instance location is read again after
                     ' Regenerate before it is compared with the pipe axis point.
                     doc.Regenerate()
                     clampPointLocation = TryCast(clampInstance.Location, LocationPoint)
-                    sFamilyVector = UnitsExtensionMethods.XyzToString(clampPointLocation.Point, UnitDisplayType.Metric)
+                    sFamilyPoint = UnitsExtensionMethods.XyzToString(clampPointLocation.Point, UnitDisplayType.Metric)
                     ' Adjust Distance diameter conduit
                     Dim clampParameterDiameter As Parameter = clampInstance.LookupParameter("d")
                     If (clampParameterDiameter IsNot Nothing) Then
@@ -215,7 +215,7 @@ Namespace Gravity.API.ModularSupportSystem
                     ' clamp once it has been oriented on the pipe.
                     CsPlaceClampUtils.ClampTransform(doc, clampInstance, SelectedPipeOrDuct)
                     Dim ptClampLocation As XYZ = TryCast(clampInstance.Location, LocationPoint).Point
-                    sFamilyVector = UnitsExtensionMethods.XyzToString(ptClampLocation, UnitDisplayType.Metric)
+                    sFamilyPoint = UnitsExtensionMethods.XyzToString(ptClampLocation, UnitDisplayType.Metric)
                     CsPlaceClampUtils.SetAngleClamp(doc, clampInstance, SelectedPipeOrDuct, L)
                     ' Write Datas
                     If (SelectedPipeOrDuct.PipeElement IsNot Nothing OrElse SelectedPipeOrDuct.DuctElement IsNot Nothing) Then
