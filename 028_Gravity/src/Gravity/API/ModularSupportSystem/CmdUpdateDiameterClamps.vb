@@ -90,20 +90,20 @@ Namespace Gravity.API.ModularSupportSystem
             Next
 
             ' Récupérer les colliers qui sont attachés au tuyau
-            Dim collection4Clamps As FilteredElementCollector = New FilteredElementCollector(doc).OfClass(GetType(FamilyInstance)).WherePasses(New ElementIntersectsElementFilter(pipe))
+            Dim instancesOnPipe As FilteredElementCollector = New FilteredElementCollector(doc).OfClass(GetType(FamilyInstance)).WherePasses(New ElementIntersectsElementFilter(pipe))
 
             ' ElementIntersectsElementFilter keeps every family instance whose solid geometry
             ' meets the pipe, not only clamps. That is why the loop below checks for the "d"
             ' parameter.
-            Dim numberOfElements As Integer = collection4Clamps.Count()
-            Dim td2 As TaskDialog = New TaskDialog("Recherche de colliers")
+            Dim numberOfElements As Integer = instancesOnPipe.Count()
+            Dim noClampDialog As TaskDialog = New TaskDialog("Recherche de colliers")
 
             ' No intersecting instance was found, so the command reports it and returns Cancelled
             ' without opening a transaction.
             If numberOfElements = 0 Then
-                td2.MainIcon = TaskDialogIcon.TaskDialogIconInformation
-                td2.MainContent = "Aucun collier a été trouvé sur ce tuyau..."
-                td2.Show()
+                noClampDialog.MainIcon = TaskDialogIcon.TaskDialogIconInformation
+                noClampDialog.MainContent = "Aucun collier a été trouvé sur ce tuyau..."
+                noClampDialog.Show()
                 Return Result.Cancelled
             End If
 
@@ -111,7 +111,7 @@ Namespace Gravity.API.ModularSupportSystem
             Using t As New Transaction(commandData.Application.ActiveUIDocument.Document, "Update Clamps on Pipe...")
                 t.Start()
                 Try
-                    For Each familyInstance As FamilyInstance In collection4Clamps
+                    For Each familyInstance As FamilyInstance In instancesOnPipe
                         'récupération de l'objet physique
                         If Not familyInstance.LookupParameter("d") Is Nothing Then
                             ' Instances without a "d" parameter are skipped. The pipe diameter is
