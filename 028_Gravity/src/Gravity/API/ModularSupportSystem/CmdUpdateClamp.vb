@@ -155,11 +155,11 @@ Namespace Gravity.API.ModularSupportSystem
                 ' entity with no Schema means the pipe carries no clamp data, and then nothing is
                 ' updated.
                 If m_PipeSchema IsNot Nothing AndAlso m_PipeEntity.Schema IsNot Nothing Then
-                    Dim f = m_PipeSchema.GetField("ClampIds")
-                    Dim l As List(Of ElementId) = m_PipeEntity.Get(Of IList(Of ElementId))(f).ToList()
+                    Dim clampIdsField = m_PipeSchema.GetField("ClampIds")
+                    Dim storedClampIds As List(Of ElementId) = m_PipeEntity.Get(Of IList(Of ElementId))(clampIdsField).ToList()
                     ' Invalid ids are skipped, but duplicates are not, so a repeated id moves the
                     ' same clamp twice.
-                    For Each eId As ElementId In l
+                    For Each eId As ElementId In storedClampIds
                         If Not eId = ElementId.InvalidElementId Then
                             ClampIds.Add(eId)
                         End If
@@ -329,9 +329,9 @@ Namespace Gravity.API.ModularSupportSystem
             Try
                 Dim ClampIds = New List(Of ElementId)
                 If m_DuctSchema IsNot Nothing AndAlso m_DuctEntity.Schema IsNot Nothing Then
-                    Dim f = m_DuctSchema.GetField("ClampIds")
-                    Dim l As List(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(f).ToList()
-                    For Each eId As ElementId In l
+                    Dim clampIdsField = m_DuctSchema.GetField("ClampIds")
+                    Dim storedClampIds As List(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(clampIdsField).ToList()
+                    For Each eId As ElementId In storedClampIds
                         If Not eId = ElementId.InvalidElementId Then
                             ClampIds.Add(eId)
                         End If
