@@ -21,8 +21,8 @@ Namespace Gravity.API.ModularSupportSystem
         ''' clamp is turned and its saved face data is rewritten.
         ''' </summary>
         Public Function Execute(commandData As ExternalCommandData, ByRef message As String, elements As ElementSet) As Result Implements IExternalCommand.Execute
-            Dim ErrorMessage1 As String = String.Empty
-            Dim ErrorMessage2 As String = String.Empty
+            Dim ErrorMessage As String = String.Empty
+            Dim SelectionPrompt As String = String.Empty
 
             Dim uiapp As UIApplication = commandData.Application
             Dim uidoc As UIDocument = uiapp.ActiveUIDocument
@@ -38,10 +38,10 @@ Namespace Gravity.API.ModularSupportSystem
 
             Dim Canceled As Boolean
 
-            ErrorMessage2 = "Sélectionnez un collier. ESC pour annuler."
+            SelectionPrompt = "Sélectionnez un collier. ESC pour annuler."
 
             'Selection 1 collier
-            FamilyInst = CsSelectionUtils.SelectClamp(uidoc, ErrorMessage2, Canceled)
+            FamilyInst = CsSelectionUtils.SelectClamp(uidoc, SelectionPrompt, Canceled)
 
             If Canceled Then
                 Return Result.Cancelled
@@ -69,8 +69,8 @@ Namespace Gravity.API.ModularSupportSystem
                 End If
 
                 If ExtensibleStorageSchema Is Nothing Then
-                    ErrorMessage1 = "Schéma non trouvé dans ce document..."
-                    message = "Replace un collier sur une face..." & vbCrLf & ErrorMessage1
+                    ErrorMessage = "Schéma non trouvé dans ce document..."
+                    message = "Replace un collier sur une face..." & vbCrLf & ErrorMessage
                     Return Result.Failed
                 End If
 
@@ -115,12 +115,12 @@ Namespace Gravity.API.ModularSupportSystem
 
                 ' The face line is computed from the pipe and the clamp before the transaction, so
                 ' a failed face pick changes nothing in the model.
-                Dim LineOverFloor As Line = CsPlaceClampUtils.CalculateLinePlanarFace(uidoc, CurrentPipe, FamilyInst, HostFace, OnSolid, ErrorMessage1)
+                Dim LineOverFloor As Line = CsPlaceClampUtils.CalculateLinePlanarFace(uidoc, CurrentPipe, FamilyInst, HostFace, OnSolid, ErrorMessage)
                 If LineOverFloor Is Nothing Then
-                    If String.IsNullOrEmpty(ErrorMessage1) Then Return Result.Cancelled ' Sélection de la Face annulée
+                    If String.IsNullOrEmpty(ErrorMessage) Then Return Result.Cancelled ' Sélection de la Face annulée
                     Dim Task As New TaskDialog("Replace un collier sur une face...")
                     Task.MainInstruction = "Impossible de placer un collier sur cette Face !."
-                    Task.MainContent = ErrorMessage1
+                    Task.MainContent = ErrorMessage
                     Task.MainIcon = TaskDialogIcon.TaskDialogIconError
                     Task.Show()
                     Return Result.Cancelled
