@@ -480,8 +480,8 @@ Public Class CsSupportageUtils
                 If eDirectSolid IsNot Nothing Then AllSolids.Add(eDirectSolid)
                 Continue For
             End If
-            Dim geoElement1 = eGeoInstance.SymbolGeometry()
-            AllSolids = (From J In geoElement1 Where J.[GetType]() = GetType(Solid) Select J, S = DirectCast(J, Solid)).Select(Function(a) a.S).ToList()
+            Dim eSymbolGeom = eGeoInstance.SymbolGeometry()
+            AllSolids = (From J In eSymbolGeom Where J.[GetType]() = GetType(Solid) Select J, S = DirectCast(J, Solid)).Select(Function(a) a.S).ToList()
 
         Next
 
