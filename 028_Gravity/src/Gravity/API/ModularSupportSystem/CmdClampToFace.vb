@@ -150,20 +150,20 @@ Public Class CmdClampToFace
 
     ' Get center-line reference from a pipe's location curve
     Private Function GetCenterline(ePipe As Pipe) As Reference
-        Dim option1 As New Options()
+        Dim geomOptions As New Options()
         ' References are only filled in on geometry obtained with ComputeReferences set.
-        option1.ComputeReferences = True
-        option1.IncludeNonVisibleObjects = True
+        geomOptions.ComputeReferences = True
+        geomOptions.IncludeNonVisibleObjects = True
 
         If Not (ePipe.Document.ActiveView Is Nothing) Then
-            option1.View = ePipe.Document.ActiveView
+            geomOptions.View = ePipe.Document.ActiveView
         Else
             ' Options rejects a DetailLevel once a View is set, so the detail level is used only
             ' when there is no active view.
-            option1.DetailLevel = ViewDetailLevel.Fine
+            geomOptions.DetailLevel = ViewDetailLevel.Fine
         End If
 
-        Dim eFamGeomElem As GeometryElement = ePipe.Geometry(option1)
+        Dim eFamGeomElem As GeometryElement = ePipe.Geometry(geomOptions)
 
         For Each geoObject As GeometryObject In eFamGeomElem
             Dim eLine As Line = TryCast(geoObject, Line)
