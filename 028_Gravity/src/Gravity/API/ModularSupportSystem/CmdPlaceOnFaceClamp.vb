@@ -209,21 +209,21 @@ Namespace Gravity.API.ModularSupportSystem
                         ' The point is given relative to the pipe's level elevation. With a clamp
                         ' at Z = 12 ft and a level at 10 ft, 2 ft is passed.
                         Dim iPoint As New XYZ(iClampPosition.X, iClampPosition.Y, iClampPosition.Z - iPipeOrDuct.LevelPipe.ProjectElevation)
-                        Dim str1 = UnitsExtensionMethods.XyzToString(iPoint, UnitDisplayType.Meters)
+                        Dim pointText = UnitsExtensionMethods.XyzToString(iPoint, UnitDisplayType.Meters)
 
 
                         ' A symbol must be active before instances of it can be created.
                         iFamilySymbol.Activate()
                         iClamp = iDoc.Create.NewFamilyInstance(iPoint, iFamilySymbol, iPipeOrDuct.LevelPipe, StructuralType.NonStructural)
                         Dim iLocClamp As LocationPoint = TryCast(iClamp.Location, LocationPoint)
-                        str1 = UnitsExtensionMethods.XyzToString(iLocClamp.Point, UnitDisplayType.Meters)
+                        pointText = UnitsExtensionMethods.XyzToString(iLocClamp.Point, UnitDisplayType.Meters)
 
                         ' Regenerating makes the Location reflect the placement before it is read
                         ' back and corrected.
                         iDoc.Regenerate()
 
                         iLocClamp = TryCast(iClamp.Location, LocationPoint)
-                        str1 = UnitsExtensionMethods.XyzToString(iLocClamp.Point, UnitDisplayType.Meters)
+                        pointText = UnitsExtensionMethods.XyzToString(iLocClamp.Point, UnitDisplayType.Meters)
                         ' "d" is set in internal units (feet). Families without this parameter
                         ' keep their own size.
                         Dim iParam As Parameter = iClamp.LookupParameter("d")
