@@ -359,21 +359,21 @@ Public Class CsSelectionPipeOrDuctUtils
         PP.PointToString(UnitDisplayType.Centimeters)
 
         ' Get the median line of the selected pipe
-        Dim DuctLine As Curve = ePipe.GetCurve()
-        Dim ductStart As XYZ = DuctLine.GetEndPoint(0)
-        Dim ductEnd As XYZ = DuctLine.GetEndPoint(1)
-        ductStart.PointToString(UnitDisplayType.Centimeters)
-        ductEnd.PointToString(UnitDisplayType.Centimeters)
-        Dim ductDirection As XYZ = ductEnd - ductStart
-        Dim pickToEnd As XYZ = PP - ductStart
+        Dim PipeLine As Curve = ePipe.GetCurve()
+        Dim pipeStart As XYZ = PipeLine.GetEndPoint(0)
+        Dim pipeEnd As XYZ = PipeLine.GetEndPoint(1)
+        pipeStart.PointToString(UnitDisplayType.Centimeters)
+        pipeEnd.PointToString(UnitDisplayType.Centimeters)
+        Dim pipeDirection As XYZ = pipeEnd - pipeStart
+        Dim pickToEnd As XYZ = PP - pipeStart
 
-        ' Make sure that the line we pick the point and the duct median line are parallel
-        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(ductDirection, pickToEnd)
+        ' Make sure that the line we pick the point and the pipe median line are parallel
+        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(pipeDirection, pickToEnd)
 
         ' Calculates picking line parameter
-        Dim param As Double = pickToEnd.DotProduct(ductDirection.Normalize())
-        ' Gets the closest point on the duct median line to the picking line
-        Dim projectPoint As XYZ = ductStart + param * ductDirection.Normalize()
+        Dim param As Double = pickToEnd.DotProduct(pipeDirection.Normalize())
+        ' Gets the closest point on the pipe median line to the picking line
+        Dim projectPoint As XYZ = pipeStart + param * pipeDirection.Normalize()
         projectPoint.PointToString(UnitDisplayType.Centimeters)
         Return projectPoint
     End Function
