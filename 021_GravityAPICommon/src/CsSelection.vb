@@ -365,13 +365,13 @@ Public Class CsSelectionPipeOrDuctUtils
         pipeStart.PointToString(UnitDisplayType.Centimeters)
         pipeEnd.PointToString(UnitDisplayType.Centimeters)
         Dim pipeDirection As XYZ = pipeEnd - pipeStart
-        Dim pickToEnd As XYZ = PP - pipeStart
+        Dim startToPick As XYZ = PP - pipeStart
 
         ' Make sure that the line we pick the point and the pipe median line are parallel
-        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(pipeDirection, pickToEnd)
+        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(pipeDirection, startToPick)
 
         ' Calculates picking line parameter
-        Dim param As Double = pickToEnd.DotProduct(pipeDirection.Normalize())
+        Dim param As Double = startToPick.DotProduct(pipeDirection.Normalize())
         ' Gets the closest point on the pipe median line to the picking line
         Dim projectPoint As XYZ = pipeStart + param * pipeDirection.Normalize()
         projectPoint.PointToString(UnitDisplayType.Centimeters)
@@ -391,13 +391,13 @@ Public Class CsSelectionPipeOrDuctUtils
         ductStart.PointToString(UnitDisplayType.Centimeters)
         ductEnd.PointToString(UnitDisplayType.Centimeters)
         Dim ductDirection As XYZ = ductEnd - ductStart
-        Dim pickToEnd As XYZ = PP - ductStart
+        Dim startToPick As XYZ = PP - ductStart
 
         ' Make sure that the line we pick the point and the duct median line are parallel
-        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(ductDirection, pickToEnd)
+        Dim isParallel As Boolean = CsGeometrieUtils.IsParallel(ductDirection, startToPick)
 
         ' Calculates picking line parameter
-        Dim param As Double = pickToEnd.DotProduct(ductDirection.Normalize())
+        Dim param As Double = startToPick.DotProduct(ductDirection.Normalize())
         ' Gets the closest point on the duct median line to the picking line
         Dim projectPoint As XYZ = ductStart + param * ductDirection.Normalize()
         projectPoint.PointToString(UnitDisplayType.Centimeters)
