@@ -968,13 +968,13 @@ Public Class PipePreferencesUtils
     Public Shared Function GetSystemPipe(uidoc As UIDocument, Id As ElementId) As String
         Dim Sytemetuyau As String = String.Empty
         Dim doc As Document = uidoc.Document
-        Dim method As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
-        For Each item3 As PipingSystemType In method
+        Dim systemTypes As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
+        For Each systemType As PipingSystemType In systemTypes
             ' Only supply and return hydronic system types are searched. Any other system gives an
             ' empty string, even when Id matches.
-            If item3.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse item3.SystemClassification = MEPSystemClassification.ReturnHydronic Then
-                If Id = item3.Id Then
-                    Sytemetuyau = item3.Name
+            If systemType.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse systemType.SystemClassification = MEPSystemClassification.ReturnHydronic Then
+                If Id = systemType.Id Then
+                    Sytemetuyau = systemType.Name
                     Exit For
                 End If
             End If
@@ -989,11 +989,11 @@ Public Class PipePreferencesUtils
     Public Shared Function GetNamedSystemPipe(uidoc As UIDocument, SystemName As String) As ElementId
         Dim Sytemetuyau As ElementId = ElementId.InvalidElementId
         Dim doc As Document = uidoc.Document
-        Dim method As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
-        For Each item3 As PipingSystemType In method
-            If item3.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse item3.SystemClassification = MEPSystemClassification.ReturnHydronic Then
-                If SystemName = item3.Name Then
-                    Sytemetuyau = item3.Id
+        Dim systemTypes As IList(Of Element) = New FilteredElementCollector(doc).OfClass(GetType(PipingSystemType)).ToElements()
+        For Each systemType As PipingSystemType In systemTypes
+            If systemType.SystemClassification = MEPSystemClassification.SupplyHydronic OrElse systemType.SystemClassification = MEPSystemClassification.ReturnHydronic Then
+                If SystemName = systemType.Name Then
+                    Sytemetuyau = systemType.Id
                     Exit For
                 End If
             End If
