@@ -52,9 +52,7 @@ Public Class PipePreferencesUtils
         ' Always remove at index 0, because each removal shifts the rest down. nbRules removals,
         ' with the count taken before any removal, empty the group.
         For index As Integer = 0 To (nbRules - 1) ' On supprime les regles
-            Dim index3 As Integer = 0
-
-            PipeType.RoutingPreferenceManager.RemoveRule(eGroupType, index3)
+            PipeType.RoutingPreferenceManager.RemoveRule(eGroupType, 0)
         Next
 
         ' Rules are added back in list order, so the final order equals the order in modifiable.
@@ -194,9 +192,7 @@ Public Class PipePreferencesUtils
 
     Public Shared Function GetPipeSegmentNameById(doc As Document, SegmentId As ElementId) As String
 
-        Dim segmentName As String = doc.GetElement(SegmentId).Name
-
-        Return segmentName
+        Return doc.GetElement(SegmentId).Name
 
     End Function
 
