@@ -37,8 +37,8 @@ Public Class PipePreferencesUtils
         Dim modifiable As New List(Of RoutingPreferenceRule)
         Dim nbRules As Integer = PipeType.RoutingPreferenceManager.GetNumberOfRules(RoutingPreferenceRuleGroupType.Elbows) ' On recupere le nombre de regles avant suppression
 
-        For index2 As Integer = 0 To (nbRules - 1)
-            modifiable.Add(PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, index2))
+        For ruleIndex As Integer = 0 To (nbRules - 1)
+            modifiable.Add(PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, ruleIndex))
         Next
 
         If ElbowType = ChangeElbowType.Inverse Then
@@ -56,8 +56,8 @@ Public Class PipePreferencesUtils
         Next
 
         ' Rules are added back in list order, so the final order equals the order in modifiable.
-        For index4 As Integer = 0 To (modifiable.Count - 1)
-            PipeType.RoutingPreferenceManager.AddRule(eGroupType, modifiable(index4)) ' On replace les regles
+        For ruleIndex As Integer = 0 To (modifiable.Count - 1)
+            PipeType.RoutingPreferenceManager.AddRule(eGroupType, modifiable(ruleIndex)) ' On replace les regles
         Next
 
     End Sub
@@ -71,8 +71,8 @@ Public Class PipePreferencesUtils
     Shared Sub ChangePipesRules(Doc As Document, PipeType As PipeType, eGroupType As RoutingPreferenceRuleGroupType, SelectedIndex As Integer, SelectedElbow As PipeFittingItem, ElbowType As ChangeElbowType)
         Dim modifiable As New List(Of RoutingPreferenceRule)
 
-        For index2 As Integer = 0 To (PipeType.RoutingPreferenceManager.GetNumberOfRules(RoutingPreferenceRuleGroupType.Elbows) - 1)
-            modifiable.Add(PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, index2))
+        For ruleIndex As Integer = 0 To (PipeType.RoutingPreferenceManager.GetNumberOfRules(RoutingPreferenceRuleGroupType.Elbows) - 1)
+            modifiable.Add(PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, ruleIndex))
         Next
 
         Dim rule0 As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, 0)
@@ -130,8 +130,8 @@ Public Class PipePreferencesUtils
         For Each eGroupType As RoutingPreferenceRuleGroupType In _list
             Dim nbRules As Integer = ePipeType.RoutingPreferenceManager.GetNumberOfRules(eGroupType) ' On recupere le nombre de regles
 
-            For index2 As Integer = 0 To (nbRules - 1)
-                Dim RoutingRule As RoutingPreferenceRule = ePipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+            For ruleIndex As Integer = 0 To (nbRules - 1)
+                Dim RoutingRule As RoutingPreferenceRule = ePipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(Doc, RoutingRule.MEPPartId)
@@ -220,11 +220,11 @@ Public Class PipePreferencesUtils
 
         Dim nbRules As Integer = pipeType.RoutingPreferenceManager.GetNumberOfRules(eGroupType) ' On recupere le nombre de regles
         If nbRules > 0 Then
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
-                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -271,7 +271,7 @@ Public Class PipePreferencesUtils
                     RuleItem.Filter = PipeTypeName
                     ' IndexRule is 1-based here, unlike the 0-based IndexRule in the
                     ' PipeElbowItem, tee, cross and union lists.
-                    RuleItem.IndexRule = index2 + 1
+                    RuleItem.IndexRule = ruleIndex + 1
 
                     Dim Para As Parameter = FindParaByName(FamilySymbol.Parameters, "CanBeUsedFor")
                     ' A part with no CanBeUsedFor parameter is never filtered out.
@@ -310,12 +310,12 @@ Public Class PipePreferencesUtils
 
         If nbRules > 0 Then
 
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
 
-                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -341,7 +341,7 @@ Public Class PipePreferencesUtils
                     RuleItem.Key = FamilySymbol.FamilyName
                     ' IndexRule is the 0-based position of the rule within its group, the same
                     ' index GetRule and RemoveRule take.
-                    RuleItem.IndexRule = index2
+                    RuleItem.IndexRule = ruleIndex
                     RuleItem.GroupType = eGroupType
                     RuleItem.GroupTypeName = eGroupType.ToString
                     RuleItem.PipeTypeName = Filter
@@ -376,12 +376,12 @@ Public Class PipePreferencesUtils
 
         If nbRules > 0 Then
 
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
 
-                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -406,7 +406,7 @@ Public Class PipePreferencesUtils
 
 
                     RuleItem.Key = FamilySymbol.FamilyName
-                    RuleItem.IndexRule = index2
+                    RuleItem.IndexRule = ruleIndex
                     RuleItem.GroupType = eGroupType
                     RuleItem.GroupTypeName = eGroupType.ToString
                     RuleItem.PipeTypeName = Filter
@@ -480,12 +480,12 @@ Public Class PipePreferencesUtils
 
         If nbRules > 0 Then
 
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
 
-                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -511,7 +511,7 @@ Public Class PipePreferencesUtils
 
 
                     RuleItem.Key = FamilySymbol.FamilyName
-                    RuleItem.IndexRule = index2
+                    RuleItem.IndexRule = ruleIndex
                     RuleItem.GroupType = eGroupType
                     RuleItem.GroupTypeName = eGroupType.ToString
                     RuleItem.PipeTypeName = Filter
@@ -582,12 +582,12 @@ Public Class PipePreferencesUtils
 
         If nbRules > 0 Then
 
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
 
-                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = pipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -613,7 +613,7 @@ Public Class PipePreferencesUtils
 
 
                     RuleItem.Key = FamilySymbol.FamilyName
-                    RuleItem.IndexRule = index2
+                    RuleItem.IndexRule = ruleIndex
                     RuleItem.GroupType = eGroupType
                     RuleItem.GroupTypeName = eGroupType.ToString
                     RuleItem.PipeTypeName = Filter
@@ -681,12 +681,12 @@ Public Class PipePreferencesUtils
 
         If nbRules > 0 Then
 
-            Dim index2 As Integer = 0
+            Dim ruleIndex As Integer = 0
 
-            For index2 = 0 To (nbRules - 1)
+            For ruleIndex = 0 To (nbRules - 1)
 
 
-                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, index2)
+                Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(eGroupType, ruleIndex)
 
                 If eGroupType = RoutingPreferenceRuleGroupType.Segments Then
                     Dim PipeSegmentName As String = GetPipeSegmentNameById(doc, RoutingRule.MEPPartId)
@@ -712,7 +712,7 @@ Public Class PipePreferencesUtils
 
 
                     RuleItem.Key = FamilySymbol.FamilyName
-                    RuleItem.IndexRule = index2
+                    RuleItem.IndexRule = ruleIndex
                     RuleItem.GroupType = eGroupType
                     RuleItem.GroupTypeName = eGroupType.ToString
                     RuleItem.PipeTypeName = Filter
@@ -909,8 +909,8 @@ Public Class PipePreferencesUtils
 
                     If TypeRule > 0 Then
 
-                        For index2 = 0 To (TypeRule - 1)
-                            Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType, index2)
+                        For ruleIndex = 0 To (TypeRule - 1)
+                            Dim RoutingRule As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType, ruleIndex)
                             ' Segment rules are left out, so only fitting rules are matched by
                             ' family name.
                             If RoutingPreferenceRuleGroupType <> RoutingPreferenceRuleGroupType.Segments Then
