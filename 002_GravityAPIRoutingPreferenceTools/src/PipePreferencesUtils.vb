@@ -81,7 +81,7 @@ Public Class PipePreferencesUtils
         Dim eType As TypeElbow = GetPipeTypeElbows(Doc, Id)
         Dim rule1 As RoutingPreferenceRule = PipeType.RoutingPreferenceManager.GetRule(RoutingPreferenceRuleGroupType.Elbows, 1)
         TypeName = GetFamilyNameById(Doc, rule1.MEPPartId)
-        Dim t2 As TypeElbow = GetPipeTypeElbows(Doc, rule1.MEPPartId)
+        Dim secondElbowType As TypeElbow = GetPipeTypeElbows(Doc, rule1.MEPPartId)
         Dim Invert As Boolean
 
         If ElbowType = ChangeElbowType.Elbow And eType = TypeElbow.Arch Then
@@ -944,17 +944,17 @@ Public Class PipePreferencesUtils
     Private Shared Function GetParameterString(SelectedElement As Element, eType As ElementType, ParameterName As String, ByRef AsValue As Boolean) As String
         Dim valueString As String = String.Empty
         Dim Para As Parameter = eType.LookupParameter(ParameterName)
-        Dim para2 As Parameter
+        Dim elementPara As Parameter
         Dim value2 As String = String.Empty
 
         If Para IsNot Nothing Then
             AsValue = True
             valueString = Para.AsString()
         Else
-            para2 = FindParaByName(SelectedElement.Parameters, ParameterName)
-            If Not para2 Is Nothing Then
+            elementPara = FindParaByName(SelectedElement.Parameters, ParameterName)
+            If Not elementPara Is Nothing Then
                 AsValue = True
-                valueString = para2.AsString
+                valueString = elementPara.AsString
 
             End If
         End If
