@@ -701,10 +701,10 @@ Public Class DuctPreferencesUtils
         ' Standard when there is no TypeCross parameter or it has no value. The symbol must exist.
         GetDuctTypeCrosss = TypeCross.Standard
         Dim eSymbol As FamilySymbol = TryCast(Doc.GetElement(MEPPartId), FamilySymbol)
-        Dim xtypeTee As Parameter = FindParaByName(eSymbol.Parameters, "TypeCross")
-        If xtypeTee IsNot Nothing Then
-            If xtypeTee.HasValue Then
-                GetDuctTypeCrosss = xtypeTee.AsInteger
+        Dim xtypeCross As Parameter = FindParaByName(eSymbol.Parameters, "TypeCross")
+        If xtypeCross IsNot Nothing Then
+            If xtypeCross.HasValue Then
+                GetDuctTypeCrosss = xtypeCross.AsInteger
             End If
         End If
 
@@ -829,8 +829,8 @@ Public Class DuctPreferencesUtils
                     Dim rule As RoutingPreferenceRule = hRPM.GetRule(RoutingPreferenceRuleGroupType.Segments, Index)
                     ' Segment rules point to Segment elements, so this implicit cast holds for
                     ' this group.
-                    Dim pollutantSegment As Segment = doc.GetElement(rule.MEPPartId)
-                    For Each pollutantSize As MEPSize In pollutantSegment.GetSizes()
+                    Dim ductSegment As Segment = doc.GetElement(rule.MEPPartId)
+                    For Each ductSize As MEPSize In ductSegment.GetSizes()
                     Next
                 Next
             Next
