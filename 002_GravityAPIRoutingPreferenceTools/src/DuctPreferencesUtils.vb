@@ -809,9 +809,8 @@ Public Class DuctPreferencesUtils
         Dim collector As New FilteredElementCollector(Doc)
         collector.WherePasses(filter)
 
-        Dim _DuctTypes = collector.ToElements()
         ' Cast is deferred: elements are cast only when the result is enumerated.
-        Return _DuctTypes.Cast(Of DuctType)
+        Return collector.ToElements().Cast(Of DuctType)
     End Function
 
     Public Shared Function GetDuctType(doc As Document, DuctTypes As IEnumerable(Of DuctType)) As DuctType
