@@ -305,7 +305,7 @@ Public Class DuctPreferencesUtils
             For Each MepSize In DuctSizes
                 ' Exact Double comparison: a diameter from another unit conversion that differs in
                 ' the last bit is not found.
-                If CDbl(MepSize.NominalDiameter) = NominalDiameter Then
+                If MepSize.NominalDiameter = NominalDiameter Then
                     ExistDuctSize = True
                 End If
             Next
