@@ -395,10 +395,10 @@ Public Class RoutingPreferenceDuctBuilder
                 sourceDuctType = (New FilteredElementCollector(m_Doc).OfClass(GetType(DuctType))).Cast(Of DuctType)().FirstOrDefault()
                 If sourceDuctType IsNot Nothing Then
                     ' Change the shape to round by changing the shape parameter
-                    Dim supplyHatchShapeParameter As Parameter = sourceDuctType.get_Parameter(BuiltInParameter.RBS_PIPING_SYSTEM_SHAPE)
+                    Dim shapeParameter As Parameter = sourceDuctType.get_Parameter(BuiltInParameter.RBS_PIPING_SYSTEM_SHAPE)
 
-                    If supplyHatchShapeParameter IsNot Nothing AndAlso Not supplyHatchShapeParameter.IsReadOnly Then
-                        supplyHatchShapeParameter.Set(0)
+                    If shapeParameter IsNot Nothing AndAlso Not shapeParameter.IsReadOnly Then
+                        shapeParameter.Set(0)
                     End If
                 End If
             End If
@@ -653,12 +653,12 @@ Public Class RoutingPreferenceDuctBuilder
 
 
     Public Function GetFittingByName(name As String) As ElementId
-        For Each pipeFittingId As FamilySymbol In m_DuctFittings
+        For Each ductFitting As FamilySymbol In m_DuctFittings
             ' A fitting is identified as "<family name> <type name>" separated by one space,
             ' the same format GetFittingNameById builds. Because of Option Compare Text, the
             ' match ignores case.
-            If (pipeFittingId.Family.Name + " " + pipeFittingId.Name) = name Then
-                Return pipeFittingId.Id
+            If (ductFitting.Family.Name + " " + ductFitting.Name) = name Then
+                Return ductFitting.Id
             End If
         Next
         Return ElementId.InvalidElementId
@@ -672,9 +672,9 @@ Public Class RoutingPreferenceDuctBuilder
     End Function
 
     Public Function GetAllDuctTypes(document As Document) As IEnumerable(Of DuctType)
-        Dim pipeTypeClassFilter = New ElementClassFilter(GetType(DuctType))
+        Dim ductTypeClassFilter = New ElementClassFilter(GetType(DuctType))
         Dim collector = New FilteredElementCollector(document)
-        collector.WherePasses(pipeTypeClassFilter)
+        collector.WherePasses(ductTypeClassFilter)
         Return collector.ToElements().Cast(Of DuctType)()
     End Function
 
@@ -702,9 +702,9 @@ Public Class RoutingPreferenceDuctBuilder
     Private Function GetDuctTypeByName(name As String) As ElementId
         ' The name match ignores case because of Option Compare Text, and the first matching
         ' duct type wins.
-        For Each pipeType In DuctTypes
-            If pipeType.Name = name Then _
-                Return pipeType.Id
+        For Each ductType In DuctTypes
+            If ductType.Name = name Then _
+                Return ductType.Id
         Next
         Return ElementId.InvalidElementId
     End Function
