@@ -24,23 +24,23 @@ Public Class CsPipeSelectionUtils
 
         Dim pType As PipeType = Nothing
         ' Tous les raccords.
-        Dim Enumerable = PipePreferencesUtils.GetAllPipeTypes(Doc)
+        Dim allPipeTypes = PipePreferencesUtils.GetAllPipeTypes(Doc)
         ' Both lists start empty and stay empty when no pipe type matches, so the dialog always
         ' receives a list, never Nothing.
         Dim collPipes As New List(Of Gravity.WPF.PipeIdTypeItem)
-        If Enumerable.Any() Then
-            collPipes = PipePreferencesUtils.ListIdPipesType(Doc, Enumerable, "Tous raccords")
+        If allPipeTypes.Any() Then
+            collPipes = PipePreferencesUtils.ListIdPipesType(Doc, allPipeTypes, "Tous raccords")
         End If
 
         ' Raccords disponibles pour la pièce sélectionnée
         Dim FamSymbol As String = Fis.Symbol.Family.Name + " " + Fis.Name
         ' Seul un pipeType est retourné dans le dialogue spécifiant:Afficher tout
-        Dim Enumerable2 = PipePreferencesUtils.GetAvailablePipeType(Doc, FamSymbol, Doc.Application.VersionNumber)
+        Dim availablePipeTypes = PipePreferencesUtils.GetAvailablePipeType(Doc, FamSymbol, Doc.Application.VersionNumber)
 
         ' Liste des raccords disponibles
         Dim PipeFittingCol As New List(Of Gravity.WPF.PipeIdTypeItem)
-        If Enumerable2.Any() Then
-            PipeFittingCol = PipePreferencesUtils.ListIdPipesType(Doc, Enumerable2, FamSymbol)
+        If availablePipeTypes.Any() Then
+            PipeFittingCol = PipePreferencesUtils.ListIdPipesType(Doc, availablePipeTypes, FamSymbol)
         End If
         ' Faire afficher la Boite de Dialogue pour le choix des types de tuyaux.
         ' Hwnd Fenêtre Parent 
@@ -55,11 +55,11 @@ Public Class CsPipeSelectionUtils
         With ShowPipeType
             .ListAllPipes = collPipes
             .ListFittingPipes = PipeFittingCol
-            Dim aa = .ShowDialog()
+            Dim dialogResult = .ShowDialog()
 
             ' ShowDialog returns a nullable Boolean; a window closed with no result counts as
             ' cancel, and the function then returns Nothing.
-            If aa.GetValueOrDefault Then
+            If dialogResult.GetValueOrDefault Then
                 Dim p As Gravity.WPF.PipeIdTypeItem = .SelectedPipe
                 ' TryCast gives Nothing if the chosen id is not a PipeType in this document.
                 pType = TryCast(Doc.GetElement(New ElementId(p.Id)), PipeType)
