@@ -114,9 +114,9 @@ Public Class CmdAddSizeDucts
     ''' runs once, in ToElements.
     ''' </summary>
     Private Function GetAllDuctTypes(document As Document) As IEnumerable(Of DuctType)
-        Dim elements = New Autodesk.Revit.DB.ElementClassFilter(GetType(DuctType))
+        Dim ductTypeFilter = New Autodesk.Revit.DB.ElementClassFilter(GetType(DuctType))
         Dim collectorDuctType = New FilteredElementCollector(document)
-        collectorDuctType.WherePasses(elements)
+        collectorDuctType.WherePasses(ductTypeFilter)
 
         Return collectorDuctType.ToElements().Cast(Of DuctType)()
     End Function
