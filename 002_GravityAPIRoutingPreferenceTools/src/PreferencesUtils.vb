@@ -17,12 +17,12 @@ Public Class PreferencesUtils
     ''' is the family name and the type name joined by a space.
     ''' </summary>
     Public Shared Function GetFamilyNameById(doc As Document, FittingId As ElementId) As String
-        Dim re As String = String.Empty
+        Dim fullName As String = String.Empty
         If Not FittingId = ElementId.InvalidElementId Then
             Dim FamilySy As FamilySymbol = TryCast(doc.GetElement(FittingId), FamilySymbol)
-            re = FamilySy.Family.Name & " " & FamilySy.Name
+            fullName = FamilySy.Family.Name & " " & FamilySy.Name
         End If
-        Return re
+        Return fullName
     End Function
 
     ''' <summary>
