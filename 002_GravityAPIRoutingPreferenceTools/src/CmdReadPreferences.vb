@@ -90,8 +90,8 @@ Public Class CmdReadPreferences
                     ' exceptions that are not caught here.
                     AddHandler uiApp.Application.FamilyLoadedIntoDocument, AddressOf OnFamilyLoaded
                     ' Import so we can track if families loaded
-                    Dim result2 As Gravity.API.RoutingPreference.Tools.ImportSytemStatus
-                    result2 = (New Gravity.API.RoutingPreference.Tools.RoutingPreferencePipeBuilder(doc, versionNumber)).ParseAllPipingPoliciesFromXml(uiApp, xml)
+                    Dim importStatus As Gravity.API.RoutingPreference.Tools.ImportSytemStatus
+                    importStatus = (New Gravity.API.RoutingPreference.Tools.RoutingPreferencePipeBuilder(doc, versionNumber)).ParseAllPipingPoliciesFromXml(uiApp, xml)
 
                     ' Sérialise la liste des familles chargées (ListFiles)
                     Dim filepath As String = System.IO.Path.Combine(SourcePath, "ListLoadedFamilies.xml")
@@ -103,7 +103,7 @@ Public Class CmdReadPreferences
                     Gravity.API.RoutingPreference.Tools.SerializeList.SerializeObject(ListFiles, filepath)
                     ' Any status other than Success skips the report, and the command still
                     ' returns Succeeded.
-                    If result2 = ImportSytemStatus.Success Then
+                    If importStatus = ImportSytemStatus.Success Then
                         TaskDialogueUtility.ShowTaskDialog(importDialog, ListFiles)
                         ' Vérifie si l'utilisateur a voulu voir le rapport des familles non chargées
                         ' Affiche la liste dans une autre dialogue
@@ -122,12 +122,12 @@ Public Class CmdReadPreferences
                                     DirectCast(w, System.Windows.Window).Topmost = True
                                     ' Deserialize List Families
                                     If System.IO.File.Exists(filepath) Then
-                                        Dim result1 As New List(Of String)()
+                                        Dim loadedFamilies As New List(Of String)()
                                         ' The list shown is read back from the file written above,
                                         ' not taken from ListFiles.
-                                        Gravity.API.RoutingPreference.Tools.SerializeList.Deserialize(result1, filepath)
+                                        Gravity.API.RoutingPreference.Tools.SerializeList.Deserialize(loadedFamilies, filepath)
                                         ' Populate list
-                                        w.LoadFamilies(result1)
+                                        w.LoadFamilies(loadedFamilies)
                                         DirectCast(w, System.Windows.Window).Show()
                                     End If
                                 End With
