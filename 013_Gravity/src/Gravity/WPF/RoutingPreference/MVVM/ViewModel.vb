@@ -660,7 +660,7 @@ Public Class ViewModel
     ''' </summary>
     Public Function CanClose(Parameter As Object) As Boolean
         If Parameter IsNot Nothing Then
-            Dim VM = DirectCast(Parameter, Window)
+            Dim RibWin = DirectCast(Parameter, Window)
             Return [Error] = String.Empty
         Else
             Return False
