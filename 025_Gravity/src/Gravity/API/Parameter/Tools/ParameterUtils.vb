@@ -492,22 +492,22 @@ Namespace Gravity.API.Parameter.Tools
                 Dim tCategory As Category = fam.FamilyCategory
 
                 ' On recherche le parametre PartType se trouvant dans la famille
-                Dim [CType] As Autodesk.Revit.DB.Parameter = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter)
+                Dim partTypeParameter As Autodesk.Revit.DB.Parameter = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter)
                 Dim S = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter).AsValueString()
                 ' Si le parametre est different de Nothing on verifie gère les differentes StrorageType
                 Dim value As String = String.Empty
-                If [CType] IsNot Nothing Then
-                    Select Case [CType].StorageType
+                If partTypeParameter IsNot Nothing Then
+                    Select Case partTypeParameter.StorageType
                         Case StorageType.[Double]
-                            Dim doubleValue As Double = [CType].AsDouble()
+                            Dim doubleValue As Double = partTypeParameter.AsDouble()
                         Case StorageType.ElementId
-                            Dim idvalue As ElementId = [CType].AsElementId()
+                            Dim idvalue As ElementId = partTypeParameter.AsElementId()
                         Case StorageType.Integer
                             ' cpType is set only for Integer storage. For any other storage it
                             ' stays 0, and the enum name of 0 is returned.
-                            cpType = [CType].AsInteger()
+                            cpType = partTypeParameter.AsInteger()
                         Case StorageType.String
-                            Dim stringValue As String = [CType].AsString()
+                            Dim stringValue As String = partTypeParameter.AsString()
                         Case StorageType.None
                     End Select
                     Dim PartType As PartType = CType(cpType, PartType)
