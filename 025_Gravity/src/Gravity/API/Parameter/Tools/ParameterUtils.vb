@@ -492,8 +492,8 @@ Namespace Gravity.API.Parameter.Tools
                 Dim tCategory As Category = fam.FamilyCategory
 
                 ' On recherche le parametre PartType se trouvant dans la famille
-                Dim partTypeParameter As Autodesk.Revit.DB.Parameter = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter)
-                Dim S = TryCast(DirectCast(fam, Element).Parameter(PartTypIndex), Autodesk.Revit.DB.Parameter).AsValueString()
+                Dim partTypeParameter As Autodesk.Revit.DB.Parameter = DirectCast(fam, Element).Parameter(PartTypIndex)
+                Dim S = DirectCast(fam, Element).Parameter(PartTypIndex).AsValueString()
                 ' Si le parametre est different de Nothing on verifie gère les differentes StrorageType
                 Dim value As String = String.Empty
                 If partTypeParameter IsNot Nothing Then
