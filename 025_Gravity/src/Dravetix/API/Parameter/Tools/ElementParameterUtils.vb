@@ -367,11 +367,11 @@ Namespace Gravity.API.Parameter.Tools
                 If Fis.Symbol Is Nothing = False Then
                     Dim p1 = ParameterUtils.ElementDesign(Fis.Symbol)
                     Dim p2 = ParameterUtils.ElementDesign(Fis.Symbol.Family)
-                    Dim p3 = Fis.Symbol.Parameter(Bip)
+                    Dim typeParameter = Fis.Symbol.Parameter(Bip)
 
-                    If p3 IsNot Nothing Then
-                        Dim v = p3.AsValueString()
-                        Model = p3.AsString()
+                    If typeParameter IsNot Nothing Then
+                        Dim v = typeParameter.AsValueString()
+                        Model = typeParameter.AsString()
                     End If
                 End If
             End If
@@ -379,10 +379,10 @@ Namespace Gravity.API.Parameter.Tools
             If TypeOf e Is Pipe Then
                 Dim eTypeId = e.GetTypeId()
                 If eTypeId IsNot Nothing Then
-                    Dim p3 = e.Document.GetElement(eTypeId).Parameter(Bip)
-                    If p3 IsNot Nothing Then
-                        Dim v = p3.AsValueString()
-                        Model = p3.AsString()
+                    Dim typeParameter = e.Document.GetElement(eTypeId).Parameter(Bip)
+                    If typeParameter IsNot Nothing Then
+                        Dim v = typeParameter.AsValueString()
+                        Model = typeParameter.AsString()
                     End If
                 End If
             End If
@@ -538,20 +538,20 @@ Namespace Gravity.API.Parameter.Tools
             Cif = eConnector.GetMEPConnectorInfo()
 
             ' Check if family has the parameter which uses "CONNECTOR_DIAMETER" parameter
-            Dim param As ElementId = Cif.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_DIAMETER))
+            Dim paramId As ElementId = Cif.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_DIAMETER))
             Dim DiamValue = Cif.GetConnectorParameterValue(New ElementId(BuiltInParameter.CONNECTOR_DIAMETER))
 
             ' Radius is only tried when the diameter has no associated family parameter.
-            If param = ElementId.InvalidElementId Then param = Cif.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_RADIUS))
+            If paramId = ElementId.InvalidElementId Then paramId = Cif.GetAssociateFamilyParameterId(New ElementId(BuiltInParameter.CONNECTOR_RADIUS))
 
             ' Get the parameter connector.
             ' This will see if CONNECTOR_DIAMETER is being used.
             Dim pParam As Autodesk.Revit.DB.Parameter = Nothing
 
-            If param <> ElementId.InvalidElementId Then
-                Dim f As ParameterElement = CType(Doc.GetElement(param), ParameterElement)
+            If paramId <> ElementId.InvalidElementId Then
+                Dim paramElement As ParameterElement = CType(Doc.GetElement(paramId), ParameterElement)
 
-                pParam = Fis.Parameter(f.GetDefinition)
+                pParam = Fis.Parameter(paramElement.GetDefinition)
                 If pParam IsNot Nothing Then
                     Dim d = pParam.Definition
                     Dim n As String = pParam.Definition.Name
