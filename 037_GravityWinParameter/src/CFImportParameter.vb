@@ -930,14 +930,14 @@ Public Class CFImportParameter
       ' one expression.
       While InlineAssignHelper(Line, Reader.ReadLine()) IsNot Nothing
         NumLine += 1
-        Dim Myregex1 As Match =
+        Dim RegexMatch As Match =
         Regex.Match(Line, "^\s*$")
 
-        If Not Myregex1.Success Then
+        If Not RegexMatch.Success Then
           ' The pattern is anchored: only a line that starts with a quote, # or * (after optional
           ' whitespace) is a comment, and the line is skipped.
-          Myregex1 = Regex.Match(Line, "^\s*['#''*'].*")
-          If Not Myregex1.Success Then
+          RegexMatch = Regex.Match(Line, "^\s*['#''*'].*")
+          If Not RegexMatch.Success Then
             Dim SplitLine() As String
             ' A run of tabs counts as one separator, so empty fields between tabs vanish instead
             ' of keeping their position.
@@ -946,8 +946,8 @@ Public Class CFImportParameter
             ' Under Option Compare Text this test ignores case, so "group" also matches.
             If SplitLine(0) = "GROUP" Then
               For Each Element In SplitLine
-                Myregex1 = Regex.Match(Element, "^\s*$")
-                If Not Myregex1.Success Then
+                RegexMatch = Regex.Match(Element, "^\s*$")
+                If Not RegexMatch.Success Then
                   ListGroup.Add(Element)
                 End If
               Next
