@@ -88,12 +88,12 @@ Partial Public Module RotateFittingRequestHandler
         If RotateCon IsNot Nothing AndAlso RotateCon.IsValidObject Then
             origin = RotateCon.Origin
             xyzTarget = RotateCon.CoordinateSystem.BasisZ
-            Dim RotateCkCon As Boolean? = RdfDlg.CkConReference.IsChecked
-            Dim ReferCkCon As Boolean? = RdfDlg.CkConRotate.IsChecked
+            Dim ReferCkCon As Boolean? = RdfDlg.CkConReference.IsChecked
+            Dim RotateCkCon As Boolean? = RdfDlg.CkConRotate.IsChecked
             ' The reference connector's BasisZ replaces the axis direction only when both boxes
             ' are ticked. An unticked or indeterminate (Nothing) box keeps the rotation
             ' connector's own BasisZ.
-            If RotateCkCon AndAlso ReferCkCon AndAlso ReferCon IsNot Nothing Then
+            If ReferCkCon AndAlso RotateCkCon AndAlso ReferCon IsNot Nothing Then
                 VecAtRef = ReferCon.CoordinateSystem.BasisZ
                 If Not (xyzTarget.IsAlmostEqualTo(VecAtRef)) Then
                     xyzTarget = VecAtRef
