@@ -78,7 +78,7 @@ Partial Public Module RotateFittingRequestHandler
             Return
         End If
 
-        Dim degree = 0.0
+        Dim angleRad = 0.0
         Dim degreeRot = 0.0
         Dim dblAngleDegre = RdfDlg.AngleValue
         Dim origin As XYZ = Nothing
@@ -105,24 +105,24 @@ Partial Public Module RotateFittingRequestHandler
             If RdfDlg.IsConnected Then
                 Select Case RdfDlg.AbsoluAngle
                     Case True
-                        degree = (RdfDlg.AngleValue).ToRadian
+                        angleRad = (RdfDlg.AngleValue).ToRadian
                         ' Without ReferCon, the value is applied as a relative angle.
                         If ReferCon IsNot Nothing Then
                             VecAtRot = RotateCon.CoordinateSystem.BasisY
                             VecAtRotZ = ReferCon.CoordinateSystem.BasisY
-                            degree = VecAtRot.AngleTo(VecAtRotZ)
+                            angleRad = VecAtRot.AngleTo(VecAtRotZ)
                             ' AngleTo alone is unsigned. AdjustAngle signs it about the negated
                             ' reference BasisZ, so the current angle can be compared with the target.
-                            degreeRot = CsGeometrieUtils.AdjustAngle(degree, VecAtRot, VecAtRotZ, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
+                            degreeRot = CsGeometrieUtils.AdjustAngle(angleRad, VecAtRot, VecAtRotZ, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
                             ' The absolute target becomes a relative rotation. For example, a target
                             ' of 90° with a measured 30° rotates by 60°, and a measured 90° gives 0,
                             ' so nothing moves.
-                            degree = (RdfDlg.AngleValue - degreeRot).ToRadian
+                            angleRad = (RdfDlg.AngleValue - degreeRot).ToRadian
                         End If
                     Case Else
                         Select Case RdfDlg.OnlyRelatifAngle
                             Case True
-                                degree = (RdfDlg.AngleValue).ToRadian
+                                angleRad = (RdfDlg.AngleValue).ToRadian
                                 ' HoldAngleValue keeps the last relative angle that was requested.
                                 RdfDlg.HoldAngleValue = RdfDlg.AngleValue
                             Case Else
@@ -130,7 +130,7 @@ Partial Public Module RotateFittingRequestHandler
                                 ' runs.
                                 Select Case RdfDlg.OnlyRelatifAngle = False And RdfDlg.AbsoluAngle = False
                                     Case True
-                                        degree = (RdfDlg.AngleValue).ToRadian
+                                        angleRad = (RdfDlg.AngleValue).ToRadian
                                         RdfDlg.HoldAngleValue = RdfDlg.AngleValue
                                 End Select
                         End Select
@@ -140,11 +140,11 @@ Partial Public Module RotateFittingRequestHandler
                 ' is applied as a relative angle.
                 Select Case RdfDlg.AbsoluAngle
                     Case True
-                        degree = (RdfDlg.AngleValue).ToRadian
+                        angleRad = (RdfDlg.AngleValue).ToRadian
                     Case Else
                         Select Case RdfDlg.OnlyRelatifAngle
                             Case True
-                                degree = (RdfDlg.AngleValue).ToRadian
+                                angleRad = (RdfDlg.AngleValue).ToRadian
                             Case Else
                                 ' With neither mode flag set, the rotation is applied only when
                                 ' the picked connector's owner is outside ElementsIds.
@@ -152,7 +152,7 @@ Partial Public Module RotateFittingRequestHandler
                                 ' picked, not when rotating.
                                 Select Case RdfDlg.ElementInSelection = False
                                     Case True
-                                        degree = (RdfDlg.AngleValue).ToRadian
+                                        angleRad = (RdfDlg.AngleValue).ToRadian
                                 End Select
                         End Select
                 End Select
@@ -163,12 +163,12 @@ Partial Public Module RotateFittingRequestHandler
         Try
             ' A zero angle skips the API call entirely; a zero can also result from an absolute
             ' target already reached.
-            If RdfDlg.ElementsIds.Count > 0 AndAlso degree <> 0.0 Then
+            If RdfDlg.ElementsIds.Count > 0 AndAlso angleRad <> 0.0 Then
                 ' The axis runs from the connector origin along xyzTarget. Reversing xyzTarget
                 ' reverses the sense of a positive angle.
                 Dim rotationAxis As Line = Line.CreateBound(origin, origin + xyzTarget)
                 ' The angle is in radians; every branch above converts from the dialog's degrees.
-                ElementTransformUtils.RotateElements(uidoc.Document, RdfDlg.ElementsIds, rotationAxis, degree)
+                ElementTransformUtils.RotateElements(uidoc.Document, RdfDlg.ElementsIds, rotationAxis, angleRad)
             End If
         Catch ex As Exception
             ' Any error here propagates to ApplyRotation, which rolls the whole transaction back.
