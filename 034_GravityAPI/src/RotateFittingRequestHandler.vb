@@ -100,7 +100,7 @@ Partial Public Module RotateFittingRequestHandler
                 End If
             End If
             Dim VecAtRot = RotateCon.CoordinateSystem.BasisY
-            Dim VecAtRotZ = XYZ.BasisZ
+            Dim VecAtRefY = XYZ.BasisZ
 
             If RdfDlg.IsConnected Then
                 Select Case RdfDlg.AbsoluAngle
@@ -109,11 +109,11 @@ Partial Public Module RotateFittingRequestHandler
                         ' Without ReferCon, the value is applied as a relative angle.
                         If ReferCon IsNot Nothing Then
                             VecAtRot = RotateCon.CoordinateSystem.BasisY
-                            VecAtRotZ = ReferCon.CoordinateSystem.BasisY
-                            angleRad = VecAtRot.AngleTo(VecAtRotZ)
+                            VecAtRefY = ReferCon.CoordinateSystem.BasisY
+                            angleRad = VecAtRot.AngleTo(VecAtRefY)
                             ' AngleTo alone is unsigned. AdjustAngle signs it about the negated
                             ' reference BasisZ, so the current angle can be compared with the target.
-                            degreeRot = CsGeometrieUtils.AdjustAngle(angleRad, VecAtRot, VecAtRotZ, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
+                            degreeRot = CsGeometrieUtils.AdjustAngle(angleRad, VecAtRot, VecAtRefY, ReferCon.CoordinateSystem.BasisZ.Negate).ToDegrees(4)
                             ' The absolute target becomes a relative rotation. For example, a target
                             ' of 90° with a measured 30° rotates by 60°, and a measured 90° gives 0,
                             ' so nothing moves.
