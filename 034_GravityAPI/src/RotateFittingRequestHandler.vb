@@ -367,7 +367,7 @@ Partial Public Module RotateFittingRequestHandler
         End If
     End Sub
 
-    Private Function SelectElements(UiApp As UIApplication, bayvalText As String, ByRef RdfDlg As RotateDynamiclyFittings) As Integer
+    Private Function SelectElements(UiApp As UIApplication, Text As String, ByRef RdfDlg As RotateDynamiclyFittings) As Integer
         Dim uidoc = UiApp.ActiveUIDocument
         Dim newSelection As Integer = 0
         Try
