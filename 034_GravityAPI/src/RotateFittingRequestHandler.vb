@@ -185,10 +185,10 @@ Partial Public Module RotateFittingRequestHandler
         Dim Fis As FamilyInstance = Nothing
         Try
             ' select elemenets to rotate
-            Dim pecFilter = New ElementsRotationInSelectionFilter(ElementsIds)
+            Dim PickFilter = New ElementsRotationInSelectionFilter(ElementsIds)
             ' The filter is built from ElementsIds, and the click point later decides which
             ' connector is used.
-            Dim RefPick As Reference = UiDoc.Selection.PickObject(ObjectType.Element, pecFilter, "Sélectionnez un élément (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
+            Dim RefPick As Reference = UiDoc.Selection.PickObject(ObjectType.Element, PickFilter, "Sélectionnez un élément (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
             If RefPick IsNot Nothing Then
                 Dim PickPoint As XYZ = RefPick.GlobalPoint
                 Dim vstrPickPoint = CsGeometrieUtils.PointToString(PickPoint, UnitDisplayType.DisplayMillimeters)
@@ -311,11 +311,11 @@ Partial Public Module RotateFittingRequestHandler
             ' select elemenets to rotate
             Select Case TypeSelection
                 Case TypeSelection.Rotation
-                    Dim pecFilter = New ElementsRotationInSelectionFilter(RdfDlg.ElementsIds)
-                    RefPick = uidoc.Selection.PickObject(ObjectType.Element, pecFilter, "Sélectionnez un élément dans la sélection (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
+                    Dim PickFilter = New ElementsRotationInSelectionFilter(RdfDlg.ElementsIds)
+                    RefPick = uidoc.Selection.PickObject(ObjectType.Element, PickFilter, "Sélectionnez un élément dans la sélection (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
                 Case TypeSelection.Reference
-                    Dim pecFilter = New ElementsRotationOutSelectionFilter(RdfDlg.ElementsIds)
-                    RefPick = uidoc.Selection.PickObject(ObjectType.Element, pecFilter, "Sélectionnez un élément en dehors de la sélection (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
+                    Dim PickFilter = New ElementsRotationOutSelectionFilter(RdfDlg.ElementsIds)
+                    RefPick = uidoc.Selection.PickObject(ObjectType.Element, PickFilter, "Sélectionnez un élément en dehors de la sélection (Raccord, Tuyau ou Element sanitaire) en cliquant près d'un connecteur...")
             End Select
 
             If RefPick IsNot Nothing Then
