@@ -74,8 +74,8 @@ Public Class PlaceDucts
 
         Dim Ct1, Ct2 As Connector
 
-        Dim ed As Element
-        Dim ef As Element
+        Dim SourceElement As Element
+        Dim TargetElement As Element
 
         Ct1 = Nothing
         Ct2 = Nothing
@@ -100,8 +100,8 @@ Public Class PlaceDucts
                     Dim p As XYZ = pickedObj.GlobalPoint
                     Dim s As String = CsGeometrieUtils.PointToString(p, UnitDisplayType.Default)
 
-                    ed = doc.GetElement(pickedObj.ElementId)
-                    Fis = CType(ed, FamilyInstance)
+                    SourceElement = doc.GetElement(pickedObj.ElementId)
+                    Fis = CType(SourceElement, FamilyInstance)
 
 
                     Dim md As MEPModel = Fis.MEPModel
@@ -151,14 +151,14 @@ Public Class PlaceDucts
                     Dim p2 As XYZ = pickedObj.GlobalPoint
                     Dim s2 As String = CsGeometrieUtils.PointToString(p2, UnitDisplayType.Default)
 
-                    ef = doc.GetElement(pickedObj.ElementId)
+                    TargetElement = doc.GetElement(pickedObj.ElementId)
                     ' The target's category decides how its connector and level are read.
                     ' Fittings, accessories and equipment go through their family connectors,
                     ' and ducts through CsConnectorUtils.GetDuctConnectors.
-                    Select Case CType(ef.Category.Id.Value, BuiltInCategory)
+                    Select Case CType(TargetElement.Category.Id.Value, BuiltInCategory)
                         Case BuiltInCategory.OST_DuctFitting, BuiltInCategory.OST_DuctAccessory, BuiltInCategory.OST_MechanicalEquipment
 
-                            TargetFis = CType(ef, FamilyInstance)
+                            TargetFis = CType(TargetElement, FamilyInstance)
 
                             ' Moving an element onto its own connector is refused.
                             If Fis.Id.Equals(TargetFis.Id) Then
@@ -197,7 +197,7 @@ Public Class PlaceDucts
                             'Cas Gaine
                         Case BuiltInCategory.OST_DuctCurves
 
-                            Dim Gaine As Duct = CType(ef, Duct)
+                            Dim Gaine As Duct = CType(TargetElement, Duct)
                             Ct2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetDuctConnectors(Gaine), p2)
                             LvlId = Gaine.LevelId
 
@@ -276,7 +276,7 @@ Public Class PlaceDucts
                             ' turns the fitting about that point. Only the later move shifts
                             ' it.
                             Dim rotLine As Line = Line.CreateBound(ptOrigin, (ptOrigin + ZAxis))
-                            ElementTransformUtils.RotateElement(doc, ed.Id, rotLine, toRotate)
+                            ElementTransformUtils.RotateElement(doc, SourceElement.Id, rotLine, toRotate)
                         End If
 
 
@@ -337,7 +337,7 @@ Public Class PlaceDucts
                         ' Moving by this difference puts the fitting's connector exactly on
                         ' the target connector.
                         Dim ptDelta As XYZ = Ct2.Origin - Ct1.Origin
-                        ElementTransformUtils.MoveElement(doc, ed.Id, ptDelta)
+                        ElementTransformUtils.MoveElement(doc, SourceElement.Id, ptDelta)
 
                         ' The connection is made only when Connect is True. Otherwise the
                         ' fitting is just placed.
