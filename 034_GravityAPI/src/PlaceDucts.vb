@@ -72,13 +72,13 @@ Public Class PlaceDucts
         Dim Fis As FamilyInstance = Nothing
         Dim TargetFis As FamilyInstance = Nothing
 
-        Dim Ct1, Ct2 As Connector
+        Dim SourceConnector, TargetConnector As Connector
 
         Dim SourceElement As Element
         Dim TargetElement As Element
 
-        Ct1 = Nothing
-        Ct2 = Nothing
+        SourceConnector = Nothing
+        TargetConnector = Nothing
         Dim fittingPartType As PartType
 
         Dim LvlId As ElementId = Nothing
@@ -116,9 +116,9 @@ Public Class PlaceDucts
 
                     ' The connector nearest the click point is the one that will be rotated,
                     ' resized and moved onto the target.
-                    Ct1 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(Fis), p)
+                    SourceConnector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(Fis), p)
 
-                    If Ct1 Is Nothing Then
+                    If SourceConnector Is Nothing Then
                         Message = "Cet élément ne contient pas de connecteur !."
                         TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                         Result = Result.Cancelled
@@ -129,7 +129,7 @@ Public Class PlaceDucts
 
                     ' Only round connectors are handled, since sizing goes through a single
                     ' diameter and the connector radius.
-                    If Not Ct1.Shape = ConnectorProfileType.Round Then
+                    If Not SourceConnector.Shape = ConnectorProfileType.Round Then
                         TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                         Result = Result.Cancelled
                         Return Result
@@ -168,9 +168,9 @@ Public Class PlaceDucts
                                 Return Result
                             End If
 
-                            Ct2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(TargetFis), p2)
+                            TargetConnector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetFisConnectors(TargetFis), p2)
 
-                            If Ct2 Is Nothing Then
+                            If TargetConnector Is Nothing Then
                                 Message = "Cet élément ne contient pas de connecteur !."
                                 TaskDialog.Show(My.Resources.Com_MsgErrorTitle, Message)
                                 Result = Result.Cancelled
@@ -187,7 +187,7 @@ Public Class PlaceDucts
                                 LvlId = CsLevelUtility.GetLevelId(TargetFis)
 
 
-                                If Not Ct2.Shape = ConnectorProfileType.Round Then
+                                If Not TargetConnector.Shape = ConnectorProfileType.Round Then
                                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Le connecteur du raccord doit être du type rond !.")
                                     Result = Result.Cancelled
                                     Return Result
@@ -198,7 +198,7 @@ Public Class PlaceDucts
                         Case BuiltInCategory.OST_DuctCurves
 
                             Dim Gaine As Duct = CType(TargetElement, Duct)
-                            Ct2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetDuctConnectors(Gaine), p2)
+                            TargetConnector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetDuctConnectors(Gaine), p2)
                             LvlId = Gaine.LevelId
 
                             ' A duct whose LevelId is invalid (-1) takes its level from the
@@ -219,7 +219,7 @@ Public Class PlaceDucts
                 Return Result
             End Try
 
-            If Not Ct1 Is Nothing Then
+            If Not SourceConnector Is Nothing Then
 
                 Using docTrans As New Transaction(doc)
                     Try
@@ -232,9 +232,9 @@ Public Class PlaceDucts
                         prmLvlRaccord.[Set](LvlId)
 
                         'Calcul des Angles
-                        Dim ptOrigin As XYZ = Ct1.Origin
-                        Dim vectorY As Autodesk.Revit.DB.XYZ = Ct1.CoordinateSystem.BasisZ
-                        Dim VectorZ As Autodesk.Revit.DB.XYZ = Ct2.CoordinateSystem.BasisZ
+                        Dim ptOrigin As XYZ = SourceConnector.Origin
+                        Dim vectorY As Autodesk.Revit.DB.XYZ = SourceConnector.CoordinateSystem.BasisZ
+                        Dim VectorZ As Autodesk.Revit.DB.XYZ = TargetConnector.CoordinateSystem.BasisZ
 
                         'calcul l'axe de rotation à partir des vecteurs Z des connecteurs
                         Dim rotationAxis As XYZ = vectorY.CrossProduct(VectorZ).Normalize()
@@ -259,7 +259,7 @@ Public Class PlaceDucts
                         ' to its Z axis, is used instead.
                         If CsGeometrieUtils.IsParallel(vectorY, VectorZ) Then
                             'les axes des 2 connecteurs sont parallèles, un axe de rotation par défaut est donc choisi:
-                            ZAxis = Ct1.CoordinateSystem.BasisX
+                            ZAxis = SourceConnector.CoordinateSystem.BasisX
                             'si l'angle de rotation nécessaire est null, on inhibe la rotation:
                             If CsGeometrieUtils.IsZero(toRotate, 0.001) Then
                                 ' The axes already point against each other: the angle is PI,
@@ -285,15 +285,15 @@ Public Class PlaceDucts
 
                         'Valide que les diamètres sont bien identiques pour les parties connectés
 
-                        If Not Ct1.Radius = Ct2.Radius Then
+                        If Not SourceConnector.Radius = TargetConnector.Radius Then
 
                             ' Errors while resizing are only shown. The transaction goes on,
                             ' so placement still happens.
                             Try
 
-                                Ct1.GetMEPConnectorInfo()
+                                SourceConnector.GetMEPConnectorInfo()
                                 Dim ParameterDiam As Autodesk.Revit.DB.Parameter =
-                                    GetAssociatedParameter(doc, Fis, Ct1)
+                                    GetAssociatedParameter(doc, Fis, SourceConnector)
 
                                 paramName = ParameterDiam.Definition.Name
                                 diamètre = UnitsExtensionMethods.FeetToMilimeter(ParameterDiam.AsDouble)
@@ -313,7 +313,7 @@ Public Class PlaceDucts
                                     ' The parameter holds a diameter in internal units (feet),
                                     ' so the target radius is doubled: a radius of 0.25 ft
                                     ' gives 0.5 ft.
-                                    ParameterDiam.[Set](Ct2.Radius * 2)
+                                    ParameterDiam.[Set](TargetConnector.Radius * 2)
                                 End If
 
                             Catch ex As Autodesk.Revit.Exceptions.ArgumentOutOfRangeException
@@ -327,7 +327,7 @@ Public Class PlaceDucts
                         End If
 
 
-                        ' Regeneration makes Ct1.Origin reflect the rotation and new diameter.
+                        ' Regeneration makes SourceConnector.Origin reflect the rotation and new diameter.
                         ' Without it the move below would be computed from the connector's old
                         ' position.
                         doc.Regenerate()
@@ -336,12 +336,12 @@ Public Class PlaceDucts
 
                         ' Moving by this difference puts the fitting's connector exactly on
                         ' the target connector.
-                        Dim ptDelta As XYZ = Ct2.Origin - Ct1.Origin
+                        Dim ptDelta As XYZ = TargetConnector.Origin - SourceConnector.Origin
                         ElementTransformUtils.MoveElement(doc, SourceElement.Id, ptDelta)
 
                         ' The connection is made only when Connect is True. Otherwise the
                         ' fitting is just placed.
-                        If Connect Then Ct1.ConnectTo(Ct2)
+                        If Connect Then SourceConnector.ConnectTo(TargetConnector)
                         docTrans.Commit()
                     Catch e As Exception
                         ' Rolling back undoes the level change, rotation and resize together.
