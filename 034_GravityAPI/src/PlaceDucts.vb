@@ -233,16 +233,16 @@ Public Class PlaceDucts
 
                         'Calcul des Angles
                         Dim ptOrigin As XYZ = SourceConnector.Origin
-                        Dim vectorY As Autodesk.Revit.DB.XYZ = SourceConnector.CoordinateSystem.BasisZ
-                        Dim VectorZ As Autodesk.Revit.DB.XYZ = TargetConnector.CoordinateSystem.BasisZ
+                        Dim sourceBasisZ As Autodesk.Revit.DB.XYZ = SourceConnector.CoordinateSystem.BasisZ
+                        Dim targetBasisZ As Autodesk.Revit.DB.XYZ = TargetConnector.CoordinateSystem.BasisZ
 
                         'calcul l'axe de rotation à partir des vecteurs Z des connecteurs
-                        Dim rotationAxis As XYZ = vectorY.CrossProduct(VectorZ).Normalize()
+                        Dim rotationAxis As XYZ = sourceBasisZ.CrossProduct(targetBasisZ).Normalize()
 
                         ' The dot product is rounded to 8 decimals so that floating error such
                         ' as 1.0000000002 cannot push it outside [-1, 1], where Math.Acos
                         ' returns NaN.
-                        Dim rotationAngle As Double = Math.Acos(Math.Round(vectorY.DotProduct(VectorZ), 8))
+                        Dim rotationAngle As Double = Math.Acos(Math.Round(sourceBasisZ.DotProduct(targetBasisZ), 8))
 
                         Dim AngleDegree As Double = CsConvertUnitUtils.ConvertRadianToDegrees(rotationAngle)
 
@@ -257,7 +257,7 @@ Public Class PlaceDucts
                         ' When the axes are parallel their cross product is zero and cannot
                         ' serve as an axis. The connector's own X axis, which is perpendicular
                         ' to its Z axis, is used instead.
-                        If CsGeometrieUtils.IsParallel(vectorY, VectorZ) Then
+                        If CsGeometrieUtils.IsParallel(sourceBasisZ, targetBasisZ) Then
                             'les axes des 2 connecteurs sont parallèles, un axe de rotation par défaut est donc choisi:
                             ZAxis = SourceConnector.CoordinateSystem.BasisX
                             'si l'angle de rotation nécessaire est null, on inhibe la rotation:
