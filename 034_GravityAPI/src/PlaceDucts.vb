@@ -204,7 +204,7 @@ Public Class PlaceDucts
                             ' A duct whose LevelId is invalid (-1) takes its level from the
                             ' start level parameter instead.
                             If LvlId.Value = -1 Then
-                                LvlId = (TryCast(Gaine.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM), Autodesk.Revit.DB.Parameter).AsElementId())
+                                LvlId = Gaine.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM).AsElementId()
                             End If
                     End Select
                 Else
