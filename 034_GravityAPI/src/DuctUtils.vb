@@ -146,7 +146,7 @@ Public Class DuctUtils
 
         Dim IsPerpendicular = IsPerpend(v1, v2)
 
-        Dim zer As Boolean = (pb - pa).CrossProduct(v1).IsZeroLength '!! Meme droite
+        Dim IsSameLine As Boolean = (pb - pa).CrossProduct(v1).IsZeroLength '!! Meme droite
 
         Return _IsParallel
 

@@ -147,7 +147,7 @@ Public Class PipeUtils
 
         Dim IsPerpendicular = IsPerpend(v1, v2)
 
-        Dim zer As Boolean = (pb - pa).CrossProduct(v1).IsZeroLength '!! Meme droite
+        Dim IsSameLine As Boolean = (pb - pa).CrossProduct(v1).IsZeroLength '!! Meme droite
 
         Return _IsParallel
 
