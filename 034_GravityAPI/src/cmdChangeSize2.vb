@@ -17,11 +17,11 @@ Public Class cmdChangeSize2
 
         Dim application As UIApplication = commandData.Application
         Dim doc As Document = application.ActiveUIDocument.Document
-        Dim uidoc As Autodesk.Revit.UI.Selection.Selection = application.ActiveUIDocument.Selection
+        Dim uiSelection As Autodesk.Revit.UI.Selection.Selection = application.ActiveUIDocument.Selection
         Dim duct_width As Double = 800 'duct width, 800 mm
         Dim duct_height As Double = 400
 
-        Dim selectedElements As IList(Of Element) = uidoc.PickElementsByRectangle("Sélectionnez un coude et deux tubes connectés à la")
+        Dim selectedElements As IList(Of Element) = uiSelection.PickElementsByRectangle("Sélectionnez un coude et deux tubes connectés à la")
 
         Dim transaction As New Transaction(doc, "mdurand")
         transaction.Start()
