@@ -228,16 +228,16 @@ Public Class RevitTool
     ''' </summary>
     Public Shared Function GetFittingsFromElements(ByVal listElement As IList(Of Element)) As List(Of FamilyInstance)
         ' declare a List of FamilyInstance to store FamilyInstance Element
-        Dim listPipe As New List(Of FamilyInstance)
+        Dim listFitting As New List(Of FamilyInstance)
         ' For each Element in listElement, check whether it is a FamilyInstance
         ' Add FamilyInstance Elements into the list
         For Each e As Element In listElement
             If TypeOf e Is FamilyInstance Then
                 ' downcast Element to FamilyInstance
                 Dim r As FamilyInstance = TryCast(e, FamilyInstance)
-                listPipe.Add(r)
+                listFitting.Add(r)
             End If
         Next
-        Return listPipe
+        Return listFitting
     End Function
 End Class
