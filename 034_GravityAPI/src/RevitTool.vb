@@ -114,7 +114,7 @@ Public Class RevitTool
     Shared Function GetFittingSolid(ByVal fi As FamilyInstance) As PlanarFace
         ' Obtenir la face pour le raccord
         Dim largeur As Double = 0, hauteur As Double = 0
-        Dim VolumeMailles As Double
+        Dim ConnectorArea As Double
 
         Dim itor As ConnectorSetIterator = fi.MEPModel.ConnectorManager.Connectors.ForwardIterator()
         While itor.MoveNext()
@@ -164,11 +164,11 @@ Public Class RevitTool
         Next
 
         ' Obtient la face ayant la même surface que la face de connexion
-        VolumeMailles = largeur * hauteur
+        ConnectorArea = largeur * hauteur
         Dim BigestPlanarFace As PlanarFace = Nothing
         If fittingSolid Is Nothing Then Return Nothing
         For Each face As Face In fittingSolid.Faces
-            If Math.Abs(face.Area - VolumeMailles) < 0.001 Then
+            If Math.Abs(face.Area - ConnectorArea) < 0.001 Then
                 BigestPlanarFace = TryCast(face, PlanarFace)
                 Exit For
             End If
@@ -180,7 +180,7 @@ Public Class RevitTool
         For Each f As Face In fittingSolid.Faces
             Dim face As PlanarFace = TryCast(f, PlanarFace)
             'Si surface de face <> surface de connexion ET la face est perpendiculaire
-            If face IsNot Nothing AndAlso Not Math.Abs(f.Area - VolumeMailles) < 0.001 AndAlso Math.Abs(face.FaceNormal.AngleTo(BigestPlanarFace.FaceNormal) - Math.PI / 2) < 0.001 Then
+            If face IsNot Nothing AndAlso Not Math.Abs(f.Area - ConnectorArea) < 0.001 AndAlso Math.Abs(face.FaceNormal.AngleTo(BigestPlanarFace.FaceNormal) - Math.PI / 2) < 0.001 Then
                 planarFace = face
             End If
         Next
