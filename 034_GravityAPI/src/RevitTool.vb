@@ -165,22 +165,22 @@ Public Class RevitTool
 
         ' Obtient la face ayant la même surface que la face de connexion
         ConnectorArea = largeur * hauteur
-        Dim BigestPlanarFace As PlanarFace = Nothing
+        Dim ConnectorFace As PlanarFace = Nothing
         If fittingSolid Is Nothing Then Return Nothing
         For Each face As Face In fittingSolid.Faces
             If Math.Abs(face.Area - ConnectorArea) < 0.001 Then
-                BigestPlanarFace = TryCast(face, PlanarFace)
+                ConnectorFace = TryCast(face, PlanarFace)
                 Exit For
             End If
         Next
-        If BigestPlanarFace Is Nothing Then Return Nothing
+        If ConnectorFace Is Nothing Then Return Nothing
 
         ' Obtient une face perpendiculaire à la face de connexion
 
         For Each f As Face In fittingSolid.Faces
             Dim face As PlanarFace = TryCast(f, PlanarFace)
             'Si surface de face <> surface de connexion ET la face est perpendiculaire
-            If face IsNot Nothing AndAlso Not Math.Abs(f.Area - ConnectorArea) < 0.001 AndAlso Math.Abs(face.FaceNormal.AngleTo(BigestPlanarFace.FaceNormal) - Math.PI / 2) < 0.001 Then
+            If face IsNot Nothing AndAlso Not Math.Abs(f.Area - ConnectorArea) < 0.001 AndAlso Math.Abs(face.FaceNormal.AngleTo(ConnectorFace.FaceNormal) - Math.PI / 2) < 0.001 Then
                 planarFace = face
             End If
         Next
