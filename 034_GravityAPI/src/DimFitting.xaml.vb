@@ -398,85 +398,85 @@ Public Class DimFitting
                 MultiDimList = New List(Of String)
 
                 ' Traiter chaque colonne Dim individuellement
-                Dim dimText2 As String = String.Empty
+                Dim dText As String = String.Empty
 
                 If ColumnExists(DataTableDim, "d") Then
                     d = Convert.ToDouble(drEntry("d"))
                     ' A zero diameter means no connection. It is left out of both texts, but the
                     ' column still counts as present.
                     If d = 0 Then
-                        dimText2 = ""
+                        dText = ""
                     Else
-                        dimText2 = $"{d}mm"
-                        SingleDimList.Add(dimText2) ' Ajoute la valeur Dim à la liste Dims
-                        MultiDimList.Add(ConvertToGaz(d, dimText2))
+                        dText = $"{d}mm"
+                        SingleDimList.Add(dText) ' Ajoute la valeur Dim à la liste Dims
+                        MultiDimList.Add(ConvertToGaz(d, dText))
                     End If
                     ' These flags are only ever set to True, and the plain auto-properties raise
                     ' no PropertyChanged.
                     Column_d_Visible = True
                 End If
 
-                Dim dimText3 As String = String.Empty
+                Dim d1Text As String = String.Empty
                 If ColumnExists(DataTableDim, "d1") Then
                     d1 = Convert.ToDouble(drEntry("d1"))
                     If d1 = 0 Then
-                        dimText3 = ""
+                        d1Text = ""
                     Else
-                        dimText3 = $"{d1}mm"
-                        SingleDimList.Add(dimText3)
-                        MultiDimList.Add(ConvertToGaz(d1, dimText3))
+                        d1Text = $"{d1}mm"
+                        SingleDimList.Add(d1Text)
+                        MultiDimList.Add(ConvertToGaz(d1, d1Text))
                     End If
                     Column_d1_Visible = True
                 End If
 
-                Dim dimText4 As String = String.Empty
+                Dim d2Text As String = String.Empty
                 If ColumnExists(DataTableDim, "d2") Then
                     d2 = Convert.ToDouble(drEntry("d2"))
                     If d2 = 0 Then
-                        dimText4 = ""
+                        d2Text = ""
                     Else
-                        dimText4 = $"{d2}mm"
-                        SingleDimList.Add(dimText4) ' Ajoute la valeur Dim à la liste Dims
-                        MultiDimList.Add(ConvertToGaz(d2, dimText4))
+                        d2Text = $"{d2}mm"
+                        SingleDimList.Add(d2Text) ' Ajoute la valeur Dim à la liste Dims
+                        MultiDimList.Add(ConvertToGaz(d2, d2Text))
                     End If
                     Column_d2_Visible = True
                 End If
 
-                Dim dimText5 As String = String.Empty
+                Dim d3Text As String = String.Empty
                 If ColumnExists(DataTableDim, "d3") Then
                     d3 = Convert.ToDouble(drEntry("d3"))
                     If d3 = 0 Then
-                        dimText5 = ""
+                        d3Text = ""
                     Else
-                        dimText5 = $"{d3}mm"
-                        SingleDimList.Add(dimText5) ' Ajoute la valeur Dim à la liste Dims
-                        MultiDimList.Add(ConvertToGaz(d3, dimText5))
+                        d3Text = $"{d3}mm"
+                        SingleDimList.Add(d3Text) ' Ajoute la valeur Dim à la liste Dims
+                        MultiDimList.Add(ConvertToGaz(d3, d3Text))
                     End If
                     Column_d3_Visible = True
                 End If
 
-                Dim dimText6 As String = String.Empty
+                Dim d4Text As String = String.Empty
                 If ColumnExists(DataTableDim, "d4") Then
                     d4 = Convert.ToDouble(drEntry("d4"))
                     If d4 = 0 Then
-                        dimText6 = ""
+                        d4Text = ""
                     Else
-                        dimText6 = $"{d4}mm"
-                        SingleDimList.Add(dimText6) ' Ajoute la valeur Dim à la liste Dims
-                        MultiDimList.Add(ConvertToGaz(d4, dimText6))
+                        d4Text = $"{d4}mm"
+                        SingleDimList.Add(d4Text) ' Ajoute la valeur Dim à la liste Dims
+                        MultiDimList.Add(ConvertToGaz(d4, d4Text))
                     End If
                     Column_d4_Visible = True
                 End If
 
-                Dim dimText7 As String = String.Empty
+                Dim d5Text As String = String.Empty
                 If ColumnExists(DataTableDim, "d5") Then
                     d5 = Convert.ToDouble(drEntry("d5"))
                     If d5 = 0 Then
-                        dimText7 = ""
+                        d5Text = ""
                     Else
-                        dimText7 = $"{d5}mm"
-                        SingleDimList.Add(dimText7) ' Ajoute la valeur Dim à la liste Dims
-                        MultiDimList.Add(ConvertToGaz(d5, dimText7))
+                        d5Text = $"{d5}mm"
+                        SingleDimList.Add(d5Text) ' Ajoute la valeur Dim à la liste Dims
+                        MultiDimList.Add(ConvertToGaz(d5, d5Text))
                     End If
                     Column_d5_Visible = True
                 End If
