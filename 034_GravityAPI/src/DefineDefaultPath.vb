@@ -70,16 +70,16 @@ Public Class CmdExploreRevitFamilyBasePath : Implements IExternalCommand : Imple
         Dim DefaultFamilyBasePath As String = Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData),
                                                                                              "Autodesk\RVT " + revitVersionNumber + "\Libraries")
 
-        Dim GravityFamilyBasePath As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE,
+        Dim RevitFamilyBasePath As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE,
                                                                   revitVersionNumber,
                                                                   "FAMILIES",
                                                                   "RevitFamilyBasePath",
                                                                   DefaultFamilyBasePath, False)
 
         ' If the default folder is missing too, Explorer still receives that path.
-        If Not (Directory.Exists(GravityFamilyBasePath)) Then GravityFamilyBasePath = DefaultFamilyBasePath
+        If Not (Directory.Exists(RevitFamilyBasePath)) Then RevitFamilyBasePath = DefaultFamilyBasePath
         Try
-            System.Diagnostics.Process.Start("explorer.exe", GravityFamilyBasePath)
+            System.Diagnostics.Process.Start("explorer.exe", RevitFamilyBasePath)
         Catch ex As Exception
             Return Result.Failed
         End Try
