@@ -107,14 +107,14 @@ Public Class CmdExploreGravityTemplateBasePath : Implements IExternalCommand : I
 
 
         ' Example: CommonApplicationData\Gravity\N for version N.
-        Dim DefaultFamilyBasePath As String = Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Gravity", revitVersionNumber)
-        Dim GravityFamilyBasePath As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE,
+        Dim DefaultTemplateBasePath As String = Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "Gravity", revitVersionNumber)
+        Dim GravityTemplateBasePath As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_LOCAL_MACHINE,
                                                                   revitVersionNumber,
                                                                   "APPLICATION",
-                                                                  "GravityTemplateBasePath", DefaultFamilyBasePath, False)
-        If Not (Directory.Exists(GravityFamilyBasePath)) Then GravityFamilyBasePath = DefaultFamilyBasePath
+                                                                  "GravityTemplateBasePath", DefaultTemplateBasePath, False)
+        If Not (Directory.Exists(GravityTemplateBasePath)) Then GravityTemplateBasePath = DefaultTemplateBasePath
         Try
-            System.Diagnostics.Process.Start("explorer.exe", GravityFamilyBasePath)
+            System.Diagnostics.Process.Start("explorer.exe", GravityTemplateBasePath)
         Catch ex As Exception
             Return Result.Failed
         End Try
