@@ -107,7 +107,6 @@ Public Class LoadedFamilyDropHandler
         Catch e1 As Autodesk.Revit.Exceptions.OperationCanceledException
             ' Cancelling placement raises OperationCanceledException. Catching it here ends
             ' the drop without an error.
-            Dim e As Autodesk.Revit.Exceptions.OperationCanceledException = e1
         End Try
     End Sub
 End Class
