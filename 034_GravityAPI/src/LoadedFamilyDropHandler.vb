@@ -104,7 +104,7 @@ Public Class LoadedFamilyDropHandler
                 ' Starts the interactive placement tool for this symbol.
                 document.PromptForFamilyInstancePlacement(symbol)
             End If
-        Catch e1 As Autodesk.Revit.Exceptions.OperationCanceledException
+        Catch ex As Autodesk.Revit.Exceptions.OperationCanceledException
             ' Cancelling placement raises OperationCanceledException. Catching it here ends
             ' the drop without an error.
         End Try
