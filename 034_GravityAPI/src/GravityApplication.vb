@@ -937,9 +937,7 @@ Public Class GravityApplication
     End Sub
 
     Private Function ConvertString(ByRef Value As String) As String
-        Dim str As String
-        str = Value.Replace("_", " ")
-        Return str
+        Return Value.Replace("_", " ")
     End Function
 
     ''' <summary>
