@@ -768,8 +768,7 @@ Public Class GravityApplication
                         ' or none, leave Undefined.
                         If TypeOf mep Is Autodesk.Revit.DB.Mechanical.MechanicalFitting Then
                             MEPFit = CType(mep, Autodesk.Revit.DB.Mechanical.MechanicalFitting)
-                            Dim PartType As PartType = MEPFit.PartType
-                            Typefiting = PartType
+                            Typefiting = MEPFit.PartType
                         End If
                     End If
 
