@@ -1200,13 +1200,13 @@ Public Class GravityApplication
     ''' </summary>
     Private Shared Sub InitSchemas(ByVal Doc As Autodesk.Revit.DB.Document, ByVal Update As Boolean)
 
-        Dim l As IList(Of Autodesk.Revit.DB.ExtensibleStorage.Schema) = Autodesk.Revit.DB.ExtensibleStorage.Schema.ListSchemas
+        Dim SessionSchemas As IList(Of Autodesk.Revit.DB.ExtensibleStorage.Schema) = Autodesk.Revit.DB.ExtensibleStorage.Schema.ListSchemas
         Dim clampSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
         Dim pullSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
         Dim BranchByOutletSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
         Dim SchemaUpdater As New DataExtention.SchemaV1Updater(Doc, m_UicApp)
 
-        If l.Count <> 0 Then
+        If SessionSchemas.Count <> 0 Then
             clampSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_ClampFull))
             pullSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_PipeFull))
             BranchByOutletSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_BranchByOutletFull))
