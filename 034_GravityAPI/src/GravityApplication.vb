@@ -1202,18 +1202,18 @@ Public Class GravityApplication
 
         Dim SessionSchemas As IList(Of Autodesk.Revit.DB.ExtensibleStorage.Schema) = Autodesk.Revit.DB.ExtensibleStorage.Schema.ListSchemas
         Dim clampSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
-        Dim pullSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
+        Dim pipeSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
         Dim BranchByOutletSchema As Autodesk.Revit.DB.ExtensibleStorage.Schema = Nothing
         Dim SchemaUpdater As New DataExtention.SchemaV1Updater(Doc, m_UicApp)
 
         If SessionSchemas.Count <> 0 Then
             clampSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_ClampFull))
-            pullSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_PipeFull))
+            pipeSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_PipeFull))
             BranchByOutletSchema = Autodesk.Revit.DB.ExtensibleStorage.Schema.Lookup(New System.Guid(Gravity.API.DataExtention.SchemaGuid.SchemaV2_BranchByOutletFull))
         End If
 
         If clampSchema Is Nothing Then clampSchema = (New Gravity.API.DataExtention.SchemaV2Constructor(Doc.Application.ActiveAddInId.GetGUID.ToString, Gravity.API.DataExtention.SchemaType.ClampSchema)).Schema
-        If pullSchema Is Nothing Then pullSchema = (New Gravity.API.DataExtention.SchemaV2Constructor(Doc.Application.ActiveAddInId.GetGUID.ToString, Gravity.API.DataExtention.SchemaType.PipeSchema)).Schema
+        If pipeSchema Is Nothing Then pipeSchema = (New Gravity.API.DataExtention.SchemaV2Constructor(Doc.Application.ActiveAddInId.GetGUID.ToString, Gravity.API.DataExtention.SchemaType.PipeSchema)).Schema
         If BranchByOutletSchema Is Nothing Then BranchByOutletSchema = (New Gravity.API.DataExtention.SchemaV2Constructor(Doc.Application.ActiveAddInId.GetGUID.ToString, Gravity.API.DataExtention.SchemaType.BranchByOutletSchema)).Schema
 
         '*****************************************************************************************************************************
