@@ -446,14 +446,14 @@ Public Class GravityApplication
             ' ExternalEvent.Create needs a valid API context such as OnStartup. The event lets
             ' the modeless explorer page request Revit API work, which then runs in the
             ' handler.
-            Dim ExternalEvent_Explorer1 = New Gravity.API.FamilyBrowser.ExternalEvent_Explorer
-            Dim External_Explorer1 = Autodesk.Revit.UI.ExternalEvent.Create(ExternalEvent_Explorer1)
+            Dim ExplorerEventHandler = New Gravity.API.FamilyBrowser.ExternalEvent_Explorer
+            Dim ExplorerEvent = Autodesk.Revit.UI.ExternalEvent.Create(ExplorerEventHandler)
 
 
-            m_DockPage_Explorer = New Gravity.API.FamilyBrowser.DockPageExplorer(External_Explorer1, ExternalEvent_Explorer1)
+            m_DockPage_Explorer = New Gravity.API.FamilyBrowser.DockPageExplorer(ExplorerEvent, ExplorerEventHandler)
             ' The page needs the event at construction and the handler needs the page, so the
             ' back reference is set only after both exist.
-            ExternalEvent_Explorer1.DockPageExplorer = m_DockPage_Explorer
+            ExplorerEventHandler.DockPageExplorer = m_DockPage_Explorer
 
             dpid = New DockablePaneId(Gravity.WIN.Common.Constant.DockConstants.IdDpExplorer)
             If Not Autodesk.Revit.UI.DockablePane.PaneExists(dpid) AndAlso Not Autodesk.Revit.UI.DockablePane.PaneIsRegistered(dpid) Then
