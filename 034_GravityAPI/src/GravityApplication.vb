@@ -778,7 +778,7 @@ Public Class GravityApplication
 
                     Dim lc As ConnectorManager = If(mep IsNot Nothing, mep.ConnectorManager, Nothing)
 
-                    Dim x = If(mep IsNot Nothing, Common.CsConnectorUtils.GetFisConnectors(ListFis(0)), Nothing)
+                    Dim FisConnectors = If(mep IsNot Nothing, Common.CsConnectorUtils.GetFisConnectors(ListFis(0)), Nothing)
 
                     m_DockPage_Properties.SetEnabled(m_DockPage_Properties.ElementSelected)
                     m_DockPage_Properties.EnabledEvents = True
