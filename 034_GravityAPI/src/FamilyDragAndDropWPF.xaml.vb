@@ -253,12 +253,10 @@ Public Class FamilyDragAndDropWPF
         ' Under Option Compare Text this name match ignores case, so the section "Manufacturer"
         ' finds the property ManuFacturer. Single throws unless exactly one public property
         ' matches, so every section name must be a real property of the item.
-        Dim objOut As Object = oType.GetProperties _
+        Return oType.GetProperties _
                         .Where(Function(pi) pi.Name = propertyName) _
                         .Single _
                         .GetValue(iData)
-
-        Return objOut
 
     End Function
 
