@@ -1165,12 +1165,12 @@ Public Class FamilyDragAndDropWPF
     ''' <remarks></remarks>
     Public Sub DoEvents()
         'This is the equivalent of Application.DoEvents in Win Form .NET
-        Dim d = New DispatcherFrame()
+        Dim frame = New DispatcherFrame()
         'this will begin async. the DispatcherFrame is being used for cooperation between threads
-        Dispatcher.CurrentDispatcher.BeginInvoke(DispatcherPriority.Background, New DispatcherOperationCallback(AddressOf ExitFrame), d)
+        Dispatcher.CurrentDispatcher.BeginInvoke(DispatcherPriority.Background, New DispatcherOperationCallback(AddressOf ExitFrame), frame)
         ' This blocks until ExitFrame runs at Background priority, after all higher-priority work
         ' has been processed.
-        Dispatcher.PushFrame(d)
+        Dispatcher.PushFrame(frame)
         'You can see this as a blocking call, but still processing the DispatcherMessages though
     End Sub
 
