@@ -219,12 +219,12 @@ Public Class FamilyDragAndDropWPF
         Me.ItemsViewSymbols.Filter = New Predicate(Of Object)(
             Function(ByVal item As Object) As Boolean
                 Dim ret As Boolean = False
-                Dim d As SymbolFamilieItem = TryCast(item, SymbolFamilieItem)
+                Dim SymbolItem As SymbolFamilieItem = TryCast(item, SymbolFamilieItem)
 
                 If (String.IsNullOrEmpty(Me.SearchText)) Then
                     ret = True
                 Else
-                    ret = Me.PredicatFilter(d, SearchArgs)
+                    ret = Me.PredicatFilter(SymbolItem, SearchArgs)
                 End If
 
                 Return ret
