@@ -552,7 +552,7 @@ DependencyProperty.Register("ImageSource", GetType(String), GetType(RotateDynami
     Private Sub ChpAngle_EditModeEnded(sender As Object, e As Infragistics.Windows.Editors.Events.EditModeEndedEventArgs)
         ' The event fires only when the bound constraint, -360..360 from the constructor, accepts
         ' the value.
-        Dim ValueData = TryCast((TryCast(sender, XamNumericEditor)).Value, Object)
+        Dim ValueData = (TryCast(sender, XamNumericEditor)).Value
         If ValueContraint.Validate(ValueData, Type.GetType("System.Double")) Then
             RaiseEvent AngleValidate(Me, CDbl(ValueData), _HoldValue)
 
@@ -561,7 +561,7 @@ DependencyProperty.Register("ImageSource", GetType(String), GetType(RotateDynami
     End Sub
 
     Private Sub ChpAngle_EditModeEnding(sender As Object, e As Infragistics.Windows.Editors.Events.EditModeEndingEventArgs)
-        Dim ValueData = TryCast((TryCast(sender, XamNumericEditor)).Value, Object)
+        Dim ValueData = (TryCast(sender, XamNumericEditor)).Value
 
         ' These are the same limits as the constructor's constraint. Cancelling the ending rejects
         ' the entry and keeps the editor in edit mode.
