@@ -317,17 +317,17 @@ Public Class UIPanelMenus
         cmdAlignInstancesButton.AvailabilityClassName = "Gravity.API.CmdAlignTwoPipeFitting"
         ' The Revit API only offers string tooltips. This Autodesk.Windows tooltip carries the
         ' title, expanded text and video, and it is attached after the item exists.
-        Dim tolltip_1 As AWIN.RibbonToolTip = New AWIN.RibbonToolTip
-        tolltip_1.Title = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Title_1
-        tolltip_1.Content = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Content
-        tolltip_1.ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ExpandedContent & vbCrLf & My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ExpandedContent_1
+        Dim toolTip As AWIN.RibbonToolTip = New AWIN.RibbonToolTip
+        toolTip.Title = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Title_1
+        toolTip.Content = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Content
+        toolTip.ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ExpandedContent & vbCrLf & My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ExpandedContent_1
         ' Path.Combine on the absolute folder gives an absolute path, which New Uri turns into a
         ' file URI; a relative path would make the constructor throw. The same video is used by
         ' the AlignTwoPipeFitting entry in the alignment pulldown.
-        tolltip_1.ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignTwoPipeFitting-low.mp4"))
+        toolTip.ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignTwoPipeFitting-low.mp4"))
         ' This is the only call to SetRibbonItemToolTip; every other rich tooltip goes through
         ' SetRibbonButtonToolTip.
-        SetRibbonItemToolTip(cmdAlignInstancesRibbonItem, tolltip_1)
+        SetRibbonItemToolTip(cmdAlignInstancesRibbonItem, toolTip)
 
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '                                                                Ajout des Groupes d'items
@@ -361,13 +361,13 @@ Public Class UIPanelMenus
         cmdRotateDynamiclyFittingsButton.AvailabilityClassName = "Gravity.API.CmdRotateDynamiclyFittings"
         ' Each button gets a new RibbonToolTip; reusing the previous instance would attach the
         ' same object to both buttons.
-        tolltip_1 = New AWIN.RibbonToolTip
-        tolltip_1.Title = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_Title
-        tolltip_1.Content = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_Content
-        tolltip_1.ExpandedContent = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_2 & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_3
+        toolTip = New AWIN.RibbonToolTip
+        toolTip.Title = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_Title
+        toolTip.Content = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_Content
+        toolTip.ExpandedContent = My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_2 & vbCrLf & My.Resources.Resources.Rb_CmdRotateDynamiclyFitting_ExpandContent_3
         ' No ExpandedVideo here, unlike the pipe and duct tools; only the title and texts are
         ' shown.
-        SetRibbonButtonToolTip(cmdRotateDynamiclyFittingsButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdRotateDynamiclyFittingsButton, toolTip)
 
         '-----------------------------
         'rotation d'un élément
@@ -864,22 +864,22 @@ Public Class UIPanelMenus
         cmdPlaceOnFaceClamp2Button.LargeImage = My.Resources.Resources.Rb_CmdPlaceOnFacePipeClamp.ToBitmapImage
         cmdPlaceOnFaceClamp2Button.Enabled = True
         cmdPlaceOnFaceClamp2Button.AvailabilityClassName = "Gravity.API.ModularSupportSystem.CmdPlaceOnFaceClamp"
-        Dim tolltip_1 As AWIN.RibbonToolTip = New AWIN.RibbonToolTip
-        tolltip_1.Title = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_Title
-        tolltip_1.Content = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_Content
-        tolltip_1.ExpandedContent = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent_2
-        SetRibbonButtonToolTip(cmdPlaceOnFaceClamp2Button, tolltip_1)
+        Dim toolTip As AWIN.RibbonToolTip = New AWIN.RibbonToolTip
+        toolTip.Title = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_Title
+        toolTip.Content = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_Content
+        toolTip.ExpandedContent = My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceOnFaceClamp_ToolTip_ExpandContent_2
+        SetRibbonButtonToolTip(cmdPlaceOnFaceClamp2Button, toolTip)
 
         Dim cmdPlaceOnSupportClampItem As PushButtonData = New PushButtonData("BtnCmdPlaceOnSupportClamp", My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_Btn, m_FullAssemblyName_ModularSupportSystem, "Gravity.API.ModularSupportSystem.CmdPlaceOnSupportClamp")
         Dim cmdPlaceOnSupportClampButton As PushButton = pulldownButton.AddPushButton(cmdPlaceOnSupportClampItem)
         cmdPlaceOnSupportClampButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceOnSupportageClamp.ToBitmapImage
         cmdPlaceOnSupportClampButton.Enabled = True
         cmdPlaceOnSupportClampButton.AvailabilityClassName = "Gravity.API.ModularSupportSystem.CmdPlaceOnSupportClamp"
-        tolltip_1 = New AWIN.RibbonToolTip()
-        tolltip_1.Title = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_Title
-        tolltip_1.Content = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_Content
-        tolltip_1.ExpandedContent = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_ExpandContent
-        SetRibbonButtonToolTip(cmdPlaceOnSupportClampButton, tolltip_1)
+        toolTip = New AWIN.RibbonToolTip()
+        toolTip.Title = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_Title
+        toolTip.Content = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_Content
+        toolTip.ExpandedContent = My.Resources.Resources.Rb_CmdPlaceOnSupportClamp_ToolTip_ExpandContent
+        SetRibbonButtonToolTip(cmdPlaceOnSupportClampButton, toolTip)
 
 
         pulldownButton.AddSeparator()
@@ -1245,8 +1245,8 @@ Public Class UIPanelMenus
         CmdPlaceFittingAndConnectButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceFittingAndConnect.ToBitmapImage
         CmdPlaceFittingAndConnectButton.Enabled = True
         CmdPlaceFittingAndConnectButton.AvailabilityClassName = "Gravity.API.CmdPlaceFittingAndConnect"
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_ExpandContent_2 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_ExpandContent_3 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFitting_ToolTip_ExpandContent_4
@@ -1254,7 +1254,7 @@ Public Class UIPanelMenus
             ' file is absent.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlaceFitting-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlaceFittingAndConnectButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlaceFittingAndConnectButton, toolTip)
 
 
         Dim CmdPlaceFittingNotConnectItem As PushButtonData = New PushButtonData("BtnPlaceFittingNotConnect", My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdPlaceFittingNotConnect")
@@ -1262,15 +1262,15 @@ Public Class UIPanelMenus
         CmdPlaceFittingNotConnectButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceFittingNotConnect.ToBitmapImage
         CmdPlaceFittingNotConnectButton.Enabled = True
         CmdPlaceFittingNotConnectButton.AvailabilityClassName = "Gravity.API.CmdPlaceFittingNotConnect"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content_2 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content_3 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content_4 & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipeFittingNotConnect_ToolTip_Content_5
             ' The not-connected variant has its own video, with the Nc suffix.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlaceFittingNc-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlaceFittingNotConnectButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlaceFittingNotConnectButton, toolTip)
 
         grpPlaceFittings.AddSeparator()
 
@@ -1325,29 +1325,29 @@ Public Class UIPanelMenus
         CmdPlaceDuctFittingAndConnectButton.Enabled = True
         CmdPlaceDuctFittingAndConnectButton.AvailabilityClassName = "Gravity.API.CmdPlaceDuctAndConnect"
 
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlaceDuct_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_ExpandContent_2 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_ExpandContent_3 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFitting_ToolTip_ExpandContent_4
             ' Same video file as the PlaceDuct entry in the duct utilities pulldown.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlaceDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlaceDuctFittingAndConnectButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlaceDuctFittingAndConnectButton, toolTip)
 
         Dim CmdPlaceDuctFittingNotConnectItem As PushButtonData = New PushButtonData("BtnPlaceDuctNotConnect", My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdPlaceDuctNotConnect")
         Dim CmdPlaceDuctFittingNotConnectButton As PushButton = grpPlaceFittings.AddPushButton(CmdPlaceDuctFittingNotConnectItem)
         CmdPlaceDuctFittingNotConnectButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceDuctNotConnect.ToBitmapImage
         CmdPlaceDuctFittingNotConnectButton.Enabled = True
         CmdPlaceDuctFittingNotConnectButton.AvailabilityClassName = "Gravity.API.CmdPlaceDuctNotConnect"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content_1 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content_2 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content_3 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content_4 & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuctFittingNotConnect_ToolTip_Content_5
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlaceDuctNc-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlaceDuctFittingNotConnectButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlaceDuctFittingNotConnectButton, toolTip)
 
         grpPlaceFittings.AddSeparator()
 
@@ -1404,15 +1404,15 @@ Public Class UIPanelMenus
         CmdInsertPipeButton.LargeImage = My.Resources.Resources.InsertPipe.ToBitmapImage
         CmdInsertPipeButton.Enabled = True
         CmdInsertPipeButton.AvailabilityClassName = "Gravity.API.CmdInsertPipe"
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdInsertPipe_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdInsertPipe_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdInsertPipe_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdInsertPipe_ToolTip_ExpandContent
             ' The file name must match a file in the Videos folder.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdInsertPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdInsertPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdInsertPipeButton, toolTip)
 
         '----------------------------------
         'insert between two pipe
@@ -1422,14 +1422,14 @@ Public Class UIPanelMenus
         cmdInsertBetweenTwoPipeButton.LargeImage = My.Resources.Resources.Rb_CmdPlacePipeBetweenTwoPipe.ToBitmapImage
         cmdInsertBetweenTwoPipeButton.Enabled = True
         cmdInsertBetweenTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdInsertPipeBetweenTwoPipe"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdInsertPipeBetweenTwoPipe_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdInsertPipeBetweenTwoPipe_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdInsertPipeBetweenTwoPipe_ToolTip_Content
             ' No ExpandedVideo for this entry, unlike its neighbours.
             .ExpandedContent = My.Resources.Resources.Rb_CmdInsertPipeBetweenTwoPipe_ToolTip_ExpandContent
         End With
-        SetRibbonButtonToolTip(cmdInsertBetweenTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdInsertBetweenTwoPipeButton, toolTip)
 
         'PlacePipe
         '------------------------------------------------
@@ -1438,14 +1438,14 @@ Public Class UIPanelMenus
         CmdPlacePipeButton.LargeImage = My.Resources.Resources.Rb_CmdPlacePipe.ToBitmapImage
         CmdPlacePipeButton.Enabled = True
         CmdPlacePipeButton.AvailabilityClassName = "Gravity.API.CmdPlacePipe"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlacePipe_ToolTip & vbCrLf & My.Resources.Resources.Rb_CmdPlacePipe_ToolTip_1
             .Content = My.Resources.Resources.Rb_CmdPlacePipe_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlacePipe_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlacePipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlacePipeButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlacePipeButton, toolTip)
 
         'ExtendPipeToFitting
         Dim cmdExtendPipeToFittingItem As PushButtonData = New PushButtonData("BtnExtendPipeToFitting", My.Resources.Resources.Rb_CmdExtendPipeToFitting_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdExtendPipeToFitting")
@@ -1453,15 +1453,15 @@ Public Class UIPanelMenus
         cmdExtendPipeToFittingButton.LargeImage = My.Resources.Resources.ExtendPipe.ToBitmapImage
         cmdExtendPipeToFittingButton.Enabled = True
         cmdExtendPipeToFittingButton.AvailabilityClassName = "Gravity.API.CmdExtendPipeToFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdExtendPipeToFitting_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdExtendPipeToFitting_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdExtendPipeToFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdExtendPipeToFitting_ToolTip_ExpandContent
             ' The extend entry uses the CmdAdjustPipe video, not a file named after its own class.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAdjustPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdExtendPipeToFittingButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdExtendPipeToFittingButton, toolTip)
 
         'ChangeLengthPipeOrDuct
         Dim cmdChangeLengthPipeItem As PushButtonData = New PushButtonData("BtnChangeLengthPipe", My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdChangeLengthPipeOrDuct")
@@ -1469,14 +1469,14 @@ Public Class UIPanelMenus
         cmdChangeLengthPipeButton.LargeImage = My.Resources.Resources.ChangeLengthPipe.ToBitmapImage
         cmdChangeLengthPipeButton.Enabled = True
         cmdChangeLengthPipeButton.AvailabilityClassName = "Gravity.API.CmdChangeLengthPipeOrDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdChangeLengthPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdChangeLengthPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdChangeLengthPipeButton, toolTip)
 
     End Sub
 
@@ -1498,14 +1498,14 @@ Public Class UIPanelMenus
         CmdInsertDuctButton.LargeImage = My.Resources.Resources.InsertDuct.ToBitmapImage
         CmdInsertDuctButton.Enabled = True
         CmdInsertDuctButton.AvailabilityClassName = "Gravity.API.CmdInsertDuct"
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdInsertDuct_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdInsertDuct_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdInsertDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdInsertDuct_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdInsertDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdInsertDuctButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdInsertDuctButton, toolTip)
 
         '----------------------------------
         'insert between two duct
@@ -1515,13 +1515,13 @@ Public Class UIPanelMenus
         cmdInsertBetweenTwoDuctButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceDuctBetweenTwoPipe.ToBitmapImage
         cmdInsertBetweenTwoDuctButton.Enabled = True
         cmdInsertBetweenTwoDuctButton.AvailabilityClassName = "Gravity.API.CmdInsertDuctBetweenTwoDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdInsertDuctBetweenTwoDuct_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdInsertDuctBetweenTwoDuct_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdInsertDuctBetweenTwoDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdInsertDuctBetweenTwoDuct_ToolTip_ExpandContent
         End With
-        SetRibbonButtonToolTip(cmdInsertBetweenTwoDuctButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdInsertBetweenTwoDuctButton, toolTip)
 
         'PlaceDuct
         '------------------------------------------------
@@ -1530,14 +1530,14 @@ Public Class UIPanelMenus
         CmdPlacePipeButton.LargeImage = My.Resources.Resources.Rb_CmdPlaceDuct.ToBitmapImage
         CmdPlacePipeButton.Enabled = True
         CmdPlacePipeButton.AvailabilityClassName = "Gravity.API.CmdPlaceDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdPlaceDuct_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdPlaceDuct_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdPlaceDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdPlaceDuct_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdPlaceDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(CmdPlacePipeButton, tolltip_1)
+        SetRibbonButtonToolTip(CmdPlacePipeButton, toolTip)
 
         'ExtendDuctToFitting
         Dim cmdExtendDuctToFittingItem As PushButtonData = New PushButtonData("BtnExtendDuctToFitting", My.Resources.Resources.Rb_CmdExtendDuctToFitting_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdExtendDuctToFitting")
@@ -1545,15 +1545,15 @@ Public Class UIPanelMenus
         cmdExtendDuctToFittingButton.LargeImage = My.Resources.Resources.ExtendDuct.ToBitmapImage
         cmdExtendDuctToFittingButton.Enabled = True
         cmdExtendDuctToFittingButton.AvailabilityClassName = "Gravity.API.CmdExtendDuctToFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdExtendDuctToFitting_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdExtendDuctToFitting_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdExtendDuctToFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdExtendDuctToFitting_ToolTip_ExpandContent
             ' As on the pipe side, the extend entry uses the CmdAdjustDuct video.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAdjustDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdExtendDuctToFittingButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdExtendDuctToFittingButton, toolTip)
 
         'ChangeLengthPipeOrDuct
         Dim cmdChangeLengthPipeItem As PushButtonData = New PushButtonData("BtnChangeLengthPipe", My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_Btn, m_FullAssemblyName_Gravity, "Gravity.API.CmdChangeLengthPipeOrDuct")
@@ -1561,15 +1561,15 @@ Public Class UIPanelMenus
         cmdChangeLengthPipeButton.LargeImage = My.Resources.Resources.ChangeLengthDuct.ToBitmapImage
         cmdChangeLengthPipeButton.Enabled = True
         cmdChangeLengthPipeButton.AvailabilityClassName = "Gravity.API.CmdChangeLengthPipeOrDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Title & vbCrLf & My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Title_1
             .Content = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdChangeLengthPipeOrDuct_ToolTip_ExpandContent
             ' Same video as the pipe change-length entry, since both entries run the same class.
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdChangeLengthPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdChangeLengthPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdChangeLengthPipeButton, toolTip)
 
     End Sub
 
@@ -1616,13 +1616,13 @@ Public Class UIPanelMenus
         cmdRepairUnionFittingDuctAndPipe.LargeImage = My.Resources.Resources.CutFittings.ToBitmapImage
         cmdRepairUnionFittingDuctAndPipe.Enabled = True
         cmdRepairUnionFittingDuctAndPipe.AvailabilityClassName = "Gravity.API.CmdCutFittings"
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdCutFittings_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdCutFittings_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdCutFittings_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdCutFittings_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdCutFittings_ToolTip_ExpandContent_2
         End With
-        SetRibbonButtonToolTip(cmdRepairUnionFittingDuctAndPipe, tolltip_1)
+        SetRibbonButtonToolTip(cmdRepairUnionFittingDuctAndPipe, toolTip)
 
         '-----------------------------------------
         'cut Fitting
@@ -1632,13 +1632,13 @@ Public Class UIPanelMenus
         cmdRepairUnionFittingDuctAndPipe.LargeImage = My.Resources.Resources.CutFitting.ToBitmapImage
         cmdRepairUnionFittingDuctAndPipe.Enabled = True
         cmdRepairUnionFittingDuctAndPipe.AvailabilityClassName = "Gravity.API.CmdCutFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdCutFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdCutFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdCutFitting_ToolTip_ExpandContent & vbCrLf & My.Resources.Resources.Rb_CmdCutFitting_ToolTip_ExpandContent_1 & vbCrLf & My.Resources.Resources.Rb_CmdCutFitting_ToolTip_ExpandContent_2 & vbCrLf & My.Resources.Resources.Rb_CmdCutFitting_ToolTip_ExpandContent_3
         End With
-        SetRibbonButtonToolTip(cmdRepairUnionFittingDuctAndPipe, tolltip_1)
+        SetRibbonButtonToolTip(cmdRepairUnionFittingDuctAndPipe, toolTip)
 
     End Sub
 
@@ -1662,14 +1662,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignTwoPipe.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignTwoPipe"
-        Dim tolltip_1 As New AWIN.RibbonToolTip
-        With tolltip_1
+        Dim toolTip As New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignTwoPipe_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignTwoPipe_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoPipe_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignTwoPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignFittingToPipe
         '------------------------------------------------
@@ -1678,14 +1678,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignFittingToPipe.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignFittingToPipe"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignFittingToPipe_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignFittingToPipe_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignFittingToPipe_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignFittingToPipe-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignPipeToFitting
         '------------------------------------------------
@@ -1694,14 +1694,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignPipeToFitting.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignPipeToFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignPipeToFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignPipeToFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignPipeToFitting_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignPipeToFitting-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignTwoPipeFitting
         '------------------------------------------------
@@ -1711,8 +1711,8 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignPipeToFitting.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignTwoPipeFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoPipeFitting_ToolTip_ExpandContent
@@ -1720,7 +1720,7 @@ Public Class UIPanelMenus
         End With
         Dim contextHelp = New ContextualHelp(ContextualHelpType.ChmFile, "https://addin-docs.example/Help/Help-AlignTwoDuctFitting-low.html")
         cmdAlignTwoPipeButton.SetContextualHelp(contextHelp)
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'separator Pipe/Duct
         '------------------------------------------------------------------
@@ -1732,14 +1732,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignTwoDuct.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignTwoDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignTwoDuct_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignTwoDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoDuct_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignTwoDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignFittingToDuct
         '------------------------------------------------
@@ -1748,14 +1748,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignFittingToDuct.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignFittingToDuct"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignFittingToDuct_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignFittingToDuct_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignFittingToDuct_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignFittingToDuct-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignDuctToFitting
         '------------------------------------------------
@@ -1764,14 +1764,14 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignDuctToFitting.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignDuctToFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignDuctToFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignDuctToFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignDuctToFitting_ToolTip_ExpandContent
             .ExpandedVideo = New Uri(Path.Combine(m_PathEmbeddedResource, "CmdAlignDuctToFitting-low.mp4"))
         End With
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
         'AlignTwoDuctFitting
         '------------------------------------------------
@@ -1781,8 +1781,8 @@ Public Class UIPanelMenus
         cmdAlignTwoPipeButton.LargeImage = My.Resources.Resources.AlignDuctToFitting.ToBitmapImage
         cmdAlignTwoPipeButton.Enabled = True
         cmdAlignTwoPipeButton.AvailabilityClassName = "Gravity.API.CmdAlignTwoDuctFitting"
-        tolltip_1 = New AWIN.RibbonToolTip
-        With tolltip_1
+        toolTip = New AWIN.RibbonToolTip
+        With toolTip
             .Title = My.Resources.Resources.Rb_CmdAlignTwoDuctFitting_ToolTip_Title
             .Content = My.Resources.Resources.Rb_CmdAlignTwoDuctFitting_ToolTip_Content
             .ExpandedContent = My.Resources.Resources.Rb_CmdAlignTwoDuctFitting_ToolTip_ExpandContent
@@ -1790,7 +1790,7 @@ Public Class UIPanelMenus
         End With
         contextHelp = New ContextualHelp(ContextualHelpType.ChmFile, "https://addin-docs.example/Help/Help-AlignTwoDuctFitting-low.html")
         cmdAlignTwoPipeButton.SetContextualHelp(contextHelp)
-        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, tolltip_1)
+        SetRibbonButtonToolTip(cmdAlignTwoPipeButton, toolTip)
 
     End Sub
 
