@@ -191,7 +191,7 @@ Class CmdPlaceBuildingElement
 
 
         ' FAMILY_SHARED is a yes/no parameter: 1 means shared.
-        If CInt(FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger) = 1 Then
+        If FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger = 1 Then
 
             FamilyIsShared = True
 

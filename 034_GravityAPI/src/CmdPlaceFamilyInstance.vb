@@ -205,7 +205,7 @@ Class CmdPlaceFamilyInstance
 
 
          ' FAMILY_SHARED is stored as 1 for shared, 0 otherwise.
-         If CInt(FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger) = 1 Then
+         If FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger = 1 Then
 
              FamilyIsShared = True
 

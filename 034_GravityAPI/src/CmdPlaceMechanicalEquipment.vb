@@ -190,7 +190,7 @@ Class CmdPlaceMechanicalEquipment
 
 
         ' FAMILY_SHARED is stored as 1 for a shared family and 0 otherwise.
-        If CInt(FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger) = 1 Then
+        If FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger = 1 Then
 
             FamilyIsShared = True
 

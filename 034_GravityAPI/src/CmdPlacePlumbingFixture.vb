@@ -196,7 +196,7 @@ Class CmdPlacePlumbingFixture
 
 
         ' FAMILY_SHARED is a yes/no parameter stored as 1 or 0.
-        If CInt(FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger) = 1 Then
+        If FamilyToCheck.Parameter(BuiltInParameter.FAMILY_SHARED).AsInteger = 1 Then
 
             FamilyIsShared = True
 
