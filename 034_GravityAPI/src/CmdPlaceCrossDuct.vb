@@ -242,11 +242,11 @@ Public Class CmdPlaceCrossDuct
                     .LookupParameter("d1").Set(Diameter)
                     SetDiameters = True
                 End If
-                If Not .LookupParameter("d2") Is Nothing AndAlso Not CType(.LookupParameter("d2"), Autodesk.Revit.DB.Parameter).IsReadOnly Then
+                If Not .LookupParameter("d2") Is Nothing AndAlso Not .LookupParameter("d2").IsReadOnly Then
                     .LookupParameter("d2").Set(Diameter)
                     SetDiameters = True
                 End If
-                If Not .LookupParameter("d3") Is Nothing AndAlso Not CType(.LookupParameter("d3"), Autodesk.Revit.DB.Parameter).IsReadOnly Then
+                If Not .LookupParameter("d3") Is Nothing AndAlso Not .LookupParameter("d3").IsReadOnly Then
                     .LookupParameter("d3").Set(Diameter)
                     SetDiameters = True
                 End If

@@ -96,7 +96,7 @@ Public Class CmdPlaceNewXYZ_OnConnector : Implements IExternalCommand : Implemen
                             Dim Pipe As Plumbing.Pipe = CType(Element, Plumbing.Pipe)
 
                             ' For a pipe, the marker goes on the pipe's reference level.
-                            LevelIdFitting = CType(Pipe.ReferenceLevel, Level).Id
+                            LevelIdFitting = Pipe.ReferenceLevel.Id
                             '' On récupère le connecteur le plus proche du Point de clique sélectionné.
                             Connector = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetPipeConnectors(Pipe), PointSelected)
 

@@ -884,11 +884,11 @@ Public Class CmdRollingPipe_Tee
 
 				ElementTransformUtils.RotateElement(doc, Tee.Id, sTemP, CsConvertUnitUtils.ConvertDegreeToRadian(90))
 
-				ok = CBool(If(V2.IsAlmostEqualTo(ConInDirectionV2.CoordinateSystem.BasisZ, 0.000001), True, False))
+				ok = If(V2.IsAlmostEqualTo(ConInDirectionV2.CoordinateSystem.BasisZ, 0.000001), True, False)
 
 				If ok = False Then
 					ElementTransformUtils.RotateElement(doc, Tee.Id, sTemP, CsConvertUnitUtils.ConvertDegreeToRadian(90))
-					ok = CBool(If(V2.IsAlmostEqualTo(ConInDirectionV2.CoordinateSystem.BasisZ, 0.000001), True, False))
+					ok = If(V2.IsAlmostEqualTo(ConInDirectionV2.CoordinateSystem.BasisZ, 0.000001), True, False)
 				End If
 			End If
 		End If

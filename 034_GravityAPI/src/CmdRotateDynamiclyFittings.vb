@@ -18,7 +18,7 @@ Public Class CmdRotateDynamiclyFittings
         Try
             ' The panel is opened through the application-level object. Any exception it raises
             ' ends the command as Failed, with its message returned to Revit.
-            GravityApplication.m_GravityApp.ShowRdfDlg(CType(commandData.Application, UIApplication))
+            GravityApplication.m_GravityApp.ShowRdfDlg(commandData.Application)
 
         Catch ex As Exception
             message = ex.Message

@@ -436,7 +436,7 @@ Public Class CsChangeDim
 
         Dim Fs_Table As FamilySizeTable = Nothing
 
-        Dim Fm = TryCast(Fis.Symbol.Family, Family)
+        Dim Fm = Fis.Symbol.Family
         Dim Fs_Manager As FamilySizeTableManager = FamilySizeTableManager.GetFamilySizeTableManager(Doc, Fm.Id)
         Dim Fs_Names As List(Of String) = Nothing
         ' Returns Nothing when the family has no size table manager or no tables.

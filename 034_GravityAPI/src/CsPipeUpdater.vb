@@ -408,7 +408,7 @@ Public Class CsPipeUpdater
 
                         Dim Cps As FamilyInstance = m_Doc.GetElement(id)
                         Dim SystemType As String = GetBuiltInParameters(ePipe, BuiltInParameter.RBS_SYSTEM_CLASSIFICATION_PARAM)
-                        Dim value As String = TryCast(ePipe.MEPSystem, MEPSystem).LookupParameter("Type").AsValueString
+                        Dim value As String = ePipe.MEPSystem.LookupParameter("Type").AsValueString
                         For Each pp As Autodesk.Revit.DB.Parameter In ePipe.Parameters
                             If pp.Definition.Name = "Type de système" Then Exit For
                         Next
@@ -442,7 +442,7 @@ Public Class CsPipeUpdater
                         Dim Cps As FamilyInstance = m_Doc.GetElement(id)
                         For Each p As Autodesk.Revit.DB.Parameter In Cps.Parameters
                             If p.Definition.Name = "Type System Dependency" Then
-                                p.Set(TryCast(ePipe.MEPSystem, MEPSystem).LookupParameter("Type").AsValueString)
+                                p.Set(ePipe.MEPSystem.LookupParameter("Type").AsValueString)
                                 Exit For
                             End If
                         Next
