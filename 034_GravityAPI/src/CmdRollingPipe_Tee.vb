@@ -301,10 +301,10 @@ Public Class CmdRollingPipe_Tee
 				' p01.
 				Dim w As Double = CsConvertUnitUtils.ConvertValueToInternalUnits(2, UnitDisplayType.Centimeter)
 				Dim pi As XYZ = RollingCreator.p00 + w * v2.Normalize
-				Dim ebo As Boolean = Not CsGeometrieUtils.IsSameDirection(v1, RollingCreator.p01 - pi)
+				Dim teePastPipeEnd As Boolean = Not CsGeometrieUtils.IsSameDirection(v1, RollingCreator.p01 - pi)
 
 				' Returns without setting message, so the reason is shown only in this dialog.
-				If ebo = True Then
+				If teePastPipeEnd = True Then
 
 					TaskDialog.Show(My.Resources.Com_MsgErrorTitle, "Pas assez d'espace pour dégauchir : Position du té va au-delà de l'extremité du Tuyau !...")
 
@@ -371,13 +371,13 @@ Public Class CmdRollingPipe_Tee
 				' ft ≈ 0.583 ft. A smaller SpaceOfRolling fails and rolls back both fittings.
 				If ((AsParameter_X(fi, RollingTypeElement.Tee45) And AsParameter_X(elbow2, RollingTypeElement.Elbow90))) Then
 
-					Dim delbow90_X = GetParameter_X(fi, RollingTypeElement.Tee45)
-					Dim e = GetParameter_X(elbow2, RollingTypeElement.Elbow90)
+					Dim teeX = GetParameter_X(fi, RollingTypeElement.Tee45)
+					Dim elbowX = GetParameter_X(elbow2, RollingTypeElement.Elbow90)
 
-					Dim lx = $"{delbow90_X.FeetToCentimeter}cm"
-					Dim ly = $"{e.FeetToCentimeter}cm"
+					Dim lx = $"{teeX.FeetToCentimeter}cm"
+					Dim ly = $"{elbowX.FeetToCentimeter}cm"
 
-					Dim M = delbow90_X + e + Dtr
+					Dim M = teeX + elbowX + Dtr
 					Dim lm = $"Valeur calculée M={M.FeetToCentimeter}cm"
 
 					If RollingCreator.SpaceOfRolling < M Then
