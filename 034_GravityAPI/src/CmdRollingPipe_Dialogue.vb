@@ -236,10 +236,10 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
             Return Autodesk.Revit.UI.Result.Failed
         End If
 
-        Dim ty = If(ElbowPipeType IsNot Nothing, ElbowPipeType,
+        Dim elbowSymbol = If(ElbowPipeType IsNot Nothing, ElbowPipeType,
                     RoutingPreference.Tools.PipePreferencesUtils.GetPipeFirstElbow(doc, pipe1))
 
-        If ty Is Nothing Then
+        If elbowSymbol Is Nothing Then
             message = "Dégauchi de 2 Tuyaux, le premier sélectionné dégauchi sur le deuxième sélectionné avec 2 coudes, et ouvre un dialogue..." & vbCrLf &
                 "Ne trouve pas de coude pour ce type de tuyau..." & vbCrLf &
                 "Charger dans ce document un coude approprié pour ce type de tuyau, et placez le dans les préférences de routage !."
@@ -276,14 +276,14 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
 
                 With RollingCreator
 
-                    If Not ty.IsActive Then
-                        ty.Activate()
+                    If Not elbowSymbol.IsActive Then
+                        elbowSymbol.Activate()
                         doc.Regenerate()
                     End If
                     ' The elbow is created first at the origin on the first pipe's level so
                     ' its "Angle" parameter can be read. Regenerate makes its location and
                     ' parameters current before the rolling calculation uses it.
-                    Dim fis As FamilyInstance = doc.Create.NewFamilyInstance(XYZ.Zero, ty, Elt_1, StructuralType.NonStructural)
+                    Dim fis As FamilyInstance = doc.Create.NewFamilyInstance(XYZ.Zero, elbowSymbol, Elt_1, StructuralType.NonStructural)
                     Dim t = TryCast(fis.Location, LocationPoint).Point.XyzToString(UnitDisplayType.Metric)
                     doc.Regenerate()
                     ' CalculRolling runs only after the elbow exists because GetStartAngle
@@ -302,7 +302,7 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
                     Dim mvtv0 = New XYZ(.q0.X, .q0.Y, .q0.Z - Elt_1.ProjectElevation)
                     ElementTransformUtils.MoveElement(doc, fis.Id, mvtv0)
 
-                    Dim Anglory = fis.Location
+                    Dim fisLocation = fis.Location
 
                     ' The local frame puts X along p0 to q0 (the run of the first pipe into
                     ' the elbow) and Z normal to the plane through p0, q0 and q1. Y = Z x X
@@ -339,7 +339,7 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
 
                     Dim mvtv1 = New XYZ(.q1.X, .q1.Y, .q1.Z - Elt_1.ProjectElevation)
 
-                    Dim fis1 As FamilyInstance = doc.Create.NewFamilyInstance(mvtv1, ty, Elt_1, StructuralType.NonStructural)
+                    Dim fis1 As FamilyInstance = doc.Create.NewFamilyInstance(mvtv1, elbowSymbol, Elt_1, StructuralType.NonStructural)
                     doc.Regenerate()
 
                     If Not SetAngleAndDiameter(fis1, .Angle_2, .DiameterTo, ErrorMessage) Then
@@ -348,7 +348,7 @@ Public Class CmdRollingPipe_Dialogue : Implements IExternalCommand, IExternalCom
                         Return Autodesk.Revit.UI.Result.Failed
                     End If
 
-                    Dim Angly = fis1.Location
+                    Dim fis1Location = fis1.Location
 
                     Dim Vector_1_1 = .q1 - .p1
                     Dim Vector_2_1 = Vector_1_1.CrossProduct(.q0 - .p1)
