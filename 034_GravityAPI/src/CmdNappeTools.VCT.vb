@@ -190,9 +190,9 @@ Public Class CmdNappeTools : Implements IExternalCommand, IExternalCommandAvaila
                 ' reconnects that connector to the tee through a new pipe segment.
                 ConDep = pipes.EndPipeConnectedTo
                 If ConDep IsNot Nothing Then
-                    Dim connveteR As Connector = CsConnectorUtils.GetIsConnectedAt(ConDep)
-                    If connveteR IsNot Nothing Then
-                        ConDep.DisconnectFrom(connveteR)
+                    Dim linkedConnector As Connector = CsConnectorUtils.GetIsConnectedAt(ConDep)
+                    If linkedConnector IsNot Nothing Then
+                        ConDep.DisconnectFrom(linkedConnector)
                     End If
                 End If
 
