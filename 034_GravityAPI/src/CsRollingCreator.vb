@@ -565,15 +565,15 @@ Public Class CsRollingCreator
         Dim z As Double = point.Z
 
         ' Matrice de transformation
-        Dim e As XYZ = trf.Basis(0)
-        Dim f As XYZ = trf.Basis(1)
-        Dim g As XYZ = trf.Basis(2)
+        Dim basisX As XYZ = trf.Basis(0)
+        Dim basisY As XYZ = trf.Basis(1)
+        Dim basisZ As XYZ = trf.Basis(2)
         Dim translation As XYZ = trf.Origin
 
         '' Appliquer la transformation
-        Dim xNew As Double = x * e.X + y * f.X + z * g.X + translation.X
-        Dim yNew As Double = x * e.Y + y * f.Y + z * g.Y + translation.Y
-        Dim zNew As Double = x * e.Z + y * f.Z + z * g.Z + translation.Z
+        Dim xNew As Double = x * basisX.X + y * basisY.X + z * basisZ.X + translation.X
+        Dim yNew As Double = x * basisX.Y + y * basisY.Y + z * basisZ.Y + translation.Y
+        Dim zNew As Double = x * basisX.Z + y * basisY.Z + z * basisZ.Z + translation.Z
 
         '' Créer et retourner le nouveau point
         Return New XYZ(xNew, yNew, zNew)
