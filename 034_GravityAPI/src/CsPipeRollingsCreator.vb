@@ -836,9 +836,9 @@ Public Class CsPipeRollingsCreator
         Dim d2 As Double = CsConvertUnitUtils.ConvertRadianToDegrees(a_2)
         Dim d3 As Double = CsConvertUnitUtils.ConvertRadianToDegrees(a_3)
 
-        Dim v As Double = vectorFrom.GetLength
+        Dim lengthFrom As Double = vectorFrom.GetLength
         ' Distance from q0 to the line of PipeTo.
-        Dim DistanceOrthoganal As Double = v * Sin(a_1)
+        Dim DistanceOrthoganal As Double = lengthFrom * Sin(a_1)
 
 
         Dim DistanceAlong As Double = DistanceOrthoganal / Tan(CsConvertUnitUtils.ConvertDegreeToRadian(AngleOf))
