@@ -1018,15 +1018,15 @@ Public Class CsDuctRollingsCreator
         CsGeometrieUtils.PointToString(m_q0, UnitDisplayType.Millimeters)
 
         ' Le vecteur du premier Ductau
-        Dim VTo As XYZ = GetVectorDuctFrom()
+        Dim VFrom As XYZ = GetVectorDuctFrom()
         ' Le vecteur du deuxiéme Ductau
-        Dim VFrom As XYZ = GetVectorDuctTo()
+        Dim VTo As XYZ = GetVectorDuctTo()
 
 
-        CsGeometrieUtils.IsPerpendicular(VFrom, p01 - p00)
-        Dim AngleDuctFrom As Double = VTo.AngleTo(VFrom)
-        Dim AngleInNapp3 As Double = VFrom.AngleOnPlaneTo(ductConnectorTo.CoordinateSystem.BasisX, ductConnectorTo.CoordinateSystem.BasisZ)
-        Dim AngleBetweenSpacex As Double = ductConnectorTo.CoordinateSystem.BasisX.AngleTo(VFrom)
+        CsGeometrieUtils.IsPerpendicular(VTo, p01 - p00)
+        Dim AngleDuctFrom As Double = VFrom.AngleTo(VTo)
+        Dim AngleInNapp3 As Double = VTo.AngleOnPlaneTo(ductConnectorTo.CoordinateSystem.BasisX, ductConnectorTo.CoordinateSystem.BasisZ)
+        Dim AngleBetweenSpacex As Double = ductConnectorTo.CoordinateSystem.BasisX.AngleTo(VTo)
 
         ''''*****'''''''
         CsConvertUnitUtils.ConvertRadianToDegrees(AngleDuctFrom)
@@ -1034,14 +1034,14 @@ Public Class CsDuctRollingsCreator
         CsConvertUnitUtils.ConvertRadianToDegrees(AngleBetweenSpacex)
         ''''*****'''''''
 
-        Dim Distance_q0_q1 As Double = VTo.GetLength * Math.Sin(AngleDuctFrom)
+        Dim Distance_q0_q1 As Double = VFrom.GetLength * Math.Sin(AngleDuctFrom)
 
         ' Distance_q0_q1 is the perpendicular distance from q0 to the axis of duct To.
         ' LongeurNappe divides it by sin(AngleOf): 300 at 30° gives 600.
         Dim LongeurNappeTangente = Distance_q0_q1 / Math.Tan(CsConvertUnitUtils.ConvertDegreeToRadian(AngleOf))
         Dim LongeurNappe = Distance_q0_q1 / Math.Sin(CsConvertUnitUtils.ConvertDegreeToRadian(AngleOf))
         ' Le point q1
-        Dim NPoint_q1 As XYZ = m_q0 + LongeurNappe * VFrom.Normalize
+        Dim NPoint_q1 As XYZ = m_q0 + LongeurNappe * VTo.Normalize
         CsGeometrieUtils.PointToString(NPoint_q1, UnitDisplayType.Millimeters)
         'transformer NPoint à la position de q1
 
@@ -1054,7 +1054,7 @@ Public Class CsDuctRollingsCreator
         CsGeometrieUtils.PointToString(P_FromFamilyToConnect, UnitDisplayType.Millimeters)
         ' If the turned point is not on a line parallel to duct To through p11, the opposite
         ' sense is used. That second result is returned without a further check.
-        If Not CsGeometrieUtils.IsParallel(VFrom, p11 - P_FromFamilyToConnect) Then
+        If Not CsGeometrieUtils.IsParallel(VTo, p11 - P_FromFamilyToConnect) Then
 
             Transform_q1 = Transform.CreateRotationAtPoint(p01 - p00, CsConvertUnitUtils.ConvertDegreeToRadian(AngleOf), m_q0)
             P_FromFamilyToConnect = Transform_q1.OfPoint(NPoint_q1)
