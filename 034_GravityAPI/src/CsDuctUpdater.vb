@@ -255,8 +255,8 @@ Public Class CsDuctUpdater
             Dim ClampIds As IList(Of ElementId) = New List(Of ElementId)
             If Not m_DuctSchema Is Nothing Then
                 If Not m_DuctEntity.Schema Is Nothing Then
-                    Dim tem As List(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds")).ToList
-                    For Each lid As ElementId In tem
+                    Dim storedClampIds As List(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds")).ToList
+                    For Each lid As ElementId In storedClampIds
                         If Not lid = ElementId.InvalidElementId Then ClampIds.Add(lid)
                     Next
                 End If
@@ -320,9 +320,9 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
         Try
             If Not m_DuctSchema Is Nothing Then
                 If Not m_DuctEntity.Schema Is Nothing Then
-                    For Each littypenew As ElementId In m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds"))
-                        If Not littypenew = ElementId.InvalidElementId Then
-                            Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
+                    For Each clampId As ElementId In m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds"))
+                        If Not clampId = ElementId.InvalidElementId Then
+                            Dim FInst As FamilyInstance = m_Doc.GetElement(clampId)
                             ' The diameter is set in internal units, as the duct reports it.
                             If Not FInst Is Nothing AndAlso Not FInst.LookupParameter("d") Is Nothing AndAlso Not FInst.LookupParameter("d").IsReadOnly Then FInst.LookupParameter("d").Set(eDuct.Diameter)
                         End If
@@ -348,9 +348,9 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
         If Not m_DuctSchema Is Nothing Then
             If Not m_DuctEntity.Schema Is Nothing Then
                 Dim ClampIds As IList(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds"))
-                For Each littypenew As ElementId In ClampIds
-                    If Not littypenew = ElementId.InvalidElementId Then
-                        Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
+                For Each clampId As ElementId In ClampIds
+                    If Not clampId = ElementId.InvalidElementId Then
+                        Dim FInst As FamilyInstance = m_Doc.GetElement(clampId)
                         Dim systemTypeDuct As String = String.Empty
                         systemTypeDuct = GetBuiltInParameters(eDuct, BuiltInParameter.RBS_DUCT_SYSTEM_TYPE_PARAM)
                         systemTypeDuct = eDuct.MEPSystem.LookupParameter("Type").AsValueString
@@ -378,9 +378,9 @@ ExtendedData:           Dim t As Transform = Collier.GetTransform(), angle As Do
         If Not m_DuctSchema Is Nothing Then
             If Not m_DuctEntity.Schema Is Nothing Then
                 Dim ClampIds As IList(Of ElementId) = m_DuctEntity.Get(Of IList(Of ElementId))(m_DuctSchema.GetField("ClampIds"))
-                For Each littypenew As ElementId In ClampIds
-                    If Not littypenew = ElementId.InvalidElementId Then
-                        Dim FInst As FamilyInstance = m_Doc.GetElement(littypenew)
+                For Each clampId As ElementId In ClampIds
+                    If Not clampId = ElementId.InvalidElementId Then
+                        Dim FInst As FamilyInstance = m_Doc.GetElement(clampId)
                         If FInst Is Nothing Then Continue For
                         For Each par As Autodesk.Revit.DB.Parameter In FInst.Parameters
                             If par.Definition.Name = "Type System Dependency" Then
