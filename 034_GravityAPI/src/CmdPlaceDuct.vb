@@ -61,10 +61,10 @@ Public Class CmdPlaceDuct
         Try
             ' Pressing Esc here throws OperationCanceledException, which is caught below and
             ' ends the command as Cancelled.
-            Dim ch As Reference = uidoc.Selection.PickObject(ObjectType.Element, New FittingAndFixturesSelectionFilter(), My.Resources.PlaceOnConnector)
-            If ch IsNot Nothing Then
+            Dim pickedRef As Reference = uidoc.Selection.PickObject(ObjectType.Element, New FittingAndFixturesSelectionFilter(), My.Resources.PlaceOnConnector)
+            If pickedRef IsNot Nothing Then
                 With selectnearconnector
-                    cn = .SelNearConnector(ch)
+                    cn = .SelNearConnector(pickedRef)
                     If cn IsNot Nothing Then
                         Dim elem As Element = .Element
                         inst = .FamilyInstance
@@ -164,11 +164,11 @@ Public Class CmdPlaceDuct
                 ' This is the far end point, not a vector: the connector origin pushed 50 mm
                 ' along the connector's outward Z axis. The duct runs from the connector to
                 ' this point.
-                Dim direction As XYZ = cn.Origin + l * cn.CoordinateSystem.BasisZ
+                Dim ductEnd As XYZ = cn.Origin + l * cn.CoordinateSystem.BasisZ
                 trans.Start("Place Tuyau")
                 Try
                     ' Create duct
-                    Duct.Create(doc, ductType.Id, InstLevelId, cn, direction)
+                    Duct.Create(doc, ductType.Id, InstLevelId, cn, ductEnd)
                 Catch e As Exception
                     trans.RollBack()
                     TaskDialog.Show(My.Resources.Com_MsgErrorTitle, e.Message)
