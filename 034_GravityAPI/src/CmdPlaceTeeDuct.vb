@@ -234,10 +234,10 @@ Public Class CmdPlaceTeeDuct
                 ' back the whole placement.
                 Dim NewIdSystem As New ElementId(eDuct.MEPSystem.GetTypeId.IntegerValue)
                 Dim NewIdType As New ElementId(eDuct.DuctType.Id.IntegerValue)
-                Dim NewIdProfil As New ElementId(eDuct.ReferenceLevel.Id.IntegerValue)
+                Dim NewIdLevel As New ElementId(eDuct.ReferenceLevel.Id.IntegerValue)
                 ' The new segment runs from the fitting connector nearest the old end to the
                 ' old end itself.
-                Dim NewDuct As Duct = Duct.Create(Doc, NewIdSystem, NewIdType, NewIdProfil, NewEnd.Origin, ptEnd)
+                Dim NewDuct As Duct = Duct.Create(Doc, NewIdSystem, NewIdType, NewIdLevel, NewEnd.Origin, ptEnd)
                 NewDuct.GetCurve()
 
                 'Diam New Duct = Diam Old Duct
@@ -569,8 +569,8 @@ Public Class CmdPlaceUnionsDuct
                 ' throws and rolls back.
                 Dim NewIdSystem As New ElementId(eDuct.MEPSystem.GetTypeId.IntegerValue)
                 Dim NewIdType As New ElementId(eDuct.DuctType.Id.IntegerValue)
-                Dim NewIdProfil As New ElementId(eDuct.ReferenceLevel.Id.IntegerValue)
-                Dim NewDuct As Duct = Duct.Create(Doc, NewIdSystem, NewIdType, NewIdProfil, NewEnd.Origin, ptEnd)
+                Dim NewIdLevel As New ElementId(eDuct.ReferenceLevel.Id.IntegerValue)
+                Dim NewDuct As Duct = Duct.Create(Doc, NewIdSystem, NewIdType, NewIdLevel, NewEnd.Origin, ptEnd)
 
 
                 'Diam New Duct = Diam Old Duct
