@@ -172,12 +172,12 @@ Public Class CmdPlaceUnionsFitting
                     Return Result.Cancelled
                 End If
                 ' The second pipe copies the parent's system type, pipe type and reference level.
-                Dim PipeTypeId As New ElementId(PipeElement.MEPSystem.GetTypeId.Value)
+                Dim SystemTypeId As New ElementId(PipeElement.MEPSystem.GetTypeId.Value)
                 'Pour la Famille de pipeType
-                Dim PipeFamily As New ElementId(PipeElement.PipeType.Id.Value)
+                Dim PipeTypeId As New ElementId(PipeElement.PipeType.Id.Value)
                 Dim LevelId2ndPipe As New ElementId(PipeElement.ReferenceLevel.Id.Value)
                 'Place le 2nd tuyau par extrapolation
-                Dim pipeCreateMEP_2nd As Autodesk.Revit.DB.Plumbing.Pipe = Autodesk.Revit.DB.Plumbing.Pipe.Create(doc, PipeTypeId, PipeFamily, LevelId2ndPipe, FitingCon2.Origin, pipeParentEnd)
+                Dim pipeCreateMEP_2nd As Autodesk.Revit.DB.Plumbing.Pipe = Autodesk.Revit.DB.Plumbing.Pipe.Create(doc, SystemTypeId, PipeTypeId, LevelId2ndPipe, FitingCon2.Origin, pipeParentEnd)
                 'Donne le diametre au tuyau didjoint
                 pipeCreateMEP_2nd.Parameter(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM).Set(PipeParentdiameterValue)
                 'Connect le tuyau didjoint
