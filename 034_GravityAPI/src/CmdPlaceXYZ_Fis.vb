@@ -24,7 +24,7 @@ Public Class CmdPlaceXYZ_Fis
 		Dim RevitDoc As Autodesk.Revit.UI.UIDocument = RevitApp.ActiveUIDocument
 		Dim RevitApplication As Autodesk.Revit.ApplicationServices.Application = RevitApp.Application
 		Dim doc As Autodesk.Revit.DB.Document = RevitDoc.Document
-		Dim family As Element
+		Dim targetElement As Element
 		Dim fi As FamilyInstance = Nothing
 		Dim fi2 As FamilyInstance = Nothing
 		Dim connectorFisAtachable2 As Connector = Nothing
@@ -65,13 +65,13 @@ Public Class CmdPlaceXYZ_Fis
 					Dim p As XYZ = ref1.GlobalPoint
 					p.PointToString(UnitDisplayType.Mixed)
 
-					family = doc.GetElement(ref1.ElementId)
+					targetElement = doc.GetElement(ref1.ElementId)
 					' Only the categories in this Select are handled; any other category leaves
 					' newPt Nothing, so the document is left unchanged.
-					targetbuiltinCat = family.Category.Id.Value
+					targetbuiltinCat = targetElement.Category.Id.Value
 					Select Case targetbuiltinCat
 						Case BuiltInCategory.OST_PipeAccessory, BuiltInCategory.OST_PipeFitting, BuiltInCategory.OST_PlumbingFixtures
-							fi2 = DirectCast(family, FamilyInstance)
+							fi2 = DirectCast(targetElement, FamilyInstance)
 							' Picking the same instance twice would align the fitting with itself.
 							If fi.Id.Equals(fi2.Id) Then
 								Message = My.Resources.Cls_ElementMustDifferent
@@ -92,7 +92,7 @@ Public Class CmdPlaceXYZ_Fis
 							newPt = lp2.Point
 
 						Case BuiltInCategory.OST_PipeCurves
-							Dim pipe As Plumbing.Pipe = DirectCast(family, Plumbing.Pipe)
+							Dim pipe As Plumbing.Pipe = DirectCast(targetElement, Plumbing.Pipe)
 							connectorFisAtachable2 = CsConnectorUtils.GetNearConnector(CsConnectorUtils.GetPipeConnectors(pipe), p)
 							' For pipes, the fitting goes to the origin of the nearest pipe
 							' connector.
