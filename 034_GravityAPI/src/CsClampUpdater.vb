@@ -175,10 +175,10 @@ Public Class CsClampUpdater : Implements IUpdater
                         ' Setting bit 1 of ClampUpdaterOptions keeps the clamp where it is. With
                         ' options 3, 3 And 1 = 1 and there is no move. With options 2 the clamp
                         ' moves.
-                        If (.ClampUpdaterOptions And 1) <> 1 Then
+                        If (.ClampUpdaterOptions And Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove) <> Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove Then
                             ' Checher pour des coordonnees identiques du XYZ 
                             Dim ptIs As XYZ = ptSart + ptInsertDbl * (ptEnd - ptSart).Normalize
-                            Dim pt As String = ptIs.XyzToString(CType(1, UnitDisplayType))
+                            Dim pt As String = ptIs.XyzToString(UnitDisplayType.Centimeters)
 
                             ' Modifier la position du piquage
                             eClamp.Location.Move(ptIs - TryCast(eClamp.Location, LocationPoint).Point)

@@ -273,7 +273,7 @@ Public Class CsDuctUpdater
                         Dim str As String = .LenghtOfStartElement.FeetToCentimeter.ToString
                         ' Bit 1 of the options skips the move and keeps only the rotation. Options
                         ' 3 skips the move, options 2 moves.
-                        If (.ClampUpdaterOptions And 1) = 1 Then GoTo ExtendedData
+                        If (.ClampUpdaterOptions And Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove) = Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove Then GoTo ExtendedData
                         Dim StartPt As XYZ = TryCast(Collier.Location, LocationPoint).Point
 
                         Dim sPUpdate As String = StartPt.XyzToString(UnitDisplayType.Feet)
