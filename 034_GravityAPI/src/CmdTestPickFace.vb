@@ -126,15 +126,12 @@ Public Class CmdTestPickFace
         Dim Joinlist = From sl As Solid In SolidList, slf As Face In sl.Faces
         ' Exact type match, so only PlanarFace objects are returned, and curved faces never are.
         Dim planes = From a In Joinlist Where a.slf.GetType Is GetType(PlanarFace) Select a.slf
-        Dim Planefaces As List(Of PlanarFace) = planes.Cast(Of PlanarFace).ToList
-        Return Planefaces
+        Return planes.Cast(Of PlanarFace).ToList
     End Function
 
     Private Function GetSolidsFromElement(ByVal El As Element, ByVal options As Options, ByVal InstGeom As Boolean) As List(Of Solid)
         Dim Geomel As GeometryElement = El.get_Geometry(options)
-        Dim SolidList As List(Of Solid) = Me.GetSolids(Geomel, InstGeom)
-
-        Return SolidList
+        Return Me.GetSolids(Geomel, InstGeom)
 
     End Function
 

@@ -28,9 +28,7 @@ Public Class CmdTestPlaceFitting
     Private Shared Function GetPipeThickness(pipe As Pipe) As Double
         Dim dIn As Double = pipe.Parameter(bipDiameterInner).AsDouble()
         Dim dOut As Double = pipe.Parameter(bipDiameterOuter).AsDouble()
-        Dim thickness As Double = 0.5 * (dOut - dIn)
-
-        Return thickness
+        Return 0.5 * (dOut - dIn)
     End Function
 
     Public Function Execute(ByVal commandData As ExternalCommandData, ByRef message As String, ByVal elements As ElementSet) As Result Implements IExternalCommand.Execute

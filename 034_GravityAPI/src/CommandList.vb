@@ -74,9 +74,7 @@ Friend Class CmdListFamily
         End If
 
         Dim ElevationOrOffset As String = LocationParam.AsValueString
-        Dim ElevationAsString As String = LocationParam.AsString
-
-        Return ElevationAsString
+        Return LocationParam.AsString
     End Function
 
     ''' <summary>
