@@ -73,22 +73,22 @@ Class CmdPlaceFamilyInstance
          While itor.MoveNext
              ' The class filter admits only FamilySymbol elements, so this cast does not yield
              ' Nothing.
-             Dim lbc As FamilySymbol = TryCast(itor.Current, FamilySymbol)
+             Dim symbol As FamilySymbol = TryCast(itor.Current, FamilySymbol)
 
-             Dim isShared As Boolean = FamilyIsShared(lbc.Family)
+             Dim isShared As Boolean = FamilyIsShared(symbol.Family)
 
-             Dim rootSymbolType As Element = lbc.Document.GetElement(lbc.Family.GetTypeId())
+             Dim rootSymbolType As Element = symbol.Document.GetElement(symbol.Family.GetTypeId())
 
              With FamSymbForm
 
-                 .UniqueId = lbc.UniqueId
-                 .Image = lbc.GetPreviewImage(New System.Drawing.Size(200, 200))
-                 .FamilyName = lbc.FamilyName
+                 .UniqueId = symbol.UniqueId
+                 .Image = symbol.GetPreviewImage(New System.Drawing.Size(200, 200))
+                 .FamilyName = symbol.FamilyName
 
-                 .Model = GetFisBuiltInParameters(lbc, BuiltInParameter.ALL_MODEL_MODEL)
-                 .Description = GetFisBuiltInParameters(lbc, BuiltInParameter.ALL_MODEL_DESCRIPTION)
+                 .Model = GetFisBuiltInParameters(symbol, BuiltInParameter.ALL_MODEL_MODEL)
+                 .Description = GetFisBuiltInParameters(symbol, BuiltInParameter.ALL_MODEL_DESCRIPTION)
 
-                 .TypeName = lbc.Name
+                 .TypeName = symbol.Name
 
                  'if shared Family, because cannot verifying
                  If Not isShared Then
