@@ -98,7 +98,7 @@ Public Class CmdPlaceXYZ_Element
                             Dim iPipe As Pipe = DirectCast(iElem, Pipe)
                             If iPipe.LevelId.Value = -1 Then
                                 Dim iParam As Autodesk.Revit.DB.Parameter = iPipe.Parameter(BuiltInParameter.RBS_START_LEVEL_PARAM)
-                                Dim OBName As ElementId = iParam.AsElementId
+                                Dim StartLevelId As ElementId = iParam.AsElementId
                             End If
 
                     End Select
