@@ -182,7 +182,7 @@ Namespace Gravity.API.ModularSupportSystem
                                     ' When bit 0 of ClampUpdaterOptions is set the clamp stays
                                     ' where it is, but it is still turned and its data is still
                                     ' rewritten below.
-                                    If (.ClampUpdaterOptions And 1) <> 1 Then
+                                    If (.ClampUpdaterOptions And Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove) <> Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove Then
                                         Dim clampLoc As XYZ = TryCast(eClamp.Location, LocationPoint).Point
                                         Dim clampLocation As String = clampLoc.XyzToString(UnitDisplayType.V1000mm)
                                         ' The clamp goes back to its stored distance from the
@@ -349,7 +349,7 @@ Namespace Gravity.API.ModularSupportSystem
                                     Dim lenght As Double = .LenghtOfStartElement.FeetToCentimeter()
                                     Dim lenghtString As String = lenght.ToString()
 
-                                    If (.ClampUpdaterOptions And 1) <> 1 Then
+                                    If (.ClampUpdaterOptions And Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove) <> Gravity.API.DataExtention.ClampUpdaterOptions.DoNotMove Then
                                         Dim clampLoc As XYZ = TryCast(eClamp.Location, LocationPoint).Point
                                         Dim clampLocation As String = clampLoc.XyzToString(UnitDisplayType.V1000mm)
                                         Dim relocation As XYZ = startDuct + (.LenghtOfStartElement * (endDuct - startDuct).Normalize)
