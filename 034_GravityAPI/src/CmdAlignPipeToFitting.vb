@@ -66,8 +66,6 @@ Public Class CmdAlignPipeToFitting
 
         Dim tuyau As Element = Nothing
 
-        Const step2 As Integer = 0
-
         Dim forcedOffset As Double = 0
         Dim isOffset As Boolean = True
         Dim Output As String = String.Empty

@@ -54,8 +54,6 @@ Public Class CmdAlignTwoPipe
         Dim NamedSystemId As ElementId
         Dim coordinates As String = String.Empty
 
-        Const step2 As Integer = 0
-
         Dim isOffset As Boolean = True
         Dim elevation1 As Double
         Dim elevation2 As Double
