@@ -52,10 +52,10 @@ Namespace Gravity.WPF
 
     Public Property Status() As String
       Get
-        Return GetValue(StatusElement).ToString()
+        Return GetValue(StatusProperty).ToString()
       End Get
       Set(ByVal value As String)
-        SetValue(StatusElement, value)
+        SetValue(StatusProperty, value)
       End Set
     End Property
 
@@ -71,10 +71,10 @@ Namespace Gravity.WPF
 
     Public Property Element() As String
       Get
-        Return GetValue(StatusProperty).ToString()
+        Return GetValue(StatusElement).ToString()
       End Get
       Set(ByVal value As String)
-        SetValue(StatusProperty, value)
+        SetValue(StatusElement, value)
       End Set
     End Property
 
