@@ -26,7 +26,7 @@ Namespace Gravity.WPF
 
     Public Sub InitStatus(ByVal Status As String, ByVal eElement As String, ByVal Min As Integer, ByVal Max As Integer)
       Title = Title
-      Status = Status
+      Me.Status = Status
       Element = Element
       With Progress
         .Value = 0
