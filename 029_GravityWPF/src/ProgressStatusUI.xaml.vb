@@ -27,7 +27,7 @@ Namespace Gravity.WPF
     Public Sub InitStatus(ByVal Status As String, ByVal eElement As String, ByVal Min As Integer, ByVal Max As Integer)
       Title = Title
       Me.Status = Status
-      Element = Element
+      Element = eElement
       With Progress
         .Value = 0
         .Minimum = Min
