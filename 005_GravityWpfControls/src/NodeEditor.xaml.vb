@@ -12,15 +12,16 @@ Public Class NodeEditor
 #Region "constructor"
 
     ''' <summary>
-    ''' Because DataContext is the control itself, a binding placed on this control's own properties
-    ''' without an explicit source resolves against the control and not against the parent's data.
+    ''' Only the inner content gets the control as DataContext, so its fields bind to this control's
+    ''' properties while a binding the parent places on those properties still resolves against the
+    ''' parent's data.
     ''' </summary>
     Public Sub New()
         ' This call is required by the designer.
         InitializeComponent()
 
-        ' on précise que l'élement est son propre Datacontext
-        Me.DataContext = Me
+        ' le contenu a le contrôle pour Datacontext; le contrôle garde celui de son parent
+        DirectCast(Me.Content, FrameworkElement).DataContext = Me
 
     End Sub
 
