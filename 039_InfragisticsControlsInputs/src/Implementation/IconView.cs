@@ -397,6 +397,8 @@ namespace Infragistics.Controls.Inputs.Implementation
                         lmnt.Height = rct.Height;
                         lmnt.RadiusX = rct.RX;
                         lmnt.RadiusY = rct.RY;
+                        System.Windows.Controls.Canvas.SetLeft(lmnt, rct.X);
+                        System.Windows.Controls.Canvas.SetTop(lmnt, rct.Y);
                         lmnt.Tag = rct;
                         shape = lmnt;
                         parent.Children.Add(lmnt);
