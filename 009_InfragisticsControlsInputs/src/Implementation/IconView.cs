@@ -419,6 +419,8 @@ namespace Infragistics.Controls.Inputs.Implementation
                         s.Height = rect.Height;
                         s.RadiusX = rect.RX;
                         s.RadiusY = rect.RY;
+                        System.Windows.Controls.Canvas.SetLeft(s, rect.X);
+                        System.Windows.Controls.Canvas.SetTop(s, rect.Y);
                         s.Tag = rect;
                         shape = s;
                         parent.Children.Add(s);
