@@ -371,10 +371,9 @@ Public Class SettingsClamps
                 .Item(ClampSettingField.AutoDiameterUpFamilySymbolId.ToString) = Me.AutoDiameterUpFamilySymbolId.ToString
                 .Item(ClampSettingField.AutoDiameterDwFamilySymbolId.ToString) = Me.AutoDiameterDwFamilySymbolId.ToString
                 .Item(ClampSettingField.AutoDiameterOn.ToString) = Me.AutoDiameterOn.ToString
-                ' Doubles are written as text in the current culture's format, for example 35.5 as
-                ' "35,5" under a comma-decimal culture. ReadPropertiesFromDictionary converts them
-                ' back the same way.
-                .Item(ClampSettingField.UpDiameter.ToString) = Me.AutoBigDiameter.ToString
+                ' Doubles are written as text in the invariant format, for example 35.5 as "35.5"
+                ' under any culture, so the document reads back the same on every machine.
+                .Item(ClampSettingField.UpDiameter.ToString) = Me.AutoBigDiameter.ToString(Globalization.CultureInfo.InvariantCulture)
             End With
         End If
     End Sub
@@ -389,8 +388,8 @@ Public Class SettingsClamps
     End Sub
     ''' <summary>
     ''' All eleven keys must be present: a missing key throws KeyNotFoundException, and text that
-    ''' does not convert to the property's type throws InvalidCastException. The held dictionary
-    ''' must not be Nothing.
+    ''' does not convert to the property's type throws InvalidCastException (FormatException for
+    ''' the diameter). The held dictionary must not be Nothing.
     ''' </summary>
     Public Sub ReadPropertiesFromDictionary()
         If Me._FieldsDataStoreDictionary.Count > 0 Then
@@ -406,7 +405,8 @@ Public Class SettingsClamps
             Me.AutoDiameterUpFamilySymbolId = Me.FieldsDataStoreDictionary.Item(ClampSettingField.AutoDiameterUpFamilySymbolId.ToString)
             Me.AutoDiameterDwFamilySymbolId = Me.FieldsDataStoreDictionary.Item(ClampSettingField.AutoDiameterDwFamilySymbolId.ToString)
             Me.AutoDiameterOn = Me.FieldsDataStoreDictionary.Item(ClampSettingField.AutoDiameterOn.ToString)
-            Me.AutoBigDiameter = Me.FieldsDataStoreDictionary.Item(ClampSettingField.UpDiameter.ToString)
+            ' Text saved before in a comma-decimal culture, such as "35,5", reads as 35.5 too.
+            Me.AutoBigDiameter = Double.Parse(Me.FieldsDataStoreDictionary.Item(ClampSettingField.UpDiameter.ToString).Replace(",", "."), Globalization.CultureInfo.InvariantCulture)
         End If
     End Sub
     ''' <summary>

@@ -35,6 +35,26 @@ Public Class DataStorageSettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheDiameterReadsBackTheSameUnderAnotherCulture()
+        Dim doc As New Document()
+        Dim saved = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+            Dim pipes As New SettingsClamps(doc, BuiltInSettings.Pipe)
+            pipes.AutoBigDiameter = 35.5
+            Assert.True(pipes.WriteSettings())
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Assert.Equal(35.5, New SettingsClamps(doc, BuiltInSettings.Pipe).AutoBigDiameter)
+            ' A document saved before under a comma-decimal culture holds "35,5".
+            pipes.FieldsDataStoreDictionary("UpDiameter") = "35,5"
+            Assert.True(SettingsStorage.WriteNamedTypeSetting(doc, BuiltInSettings.Pipe, pipes.FieldsDataStoreDictionary))
+            Assert.Equal(35.5, New SettingsClamps(doc, BuiltInSettings.Pipe).AutoBigDiameter)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = saved
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ReadingAnEntryWithNothingStoredGivesItsDefaults()
         Dim doc As New Document()
         Dim clamps As New SettingsClamps(doc, BuiltInSettings.Pipe)
