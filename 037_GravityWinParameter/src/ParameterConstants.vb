@@ -5,7 +5,7 @@
 Public Class ParameterConstants
 
     Public Const TYPE_STRING As String = "autodesk.spec:spec.string-2.0.0"
-    Public Const TYPE_INT64 As String = "autodesk.spec:spec.string-2.0.0"
+    Public Const TYPE_INT64 As String = "autodesk.spec:spec.int64-2.0.0"
     Public Const TYPE_BOOL As String = "autodesk.spec:spec.bool-1.0.0"
     Public Const TYPE_MULTILINE As String = "autodesk.spec.aec:multilineText-2.0.0"
 
