@@ -114,7 +114,7 @@ Public Class SchemaV1Constructor
         Dim oRet As Schema = Nothing
         Try
             ' This GUID identifies the schema in the model. Revit keeps one definition per GUID.
-            Dim schemaBuilder = New SchemaBuilder(New Guid("85779B6F-992E-4212-877A-E596EF5F3FD6"))
+            Dim schemaBuilder = New SchemaBuilder(New Guid("1823E8B5-D8D7-40F5-8232-E4F414AC8506"))
 
             With schemaBuilder
                 .SetApplicationGUID(New Guid(m_ApplicationId))
@@ -168,7 +168,7 @@ Public Class SchemaV1Constructor
     Private Function CreatePipeSchema() As Schema
         Dim oRet As Schema = Nothing
         Try
-            Dim schemaBuilder = New SchemaBuilder(New Guid("3768B191-8490-4ED0-BB6E-175DC6E4E68E"))
+            Dim schemaBuilder = New SchemaBuilder(New Guid("7BBFD509-EEE2-4A07-9D6F-126537F65135"))
 
             With schemaBuilder
                 .SetApplicationGUID(New Guid(m_ApplicationId))

@@ -114,9 +114,6 @@ Public Class SchemaV2Constructor
     Private Function CreateClampsSchema() As Schema
         Dim oRet As Schema = Nothing
         Try
-            ' SchemaV1Constructor uses the same GUID for its clamp schema, with fewer fields.
-            ' Revit keeps one definition per GUID, so the first one registered in a session is the
-            ' one in force.
             Dim schemaBuilder = New SchemaBuilder(New Guid("85779B6F-992E-4212-877A-E596EF5F3FD6"))
 
             With schemaBuilder
@@ -175,8 +172,6 @@ Public Class SchemaV2Constructor
     Private Function CreatePipeSchema() As Schema
         Dim oRet As Schema = Nothing
         Try
-            ' SchemaV1Constructor uses the same GUID for its pipe schema, with fewer fields. Revit
-            ' keeps one definition per GUID.
             Dim schemaBuilder = New SchemaBuilder(New Guid("3768B191-8490-4ED0-BB6E-175DC6E4E68E"))
 
             With schemaBuilder

@@ -8,26 +8,11 @@ Imports Gravity.API.DataExtention
 Public Class DataExtentionTests
 
     Private Const AppId As String = "0F3C4A52-5B0D-4D6E-9E4F-2C1B8E7A9D10"
-    Private Shared ReadOnly PipeV1 As New Guid(DataExtentionConstants.PIPE_SCHEMABUILDER_SCHEMA_GUID_V1)
 
     Private Shared Function NewPipe(doc As Document, p0 As XYZ, p1 As XYZ) As Pipe
         Dim pipe = doc.AddElement(New Pipe With {.Location = New LocationCurve With {.Curve = Line.CreateBound(p0, p1)}})
         pipe.AddParameter(New Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, p0.DistanceTo(p1)))
         Return pipe
-    End Function
-
-    ''' <summary>The V1 pipe schema as documents of the first version carry it.</summary>
-    Private Shared Function PipeSchemaV1() As Schema
-        Dim existing = Schema.Lookup(PipeV1)
-        If existing IsNot Nothing Then Return existing
-        Dim b As New SchemaBuilder(PipeV1)
-        b.SetSchemaName("RGY_Pipe").SetVendorId("RGY_")
-        b.AddSimpleField("VersionAddIn", GetType(String))
-        b.AddSimpleField("VersionSchema", GetType(String))
-        b.AddSimpleField("PipeId", GetType(ElementId))
-        b.AddArrayField("DependencyIds", GetType(ElementId))
-        b.AddArrayField("ClampIds", GetType(ElementId))
-        Return b.Finish()
     End Function
 
     <Fact>
@@ -72,7 +57,7 @@ Public Class DataExtentionTests
     <Fact>
     Public Sub V1PipeDataMovesToTheV2SchemaWithoutInvalidClampIds()
         Dim doc As New Document()
-        Dim v1 = PipeSchemaV1()
+        Dim v1 = New SchemaV1Constructor(AppId, SchemaType.Pipe).Schema
         Dim v2 = New SchemaV2Constructor(AppId, SchemaType.Pipe).Schema
         Dim pipe = NewPipe(doc, New XYZ(1, 2, 3), New XYZ(1, 2, 13))
         Dim old As New Entity(v1)
