@@ -141,7 +141,7 @@ Public Class CmdPlaceXYZ_Fis
 								trans.Origin = newPt
 								CsTransformUtils.SetTransform(doc, fi, trans)
 						End Select
-						fi.Location.Move(lp2.Point - lpFixtures.Point)
+						fi.Location.Move(newPt - lpFixtures.Point)
 						ts.Commit()
 					Catch ex As Exception
 						' Rolling back discards a transform that was already applied when a later

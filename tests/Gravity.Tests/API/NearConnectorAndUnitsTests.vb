@@ -52,6 +52,18 @@ Public Class NearConnectorAndUnitsTests
     End Sub
 
     <Fact>
+    Public Sub PlaceXYZFisMovesTheFittingOntoThePickedPipesNearConnector()
+        Dim s As New RevitScene()
+        s.Doc.ActiveView = s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim fit = s.AddFitting(XYZ.Zero, New XYZ(0.2, 0, 0), XYZ.BasisX)
+        Dim pipe = s.AddPipe(New XYZ(1, 2, 3), New XYZ(6, 2, 3))
+        s.Pick(fit, New XYZ(0.1, 0, 0))
+        s.Pick(pipe, New XYZ(5, 2, 3))
+        Assert.Equal(Result.Succeeded, s.Run(New CmdPlaceXYZ_Fis()))
+        Assert.True(CType(fit.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(6, 2, 3)))
+    End Sub
+
+    <Fact>
     Public Sub InsertPipeTakesTheTypeOfThePipeOnTheChosenConnector()
         Dim s As New RevitScene()
         Dim steel = s.Doc.AddElement(New Plumbing.PipeType With {.Name = "Acier"})
