@@ -85,8 +85,9 @@ Public Class CsDuctRollingsCreator
         ' throws when it compares the level ids.
         m_LevelDuctFrom = TryCast(DuctFrom.Document.GetElement(Me.GetLevelId(DuctFrom)), Level)
         m_LevelDuctTo = TryCast(DuctTo.Document.GetElement(Me.GetLevelId(DuctTo)), Level)
-        ' Each flag in this value enables one check in ConditionForContinue.
-        m_MustControl = CType(511, CsRollingEnumerators.MustControl)
+        ' Each flag in this value enables one check in ConditionForContinue: every check two
+        ' parallel ducts can pass (Perpendicular would refuse every pair that is Parallel).
+        m_MustControl = CsRollingEnumerators.MustControl.Yes
         ' Replaces the 1.5 initialiser, so every instance starts at 1 until DiameterFactor is
         ' set.
         m_DiameterFactor = 1

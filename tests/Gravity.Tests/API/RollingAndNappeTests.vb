@@ -202,6 +202,23 @@ Public Class RollingAndNappeTests
         Assert.Equal(45, creator.Angle_2, 6)
     End Sub
 
+    ''' <summary>The controls a new creator starts with accept two parallel runs side by side.</summary>
+    <Theory>
+    <InlineData(True)>
+    Public Sub RollingCreatorsDefaultControlsAcceptTwoParallelOffsetRuns(ducts As Boolean)
+        Dim s As New RevitScene()
+        Dim ok As Boolean, why As String = Nothing
+        If ducts Then
+            Dim d = AddDucts(s, XYZ.Zero, New XYZ(5, 0, 0), New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+            Dim creator As New CsDuctRollingsCreator(d(0), d(1), CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
+                .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 3, 0)}
+            creator.CalculeGeometric()
+            ok = creator.AsConditionForContinue
+            why = creator.Message
+        End If
+        Assert.True(ok, why)
+    End Sub
+
     ''' <summary>Two ducts on one line leave nothing to offset: the command is told why, before any elbow is placed.</summary>
     <Fact>
     Public Sub DuctRollingRefusesTwoDuctsOnOneLine()
