@@ -74,8 +74,9 @@ Public Class CsPipeRollingsCreator
     Private m_StartPipeConnector As Connector
     Private m_EndPipeConnector As Connector
     ''' <summary>
-    ''' Diameters and levels are read here. Geometry waits for CalculeGeometric. All checks are
-    ''' enabled by default. The value 1 replaces the field initializer of 1.5.
+    ''' Diameters and levels are read here. Geometry waits for CalculeGeometric. Every check but
+    ''' Perpendicular, which no parallel pipes pass, is enabled by default. The value 1 replaces
+    ''' the field initializer of 1.5.
     ''' </summary>
     Sub New(ByVal PipeFrom As Pipe, ByVal PipeTo As Pipe,
             ByVal TypeRolling As CsRollingEnumerators.TypeRolling,
@@ -89,7 +90,6 @@ Public Class CsPipeRollingsCreator
         m_LevelPipeFrom = PipeFrom.Document.GetElement(GetLevelId(PipeFrom))
         m_LevelPipeTo = PipeTo.Document.GetElement(GetLevelId(PipeTo))
         m_MustControl = CsRollingEnumerators.MustControl.Parallel Or
-                        CsRollingEnumerators.MustControl.Perpendicular Or
                         CsRollingEnumerators.MustControl.SameDiameter Or
                         CsRollingEnumerators.MustControl.SameLevel Or
                         CsRollingEnumerators.MustControl.SimilarMEPSystem Or

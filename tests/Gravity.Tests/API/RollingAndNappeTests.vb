@@ -205,12 +205,20 @@ Public Class RollingAndNappeTests
     ''' <summary>The controls a new creator starts with accept two parallel runs side by side.</summary>
     <Theory>
     <InlineData(True)>
+    <InlineData(False)>
     Public Sub RollingCreatorsDefaultControlsAcceptTwoParallelOffsetRuns(ducts As Boolean)
         Dim s As New RevitScene()
         Dim ok As Boolean, why As String = Nothing
         If ducts Then
             Dim d = AddDucts(s, XYZ.Zero, New XYZ(5, 0, 0), New XYZ(8, 3, 0), New XYZ(15, 3, 0))
             Dim creator As New CsDuctRollingsCreator(d(0), d(1), CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Duct) With {
+                .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 3, 0)}
+            creator.CalculeGeometric()
+            ok = creator.AsConditionForContinue
+            why = creator.Message
+        Else
+            Dim a = s.AddPipe(XYZ.Zero, New XYZ(5, 0, 0)), b = s.AddPipe(New XYZ(8, 3, 0), New XYZ(15, 3, 0))
+            Dim creator As New CsPipeRollingsCreator(a, b, CsRollingEnumerators.TypeRolling.Elbow, CsRollingEnumerators.RollingTypeElement.Pipe) With {
                 .Picked_1 = New XYZ(4, 0, 0), .Picked_2 = New XYZ(9, 3, 0)}
             creator.CalculeGeometric()
             ok = creator.AsConditionForContinue
