@@ -2,7 +2,8 @@ Imports System.ComponentModel.DataAnnotations
 
 Namespace Gravity.WPF.Families.Explorer
     ''' <summary>
-    ''' Fails when the value's text equals the constructor string. Null counts as an empty string.
+    ''' Fails when the value's text equals the text of the property named by the constructor string,
+    ''' read from the validated object. Null counts as an empty string.
     ''' </summary>
     Public Class EqualValueAttribute
         Inherits ValidationAttribute
@@ -19,9 +20,9 @@ Namespace Gravity.WPF.Families.Explorer
         End Property
 
         Protected Overrides Function IsValid(value As Object, validationContext As System.ComponentModel.DataAnnotations.ValidationContext) As System.ComponentModel.DataAnnotations.ValidationResult
-            ' The comparison is with the constructor string as given. It is ordinal and
-            ' case-sensitive, and no property is read through reflection.
-            Dim otherPropertyValue As String = OtherPropertyName
+            ' The comparison is with the other property's value. It is ordinal and case-sensitive; a
+            ' missing property counts as an empty string.
+            Dim otherPropertyValue As String = If(validationContext.ObjectInstance.GetType().GetProperty(OtherPropertyName)?.GetValue(validationContext.ObjectInstance, Nothing)?.ToString(), String.Empty)
             Dim propertyValue As String = If(value IsNot Nothing, value.ToString(), String.Empty)
 
             If String.Equals(otherPropertyValue, propertyValue) Then
