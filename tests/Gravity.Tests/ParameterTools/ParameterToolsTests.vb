@@ -112,6 +112,18 @@ Namespace ParameterTools
         End Sub
 
         <Fact>
+        Public Sub SuffixedXParametersAreStoredOnTheirBranch()
+            ' X<n>_<suffix> goes to branch n under X_<suffix>, where the properties pane and Apply read it.
+            Dim doc As New Document()
+            Dim Symbol = doc.AddElement(New FamilySymbol With {.Name = "PEHD", .Family = doc.AddElement(New Family With {.Name = "Te"})})
+            Dim Fitting = doc.AddElement(New FamilyInstance With {.Symbol = Symbol, .TypeId = Symbol.Id})
+            Fitting.AddParameter(New Parameter("X3_TypeUnion", 3))
+            Dim Branch = New ElementParametersUtils(Fitting).ElementParameters.BranchColl.Single()
+            Assert.Equal(3, Branch.Index)
+            Assert.Equal(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Soudure, Branch.X_TypeUnion)
+        End Sub
+
+        <Fact>
         Public Sub SetXParametersRunsInAFamilyWithoutSizeTables()
             ' CmdSetXParameters in a family that has neither a lookup table nor UnionsMayBe / Table_Dim: nothing to assign.
             Dim doc = FamilyDocument()

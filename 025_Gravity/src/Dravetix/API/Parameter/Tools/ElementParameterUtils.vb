@@ -211,7 +211,7 @@ Namespace Gravity.API.Parameter.Tools
 
         ''' <summary>
         ''' A trimmed name qualifies when it is X or K followed by 1 to 4, or when it starts with an
-        ''' enum name, a digit 1 to 4 and an underscore. Names under two characters never qualify.
+        ''' enum name and an underscore. Names under two characters never qualify.
         ''' The equality test ignores case under Option Compare Text, but StartsWith does not.
         ''' </summary>
         Private Function IsTypeVariableParameter(Value As String) As Boolean
@@ -224,7 +224,7 @@ Namespace Gravity.API.Parameter.Tools
                     Else
                         ' Parameter with Type and Index
                         For Each item As String In TypeVariable
-                            If Value.StartsWith(item & i.ToString & "_") Then
+                            If Value.StartsWith(item & "_") Then
                                 Return True
                             End If
                         Next
@@ -444,12 +444,12 @@ Namespace Gravity.API.Parameter.Tools
                     If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
                         vBranchItem.SetValue(vType.ToString(), vDouble)
-                    ElseIf vName.StartsWith(vType.ToString() & vIndex.ToString() & "_") Then
+                    ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         ' X2_DiameterAssocied, X2_DiameterAlternative
                         Dim v As String = vName.Substring(3)
                         ' For "X2_Diameter" with type X2, Substring(3) gives "Diameter" and the
-                        ' key becomes "X2_Diameter".
-                        Dim Key = vType.ToString() & "_" & v
+                        ' key becomes the branch property "X_Diameter".
+                        Dim Key = vType.ToString().Substring(0, 1) & "_" & v
                         vBranchItem.SetValue(Key, vDouble)
                     End If
 
@@ -463,21 +463,21 @@ Namespace Gravity.API.Parameter.Tools
                         ' K1, K2, K3
                         vBranchItem.SetValue(vType.ToString(), vInt)
 
-                    ElseIf vName.StartsWith(vType.ToString() & vIndex.ToString() & "_") Then
+                    ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         Dim v As String = vName.Substring(3)
-                        Dim Key = vType.ToString() & "_" & v
+                        Dim Key = vType.ToString().Substring(0, 1) & "_" & v
 
                         vBranchItem.SetValue(Key, vInt)
                     End If
 
                 ' The string value names another parameter that holds the diameter. That parameter
                 ' is searched on the instance first, then on the type. The branch gets the
-                ' diameter in millimetres under type_suffix and the parameter's name under
-                ' type_suffixAssocied.
+                ' diameter in millimetres under letter_suffix (X_Diameter) and the parameter's name
+                ' under letter_suffixAssocied.
                 Case StorageType.String
                     ' add parameter X_DiameterAssocied value to Branch
 
-                    If vName.StartsWith(vType.ToString() & vIndex.ToString() & "_") AndAlso vName.EndsWith("diameter", StringComparison.OrdinalIgnoreCase) Then
+                    If vName.StartsWith(vType.ToString() & "_") AndAlso vName.EndsWith("diameter", StringComparison.OrdinalIgnoreCase) Then
                         Dim pString As Autodesk.Revit.DB.Parameter = ParameterUtils.FindParaByName(parameters, vName)
                         If pString.HasValue = True Then
                             Dim vDiamValue As String = pString.AsString()
@@ -489,9 +489,9 @@ Namespace Gravity.API.Parameter.Tools
                                 Dim v As String = vName.Substring(3)
                                 Dim Key As String = String.Empty
 
-                                Key = vType.ToString() & "_" & v
+                                Key = vType.ToString().Substring(0, 1) & "_" & v
                                 vBranchItem.SetValue(Key, vDouble)
-                                Key = vType.ToString() & "_" & v & "Associed"
+                                Key = vType.ToString().Substring(0, 1) & "_" & v & "Associed"
                                 vBranchItem.SetValue(Key, vDiamValue)
 
                             Else
@@ -502,9 +502,9 @@ Namespace Gravity.API.Parameter.Tools
                                     Dim v As String = vName.Substring(3)
                                     Dim Key As String = String.Empty
 
-                                    Key = vType.ToString() & "_" & v
+                                    Key = vType.ToString().Substring(0, 1) & "_" & v
                                     vBranchItem.SetValue(Key, vDouble)
-                                    Key = vType.ToString() & "_" & v & "Associed"
+                                    Key = vType.ToString().Substring(0, 1) & "_" & v & "Associed"
                                     vBranchItem.SetValue(Key, vDiamValue)
                                 End If
 
