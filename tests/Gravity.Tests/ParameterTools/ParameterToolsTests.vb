@@ -118,9 +118,12 @@ Namespace ParameterTools
             Dim Symbol = doc.AddElement(New FamilySymbol With {.Name = "PEHD", .Family = doc.AddElement(New Family With {.Name = "Te"})})
             Dim Fitting = doc.AddElement(New FamilyInstance With {.Symbol = Symbol, .TypeId = Symbol.Id})
             Fitting.AddParameter(New Parameter("X3_TypeUnion", 3))
+            Fitting.AddParameter(New Parameter("K3", 0.5))
             Dim Branch = New ElementParametersUtils(Fitting).ElementParameters.BranchColl.Single()
             Assert.Equal(3, Branch.Index)
             Assert.Equal(Gravity.WIN.Common.Enumeration.CsFittingParameterEnum.TypesUnion.Soudure, Branch.X_TypeUnion)
+            ' A bare K3 is the branch's K, which Apply writes back to K3.
+            Assert.Equal(0.5, Branch.K)
         End Sub
 
         <Fact>

@@ -440,10 +440,11 @@ Namespace Gravity.API.Parameter.Tools
                 Case StorageType.Double
                     Dim vDouble As Double = UnitUtils.ConvertFromInternalUnits(param.AsDouble(), param.GetUnitTypeId())
 
-                    ' Only a bare two-character name is stored under the plain type name.
+                    ' Only a bare two-character name is stored under the type's letter, the
+                    ' branch property X or K.
                     If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
-                        vBranchItem.SetValue(vType.ToString(), vDouble)
+                        vBranchItem.SetValue(vType.ToString().Substring(0, 1), vDouble)
                     ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         ' X2_DiameterAssocied, X2_DiameterAlternative
                         Dim v As String = vName.Substring(3)
@@ -461,7 +462,7 @@ Namespace Gravity.API.Parameter.Tools
 
                     If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
-                        vBranchItem.SetValue(vType.ToString(), vInt)
+                        vBranchItem.SetValue(vType.ToString().Substring(0, 1), vInt)
 
                     ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         Dim v As String = vName.Substring(3)
