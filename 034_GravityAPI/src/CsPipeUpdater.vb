@@ -47,7 +47,7 @@ Public Class CsPipeUpdater
 
         ' Lookup returns Nothing when the schema is not loaded. Most of the work below is then
         ' skipped.
-        m_PipeSchema = Schema.Lookup(New Guid("C27B7C3E-6B25-44BB-9C3D-841FCED87C01"))
+        m_PipeSchema = Schema.Lookup(New Guid("3768B191-8490-4ED0-BB6E-175DC6E4E68E"))
         m_ClampSchema = Schema.Lookup(New Guid("85779B6F-992E-4212-877A-E596EF5F3FD6"))
 
 

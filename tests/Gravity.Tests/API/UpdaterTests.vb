@@ -103,6 +103,34 @@ Public Class UpdaterTests
         duct.SetEntity(ent)
     End Sub
 
+    ''' <summary>The pipe's stored data: ends (0,0,0) and (10,0,0), its length, and the clamps it holds.</summary>
+    Private Shared Sub StorePipe(pipe As Element, ParamArray clampIds As ElementId())
+        Dim ent As New Entity(SchemaOf(Gravity.API.DataExtention.SchemaType.Pipe))
+        ent.Set(Of Double)("Length", 304.8, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("StartPoint", XYZ.Zero, UnitTypeId.Centimeters)
+        ent.Set(Of XYZ)("EndPoint", New XYZ(10, 0, 0), UnitTypeId.Centimeters)
+        ent.Set(Of IList(Of ElementId))("ClampIds", clampIds.ToList())
+        pipe.SetEntity(ent)
+    End Sub
+
+    <Fact>
+    Public Sub AMovedPipeTakesItsClampsAlong()
+        Dim s As New RevitScene()
+        s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        ' The pipe was stored from (0,0,0) to (10,0,0) and has been moved 2 ft along Y.
+        Dim pipe = s.AddPipe(New XYZ(0, 2, 0), New XYZ(10, 2, 0))
+        pipe.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        Dim clamp = AddClamp(s, New XYZ(3, 0, 0), pipe, 3.0)
+        StorePipe(pipe, clamp.Id)
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Modified.Add(pipe.Id)
+        data.Trigger(pipe.Id, Element.GetChangeTypeGeometry())
+        Call New CsPipeUpdater(App).Execute(data)
+
+        Assert.True(CType(clamp.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(3, 2, 0)))
+    End Sub
+
     <Fact>
     Public Sub AResizedDuctOnNoSystemSizesItsClampsPastOneSinceDeleted()
         Dim s As New RevitScene()
