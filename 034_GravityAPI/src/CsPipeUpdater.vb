@@ -617,6 +617,7 @@ Public Class CsPipeUpdater
     Private Sub AddedPipe(ByVal ePipe As Pipe)
         Try
             If m_PipeSchema Is Nothing = False Then
+                m_PipeEntity = ePipe.GetEntity(m_PipeSchema)
                 If (Not m_PipeEntity.Schema Is Nothing) Then
                     ePipe.DeleteEntity(m_PipeSchema)
                 End If

@@ -132,6 +132,19 @@ Public Class UpdaterTests
     End Sub
 
     <Fact>
+    Public Sub ACopiedPipeDropsTheDataItCopied()
+        Dim s As New RevitScene()
+        Dim copy = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
+        StorePipe(copy)
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Added.Add(copy.Id)
+        Call New CsPipeUpdater(App).Execute(data)
+
+        Assert.False(copy.GetEntity(SchemaOf(Gravity.API.DataExtention.SchemaType.Pipe)).IsValid())
+    End Sub
+
+    <Fact>
     Public Sub AResizedDuctOnNoSystemSizesItsClampsPastOneSinceDeleted()
         Dim s As New RevitScene()
         s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
