@@ -155,11 +155,6 @@ Public Class CsClampUpdater : Implements IUpdater
                                 ptSart = cCurve.GetEndPoint(0)
                                 ptEnd = cCurve.GetEndPoint(1)
 
-                                ' The move below uses this straight-line distance from the curve
-                                ' start, not the offset read above. Example: start (0,0,0) and
-                                ' clamp at (3,4,0) give 5.
-                                ptInsertDbl = cCurve.GetEndPoint(0).DistanceTo(ptInsert)
-
                                 Dim Result As IntersectionResult = Line1.Project(TryCast(eClamp.Location, LocationPoint).Point)
                             Case TypeOf eParent Is Mechanical.Duct
                                 Dim cCurve As Curve = eDuct.GetCurve()
@@ -167,8 +162,6 @@ Public Class CsClampUpdater : Implements IUpdater
 
                                 ptSart = cCurve.GetEndPoint(0)
                                 ptEnd = cCurve.GetEndPoint(1)
-
-                                ptInsertDbl = cCurve.GetEndPoint(0).DistanceTo(ptInsert)
 
                                 Dim Result As IntersectionResult = Line1.Project(TryCast(eClamp.Location, LocationPoint).Point)
                         End Select

@@ -49,20 +49,20 @@ Public Class UpdaterTests
         Return clamp
     End Function
 
-    <Fact>
-    Public Sub AClampChangingTypeGoesBackOntoItsPipeAndTakesItsInnerDiameter()
+    <Theory, InlineData(5.0), InlineData(2.0)>
+    Public Sub AClampChangingTypeGoesBackOntoItsPipeAndTakesItsInnerDiameter(storedFromStart As Double)
         Dim s As New RevitScene()
         Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
         pipe.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.RBS_PIPE_INNER_DIAM_PARAM, 0.3))
-        ' The new type left the clamp 4 ft off the pipe, 5 ft from its start.
-        Dim clamp = AddClamp(s, New XYZ(3, 4, 0), pipe, 5.0)
+        ' The new type left the clamp 4 ft off the pipe, 5 ft from its start; it goes back to its stored distance.
+        Dim clamp = AddClamp(s, New XYZ(3, 4, 0), pipe, storedFromStart)
 
         Dim data As New UpdaterData(s.Doc)
         data.Modified.Add(clamp.Id)
         data.Trigger(clamp.Id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.ELEM_FAMILY_AND_TYPE_PARAM)))
         Call New CsClampUpdater(App).Execute(data)
 
-        Assert.True(CType(clamp.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(5, 0, 0)))
+        Assert.True(CType(clamp.Location, LocationPoint).Point.IsAlmostEqualTo(New XYZ(storedFromStart, 0, 0)))
         Assert.Equal(0.3, clamp.LookupParameter("d").AsDouble(), 9)
     End Sub
 
