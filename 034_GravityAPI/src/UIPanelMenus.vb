@@ -99,13 +99,13 @@ Public Class UIPanelMenus
                 Call DockablePane.PaneExists(dpIdProperties)
 
                 If (DockablePane.PaneExists(dpIdProperties) = False) Then
-                    If DockablePane.PaneIsRegistered(dpIdProperties) Then
+                    If Not DockablePane.PaneIsRegistered(dpIdProperties) Then
                         Dim dockState As New DockablePaneState
 
                         ' Provide the initial position for this Dockable Pane.
                         dockState.DockPosition = DockPosition.Right
 
-                        Call UicApp.RegisterDockablePane(dpIdProperties, "Gravity Propriétés", New DockPageProperties(), dockState)
+                        Call UicApp.RegisterDockablePane(dpIdProperties, "Gravity Propriétés", DckPageProperties, dockState)
                     End If
                 Else
                     ' When the pane exists, the handle comes from UicApp rather than the cache, so
