@@ -366,7 +366,7 @@ Public Class CsPipeUpdater
                     For Each id As ElementId In clampIds
                         If id <> ElementId.InvalidElementId Then
                             Dim fi As FamilyInstance = m_Doc.GetElement(id)
-                            If Not fi.LookupParameter("d") Is Nothing Then
+                            If Not fi Is Nothing AndAlso Not fi.LookupParameter("d") Is Nothing AndAlso Not fi.LookupParameter("d").IsReadOnly Then
                                 fi.LookupParameter("d").Set(ePipe.Diameter)
                             End If
                         End If
@@ -440,9 +440,10 @@ Public Class CsPipeUpdater
                 For Each id As ElementId In clampIds
                     If id <> ElementId.InvalidElementId Then
                         Dim Cps As FamilyInstance = m_Doc.GetElement(id)
+                        If Cps Is Nothing Then Continue For
                         For Each p As Autodesk.Revit.DB.Parameter In Cps.Parameters
                             If p.Definition.Name = "Type System Dependency" Then
-                                p.Set(ePipe.MEPSystem.LookupParameter("Type").AsValueString)
+                                If ePipe.MEPSystem IsNot Nothing Then p.Set(ePipe.MEPSystem.LookupParameter("Type").AsValueString)
                                 Exit For
                             End If
                         Next

@@ -164,6 +164,26 @@ Public Class UpdaterTests
     End Sub
 
     <Fact>
+    Public Sub AResizedPipeOnNoSystemSizesItsClampsPastOneSinceDeleted()
+        Dim s As New RevitScene()
+        s.Doc.AddElement(New View3D With {.ViewType = ViewType.ThreeD})
+        Dim pipe = s.AddPipe(XYZ.Zero, New XYZ(10, 0, 0))
+        pipe.AddParameter(New Autodesk.Revit.DB.Parameter(BuiltInParameter.CURVE_ELEM_LENGTH, 10.0))
+        pipe.MEPSystem = Nothing
+        Dim clamp = AddClamp(s, New XYZ(3, 0, 0), pipe, 3.0)
+        clamp.AddParameter(New Autodesk.Revit.DB.Parameter("Type System Dependency", "EU"))
+        StorePipe(pipe, New ElementId(999999L), clamp.Id)
+        pipe.Diameter = 0.5
+
+        Dim data As New UpdaterData(s.Doc)
+        data.Modified.Add(pipe.Id)
+        data.Trigger(pipe.Id, Element.GetChangeTypeParameter(New ElementId(BuiltInParameter.RBS_PIPE_DIAMETER_PARAM)))
+        Call New CsPipeUpdater(App).Execute(data)
+
+        Assert.Equal(0.5, clamp.LookupParameter("d").AsDouble(), 9)
+    End Sub
+
+    <Fact>
     Public Sub ACopiedDuctDropsTheDataItCopied()
         Dim s As New RevitScene()
         Dim original = AddDuct(s)
