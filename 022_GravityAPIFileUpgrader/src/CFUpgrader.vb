@@ -783,7 +783,7 @@ Public Class CFUpgrader
                         Status.Text = ListViewLog.CheckedItems.Count.ToString & " Fichiers seront mis à niveau..."
                 End Select
 
-                BtnUpgradeFiles.Enabled = ListViewLog.CheckedItems.Count > 0
+                BtnUpgradeFiles.Enabled = BtnUpgradeFiles.Enabled And ListViewLog.CheckedItems.Count > 0
                 ToolTip1.SetToolTip(BtnUpgradeFiles, "Mettre à niveau les fichiers sélectionnés...")
 
             Case False
@@ -795,7 +795,7 @@ Public Class CFUpgrader
                     Case m_cfiles.Count > 1
                         Status.Text = m_cfiles.Count.ToString & " Fichiers seront mis à niveau..."
                 End Select
-                BtnUpgradeFiles.Enabled = m_cfiles.Count > 0
+                BtnUpgradeFiles.Enabled = BtnUpgradeFiles.Enabled And m_cfiles.Count > 0
                 ToolTip1.SetToolTip(BtnUpgradeFiles, "Mettre à niveau les fichiers de la liste...")
 
         End Select
