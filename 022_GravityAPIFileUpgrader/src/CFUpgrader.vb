@@ -415,6 +415,7 @@ Public Class CFUpgrader
             SetValues()
 
             m_IsListUpgraded = False
+            m_cfiles.Clear()
             SettingListView(m_IsListUpgraded, True)
             SetEnabled()
             m_OpenFile = False
@@ -639,6 +640,7 @@ Public Class CFUpgrader
                 SetValues()
 
                 m_IsListUpgraded = False
+                m_cfiles.Clear()
                 SettingListView(m_IsListUpgraded, True)
                 SetEnabled()
                 m_OpenFile = False

@@ -107,5 +107,34 @@ Namespace Upgrader
             End Try
         End Sub
 
+        <Fact>
+        Public Sub DropsTheFilesFoundWhenAnotherSourceFolderIsGiven()
+            Dim Version As String = "T" & Guid.NewGuid().ToString("N")
+            Dim Work = Path.Combine(Path.GetTempPath(), "F" & Guid.NewGuid().ToString("N"))
+            Dim Source = Path.Combine(Work, "In"), Other = Directory.CreateDirectory(Path.Combine(Work, "Other")).FullName
+            UpgradeServiceTests.MakeRevitFile(Path.Combine(Source, "A.rfa"), "2019")
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathSourceFiles", Source)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathCibleFiles", Path.Combine(Work, "Out"))
+            Dim App As New Autodesk.Revit.ApplicationServices.Application With {.VersionNumber = "2024"}
+            Try
+                Using Form As New CFUpgrader(New ExternalCommandData(New UIApplication(App)), Version, IntPtr.Zero)
+                    Form.Show()
+                    CType(Form.Controls.Find("BtnRechercheFiles", True)(0), Button).PerformClick()
+                    ' The user types another source folder and goes to Upgrade without searching again.
+                    Dim Combo = Form.Controls.Find("CbSourcePath", True)(0)
+                    Dim Upgrade = CType(Form.Controls.Find("BtnUpgradeFiles", True)(0), Button)
+                    Combo.Focus()
+                    Combo.Text = Other
+                    Upgrade.Focus()
+                    Assert.False(Upgrade.Enabled)
+                    Upgrade.PerformClick()
+                End Using
+                Assert.Equal("2019", New Gravity.Win.OleStorage.StructuredStorage.Storage(Path.Combine(Source, "A.rfa")).BasicInfo.Format)
+            Finally
+                Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & Version, False)
+                Directory.Delete(Work, True)
+            End Try
+        End Sub
+
     End Class
 End Namespace
