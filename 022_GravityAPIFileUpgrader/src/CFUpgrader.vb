@@ -816,6 +816,7 @@ Public Class CFUpgrader
     Private Sub Upgrade()
 
         m_UpgradeProcess = True
+        m_Cancelled = False
         BtnUpgradeFiles.Enabled = False
 
         ' The target folder has to exist before the log file is created in it.

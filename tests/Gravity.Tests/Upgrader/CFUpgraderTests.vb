@@ -136,5 +136,37 @@ Namespace Upgrader
             End Try
         End Sub
 
+        <Fact>
+        Public Sub UpgradesAgainAfterACancelledRun()
+            Dim Version As String = "T" & Guid.NewGuid().ToString("N")
+            Dim Work = Path.Combine(Path.GetTempPath(), "F" & Guid.NewGuid().ToString("N"))
+            Dim Source = Path.Combine(Work, "In"), Target = Path.Combine(Work, "Out")
+            UpgradeServiceTests.MakeRevitFile(Path.Combine(Source, "A.rfa"), "2019")
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathSourceFiles", Source)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathCibleFiles", Target)
+            Dim App As New Autodesk.Revit.ApplicationServices.Application With {.VersionNumber = "2024"}
+            Try
+                Using Form As New CFUpgrader(New ExternalCommandData(New UIApplication(App)), Version, IntPtr.Zero)
+                    Form.Show()
+                    Dim Search = CType(Form.Controls.Find("BtnRechercheFiles", True)(0), Button)
+                    Dim Upgrade = CType(Form.Controls.Find("BtnUpgradeFiles", True)(0), Button)
+                    Dim Status = CType(Form.Controls.Find("StatusStrip", True)(0), StatusStrip).Items("Status")
+                    ' The user clicks Annuler as the first file comes up, then searches and upgrades again.
+                    Dim Cancel As EventHandler = Sub() If Status.Text.StartsWith("Traitement") Then CType(Form.Controls.Find("BtnCancel", True)(0), Button).PerformClick()
+                    Search.PerformClick()
+                    AddHandler Status.TextChanged, Cancel
+                    Upgrade.PerformClick()
+                    RemoveHandler Status.TextChanged, Cancel
+                    Assert.False(File.Exists(Path.Combine(Target, "A.rfa")))
+                    Search.PerformClick()
+                    Upgrade.PerformClick()
+                End Using
+                Assert.Equal("2024", New Gravity.Win.OleStorage.StructuredStorage.Storage(Path.Combine(Target, "A.rfa")).BasicInfo.Format)
+            Finally
+                Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & Version, False)
+                Directory.Delete(Work, True)
+            End Try
+        End Sub
+
     End Class
 End Namespace
