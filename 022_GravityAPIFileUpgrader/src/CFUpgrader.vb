@@ -460,8 +460,7 @@ Public Class CFUpgrader
 
         Upgrade()
 
-        ' m_UpgradeError is reset only in the constructor, so this count covers every run made by
-        ' this dialog instance.
+        ' Upgrade resets m_UpgradeError, so this count covers this run only, as its log does.
         If m_UpgradeError = 0 Then
             Status.Text = "Mise à niveau terminé..."
 
@@ -817,6 +816,7 @@ Public Class CFUpgrader
 
         m_UpgradeProcess = True
         m_Cancelled = False
+        m_UpgradeError = 0
         BtnUpgradeFiles.Enabled = False
 
         ' The target folder has to exist before the log file is created in it.

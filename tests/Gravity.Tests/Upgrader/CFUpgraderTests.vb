@@ -168,5 +168,42 @@ Namespace Upgrader
             End Try
         End Sub
 
+
+        <Fact>
+        Public Sub ReportsNoErrorForACleanRunThatFollowsAFailedOne()
+            Dim Version As String = "T" & Guid.NewGuid().ToString("N")
+            Dim Work = Path.Combine(Path.GetTempPath(), "F" & Guid.NewGuid().ToString("N"))
+            Dim Source = Directory.CreateDirectory(Path.Combine(Work, "In")).FullName
+            File.WriteAllText(Path.Combine(Source, "Bad.rfa"), "no Revit file")
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathSourceFiles", Source)
+            CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, Version, "FILEUPGRADER", "PathCibleFiles", Path.Combine(Work, "Out"))
+            Dim App As New Autodesk.Revit.ApplicationServices.Application With {.VersionNumber = "2024"}
+            ' The user answers No when asked to open the log.
+            Dim Answer As New Timer With {.Interval = 200}
+            AddHandler Answer.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(f) TypeOf f IsNot CFUpgrader).ToList().ForEach(Sub(f) f.Close())
+            Try
+                Using Form As New CFUpgrader(New ExternalCommandData(New UIApplication(App)), Version, IntPtr.Zero)
+                    Form.Show()
+                    Answer.Start()
+                    Dim Search = CType(Form.Controls.Find("BtnRechercheFiles", True)(0), Button)
+                    Dim Upgrade = CType(Form.Controls.Find("BtnUpgradeFiles", True)(0), Button)
+                    Dim Status = CType(Form.Controls.Find("StatusStrip", True)(0), StatusStrip).Items("Status")
+                    Search.PerformClick()
+                    Upgrade.PerformClick()
+                    Assert.Equal("Mise à niveau terminé... Avec 1 Erreur(s) ", Status.Text)
+                    ' The bad file is replaced by a good one: the next run has no error.
+                    File.Delete(Path.Combine(Source, "Bad.rfa"))
+                    UpgradeServiceTests.MakeRevitFile(Path.Combine(Source, "A.rfa"), "2019")
+                    Search.PerformClick()
+                    Upgrade.PerformClick()
+                    Assert.Equal("Mise à niveau terminé...", Status.Text)
+                End Using
+            Finally
+                Answer.Dispose()
+                Registry.CurrentUser.DeleteSubKeyTree(CsRegistre.REG_KEY_GRAVITY_KEYNAME & Version, False)
+                Directory.Delete(Work, True)
+            End Try
+        End Sub
+
     End Class
 End Namespace
