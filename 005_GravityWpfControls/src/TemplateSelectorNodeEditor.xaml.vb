@@ -15,8 +15,8 @@ Public Class TemplateSelectorNodeEditor
         ' This call is required by the designer.
         InitializeComponent()
 
-        ' on précise que l'élement est son propre Datacontext
-        Me.DataContext = Me
+        ' le contenu a le contrôle pour Datacontext; le contrôle garde celui de son parent
+        DirectCast(Me.Content, FrameworkElement).DataContext = Me
 
         Dim _contentControl As ContentControl = Me.Content
 
