@@ -435,6 +435,9 @@ Namespace Gravity.API.Parameter.Tools
                 End If
             End If
 
+            ' The branch properties are named by the type's letter: X2_Diameter goes to X_Diameter.
+            Dim vLetter As String = vType.ToString().Substring(0, 1)
+
             Select Case param.StorageType
 
                 Case StorageType.Double
@@ -444,13 +447,13 @@ Namespace Gravity.API.Parameter.Tools
                     ' branch property X or K.
                     If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
-                        vBranchItem.SetValue(vType.ToString().Substring(0, 1), vDouble)
+                        vBranchItem.SetValue(vLetter, vDouble)
                     ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         ' X2_DiameterAssocied, X2_DiameterAlternative
                         Dim v As String = vName.Substring(3)
                         ' For "X2_Diameter" with type X2, Substring(3) gives "Diameter" and the
                         ' key becomes the branch property "X_Diameter".
-                        Dim Key = vType.ToString().Substring(0, 1) & "_" & v
+                        Dim Key = vLetter & "_" & v
                         vBranchItem.SetValue(Key, vDouble)
                     End If
 
@@ -462,11 +465,11 @@ Namespace Gravity.API.Parameter.Tools
 
                     If vName.Length = 2 And vName = vType.ToString() Then
                         ' K1, K2, K3
-                        vBranchItem.SetValue(vType.ToString().Substring(0, 1), vInt)
+                        vBranchItem.SetValue(vLetter, vInt)
 
                     ElseIf vName.StartsWith(vType.ToString() & "_") Then
                         Dim v As String = vName.Substring(3)
-                        Dim Key = vType.ToString().Substring(0, 1) & "_" & v
+                        Dim Key = vLetter & "_" & v
 
                         vBranchItem.SetValue(Key, vInt)
                     End If
@@ -490,9 +493,9 @@ Namespace Gravity.API.Parameter.Tools
                                 Dim v As String = vName.Substring(3)
                                 Dim Key As String = String.Empty
 
-                                Key = vType.ToString().Substring(0, 1) & "_" & v
+                                Key = vLetter & "_" & v
                                 vBranchItem.SetValue(Key, vDouble)
-                                Key = vType.ToString().Substring(0, 1) & "_" & v & "Associed"
+                                Key = vLetter & "_" & v & "Associed"
                                 vBranchItem.SetValue(Key, vDiamValue)
 
                             Else
@@ -503,9 +506,9 @@ Namespace Gravity.API.Parameter.Tools
                                     Dim v As String = vName.Substring(3)
                                     Dim Key As String = String.Empty
 
-                                    Key = vType.ToString().Substring(0, 1) & "_" & v
+                                    Key = vLetter & "_" & v
                                     vBranchItem.SetValue(Key, vDouble)
-                                    Key = vType.ToString().Substring(0, 1) & "_" & v & "Associed"
+                                    Key = vLetter & "_" & v & "Associed"
                                     vBranchItem.SetValue(Key, vDiamValue)
                                 End If
 
