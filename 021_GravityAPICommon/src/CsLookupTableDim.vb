@@ -368,14 +368,14 @@ Public Class CsLookupTableDim
 
 	''' <summary>
 	''' Keeps only Length columns accepted by GetIsColonneDiameter, typed Double, in size-table
-	''' order. FamilySizeTable must not be Nothing. With AddEmptyRow, row 0 is an all-zero
-	''' placeholder so list index 0 can stand for -Aucun-.
+	''' order. A Nothing table yields no columns and no rows of values. With AddEmptyRow, row 0 is
+	''' an all-zero placeholder so list index 0 can stand for -Aucun-.
 	''' </summary>
 	Public Function SetToDataTableDiameters(FamilySizeTable As FamilySizeTable) As DataTable
 		Dim _dat As New DataTable
 		Dim _datNewRow As DataRow
 
-		If FamilySizeTable.NumberOfColumns > 0 Then
+		If FamilySizeTable IsNot Nothing AndAlso FamilySizeTable.NumberOfColumns > 0 Then
 			For i = 0 To FamilySizeTable.NumberOfColumns - 1
 				Dim clm As FamilySizeTableColumn = FamilySizeTable.GetColumnHeader(i)
 				Dim NameColoumn As String = clm.Name
@@ -400,7 +400,7 @@ Public Class CsLookupTableDim
 		End If
 
 
-		If FamilySizeTable.NumberOfRows > 0 Then
+		If FamilySizeTable IsNot Nothing AndAlso FamilySizeTable.NumberOfRows > 0 Then
 			For row = 0 To FamilySizeTable.NumberOfRows - 1
 				_datNewRow = _dat.NewRow()
 

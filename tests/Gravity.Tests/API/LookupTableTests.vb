@@ -1,0 +1,54 @@
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.UI
+Imports Gravity.API
+Imports Gravity.API.Common
+Imports Gravity.WIN.Common.RegistreUtils
+
+''' <summary>CmdListLookupTable and the size table reader it shares with the properties pane (CsLookupTableDim).</summary>
+Public Class LookupTableTests
+    Implements IDisposable
+
+    ' The reader looks for the gas-thread table in the families folder that the installer records
+    ' for the add-in version (Addins.ini beside the tests says 2025); else it asks for the folder.
+    Private ReadOnly OldFamiliesFolder As String = CsRegistre.GetRegSZ(RegRootKey.HKEY_CURRENT_USER, "2025", "FAMILIES", "GravityFamilyBasePath", String.Empty, False)
+
+    Public Sub New()
+        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, "2025", "FAMILIES", "GravityFamilyBasePath", Path.GetTempPath())
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, "2025", "FAMILIES", "GravityFamilyBasePath", OldFamiliesFolder)
+    End Sub
+
+    ''' <summary>A fitting whose Table_Dim names a table; the family holds the given tables.</summary>
+    Private Shared Function AddTableFitting(s As RevitScene, ParamArray tables As KeyValuePair(Of String, FamilySizeTable)()) As FamilyInstance
+        Dim family = s.Doc.AddElement(New Family With {.Name = "Coude"})
+        Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = "PEHD", .Family = family})
+        Dim fitting = s.AddFitting(XYZ.Zero, New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0, 0.2, 0), XYZ.BasisY)
+        fitting.Symbol = symbol
+        fitting.TypeId = symbol.Id
+        fitting.AddParameter(New Autodesk.Revit.DB.Parameter("Table_Dim", "Coudes"))
+        If tables.Length > 0 Then
+            Dim manager As New FamilySizeTableManager()
+            For Each t In tables
+                manager.Tables.Add(t.Key, t.Value)
+            Next
+            FamilySizeTableManager.Managers(family.Id) = manager
+        End If
+        Return fitting
+    End Function
+
+    <Fact>
+    Public Sub ListingCancelsForAFittingWhoseFamilyHasNoTableOfTheGivenName()
+        Dim s As New RevitScene()
+        Dim fitting = AddTableFitting(s)
+        s.Pick(fitting, XYZ.Zero)
+        Assert.Equal(Result.Cancelled, s.Run(New CmdListLookupTable()))
+        Dim other = AddTableFitting(s, New KeyValuePair(Of String, FamilySizeTable)("Autre", New FamilySizeTable()))
+        Dim lookup As New CsLookupTableDim(other, True)
+        Assert.True(lookup.TableDimExist)
+        Assert.Null(lookup.FamilySizeTable)
+        Assert.Equal({"-Aucun-"}, lookup.ListDiameters)
+    End Sub
+
+End Class
