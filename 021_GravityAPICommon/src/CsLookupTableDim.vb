@@ -352,6 +352,12 @@ Public Class CsLookupTableDim
 											_datNewRow(column) = dblTypeValue
 										End If
 
+									Case Type.GetType("System.Decimal")
+										Dim decTypeValue As Decimal
+										If Decimal.TryParse(StrValue, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, decTypeValue) Then
+											_datNewRow(column) = decTypeValue
+										End If
+
 								End Select
 
 						End Select

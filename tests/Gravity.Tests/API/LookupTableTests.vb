@@ -51,4 +51,17 @@ Public Class LookupTableTests
         Assert.Equal({"-Aucun-"}, lookup.ListDiameters)
     End Sub
 
+    <Fact>
+    Public Sub ANumberColumnOtherThanTheTypeColumnsKeepsItsValues()
+        Dim s As New RevitScene()
+        Dim table As New FamilySizeTable()
+        table.Columns.Add(New FamilySizeTableColumn("Article", New ForgeTypeId(), New ForgeTypeId()))
+        table.Columns.Add(New FamilySizeTableColumn("d", SpecTypeId.Length, UnitTypeId.Millimeters))
+        table.Columns.Add(New FamilySizeTableColumn("Ep", SpecTypeId.Number, New ForgeTypeId()))
+        table.Rows.Add({"A20", "20", "2.5"})
+        Dim lookup As New CsLookupTableDim(AddTableFitting(s, New KeyValuePair(Of String, FamilySizeTable)("Coudes", table)), False)
+        Assert.Equal(2.5D, lookup.TableDim.Rows(0)("Ep"))
+        Assert.Equal(20.0, lookup.TableDim.Rows(0)("d"))
+    End Sub
+
 End Class
