@@ -145,8 +145,8 @@ namespace Autodesk.Revit.DB
 
     public partial class FamilyManager
     {
-        private readonly FamilyType _currentType = new FamilyType();
-        public FamilyType CurrentType => _currentType;
+        /// <summary>The type the values are read from and set on; null when the family has no type.</summary>
+        public FamilyType CurrentType { get; set; } = new FamilyType();
 
         public FamilyParameter get_Parameter(string name) => Parameters.Cast<FamilyParameter>().FirstOrDefault(p => p.Definition.Name == name);
         public FamilyParameter Parameter(string name) => get_Parameter(name);
@@ -183,10 +183,10 @@ namespace Autodesk.Revit.DB
             familyParameter.Formula = formula;
         }
         public void SetDescription(FamilyParameter familyParameter, string description) => familyParameter.Description = description;
-        public void Set(FamilyParameter familyParameter, double value) => _currentType.Values[familyParameter] = value;
-        public void Set(FamilyParameter familyParameter, int value) => _currentType.Values[familyParameter] = value;
-        public void Set(FamilyParameter familyParameter, string value) => _currentType.Values[familyParameter] = value;
-        public void Set(FamilyParameter familyParameter, ElementId value) => _currentType.Values[familyParameter] = value;
+        public void Set(FamilyParameter familyParameter, double value) => CurrentType.Values[familyParameter] = value;
+        public void Set(FamilyParameter familyParameter, int value) => CurrentType.Values[familyParameter] = value;
+        public void Set(FamilyParameter familyParameter, string value) => CurrentType.Values[familyParameter] = value;
+        public void Set(FamilyParameter familyParameter, ElementId value) => CurrentType.Values[familyParameter] = value;
     }
 
     /// <summary>A connector placed in a family document.</summary>

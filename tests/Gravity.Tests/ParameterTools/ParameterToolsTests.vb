@@ -88,6 +88,15 @@ Namespace ParameterTools
         End Sub
 
         <Fact>
+        Public Sub ListingTheParametersOfAFamilyWithNoTypeSucceeds()
+            Dim doc = FamilyDocument()
+            ParameterUtils.AddFamilyParameter(doc, "DN", GroupTypeId.Graphics, SpecTypeId.Length, False)
+            doc.FamilyManager.CurrentType = Nothing
+            Dim Data As New Autodesk.Revit.UI.ExternalCommandData(New Autodesk.Revit.UI.UIApplication(doc.Application) With {.ActiveUIDocument = New Autodesk.Revit.UI.UIDocument(doc)})
+            Assert.Equal(Autodesk.Revit.UI.Result.Succeeded, New CmdListAllParameter().Execute(Data, String.Empty, New ElementSet()))
+        End Sub
+
+        <Fact>
         Public Sub XParameterAssignerListsTheRaccordConnectorsBesideADuctConnector()
             ' CmdXParameterAssigner first lists the "Raccord" connectors; a duct connector has no pipe diameter.
             Dim doc = FamilyDocument()

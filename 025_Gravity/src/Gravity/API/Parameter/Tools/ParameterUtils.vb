@@ -413,14 +413,14 @@ Namespace Gravity.API.Parameter.Tools
 
             Dim eFamilyParameter As FamilyParameter = eFamilyManager.Parameter(ParameterName)
 
-            If eFamilyParameter IsNot Nothing Then
+            If eFamilyParameter IsNot Nothing AndAlso eFamilyManager.CurrentType IsNot Nothing Then
 
                 Dim eParaleId As ElementId = eFamilyParameter.Id
                 Dim eParameterElement As ParameterElement = TryCast(doc.GetElement(eParaleId), ParameterElement)
 
                 ' Values come from the current family type. Doubles are in internal units, for
-                ' example feet for lengths. This overload needs CurrentType to be set. An unknown
-                ' name returns Nothing.
+                ' example feet for lengths. An unknown name, or a family with no type, returns
+                ' Nothing.
                 Select Case eFamilyParameter.StorageType
                     Case StorageType.[Double]
                         eParalueObj = eFamilyManager.CurrentType.AsDouble(eFamilyParameter)
