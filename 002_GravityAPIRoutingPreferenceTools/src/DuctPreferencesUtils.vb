@@ -959,16 +959,16 @@ Public Class DuctPreferencesUtils
         Dim _System As String = String.Empty
         Dim _doc = uidoc.Document
 
-        ' Only piping system types are searched.
-        Dim filteredElements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(Plumbing.PipingSystemType)).ToElements()
+        ' Only duct system types are searched.
+        Dim filteredElements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(MechanicalSystemType)).ToElements()
 
         For Each Element In filteredElements
-            ' OfClass returns only PipingSystemType elements, so this implicit cast succeeds.
-            Dim ds As Plumbing.PipingSystemType = Element
+            ' OfClass returns only MechanicalSystemType elements, so this implicit cast succeeds.
+            Dim ds As MechanicalSystemType = Element
 
-            ' Only DomesticColdWater and Sanitary systems are matched; any other id gives an empty
+            ' Only SupplyAir and ReturnAir systems are matched; any other id gives an empty
             ' string.
-            If ds.SystemClassification = MEPSystemClassification.DomesticColdWater OrElse ds.SystemClassification = MEPSystemClassification.Sanitary Then
+            If ds.SystemClassification = MEPSystemClassification.SupplyAir OrElse ds.SystemClassification = MEPSystemClassification.ReturnAir Then
                 If Id = ds.Id Then
                     _System = ds.Name
                     Exit For
@@ -984,12 +984,12 @@ Public Class DuctPreferencesUtils
         Dim _System As ElementId = ElementId.InvalidElementId
         Dim _doc = uidoc.Document
 
-        Dim filteredElements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(Plumbing.PipingSystemType)).ToElements()
+        Dim filteredElements As IList(Of Element) = New FilteredElementCollector(_doc).OfClass(GetType(MechanicalSystemType)).ToElements()
 
         For Each Element In filteredElements
-            Dim ds As Plumbing.PipingSystemType = Element
+            Dim ds As MechanicalSystemType = Element
 
-            If ds.SystemClassification = MEPSystemClassification.DomesticColdWater OrElse ds.SystemClassification = MEPSystemClassification.Sanitary Then
+            If ds.SystemClassification = MEPSystemClassification.SupplyAir OrElse ds.SystemClassification = MEPSystemClassification.ReturnAir Then
                 ' Case-insensitive under Option Compare Text. The first match in collector order
                 ' wins, and InvalidElementId is returned when none matches.
                 If SystemName = ds.Name Then
