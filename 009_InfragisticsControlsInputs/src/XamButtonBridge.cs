@@ -236,10 +236,12 @@ namespace Infragistics.Controls.Inputs
                     {
                         var ii = (Infragistics.FontInfo)value;
                         var ctl = (XamButton)target;
-                        // FontFamily is always assigned, even when it is null. Each other font
-                        // part is applied only when it has a value, so missing parts keep what the
-                        // control already has.
-                        ctl.FontFamily = ii.FontFamily;
+                        // Each font part, the family included, is applied only when it has a
+                        // value, so missing parts keep what the control already has.
+                        if (ii.FontFamily != null)
+                        {
+                            ctl.FontFamily = ii.FontFamily;
+                        }
                         if (ii.FontSize != null)
                         {
                             ctl.FontSize = ii.FontSize.Value;

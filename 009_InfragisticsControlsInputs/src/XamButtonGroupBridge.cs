@@ -184,8 +184,11 @@ namespace Infragistics.Controls.Inputs
                     {
                         var ii = (Infragistics.FontInfo)value;
                         var ctl = (XamButtonGroup)target;
-                        // FontFamily is always assigned, and each other part only when present.
-                        ctl.FontFamily = ii.FontFamily;
+                        // Each font part, the family included, is assigned only when present.
+                        if (ii.FontFamily != null)
+                        {
+                            ctl.FontFamily = ii.FontFamily;
+                        }
                         if (ii.FontSize != null)
                         {
                             ctl.FontSize = ii.FontSize.Value;

@@ -302,13 +302,13 @@ namespace Infragistics.Controls.Inputs
                 case NativeUIBuiltInProperties.CornerRadius:
                     ((XamButton)target).CornerRadius = (CornerRadius)value;
                     break;
-                // FontInfo is applied piecewise. FontFamily is always assigned, even when null,
-                // while the other members are applied only when present, so missing ones keep
-                // their current values.
+                // FontInfo is applied piecewise. Each member, the family included, is applied
+                // only when present, so missing ones keep their current values.
                 case NativeUIBuiltInProperties.FontInfo:
                     var fontInfo = (FontInfo)value;
                     var xamButtonDM = (XamButton)target;
-                    ((XamButton)target).FontFamily = fontInfo.FontFamily;
+                    if (fontInfo.FontFamily != null)
+                        ((XamButton)target).FontFamily = fontInfo.FontFamily;
                     if (fontInfo.FontSize != null)
                         ((XamButton)target).FontSize = (double)fontInfo.FontSize;
                     if (fontInfo.FontStretch != null)

@@ -210,7 +210,8 @@ namespace Infragistics.Controls.Inputs
                 case NativeUIBuiltInProperties.FontInfo:
                     var fontInfo = (FontInfo)value;
                     var xamButtonGroupDM = (XamButtonGroup)target;
-                    ((XamButtonGroup)target).FontFamily = fontInfo.FontFamily;
+                    if (fontInfo.FontFamily != null)
+                        ((XamButtonGroup)target).FontFamily = fontInfo.FontFamily;
                     if (fontInfo.FontSize != null)
                         ((XamButtonGroup)target).FontSize = (double)fontInfo.FontSize;
                     if (fontInfo.FontStretch != null)

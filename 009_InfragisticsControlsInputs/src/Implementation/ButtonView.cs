@@ -479,8 +479,11 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (fontInfo != null)
             {
-                _actualNativeButton.FontFamily = fontInfo.FontFamily;
-                _containerLabel.FontFamily = fontInfo.FontFamily;
+                if (fontInfo.FontFamily != null)
+                {
+                    _actualNativeButton.FontFamily = fontInfo.FontFamily;
+                    _containerLabel.FontFamily = fontInfo.FontFamily;
+                }
 
                 if (fontInfo.FontSize.HasValue)
                 {

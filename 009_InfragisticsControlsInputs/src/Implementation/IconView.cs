@@ -621,14 +621,17 @@ namespace Infragistics.Controls.Inputs.Implementation
 
 
         /// <summary>
-        /// A null fontInfo leaves the current text style unchanged. The optional parts are applied
-        /// only when they have a value, and the family is always assigned.
+        /// A null fontInfo leaves the current text style unchanged. The optional parts, the family
+        /// included, are applied only when they have a value.
         /// </summary>
         public void UpdateTextStyle(FontInfo fontInfo)
         {
             if (fontInfo != null)
             {
-                this._content.FontFamily = fontInfo.FontFamily;
+                if (fontInfo.FontFamily != null)
+                {
+                    this._content.FontFamily = fontInfo.FontFamily;
+                }
 
                 if (fontInfo.FontSize.HasValue)
                 {

@@ -220,7 +220,10 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (fontInfo != null)
             {
-                this._nativeLabel.FontFamily = fontInfo.FontFamily;
+                if (fontInfo.FontFamily != null)
+                {
+                    this._nativeLabel.FontFamily = fontInfo.FontFamily;
+                }
 
                 if (fontInfo.FontSize.HasValue)
                 {

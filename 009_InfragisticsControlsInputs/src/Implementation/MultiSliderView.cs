@@ -355,10 +355,10 @@ namespace Infragistics.Controls.Inputs.Implementation
             if (calloutText.Text != text)
                 calloutText.Text = text;
             // The font is applied to each callout text block when it differs from the block's
-            // current settings. A null FontSize keeps the existing size.
+            // current settings. A null FontFamily or FontSize keeps the existing one.
             if (_currentCalloutFontInfo != fontInfo)
                 _currentCalloutFontInfo = fontInfo;
-            if (calloutText.FontFamily != fontInfo.FontFamily)
+            if (fontInfo.FontFamily != null && calloutText.FontFamily != fontInfo.FontFamily)
                 calloutText.FontFamily = fontInfo.FontFamily;
             if (fontInfo.FontSize.HasValue && calloutText.FontSize != fontInfo.FontSize.Value)
                 calloutText.FontSize = fontInfo.FontSize.Value;

@@ -424,8 +424,11 @@ namespace Infragistics.Controls.Inputs.Implementation
         {
             if (fontInfo == null)
                 return;
-            this._actualNativeButton.FontFamily = fontInfo.FontFamily;
-            this._containerLabel.FontFamily = fontInfo.FontFamily;
+            if (fontInfo.FontFamily != null)
+            {
+                this._actualNativeButton.FontFamily = fontInfo.FontFamily;
+                this._containerLabel.FontFamily = fontInfo.FontFamily;
+            }
             if (fontInfo.FontSize.HasValue)
             {
                 this._actualNativeButton.FontSize = (double)fontInfo.FontSize.Value;

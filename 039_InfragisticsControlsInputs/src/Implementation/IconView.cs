@@ -619,14 +619,17 @@ namespace Infragistics.Controls.Inputs.Implementation
         }        
 
         /// <summary>
-        /// FontFamily is always copied when font info is given. The other font settings are copied
-        /// only when they have a value, so unset parts keep their current value.
+        /// Each font setting, FontFamily included, is copied only when it has a value, so unset
+        /// parts keep their current value.
         /// </summary>
         public void UpdateTextStyle(Infragistics.FontInfo fontInfo)
         {
             if(fontInfo != null)
             {
-                _content.FontFamily = fontInfo.FontFamily;
+                if(fontInfo.FontFamily != null)
+                {
+                    _content.FontFamily = fontInfo.FontFamily;
+                }
                 if(fontInfo.FontSize != null)
                 {
                     _content.FontSize = fontInfo.FontSize.Value;
