@@ -550,15 +550,15 @@ namespace Infragistics.Controls.Inputs.Implementation
         public void UpdateViewbox()
         {
            
-            // Uses 24 by 24 as the default size for path-based icons.
-            this.UpdateViewboxInternal(24, 24);
+            // Path-based icons and templates take the model's viewbox, which defaults to 24 by 24.
+            this.UpdateViewboxInternal(this.Model.ActualViewBoxWidth, this.Model.ActualViewBoxHeight);
         }
 
         /// <summary>
-        /// Sizes the canvas to the viewbox and shifts it by the negated origin, so the viewbox's
-        /// top-left corner sits at the canvas origin. The outer Viewbox then stretches that area to
-        /// fill the control. For example, a viewbox of 2,2,20,20 gives a 20 by 20 canvas moved by
-        /// -2,-2.
+        /// Sizes the canvas to the viewbox set on the model, else to the given size, and shifts it
+        /// by the negated origin, so the viewbox's top-left corner sits at the canvas origin. The
+        /// outer Viewbox then stretches that area to fill the control. For example, a viewbox of
+        /// 2,2,20,20 gives a 20 by 20 canvas moved by -2,-2.
         /// </summary>
         private void UpdateViewboxInternal(double defaultWidth, double defaultHeight)
         {
@@ -566,8 +566,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             {
                 var viewBoxLeft = this.Model.ActualViewBoxLeft;
                 var viewBoxTop = this.Model.ActualViewBoxTop;
-                var viewBoxWidth = this.Model.ActualViewBoxWidth;
-                var viewBoxHeight = this.Model.ActualViewBoxHeight;
+                var viewBoxWidth = !double.IsNaN(this.Model.ViewBoxWidth) ? this.Model.ViewBoxWidth : defaultWidth;
+                var viewBoxHeight = !double.IsNaN(this.Model.ViewBoxHeight) ? this.Model.ViewBoxHeight : defaultHeight;
 
                 viewBoxLeft = -viewBoxLeft;
                 viewBoxTop = -viewBoxTop;

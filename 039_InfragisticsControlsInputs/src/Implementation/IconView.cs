@@ -547,13 +547,14 @@ namespace Infragistics.Controls.Inputs.Implementation
 
         public void UpdateViewbox()
         {
-            UpdateViewboxInternal(24, 24);
+            UpdateViewboxInternal(Model.ActualViewBoxWidth, Model.ActualViewBoxHeight);
         }
 
         /// <summary>
-        /// The canvas takes the model's viewbox size, and it is shifted by the negated origin so
-        /// the viewbox corner lands at 0,0. For example, left 4 and top 2 give a translation of
-        /// -4,-2. The Viewbox then stretches this area over the container.
+        /// The canvas takes the viewbox size set on the model, else the given size (an image's own
+        /// size, or the model's viewbox for paths and templates), and it is shifted by the negated
+        /// origin so the viewbox corner lands at 0,0. For example, left 4 and top 2 give a
+        /// translation of -4,-2. The Viewbox then stretches this area over the container.
         /// </summary>
         private void UpdateViewboxInternal(double defaultWidth, double defaultHeight)
         {
@@ -561,8 +562,8 @@ namespace Infragistics.Controls.Inputs.Implementation
             {
                 double left = Model.ActualViewBoxLeft;
                 double top = Model.ActualViewBoxTop;
-                double width = Model.ActualViewBoxWidth;
-                double height = Model.ActualViewBoxHeight;
+                double width = !double.IsNaN(Model.ViewBoxWidth) ? Model.ViewBoxWidth : defaultWidth;
+                double height = !double.IsNaN(Model.ViewBoxHeight) ? Model.ViewBoxHeight : defaultHeight;
 
                 // The origin is negated because the translation has to move content from the
                 // viewbox origin back to the canvas origin.
