@@ -18,21 +18,22 @@ Public Class LookupTableTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CsRegistre.SetRegSZ(RegRootKey.HKEY_CURRENT_USER, "2025", "FAMILIES", "GravityFamilyBasePath", OldFamiliesFolder)
+        ' Each test's document numbers its elements from the same start, so a family of another
+        ' test would find this test's tables.
+        FamilySizeTableManager.Managers.Clear()
     End Sub
 
-    ''' <summary>A fitting whose Table_Dim names a table; the family holds the given tables.</summary>
-    Private Shared Function AddTableFitting(s As RevitScene, ParamArray tables As KeyValuePair(Of String, FamilySizeTable)()) As FamilyInstance
+    ''' <summary>A fitting whose Table_Dim names the table Coudes; the family holds the given table, if any.</summary>
+    Private Shared Function AddTableFitting(s As RevitScene, Optional tableName As String = Nothing, Optional table As FamilySizeTable = Nothing) As FamilyInstance
         Dim family = s.Doc.AddElement(New Family With {.Name = "Coude"})
         Dim symbol = s.Doc.AddElement(New FamilySymbol With {.Name = "PEHD", .Family = family})
         Dim fitting = s.AddFitting(XYZ.Zero, New XYZ(-0.2, 0, 0), -XYZ.BasisX, New XYZ(0, 0.2, 0), XYZ.BasisY)
         fitting.Symbol = symbol
         fitting.TypeId = symbol.Id
         fitting.AddParameter(New Autodesk.Revit.DB.Parameter("Table_Dim", "Coudes"))
-        If tables.Length > 0 Then
+        If tableName IsNot Nothing Then
             Dim manager As New FamilySizeTableManager()
-            For Each t In tables
-                manager.Tables.Add(t.Key, t.Value)
-            Next
+            manager.Tables.Add(tableName, table)
             FamilySizeTableManager.Managers(family.Id) = manager
         End If
         Return fitting
@@ -44,7 +45,7 @@ Public Class LookupTableTests
         Dim fitting = AddTableFitting(s)
         s.Pick(fitting, XYZ.Zero)
         Assert.Equal(Result.Cancelled, s.Run(New CmdListLookupTable()))
-        Dim other = AddTableFitting(s, New KeyValuePair(Of String, FamilySizeTable)("Autre", New FamilySizeTable()))
+        Dim other = AddTableFitting(s, "Autre", New FamilySizeTable())
         Dim lookup As New CsLookupTableDim(other, True)
         Assert.True(lookup.TableDimExist)
         Assert.Null(lookup.FamilySizeTable)
@@ -59,7 +60,7 @@ Public Class LookupTableTests
         table.Columns.Add(New FamilySizeTableColumn("d", SpecTypeId.Length, UnitTypeId.Millimeters))
         table.Columns.Add(New FamilySizeTableColumn("Ep", SpecTypeId.Number, New ForgeTypeId()))
         table.Rows.Add({"A20", "20", "2.5"})
-        Dim lookup As New CsLookupTableDim(AddTableFitting(s, New KeyValuePair(Of String, FamilySizeTable)("Coudes", table)), False)
+        Dim lookup As New CsLookupTableDim(AddTableFitting(s, "Coudes", table), False)
         Assert.Equal(2.5D, lookup.TableDim.Rows(0)("Ep"))
         Assert.Equal(20.0, lookup.TableDim.Rows(0)("d"))
     End Sub
